@@ -1,0 +1,59 @@
+Partial Class frmChnlPowerMonitor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents bcolAntenna As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolStartFreq As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolStopFreq As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolRBW As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolVBW As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolRefLevel As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcoldBperDiv As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolPreamp As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolDisplayPoints As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolUpperLimit As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolLowerLimit As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolMarker1Freq As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolDeltaMarker1Freq As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolMarker1Power As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolDeltaMarker1Power As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolMarker2Freq As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolDeltaMarker2Freq As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolMarker2Power As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolDeltaMarker2Power As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolPassCount As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolPassRate As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolChannelPower As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents radioShowRSSI As System.Windows.Forms.RadioButton
+    Friend WithEvents radioShowSweep As System.Windows.Forms.RadioButton
+    Friend WithEvents radioShowTable As System.Windows.Forms.RadioButton
+    Friend WithEvents hscrollPvT As System.Windows.Forms.HScrollBar
+    Friend WithEvents pnlScrollBar As System.Windows.Forms.Panel
+    Friend WithEvents bttnScrollMax As System.Windows.Forms.Button
+    Friend WithEvents bttnPrint As System.Windows.Forms.Button
+    Friend WithEvents pnlExploteHead As System.Windows.Forms.Panel
+    Friend WithEvents chkExpandPlots As System.Windows.Forms.CheckBox
+    Friend WithEvents pctrExplodeImage2 As System.Windows.Forms.PictureBox
+    Friend WithEvents pctrExplodeImage3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents bcolTraceMode As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bcolTraceCount As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveConfigurationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuStripTraceView As System.Windows.Forms.MenuStrip
+    Friend WithEvents TraceDisplayOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MinHoldTraceDisplayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MaxHoldTraceDisplayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+    Public Event ExitVision As ExitVisionEventHandler
+End Class

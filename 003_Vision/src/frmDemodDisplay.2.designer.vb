@@ -1,0 +1,49 @@
+Partial Class frmDemodDisplay
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnlDemodDisplay As Panel
+    Friend WithEvents lblIPAddress As Label
+    Friend WithEvents txtIPAddress As TextBox
+    Friend WithEvents comboDisplayMode As ComboBox
+    Friend WithEvents chkConnect As CheckBox
+    Friend WithEvents radio5G As RadioButton
+    Friend WithEvents radioLTE As RadioButton
+    Friend WithEvents pnlButtonControl As Panel
+    Friend WithEvents pnlConnectionControl As Panel
+    Friend WithEvents updnTimeOut As NumericUpDown
+    Friend WithEvents Label1 As Label
+    Friend WithEvents freqVBW As FrequencyInput.UserControl1
+    Friend WithEvents freqRBW As FrequencyInput.UserControl1
+    Friend WithEvents freqSpan As FrequencyInput.UserControl1
+    Friend WithEvents freqCenter As FrequencyInput.UserControl1
+    Friend WithEvents Label6 As Label
+    Friend WithEvents pnlRefLevelEntry As Panel
+    Friend WithEvents txtRefLevel As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents pnlVBW As Panel
+    Friend WithEvents chkAutoVBW As CheckBox
+    Friend WithEvents pnlRBW As Panel
+    Friend WithEvents chkAutoRBW As CheckBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents pnlRefLevel As Panel
+    Friend WithEvents Label10 As Label
+    Friend WithEvents pnlFreqSpan As Panel
+    Friend WithEvents Label7 As Label
+    Friend WithEvents pnlCenterFreq As Panel
+    Friend WithEvents Label9 As Label
+    Friend WithEvents pnlSSBOffset As Panel
+    Friend WithEvents freqSSBOffset As FrequencyInput.UserControl1
+    Friend WithEvents Label3 As Label
+    Friend WithEvents pnlSubCarrierSpacing As Panel
+    Friend WithEvents comboSubCarrierSpacing As ComboBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents pnlSweepControl As Panel
+    Friend WithEvents bttnSweepOnce As Button
+    Friend WithEvents chkSweepContinuous As CheckBox
+    Friend WithEvents pnlChannelBW As Panel
+    Friend WithEvents freqChannelBW As FrequencyInput.UserControl1
+    Friend WithEvents Label4 As Label
+    Friend WithEvents updnBeam As NumericUpDown
+    Friend WithEvents lblBeam As Label
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmFileViewer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pctrTrace As PictureBox
+    Friend WithEvents HScrollBar1 As HScrollBar
+    Friend WithEvents lblTraceDeltaMarker As CheckBox
+    Friend WithEvents lblTraceViewMarker As CheckBox
+    Friend WithEvents pnlCrumbControl As Panel
+    Friend WithEvents pnl3DControls As Panel
+    Friend WithEvents lblMarkerTimeStamp As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents lblFreqMarker As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents lblMarkerPower As Label
+    Friend WithEvents lblTraceMarker As Label
+    Friend WithEvents chkAutoScale As CheckBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents bttnReload As Button
+    Friend WithEvents radioMergeMaxMin As RadioButton
+    Friend WithEvents radioMergeMean As RadioButton
+    Friend WithEvents radioMergeMin As RadioButton
+    Friend WithEvents radioMergeMax As RadioButton
+    Friend WithEvents bttnMergeTraces As Button
+    Friend WithEvents pctrMarkerTrace As PictureBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents bttnNextPeak As Button
+    Friend WithEvents bttnPeakSearch As Button
+    Friend WithEvents bttnPreviousPeak As Button
+    Friend WithEvents pnlScale As Panel
+    Friend WithEvents lblTraceChnlPwrCaption As Label
+    Friend WithEvents lblTraceOBWCaption As Label
+    Friend WithEvents lblTraceChnlPwr As Label
+    Friend WithEvents lblTraceOBW As Label
+    Friend WithEvents pnlMultiTraceControls As Panel
+    Friend WithEvents radioTraceAll As RadioButton
+    Friend WithEvents RadioTraceSingle As RadioButton
+    Friend WithEvents colRSMDate As ColumnHeader
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents bttnPlayTraces As Button
+    Friend WithEvents TrackBarFreqMarker As TrackBar
+    Friend WithEvents TrackBarTraceMarker As TrackBar
+    Friend WithEvents TrackBarZ As TrackBar
+    Friend WithEvents TrackBarY As TrackBar
+End Class

@@ -1,0 +1,57 @@
+Public Partial Class frmLocator
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtSourceFrequency As System.Windows.Forms.TextBox
+    Friend WithEvents lblFrequency As System.Windows.Forms.Label
+    Friend WithEvents chkShowDatabase As System.Windows.Forms.CheckBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents chkHeatMap As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPeakTrack As System.Windows.Forms.CheckBox
+    Friend WithEvents bttnSaveResults As System.Windows.Forms.Button
+    Friend WithEvents bttnFindMaximumPowerSectors As System.Windows.Forms.Button
+    Friend WithEvents chkOverlapOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTracking As System.Windows.Forms.CheckBox
+    Friend WithEvents pnlToolBar As System.Windows.Forms.Panel
+    Friend WithEvents cmboVBW As System.Windows.Forms.ComboBox
+    Friend WithEvents cmboRBW As System.Windows.Forms.ComboBox
+    Friend WithEvents cmboTraceMode As System.Windows.Forms.ComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents bttnApplyAll As System.Windows.Forms.Button
+    Friend WithEvents cmboPreamp As System.Windows.Forms.ComboBox
+    Friend WithEvents bttnReset As System.Windows.Forms.Button
+    Friend WithEvents bttnApply As System.Windows.Forms.Button
+    Friend WithEvents txtRefLevelOffset As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents txtReferenceLevel As System.Windows.Forms.TextBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents txtStopFreq As System.Windows.Forms.TextBox
+    Friend WithEvents txtStartFreq As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents bttnClearTracks As System.Windows.Forms.Button
+    Friend WithEvents bttnCreateTracks As System.Windows.Forms.Button
+    Friend WithEvents bttnReport As System.Windows.Forms.Button
+    Friend WithEvents statusMode As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents statusSynch As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents statusPeakTrack As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents statusRestrict As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents statusTracking As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents radioTrackingAveHigh As System.Windows.Forms.RadioButton
+    Friend WithEvents radioTrackingAveMedium As System.Windows.Forms.RadioButton
+    Friend WithEvents radioTrackingAveLow As System.Windows.Forms.RadioButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblSignalLostWarning As System.Windows.Forms.Label
+    Friend WithEvents pnlTopButtons As System.Windows.Forms.Panel
+    Friend WithEvents radioOneMonitor As System.Windows.Forms.RadioButton
+    Friend WithEvents radioThreeMonitor As System.Windows.Forms.RadioButton
+    Friend WithEvents radioAMPoA As System.Windows.Forms.RadioButton
+    Friend WithEvents radioTrackingAveNone As System.Windows.Forms.RadioButton
+End Class

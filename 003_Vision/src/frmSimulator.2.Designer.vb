@@ -1,0 +1,49 @@
+Partial Class frmSimulator
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents updnInterfererBandwidth1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents updnInterfererRefLevel1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents updnInterfererFrequency1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtInterfererLongitude1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtInterfererLatitude1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txt9009GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9008GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9007GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9006GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9005GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9004GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9003GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9002GPS As System.Windows.Forms.TextBox
+    Friend WithEvents txt9001GPS As System.Windows.Forms.TextBox
+    Friend WithEvents chkOmni As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents chkAmplitudeModulation As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl9009Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9008Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9007Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9006Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9005Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9004Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9003Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9002Pwr As System.Windows.Forms.Label
+    Friend WithEvents lbl9001Pwr As System.Windows.Forms.Label
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtOptions As System.Windows.Forms.TextBox
+    Friend WithEvents chkUseInterferer1 As System.Windows.Forms.CheckBox
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents lbl9009 As System.Windows.Forms.Label
+    Friend WithEvents lbl9008 As System.Windows.Forms.Label
+    Friend WithEvents lbl9007 As System.Windows.Forms.Label
+    Friend WithEvents lbl9006 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,7 @@
+Option Explicit On
+Imports VisionAPI
+
+Partial Public Class frmSimulator
+    Inherits System.Windows.Forms.Form
+
+End Class

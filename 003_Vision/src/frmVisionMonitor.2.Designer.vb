@@ -1,0 +1,57 @@
+Partial Class frmVisionMonitor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkColorScheme As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GroupsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddANewGroupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteAGroupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AssignBaseStationToAGroupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ShowGroupsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents pctrSpectrogramMarker As System.Windows.Forms.PictureBox
+    Friend WithEvents lblBSHostName As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents txtFrequency As System.Windows.Forms.TextBox
+    Friend WithEvents txtSector As System.Windows.Forms.TextBox
+    Friend WithEvents chkPreamp As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLockParams As System.Windows.Forms.CheckBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents RetrieveMonitorOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateSelectedMonitorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateAllMonitorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblAcquire As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblLocate As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblTDOA As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents EnterBaseStationHeightToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents SideBarContextMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TraceHistoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MonitorMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator25 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CollapseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator26 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents VScrollBar1 As System.Windows.Forms.VScrollBar
+    Friend WithEvents ToolStripLabelActiveChannel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents updnTraceCount As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtTracePoints As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents chkFFT As System.Windows.Forms.CheckBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents EditChannelDelayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImgTools As System.Windows.Forms.ImageList
+    Friend WithEvents toollabelCursor As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents lblSpacer As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents toolbttnFailedOnly As System.Windows.Forms.ToolStripButton
+    Friend WithEvents lblSpectrogramMarker As System.Windows.Forms.Label
+    Friend WithEvents pctrSpectrogramLegend As PictureBox
+End Class

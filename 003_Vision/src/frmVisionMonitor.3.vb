@@ -1,0 +1,6 @@
+Imports ComponentOwl.BetterListView
+
+Partial Public Class frmVisionMonitor
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmVisionMonitor
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmVisionMonitor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents comboMaskList As System.Windows.Forms.ComboBox
+    Friend WithEvents bttnMaskEditor As System.Windows.Forms.Button
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents txtRefLevelOffset As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents txtReferenceLevel As System.Windows.Forms.TextBox
+    Friend WithEvents txtVBW As System.Windows.Forms.TextBox
+    Friend WithEvents txtRBW As System.Windows.Forms.TextBox
+    Friend WithEvents txtStopFreq As System.Windows.Forms.TextBox
+    Friend WithEvents txtStartFreq As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents lblStopFrequencyUnits As System.Windows.Forms.Label
+    Friend WithEvents lblStartFrequencyUnits As System.Windows.Forms.Label
+    Friend WithEvents lblTraceTime As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents bttnApply As System.Windows.Forms.Button
+    Friend WithEvents lblUpdateStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents FilterToolStripDropDownButton As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents NoFilterShowAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FilterByMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FilterByLastSweepToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FilterByFailuresHourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FilterByFaiTodayItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimerFilterBSList As System.Windows.Forms.Timer
+    Friend WithEvents lblCarrierFrequency As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents BaseStationContextMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents OpenBaseStationInBrowserToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EditDescriptionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddContactEmailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RenameBaseStationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteBaseStationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddNewBaseStationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EditBaseStationURLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PingBaseStationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents radioAverageTrace As System.Windows.Forms.RadioButton
+End Class

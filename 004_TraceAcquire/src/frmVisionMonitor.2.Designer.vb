@@ -1,0 +1,51 @@
+Partial Class frmVisionMonitor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SystemTrayIcon As System.Windows.Forms.NotifyIcon
+    Friend WithEvents SystemTrayContextMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ShowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtDBPath As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents bttnDBCompress As System.Windows.Forms.Button
+    Friend WithEvents bttnDBArchive As System.Windows.Forms.Button
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents bttnTestContact As System.Windows.Forms.Button
+    Friend WithEvents bttnAddContact As System.Windows.Forms.Button
+    Friend WithEvents chkMonitoring As System.Windows.Forms.CheckBox
+    Friend WithEvents TimerGetAllTraces As System.Windows.Forms.Timer
+    Friend WithEvents updownThreadCount As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblProcessorCount As System.Windows.Forms.Label
+    Friend WithEvents lblProcessStatus As System.Windows.Forms.Label
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents emailAddressList As ComponentOwl.BetterListView.BetterListView
+    Friend WithEvents blvcDaily As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents blvcWeekly As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents blvcEmails As ComponentOwl.BetterListView.BetterListViewColumnHeader
+    Friend WithEvents bttnSetup As Button
+    Friend WithEvents bttnCreateReport As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents chkRemoveStaleTraces As CheckBox
+    Friend WithEvents bttnSetDBPath As Button
+    Friend WithEvents comboSweepPeriod As ComboBox
+    Friend WithEvents bttnDeleteContact As Button
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents StartDataCollectionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents StopDataCollectionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents LaunchVisionAcquireOnPCStartupToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewLogToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents UsePingToVerifyRemoteMonitorsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents SweepOnceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TrimTracesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents bttnSweepOnce As Button
+    Friend WithEvents bttnTrimTraces As Button
+    Friend WithEvents bttnViewLog As Button
+    Friend WithEvents ViewSchedulerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TimerDBSchedule As Timer
+End Class
