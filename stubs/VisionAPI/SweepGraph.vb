@@ -168,7 +168,8 @@ Public Class SweepGraph
                 g.DrawLine(gridPen, x, area.Top, x, area.Bottom)
                 g.DrawLine(gridPen, area.Left, y, area.Right, y)
                 If m_ShowAmplitudes AndAlso i Mod 2 = 0 Then
-                    g.DrawString((m_RefLevel - i * DbPerDivision).ToString("F0"), Font, textBrush, 2, y - Font.Height \ 2)
+                    g.DrawString((m_RefLevel - i * DbPerDivision).ToString("F0"), Font, textBrush, 2,
+                                  Math.Max(0, Math.Min(ClientSize.Height - Font.Height, y - Font.Height \ 2)))
                 End If
             Next
             If m_ShowFrequencies Then
