@@ -898,7 +898,7 @@ Public Class frmConverter
         CmdLine = CmdLine.Replace("/a ", "").Replace("/A ", "").Replace("/t ", "").Replace("/T ", "").Replace("/s ", "").Replace("/S ", "")
 
 
-        If Directory.Exists(CmdLine) Then
+        If Directory.Exists(CmdLine.Trim) Then
             txtDatabasePath.Text = CmdLine.Trim
             ' AutoClose closes the form after a run in which no folder failed.
             AutoClose = True
