@@ -674,7 +674,7 @@ Public Class clsMonitorThreads
             If Not IsNothing(cInfo.Mask) AndAlso Not IsNothing(cInfo.Mask.MaskName) Then
 
                 ' SpecMon 1.0 Trace Mask
-                If cInfo.Mask.MaskType = MaskTypes.SegMask AndAlso Not IsNothing(cInfo.Mask.Segments) Then
+                If cInfo.Mask.MaskType = MaskTypes.Segmented AndAlso Not IsNothing(cInfo.Mask.Segments) Then
 
                     For iSegment = 0 To cInfo.Mask.Segments.Length - 1
                         If Not IsNothing(cInfo.Mask.Segments(iSegment)) Then

@@ -593,11 +593,11 @@ Partial Public Class frmVisionMonitor
 
                 Dim intTimeSinceLastFail As Integer = GetHoursSinceLastFailInterval()
 
-                ' Continuous sends on every sweep. Hourly and FourHours wait until that many
+                ' Sweep sends on every sweep. Hourly and FourHours wait until that many
                 ' hours have passed since the last failure interval. Only a real send resets
                 ' the interval and clears NetworkFailList, so failures keep adding up until
                 ' then.
-                If EmailSendRate = MailRates.Continuous OrElse
+                If EmailSendRate = MailRates.Sweep OrElse
                     (EmailSendRate = MailRates.Hourly AndAlso intTimeSinceLastFail >= 1) OrElse
                     (EmailSendRate = MailRates.FourHours AndAlso intTimeSinceLastFail >= 4) Then
                     SendFailMail(True)

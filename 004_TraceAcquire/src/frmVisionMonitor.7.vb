@@ -356,8 +356,8 @@ Partial Public Class frmVisionMonitor
         comboArchiveMode.SelectedIndexChanged
         CurrentArchiveMode = CType(CType(comboArchiveMode.SelectedItem, ComboBoxItem).Value, ArchiveMode.ArchiveModeEnum)
 
-        ' The auto-archive checkbox is shown for every mode except Manual.
-        chkAutoArchiveLog.Visible = CurrentArchiveMode <> ArchiveMode.ArchiveModeEnum.Manual
+        ' The auto-archive checkbox is shown for every mode except None (manual).
+        chkAutoArchiveLog.Visible = CurrentArchiveMode <> ArchiveMode.ArchiveModeEnum.None
 
         lblArchiveEvery.Visible = CurrentArchiveMode = ArchiveMode.ArchiveModeEnum.TimeBased
         comboArchivePeriod.Visible = CurrentArchiveMode = ArchiveMode.ArchiveModeEnum.TimeBased

@@ -492,7 +492,7 @@ Module modMonitor
             Dim SweepStop As Single = CSng(StopFreq / MHz)
             Dim X1, X2 As Integer
             If SweepStop > SweepStart Then
-                If Mask.MaskType = MaskTypes.Mask AndAlso Mask.SegCount > 0 Then
+                If Mask.MaskType = MaskTypes.Segmented AndAlso Mask.SegCount > 0 Then
                     For S As Integer = 0 To Mask.SegCount - 1
                         Dim Seg As MaskSegment = Mask.Segments(S)
                         Mask.Segments(S).Status = True

@@ -430,7 +430,6 @@ Partial Public Class frmVisionMonitor
     End Sub
     Private Delegate Function HideAcquireDelegate() As Boolean
 
-    Private Delegate Sub EndProgramDelegate()
 
     Private Function UpdateTable(ByVal cmdSQLite As SQLiteCommand) As String
         Dim strReturn As String = "Ok"
@@ -450,7 +449,7 @@ Partial Public Class frmVisionMonitor
         Dim cmdSQL As New SQLiteCommand
         Dim strCmd As String = ""
 
-        If Mask.MaskType = MaskSegment.SegmentType.UsesTraceMask Then
+        If Mask.MaskType = MaskTypes.TraceMask Then
 
             strCmd = "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1, Lower_1) " &
                      "VALUES (@name, " &
@@ -476,7 +475,7 @@ Partial Public Class frmVisionMonitor
         If DatabaseManager.OpenDB(connSQL) Then
             cmdSQL = New SQLiteCommand(strCmd, connSQL)
             cmdSQL.Parameters.AddWithValue("@name", Mask.MaskName)
-            If Mask.MaskType = MaskSegment.SegmentType.UsesTraceMask Then cmdSQL.Parameters.AddWithValue("@trace", Mask.TraceMask)
+            If Mask.MaskType = MaskTypes.TraceMask Then cmdSQL.Parameters.AddWithValue("@trace", Mask.TraceMask)
             cmdSQL.ExecuteNonQuery()
         End If
 
