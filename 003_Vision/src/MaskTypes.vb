@@ -4,4 +4,5 @@
 Public Enum MaskTypes
     Segmented
     TraceMask
+    SuperSegmented
 End Enum

@@ -4,8 +4,6 @@ Imports System.IO
 Imports System.Net
 Imports System.Text.Json
 Partial Module Sam
-    Public Const MHz As Long = 1000000
-    Public Const GHz As Long = 1000000000
     Friend Function AMModulation(Traces() As String, Frequency As Long, StartFreq As Long, StopFreq As Long) As Single
 
         AMModulation = -1

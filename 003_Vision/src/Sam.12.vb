@@ -82,27 +82,6 @@ Partial Module Sam
         End If
     End Function
 
-    Public Function FormatFrequency(ByVal Freq As Long) As String
-        Dim dblFreq As Double = Freq
-        Dim strFreq As String = Freq.ToString & " Hz"
-        If Math.Abs(dblFreq) > 1000000000.0 Then
-            strFreq = (dblFreq / 1000000000.0).ToString("F9", ci)
-            strFreq = RemoveZeros(strFreq, 6)
-            strFreq &= " GHz"
-        ElseIf Math.Abs(dblFreq) > 1000000.0 Then
-            strFreq = (dblFreq / 1000000.0).ToString("F6", ci)
-            strFreq = RemoveZeros(strFreq, 3)
-            strFreq &= " MHz"
-        ElseIf Math.Abs(dblFreq) > 1000.0 Then
-            strFreq = (dblFreq / 1000.0).ToString("F3", ci)
-            strFreq = RemoveZeros(strFreq, 2)
-            strFreq &= " kHz"
-        Else
-            strFreq = Freq.ToString & " Hz"
-        End If
-        Return strFreq
-    End Function
-
     Friend Function FormatRBW_VBW(ByVal bw As Long) As String
         Dim strBW As String = bw.ToString & " Hz"
         If bw > GHz Then
@@ -359,13 +338,6 @@ Partial Module Sam
 
     ' Mask type definitions and structures
 
-    Public Enum MaskTypes
-        ' Mask Type definitions
-        Segmented
-        TraceMask
-        SuperSegmented
-    End Enum
-
     Public Structure MaskDefinition
         Dim MaskName As String
         Dim MaskType As MaskTypes
@@ -410,6 +382,16 @@ Partial Module Sam
         Dim TimeStamp As DateTime
         Dim TraceIndex As Integer
     End Structure
+
+    ''' <summary>
+    ''' TimeChartCell.State; NoData (0) is an empty cell.
+    ''' </summary>
+    Public Enum ChannelState As Byte
+        NoData
+        Cleared
+        Detect_Occupancy
+        Present
+    End Enum
 
     Public Enum TimeChartTypes
         Hour_1
@@ -520,11 +502,6 @@ Partial Module Sam
 
 #Region "Variables"
 
-    Public Const MHz As Long = 1000000
-    Public Const GHz As Long = 1000000000
-    Public Const MB As Long = 1048576
-    Public Const GB As Long = 1073741824
-    Public Const TB As Long = 1099511627776
 
 #End Region
 

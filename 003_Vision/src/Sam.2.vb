@@ -110,7 +110,7 @@ Partial Module Sam
     '  Make certain we have a control Segment and it is valid, else pass the trace regardless
     If Not (SegHigh > SegLow) Then Exit Function
 
-    If Mask.MaskType = MaskTypes.CSV AndAlso Mask.SegCount > 0 Then
+    If Mask.MaskType = MaskTypes.Segmented AndAlso Mask.SegCount > 0 Then
       Dim Seg As Segment
       For SegmentCount As Integer = 0 To Mask.SegCount - 1
         Seg = Mask.Segments(SegmentCount)

@@ -3,8 +3,6 @@ Option Compare Text
 Imports System.Globalization
 
 Partial Module Sam
-    Public Const MHz As Long = 1000000
-    Public Const GHz As Long = 1000000000
     ''' <summary>
     ''' Renders one trace into a new Bitmap that the caller owns and must dispose. Frequencies are
     ''' in Hz, and TraceData holds one dBm string per bin. For a segment mask, the pass or fail
@@ -261,7 +259,7 @@ Partial Module Sam
             Dim Mfreq2 As Single = FrequencyWithUnits2MHz(strStopFreq)
 
             If Mfreq2 > Mfreq1 Then
-                If Mask.MaskType = MaskTypes.Segments Then
+                If Mask.MaskType = MaskTypes.Segmented Then
 
                     If Mask.SegCount > 0 Then
                         For s As Integer = 0 To Mask.SegCount - 1

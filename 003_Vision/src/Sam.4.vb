@@ -50,7 +50,7 @@ Partial Module Sam
                 Dim StopMHz As Single = StopF / 1000000
 
                 If StopMHz > StartMHz Then
-                    If Mask.MaskType = MaskTypes.SegmentMask AndAlso Mask.SegCount > 0 Then
+                    If Mask.MaskType = MaskTypes.Segmented AndAlso Mask.SegCount > 0 Then
                         Dim a, b As Integer
                         For i As Integer = 0 To Mask.SegCount - 1
                             With Mask.Segments(i)

@@ -435,7 +435,7 @@ Partial Friend Module Sam
                 Qry = "UPDATE BaseStations Set Port=" & WebPort.ToString("F0") & " WHERE BaseStationName=@BaseStationName"
                 SQLiteCmd = New SQLiteCommand(Qry, SQLiteConnection)
                 SQLiteCmd.Parameters.AddWithValue("@BaseStationName", MonitorName)
-                Success = UpdateTable(SQLiteCmd)
+                UpdateTable(SQLiteCmd)
                 SQLiteConnection.Close()
             End If
         End If

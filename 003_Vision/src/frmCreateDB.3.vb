@@ -52,7 +52,7 @@ Partial Public Class frmCreateDB
 			' This replaces any channels the monitor already had, including imported ones.
 			ReDim MonitorList(BS).Channels(CInt(frmNewDB.updnChannelCount.Value - 1))
 			' chan steps one group of sectors at a time. sector counts these groups 1, 2, ... and
-			' picks the frequency settings, while subchan picks cmboSector.
+			' picks the frequency settings, while subchan picks Sector.
 			For chan As Integer = 1 To CInt(frmNewDB.updnChannelCount.Value) Step CInt(frmNewDB.updnSectorCount.Value)
 				'	Build all sectors for a given channel
 				sector += 1
@@ -90,7 +90,7 @@ Partial Public Class frmCreateDB
 					MonitorList(BS).Channels(channelCount).MaskName = ""
 					MonitorList(BS).Channels(channelCount).TraceMode = "Normal"
 
-					MonitorList(BS).Channels(channelCount).Sector = CInt(frmNewDB.cmboSector(subchan))
+					MonitorList(BS).Channels(channelCount).Sector = CInt(frmNewDB.Sector(subchan))
 					' The carrier is the midpoint, e.g. 100 and 110 give 105.
 					MonitorList(BS).Channels(channelCount).CarrierFreq = (MonitorList(BS).Channels(channelCount).StartFreq + MonitorList(BS).Channels(channelCount).StopFreq) / 2.0
 					MonitorList(BS).Channels(channelCount).Preamp = CBool(frmNewDB.Preamp(sector))

@@ -12,13 +12,6 @@ Partial Public Class frmCreateDB
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Channel frequencies are entered in MHz and multiplied by 1000000 before they are compared
-    ''' with these Hz limits, so 0.009 MHz is the lowest accepted value.
-    ''' </summary>
-    Private Const MinFrequency As Long = 9000 'Hz
-    Private Const MaxFrequency As Long = 54000000000
-
-    ''' <summary>
     ''' Logs every problem it finds instead of stopping at the first one, and returns False if any
     ''' error was logged. Warnings correct the value in place and do not fail the check.
     ''' </summary>

@@ -63,6 +63,13 @@ Partial Public Class frmCreateDB
         Segmented
         TraceMask
     End Enum
+    ''' <summary>
+    ''' The isError values of LogIt: Warning is shown dark yellow, Error dark red.
+    ''' </summary>
+    Private Enum MessageType
+        Warning = 1
+        [Error] = 2
+    End Enum
 
     Public Structure Segment
         Dim Freq1 As Single
@@ -134,7 +141,7 @@ Partial Public Class frmCreateDB
     Private Function FileInUse(ByVal sFile As String) As Boolean
         If System.IO.File.Exists(sFile) Then
             Try
-                Using f As FileStream = New FileStream(sFile, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                Using f As FileStream = New FileStream(sFile, IO.FileMode.Open, FileAccess.ReadWrite, FileShare.None)
                     f.Close()
                 End Using
             Catch

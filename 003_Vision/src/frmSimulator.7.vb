@@ -514,10 +514,10 @@ Partial Public Class frmSimulator
             strSave &= "<FileMap>" & MapFilename & "</FileMap>" & vbCrLf
             ' ListBox1 points are written as TestPoint and ListBox2 points as AlternatePoint, in
             ' list order.
-            For Each val In ListBox1.Items
+            For Each val As Object In ListBox1.Items
                 strSave &= "<TestPoint>" & CStr(val) & "</TestPoint>" & vbCrLf
             Next
-            For Each val In ListBox2.Items
+            For Each val As Object In ListBox2.Items
                 strSave &= "<AlternatePoint>" & CStr(val) & "</AlternatePoint>" & vbCrLf
             Next
             For Each tr As BaseTraces In TraceList

@@ -13,7 +13,6 @@ Partial Public Class frmWrapper
 
 #End Region
 #Region "MDI API Calls"
-    Private Declare Function ShowWindow Lib "user32" (ByVal handle As IntPtr, ByVal nCmdShow As Integer) As Integer
 #End Region
 #Region "Wrapper Form Tool Strip Buttons"
     Private Sub bttnDBBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnDBBrowser.Click
