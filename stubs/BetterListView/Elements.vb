@@ -132,6 +132,12 @@ Public Class BetterListViewSubItem
         End Get
     End Property
 
+    ''' <summary>Opens this cell for editing.</summary>
+    Public Sub BeginEdit()
+        Dim lv = If(Owner Is Nothing, Nothing, Owner.ListView)
+        If lv IsNot Nothing Then lv.BeginEdit(Me, True)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
     End Sub
 
