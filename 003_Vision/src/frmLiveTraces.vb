@@ -297,7 +297,7 @@ Public Class frmLiveTraces
                     Dim sp As Single = TraceInfo.StopFreq / 1000000
 
                     Select Case Mask.MaskType
-                        Case MaskTypes.MultiPointMask
+                        Case MaskTypes.Segmented
                             If Mask.SegCount > 0 Then
                                 'check to see if current signal is violating the mask
                                 Dim l As Integer

@@ -37,7 +37,7 @@ Partial Public Class frmVisionMonitor
             XMittDetails.Show()
         Else
             If toollabelCursor.Text.Length > 0 Then
-                If CursorMode = SpectrumCursorMode.PowerFreq AndAlso My.Computer.Keyboard.ShiftKeyDown AndAlso lblTraceMarker.Visible Then
+                If CursorMode = SpectrumCursorMode.Marker AndAlso My.Computer.Keyboard.ShiftKeyDown AndAlso lblTraceMarker.Visible Then
                     ' The cursor text is "frequency, power dBm". Splitting only at ", " yields the
                     ' frequency text and the power.
                     Dim A() As String = toollabelCursor.Text.Replace(", ", "|").Split({"|"c})
@@ -50,7 +50,7 @@ Partial Public Class frmVisionMonitor
                             FormatFrequency(TraceDeltaMarker.X) & ", " & TraceDeltaMarker.Y.ToString("F2", ci) & " dB"
                     End If
                 Else
-                    If CursorMode = SpectrumCursorMode.PowerFreq OrElse Not lblTraceMarker.Visible OrElse CursorMode <> SpectrumCursorMode.PowerFreq Then
+                    If CursorMode = SpectrumCursorMode.Marker OrElse Not lblTraceMarker.Visible OrElse CursorMode <> SpectrumCursorMode.Marker Then
                         Dim PeakIndx As Integer
                         PeakIndx = GetPeakInTrace(e.X, MaxPwr, Freq, My.Computer.Keyboard.CtrlKeyDown)
                         ' Tag is set only in bandwidth mode and holds the centre frequency text.
@@ -96,7 +96,7 @@ Partial Public Class frmVisionMonitor
         If SelectedChannelTraceData.TraceCount > 0 Then
             DrawPreviewTrace(SelectedChannelTraceData, HScrollBarPreview.Value)
         End If
-        If CursorMode = SpectrumCursorMode.PowerFreq Then
+        If CursorMode = SpectrumCursorMode.Marker Then
             ToolTip1.SetToolTip(lblTraceMarker, "[Frequency, Power]")
         Else
             ToolTip1.SetToolTip(lblTraceMarker, "[Center Frequency, OCC BW, Channel Power]")
@@ -137,7 +137,7 @@ Partial Public Class frmVisionMonitor
             Dim TraceDataLeftFreq As Double = GraphUnitBounds.Left
             Dim TraceDataRightFreq As Double = GraphUnitBounds.Right
             TraceDataLeftFreq += (TraceDataRightFreq - TraceDataLeftFreq) * (e.X - GraphBounds.Left) / GraphBounds.Width
-            If CursorMode = SpectrumCursorMode.PowerFreq Then
+            If CursorMode = SpectrumCursorMode.Marker Then
                 Dim TraceIndex As Integer = CInt(TraceData.Count * (e.X - GraphBounds.Left) / GraphBounds.Width)
                 ' SAMN-13618
                 If ZoomTraceGraph And ZoomBounds.Contains(New Point(e.X, e.Y)) Then

@@ -539,7 +539,6 @@ Partial Public Class frmVisionMonitor
     ''' Each helper below re-invokes itself on the control's thread when called from another thread.
     ''' There InvokeRequired is False and the control is touched directly.
     ''' </summary>
-    Delegate Sub SetCheckBoxDelegate(ByVal ChkBox As CheckBox, ByVal Value As Boolean)
     Private Sub SetCheckBox(ByVal ChkBox As CheckBox, ByVal Value As Boolean)
         If ChkBox.InvokeRequired Then
             Dim d As New SetCheckBoxDelegate(AddressOf SetCheckBox)
@@ -548,7 +547,6 @@ Partial Public Class frmVisionMonitor
             ChkBox.Checked = Value
         End If
     End Sub
-    Delegate Function GetCheckBoxDelegate(ByVal ChkBox As CheckBox) As Boolean
     Private Function GetCheckBox(ByVal ChkBox As CheckBox) As Boolean
         If ChkBox.InvokeRequired Then
             Dim d As New GetCheckBoxDelegate(AddressOf GetCheckBox)
@@ -557,7 +555,6 @@ Partial Public Class frmVisionMonitor
             Return ChkBox.Checked
         End If
     End Function
-    Delegate Sub SetTextBoxDelegate(ByVal TxtBox As TextBox, ByVal Value As String)
     Private Sub SetTextBox(ByVal TxtBox As TextBox, ByVal Value As String)
         If TxtBox.InvokeRequired Then
             Dim d As New SetTextBoxDelegate(AddressOf SetTextBox)
@@ -567,7 +564,6 @@ Partial Public Class frmVisionMonitor
         End If
     End Sub
 
-    Delegate Function GetTextBoxDelegate(ByVal TxtBox As TextBox) As String
     Private Function GetTextBox(ByVal TxtBox As TextBox) As String
         If TxtBox.InvokeRequired Then
             Dim d As New GetTextBoxDelegate(AddressOf GetTextBox)
@@ -576,7 +572,6 @@ Partial Public Class frmVisionMonitor
             Return TxtBox.Text
         End If
     End Function
-    Delegate Sub PerformClickDelegate(ByVal bttn As Button)
     Private Sub PerformClick(ByVal bttn As Button)
         If bttn.InvokeRequired Then
             Dim d As New PerformClickDelegate(AddressOf PerformClick)

@@ -11,7 +11,7 @@ Partial Public Class frmVisionMonitor
 
 #Region "RSM code"
 
-    Private WithEvents rsm As RSM
+    Private WithEvents rsm As New RSM
 
     Private Sub rsm_AMUpdate(ByVal Percent As Integer) Handles rsm.AMUpdate
         ' ProgressBar.Value throws when set above Maximum, so reports beyond it are capped.
@@ -337,8 +337,6 @@ Partial Public Class frmVisionMonitor
         lblSigIDFMDeviation.Text = FMDev
 
     End Sub
-
-    Delegate Sub LabelVisibleDelegate(ByRef lbl As Label, ByVal Visible As Boolean, ByVal Text As String)
 
     Friend Sub LabelVisible(ByRef lblLabel As Label, ByVal Visible As Boolean, ByVal Text As String)
         ' Marshals to the UI thread with Invoke, which waits for the update to finish.

@@ -62,7 +62,6 @@ Partial Public Class frmVisionMonitor
     Private TrackingFreqFirst As Long = 0
     Private TrackingFreqLast As Long = 0
     Private StopPlayingTraces As Boolean = True
-    Private Property rsm As New VisionAPI.RSM
     Private RunTest As Boolean = False
     Private bRunning As Boolean = False
     Private SweepLoop As Boolean = False

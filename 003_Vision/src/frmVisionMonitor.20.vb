@@ -66,8 +66,8 @@ Partial Public Class frmVisionMonitor
     Public Delegate Function GetMonitorToolstripLabel(ByRef lbl As ToolStripStatusLabel) As String
     Public Delegate Sub SaveToolstripLabelDelegate(ByVal lbl As ToolStripStatusLabel)
     Public Delegate Sub RestoreToolstripLabelDelegate(ByRef lbl As ToolStripStatusLabel)
-    Public Delegate Sub SetMonitorCursor(ByVal Value As Cursor)
-    Public Delegate Function GetMonitorCursor() As Cursor
+    Public Delegate Sub SetMonitorCursor(ByVal Value As System.Windows.Forms.Cursor)
+    Public Delegate Function GetMonitorCursor() As System.Windows.Forms.Cursor
     Public Delegate Function TracksToStringDelegate() As String
     Public Delegate Function GetFreqList() As PointD()
     Public Delegate Sub SetMarkerColorOnMap(ByVal Index As Integer, ByVal ColorIndex As Integer)

@@ -195,7 +195,7 @@ Partial Public Class frmVisionMonitor
                                     'First check if lat, long, URL and tracedb are present. If not, skip this BS
 
                                     'Then check if it matches 'visible on map' criterium, fail since criteriums, if needed
-                                    If CurrentFilter = BSFilter.NoFilter OrElse (CurrentFilter = BSFilter.ByMap AndAlso MapBounds.Contains(New PointF(CType(Monitor.Latitude, Single), CType(Monitor.Longitude, Single)))) OrElse (CurrentFilter = BSFilter.ByFailLast AndAlso LastOnline) OrElse (CurrentFilter = BSFilter.ByFailHour AndAlso HoursFromLastOK <= 60L) OrElse (CurrentFilter = BSFilter.ByFailDay AndAlso HoursFromLastOK <= 1440) Then
+                                    If CurrentFilter = BSFilter.None OrElse (CurrentFilter = BSFilter.ByMap AndAlso MapBounds.Contains(New PointF(CType(Monitor.Latitude, Single), CType(Monitor.Longitude, Single)))) OrElse (CurrentFilter = BSFilter.ByFailLast AndAlso LastOnline) OrElse (CurrentFilter = BSFilter.ByFailHour AndAlso HoursFromLastOK <= 60L) OrElse (CurrentFilter = BSFilter.ByFailDay AndAlso HoursFromLastOK <= 1440) Then
                                         'Then just load a dummy trace into the tracebar column(s) and have the program run ForceCacheRebuild to generate real ones
                                         Monitor.Name = rdr.GetString(0)                 'Store the name for the BS
                                         SetMonitorToolstripLabelText(lblStatus, "Loading traces for " & Monitor.Name, Me.BackColor, Color.Black)
