@@ -5,7 +5,7 @@ Imports System.Threading
 
 Module CPM_Module
     Private PipeThread As New System.Threading.Thread(AddressOf Pipe)
-    Private frmMain As New frmChnlPowerMonitor
+    Private frmMain As frmChnlPowerMonitor
     Friend CPMStopListening As Boolean = False
 
     Friend sw As New Stopwatch
@@ -30,6 +30,7 @@ Module CPM_Module
 
     Sub Main()
 
+        frmMain = New frmChnlPowerMonitor
         sw.Start()
 
         Call frmMain.Form1_Load(New Object, New EventArgs)

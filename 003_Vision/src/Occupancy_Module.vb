@@ -11,11 +11,12 @@ Module Occupancy_Module
     ''' Should be True if the skin is running in automated / API mode
     ''' </summary>
     Friend RunningFromAPI As Boolean = False
-    Private frmMain As New frmOccupancy
+    Private frmMain As frmOccupancy
 
     Friend StopListening As Boolean = False
     Sub Main()
 
+        frmMain = New frmOccupancy
         ' Initialize and load preferences
         frmMain.frmOccupancy_Load(New Object, New System.EventArgs)
 

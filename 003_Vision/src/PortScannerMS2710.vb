@@ -9,7 +9,7 @@ Public Class PortScannerMS2710
   ''' <summary>
   ''' Sets FFT sweep mode and static input, then enters the base sweep loop, which never returns.
   ''' </summary>
-  Private Sub ScanChannels()
+  Public Overrides Sub ScanChannels()
     SendSCPI(":SWEep:MODE FFT", HostAddress)
     SendSCPI("ROUTe:INPut:CLOSe:MODE STATic", HostAddress)
     MyBase.ScanChannels()

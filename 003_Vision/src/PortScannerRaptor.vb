@@ -9,7 +9,7 @@ Public Class PortScannerRaptor
   ''' <summary>
   ''' Adds no setup of its own and runs the base sweep loop directly.
   ''' </summary>
-  Public Sub ScanChannels()
+  Public Overrides Sub ScanChannels()
     MyBase.ScanChannels()
   End Sub
 

@@ -52,7 +52,7 @@ Public Class PortScannerStrategy
     SweepInterval = IntervalInS
   End Sub
 
-  Public Sub ScanChannels() Implements IPortScannerStrategy.ScanChannels
+  Public Overridable Sub ScanChannels() Implements IPortScannerStrategy.ScanChannels
     Dim sw As New Stopwatch
     ' Never exits, so the calling thread stays in this loop.
     Do

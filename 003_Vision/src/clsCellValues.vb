@@ -1,4 +1,3 @@
-Imports Sam = Vision.clsSamConstants
 
 ''' <summary>
 ''' Placeholders replace only Nothing; readings already present stay as they are, so calling

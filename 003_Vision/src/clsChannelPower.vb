@@ -1,6 +1,5 @@
 Option Compare Text
 
-Imports Sam = Vision.clsSamConstants
 
 Public Class clsChannelPower
     Public Property density As String

@@ -1,4 +1,3 @@
-Imports Sam = Vision.clsSamConstants
 
 ''' <summary>
 ''' Only beam and carrierId get markers, so the constellation point arrays may remain Nothing.

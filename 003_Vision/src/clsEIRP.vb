@@ -1,4 +1,3 @@
-Imports Sam = Vision.clsSamConstants
 
 ''' <summary>
 ''' Each reading and its LimitFail flag are held as text, so every gap takes the string marker.

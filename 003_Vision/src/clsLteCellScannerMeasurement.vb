@@ -1,4 +1,3 @@
-Imports Sam = Vision.clsSamConstants
 
 Public Class clsLteCellScannerMeasurement
     Public Property carrierId As Integer?

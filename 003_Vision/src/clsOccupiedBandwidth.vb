@@ -1,4 +1,3 @@
-Imports Sam = Vision.clsSamConstants
 
 ''' <summary>
 ''' Every reading is held as text, so each gap takes the string marker.

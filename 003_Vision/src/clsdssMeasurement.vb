@@ -1,4 +1,3 @@
-Imports Sam = Vision.clsSamConstants
 
 Public Class clsdssMeasurement
     Public Property beamNumberDetected As Integer?

@@ -178,7 +178,7 @@ Public Class frmCPMMaskEdit
 
                 e.Handled = True
 
-            ElseIf e.KeyChar = ControlChars.Esc Then
+            ElseIf e.KeyChar = ChrW(27) Then
 
                 ' Restores the cell's text before focus leaves, so LostFocus writes back the
                 ' unchanged value.

@@ -31,6 +31,11 @@ Partial Public Class frmChnlPowerMonitor
         File
     End Enum
 
+    Friend Enum RSSIValue
+        Average
+        Peak
+    End Enum
+
     Public Structure MaskDef
         Dim StartFreq As Double
         Dim StopFreq As Double

@@ -399,6 +399,101 @@ Partial Public Class frmChnlPowerMonitor
     Console.WriteLine("All stopped.")
   End Sub
 
+  Friend Sub StartScanning()
+    If Me.boolRunning OrElse Me.blvChannelList.Items.Count = 0 Then Return
+
+    Dim Hosts As New List(Of String)
+    Dim Sets As New List(Of List(Of CMPSam.ChannelDefinition))
+    For Each Item As BetterListViewItem In Me.blvChannelList.Items
+      Dim ChannelDef As New CMPSam.ChannelDefinition
+      ChannelDef.ListIndex = Item.Index
+      ChannelDef.Hostname = Item.SubItems(bcolHostname.DisplayIndex).Text.Trim
+      ChannelDef.ParamString = GetSweepString(Item)
+      Integer.TryParse(Item.SubItems(bcolDisplayPoints.DisplayIndex).Text, ChannelDef.DisplayPoints)
+      ChannelDef.TraceMode = Item.SubItems(bcolTraceMode.DisplayIndex).Text
+      Integer.TryParse(Item.SubItems(bcolTraceCount.DisplayIndex).Text, ChannelDef.TraceCount)
+      Single.TryParse(Item.SubItems(bcolRefLevel.DisplayIndex).Text, System.Globalization.NumberStyles.Any, Sam.ci, ChannelDef.RefLevel)
+      Integer.TryParse(Item.SubItems(bcoldBperDiv.DisplayIndex).Text, ChannelDef.dBPerDiv)
+      ChannelDef.UpperLimit = GetLimit(Item.SubItems(bcolUpperLimit.DisplayIndex), ChannelDef.UpperMask)
+      ChannelDef.LowerLimit = GetLimit(Item.SubItems(bcolLowerLimit.DisplayIndex), ChannelDef.LowerMask)
+      Item.Tag = ChannelDef
+
+      ' A fresh power-vs-time buffer and counters for each run.
+      Dim pt As New CPM_Module.PowerTag
+      ReDim pt.Value(CPM_Module.MaxRSSiCount)
+      pt.MinPower = Single.MaxValue
+      pt.MaxPower = Single.MinValue
+      Item.SubItems(bcolChannelPower.DisplayIndex).Tag = pt
+      Item.SubItems(bcolPassCount.DisplayIndex).Text = ""
+      Item.SubItems(bcolPassRate.DisplayIndex).Text = ""
+
+      HostToFind = ChannelDef.Hostname
+      Dim j As Integer = Hosts.FindIndex(AddressOf FindURL)
+      If j = -1 Then
+        Hosts.Add(ChannelDef.Hostname)
+        Sets.Add(New List(Of CMPSam.ChannelDefinition))
+        j = Hosts.Count - 1
+      End If
+      Sets(j).Add(ChannelDef)
+    Next
+
+    ReDim SweepCounts(Me.blvChannelList.Items.Count - 1)
+    MinSweepCounts = 0
+    LastSweepSecs = 0
+    TotalElapsed.Restart()
+
+    ChannelSets = Sets.ToArray
+    ReDim PortScannerStrategies(ChannelSets.Length - 1)
+    ReDim Sweeping(ChannelSets.Length - 1)
+    Dim Warning As String = ""
+    For j As Integer = 0 To ChannelSets.Length - 1
+      ' Hosts without the instrument option are not scanned.
+      Dim Status As CMPSam.LicenseStatus = LicenseIsValid(Hosts(j))
+      If Status <> CMPSam.LicenseStatus.Valid Then
+        Warning &= Hosts(j) & ": " & If(Status = CMPSam.LicenseStatus.NoResponse, "no response", "option 407 missing") & "  "
+        Continue For
+      End If
+      Dim ps As IPortScannerStrategy = PortScannerStrategyFactory.CreatePortScannerStrategy(ChannelSets(j), updnInterval.Value, boolSaveGPS, Sam.ConnectionManager)
+      AddHandler ps.ChannelUpdated, AddressOf DisplayResults
+      AddHandler ps.ChannelScanCompleted, AddressOf SweepAllChannelsComplete
+      PortScannerStrategies(j) = ps
+      Sweeping(j) = New Threading.Thread(AddressOf ps.ScanChannels)
+      Sweeping(j).IsBackground = True
+      Sweeping(j).Start()
+      Me.boolRunning = True
+    Next
+
+    If Warning.Length > 0 Then
+      If Not timerLicenseWarningClear.Enabled Then lblFilename.Tag = lblFilename.Text
+      lblFilename.Text = Warning
+      lblFilename.ForeColor = Color.Red
+      timerLicenseWarningClear.Interval = 10000
+      timerLicenseWarningClear.Start()
+    End If
+  End Sub
+
+  ''' <summary>
+  ''' None or an empty cell gives NoMask, "Segmented" gives Segmented with the mask XML from the
+  ''' cell's Tag, anything else is the limit in dBm.
+  ''' </summary>
+  Private Function GetLimit(Cell As BetterListViewSubItem, ByRef Mask As String) As Single
+    Dim Limit As Single = CMPSam.NoMask
+    Mask = ""
+    If Cell.Text.ToLower.StartsWith("segment") Then
+      Mask = CStr(Cell.Tag)
+      Limit = CMPSam.Segmented
+    ElseIf Cell.Text.Trim.Length > 0 AndAlso Cell.Text <> "None" Then
+      If Not Single.TryParse(Cell.Text, System.Globalization.NumberStyles.Any, Sam.ci, Limit) Then Limit = CMPSam.NoMask
+    End If
+    Return Limit
+  End Function
+
+  Private Sub timerLicenseWarningClear_Tick(sender As Object, e As EventArgs) Handles timerLicenseWarningClear.Tick
+    timerLicenseWarningClear.Stop()
+    lblFilename.ForeColor = SystemColors.ControlText
+    lblFilename.Text = If(Save2Filename.Length > 0, Save2Filename, CStr(lblFilename.Tag))
+  End Sub
+
   ''' <summary>
   ''' Under Option Compare Text this comparison ignores case.
   ''' </summary>

@@ -58,10 +58,22 @@ Partial Public Class frmChnlPowerMonitor
     End Function
 
     Private Sub SetHScrollValue(Value As Integer)
+        If hscrollPvT.InvokeRequired Then
+            Dim d As New SetHScrollValueDelegate(AddressOf SetHScrollValue)
+            hscrollPvT.Invoke(d, Value)
+        Else
+            hscrollPvT.Value = Value
+        End If
     End Sub
 
 
     Private Sub SetHScrollMaximum(Value As Integer)
+        If hscrollPvT.InvokeRequired Then
+            Dim d As New SetHScrollMaximumDelegate(AddressOf SetHScrollMaximum)
+            hscrollPvT.Invoke(d, Value)
+        Else
+            hscrollPvT.Maximum = Value
+        End If
     End Sub
 
 #End Region

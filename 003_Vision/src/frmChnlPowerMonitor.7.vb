@@ -252,7 +252,7 @@ Partial Public Class frmChnlPowerMonitor
 			If Destination = ImageDestination.Expanded OrElse Destination = ImageDestination.File Then
 				MapX = 0
 				MapY = 0
-			ElseIf Destination = ImageDestination.Screen Then
+			ElseIf Destination = ImageDestination.Normal Then
 				GrayPen.Color = Color.Black
 				GrayPen.Width = 1
 				g2.DrawRectangle(GrayPen, 0, 0, ImgWidth - 2, ImgHeight - 2)
@@ -317,14 +317,14 @@ Partial Public Class frmChnlPowerMonitor
 	End Sub
 
 	''' <summary>
-	''' DailyAuto picks the first unused name of the date, (1), (2) and so on. Append follows the
+	''' NewFile picks the first unused name of the date, (1), (2) and so on. Append follows the
 	''' numbered chain to the last file that exists, stopping at the first gap. The month name
 	''' follows the current culture.
 	''' </summary>
 	Private Sub SetSaveFilename(Create As Boolean)
 		OutputPath = OutputPath.Replace("\\", "\")
 		Dim BaseFilename$ = OutputPath & Now.ToString("MMMM d, yyyy")
-		If FileSaveMode = CMPSam.SaveModes.DailyAuto Then
+		If FileSaveMode = CMPSam.SaveModes.NewFile Then
 			Save2Filename = BaseFilename & ".cpm"
 			Dim t As Integer = 1
 			Do While File.Exists(Save2Filename)

@@ -143,7 +143,7 @@ Public Class frmCrossPole
         Dim fnt As Font
         Dim SBr As SolidBrush
         Dim SF As StringFormat
-        Dim FontSize As System.SizeF
+        Dim FontSize As System.Drawing.SizeF
         Dim FHy2 As Integer
         Dim FHy1 As Integer
         Dim MinYi As Integer
@@ -387,7 +387,7 @@ Public Class frmCrossPole
         Dim fnt As Font
         Dim SBr As SolidBrush
         Dim SF As StringFormat
-        Dim FontSize As System.SizeF
+        Dim FontSize As System.Drawing.SizeF
         Dim FHy2 As Integer
         Dim FHy1 As Integer
         Dim MinYi As Integer

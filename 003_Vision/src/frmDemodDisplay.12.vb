@@ -277,8 +277,8 @@ Partial Public Class frmDemodDisplay
                     chkConnect.Checked = False
                     Return False
                 Else
-                    ' Any reply other than NORM or EXT is taken as Flexible.
-                    TraceDisplay.CyclicPrefix = If(sResp = "NORM", Sam.CyclicPrefix.Normal, If((sResp = "EXT"), Sam.CyclicPrefix.Extended, Sam.CyclicPrefix.Flexible))
+                    ' Any reply other than NORM or EXT is taken as AutoDetect.
+                    TraceDisplay.CyclicPrefix = If(sResp = "NORM", Sam.CyclicPrefix.Normal, If((sResp = "EXT"), Sam.CyclicPrefix.Extended, Sam.CyclicPrefix.AutoDetect))
                 End If
 
                 '----- Get Carrier Aggregation Carrier Count -----
@@ -395,8 +395,8 @@ Partial Public Class frmDemodDisplay
                         Return False
                     Else
                         ' A reply starting with "P" selects Percent; every other reply selects
-                        ' Spectrum.
-                        TraceDisplay.OBWMethod = If(sResp.StartsWith("P"), Sam.OBWMethods.Percent, Sam.OBWMethods.Spectrum)
+                        ' xdB.
+                        TraceDisplay.OBWMethod = If(sResp.StartsWith("P"), Sam.OBWMethods.Percent, Sam.OBWMethods.xdB)
                     End If
                 End If
 

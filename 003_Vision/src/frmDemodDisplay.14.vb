@@ -173,8 +173,8 @@ Partial Public Class frmDemodDisplay
                             SetCSpacing(TrFreq)
                             pnlDemodDisplay.Invalidate()
                         Case "SENS:CONS"
-                            ' Every value other than PBCH selects NR.
-                            TraceDisplay.ConstType = If(value = "PBCH", Sam.ConstellationTypes.PBCH, Sam.ConstellationTypes.NR)
+                            ' Every value other than PBCH selects PDSCH.
+                            TraceDisplay.ConstType = If(value = "PBCH", Sam.ConstellationTypes.PBCH, Sam.ConstellationTypes.PDSCH)
                             pnlDemodDisplay.Invalidate()
                         Case "SENS:MOD:TYPE"
                             ' Any value that is not QPSK, Q16 or Q64, including an empty one, maps
@@ -183,12 +183,12 @@ Partial Public Class frmDemodDisplay
                                                       If(value = "Q16", Sam.ModulationTypes.qam16, If(value = "Q64", Sam.ModulationTypes.qam64, Sam.ModulationTypes.qam256)))
                             pnlDemodDisplay.Invalidate()
                         Case "SENS:OBW:METH"
-                            ' A value starting with "P" selects Percent; all others select OBW.
-                            TraceDisplay.OBWMethod = If(value.StartsWith("P"), Sam.OBWMethods.Percent, Sam.OBWMethods.OBW)
+                            ' A value starting with "P" selects Percent; all others select xdB.
+                            TraceDisplay.OBWMethod = If(value.StartsWith("P"), Sam.OBWMethods.Percent, Sam.OBWMethods.xdB)
                             pnlDemodDisplay.Invalidate()
                         Case "SENS:CYCL"
-                            ' Neither NORM nor EXT selects Both.
-                            TraceDisplay.CyclicPrefix = If(value = "NORM", Sam.CyclicPrefix.Normal, If(value = "EXT", Sam.CyclicPrefix.Extended, Sam.CyclicPrefix.Both))
+                            ' Neither NORM nor EXT selects AutoDetect.
+                            TraceDisplay.CyclicPrefix = If(value = "NORM", Sam.CyclicPrefix.Normal, If(value = "EXT", Sam.CyclicPrefix.Extended, Sam.CyclicPrefix.AutoDetect))
                             pnlDemodDisplay.Invalidate()
                         ' The sweep state only updates the checkbox; no redraw is requested.
                         Case "INIT:CONT"

@@ -523,7 +523,7 @@ Partial Public Class frmFileViewer
                 OpenCPMFile(txtCPMFilename.Text)
             End If
 
-        ElseIf FileMode = Sam.FileModes.RemoteMonitoring Then
+        ElseIf FileMode = Sam.FileModes.RemoteRSM Then
             pnlLocalFolder.Visible = False
             pnlRemoteMonitor.Visible = True
             pnlCPMFile.Visible = False

@@ -256,7 +256,7 @@ Partial Public Class frmFileViewer
             g = pg.CreateGraphics
             Dim fill As New SolidBrush(clr)
             ' The fill width is proportional. Example: 200 px wide at 40 gives 80 px.
-            g.FillRectangle(fill, 0, 0, pg.Width * Value / 100, pg.Height)
+            g.FillRectangle(fill, 0, 0, CInt(pg.Width * Value / 100), pg.Height)
             g.DrawString(pg.Text, pg.Font, Brushes.Black, -1, 1)
             g.Dispose()
         End If

@@ -147,13 +147,13 @@ Partial Public Class frmLocator
             End If
         End If
 
-        If Sam.TrackingAverageMode = Sam.TrackingAveModes.None Then
+        If Sam.TrackingAverageMode = VisionAPI.ctlMapFileViewer.TrackSmoothing.None Then
             radioTrackingAveNone.Checked = True
-        ElseIf Sam.TrackingAverageMode = Sam.TrackingAveModes.Low Then
+        ElseIf Sam.TrackingAverageMode = VisionAPI.ctlMapFileViewer.TrackSmoothing.Low Then
             Me.radioTrackingAveLow.Checked = True
-        ElseIf Sam.TrackingAverageMode = Sam.TrackingAveModes.Medium Then
+        ElseIf Sam.TrackingAverageMode = VisionAPI.ctlMapFileViewer.TrackSmoothing.Medium Then
             Me.radioTrackingAveMedium.Checked = True
-        ElseIf Sam.TrackingAverageMode = Sam.TrackingAveModes.High Then
+        ElseIf Sam.TrackingAverageMode = VisionAPI.ctlMapFileViewer.TrackSmoothing.High Then
             radioTrackingAveHigh.Checked = True
         Else
             ' An unrecognised tracking mode falls back to Medium.

@@ -237,7 +237,7 @@ Partial Public Class frmLocator
                     lblInterfererCoords.Text = dblCentralLat.ToString("F5", ci) & "°; " & dblCentralLng.ToString("F5", ci) & "°"
                 End If
 
-            ElseIf DetectionMode = LocaterMode.AngleOfArrival Then
+            ElseIf DetectionMode = LocaterMode.OneMonitorAoA Then
                 ' Only strict comparisons are used, so with tied powers no branch is taken.
                 If DataSet(0).Power > DataSet(1).Power AndAlso DataSet(0).Power > DataSet(2).Power Then
                     dblMax = DataSet(0).Power

@@ -120,7 +120,7 @@ Partial Public Class frmLocator
                     dblLatLng(4) = 0
                     MapFileViewer.AddLine(New VisionAPI.PointD(CDbl(dblLatLng(1)), CDbl(dblLatLng(0))), New VisionAPI.PointD(CDbl(dblLatLng(3)), CDbl(dblLatLng(2))), Color.Red, 2)
                 End If
-            ElseIf DetectionMode = LocaterMode.RFStudio Then
+            ElseIf DetectionMode = LocaterMode.OneMonitorAoA Then
                 ' In this mode only the monitor shown in the first trace panel is drawn as active
                 ' with its sector.
                 Dim cd As ChannelData = DirectCast(pnlUnit1.Tag, ChannelData)

@@ -31,7 +31,7 @@ Partial Public Class frmLocator
                 ' SelectedIndex = Channel - 1 when the trace is shown.
                 Dim Channel As Integer = Math.Max(Channels(i).ChannelNumber, 1)
                 If LoadTraces Then
-                    Dim Tracedata = GetTracesFromDB(MonitorName, Channel, booFailedOnly, , ProgressArray(i))
+                    Dim Tracedata = GetTracesFromDB(MonitorName, Channel, booFailedOnly, "", ProgressArray(i))
                     ' Only the third unit passes DrawAndCalc, so the location is calculated once,
                     ' after all three have loaded.
                     AddTraceToPanel(Tracedata, i, i = 2)
@@ -79,8 +79,8 @@ Partial Public Class frmLocator
         End If
 
         Dim boolSelected As Boolean
-        If Not IsNothing(frmLocator.SelectedPnl) Then
-            boolSelected = frmLocator.SelectedPnl.Equals(SelectedPnl)
+        If Not IsNothing(Me.SelectedPnl) Then
+            boolSelected = Me.SelectedPnl.Equals(SelectedPnl)
         Else
             boolSelected = False
         End If
@@ -327,7 +327,7 @@ Partial Public Class frmLocator
         ' The index is clamped to the scroll bar's Maximum, because assigning a larger Value
         ' throws.
         ScrollBar.Value = Min(i, ScrollBar.Maximum)
-        RedrawPanel(UnitPanel, ScrollBar.Value, locRefLevel)
+        RedrawPanel(UnitPanel, ScrollBar.Value, locRefLevel, False)
     End Sub
 
     ''' <summary>
@@ -482,7 +482,7 @@ Partial Public Class frmLocator
                     Dim values() As String = strValue.Split(","c)
 
                     ' The selected panel is drawn highlighted.
-                    boolSelected = Not IsNothing(frmLocator.SelectedPnl) AndAlso PanelArray(ActivePanel).Equals(frmLocator.SelectedPnl)
+                    boolSelected = Not IsNothing(Me.SelectedPnl) AndAlso PanelArray(ActivePanel).Equals(Me.SelectedPnl)
                     If ActivePanel = 0 Then
                         LiveData1.Traces(LiveData1.TraceCount) = strValue
                         LiveData1.Times(LiveData1.TraceCount) = Now()
