@@ -117,7 +117,9 @@ Partial Public Class frmVisionMonitor
         Dim IPAddress As IPAddress
 
         'Get IP & Port Used To Listen For Connections
-        IPAddress = Dns.GetHostEntry(Dns.GetHostName).AddressList(1)
+        Dim HostAddresses() As IPAddress = Dns.GetHostEntry(Dns.GetHostName).AddressList
+        ' A host with a single address has no second entry; that one is used then.
+        IPAddress = HostAddresses(Math.Min(1, HostAddresses.Length - 1))
 
         ' Create a TcpListener.
         Dim server As TcpListener

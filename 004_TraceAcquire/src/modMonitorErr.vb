@@ -67,8 +67,8 @@ Partial Public Class frmVisionMonitor
                         Case "Sweeping"
                             'Return true or false (are any threads running)
                             Dim Sweeping As Boolean = False
-                            For Each t As Thread In Threads
-                                Sweeping = Sweeping OrElse t.IsAlive
+                            For Each t As Thread In If(Threads, {})
+                                Sweeping = Sweeping OrElse (t IsNot Nothing AndAlso t.IsAlive)
                             Next
                             strRetVal = Sweeping.ToString
 
@@ -218,7 +218,7 @@ Partial Public Class frmVisionMonitor
                             strRetVal = ""
                             For Each item As BetterListViewItem In Me.emailAddressList.Items
                                 If strRetVal.Length Then strRetVal &= "|"
-                                If item.SubItems.Count > 3 Then
+                                If item.SubItems.Count > 2 Then
                                     strRetVal &= item.ToString & vbTab & item.SubItems(1).Text & vbTab & item.SubItems(2).Text
                                 End If
                             Next
@@ -338,7 +338,7 @@ Partial Public Class frmVisionMonitor
                         Case "AddGroup"
 
                             If DatabaseManager.Check4MonitorDB = False Then
-                                Exit Sub
+                                Exit Select
                             End If
 
                             Dim strGroupName As String = [Optional]
@@ -365,7 +365,7 @@ Partial Public Class frmVisionMonitor
                         Case "DeleteGroup"
 
                             If DatabaseManager.Check4MonitorDB = False Then
-                                Exit Sub
+                                Exit Select
                             End If
 
                             Dim strGroupName As String = [Optional]
