@@ -44,6 +44,8 @@ Public Class BetterListView
         MyBase.OwnerDraw = True
         MyBase.HideSelection = False
         MyBase.ShowGroups = False
+        ' A click anywhere on a row selects it; FullRowSelect below only sets how selection is drawn.
+        MyBase.FullRowSelect = True
         DoubleBuffered = True
     End Sub
 
@@ -201,6 +203,8 @@ Public Class BetterListView
             SmallImageList = value
         End Set
     End Property
+
+    Public Shadows Property FullRowSelect As Boolean = True
 
     Public Property LabelEditModeItems As BetterListViewLabelEditMode = BetterListViewLabelEditMode.None
     Public Property LabelEditModeSubItems As BetterListViewLabelEditMode = BetterListViewLabelEditMode.None
@@ -512,20 +516,25 @@ Public Class BetterListView
         Return If(subItem.Index = 0, LabelEditModeItems, LabelEditModeSubItems)
     End Function
 
-    Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
-        MyBase.OnMouseDoubleClick(e)
-        If e.Button <> MouseButtons.Left Then Exit Sub
-        Dim hit = HitTest(e.Location)
-        If hit.SubItem IsNot Nothing Then BeginEdit(hit.SubItem, False)
-    End Sub
-
     Private _clickWasOnSelected As Boolean
 
+    ''' <summary>A double click opens the cell for editing.</summary>
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
         If _editControl IsNot Nothing Then EndEdit(True)
         Dim hit = HitTest(e.Location)
         _clickWasOnSelected = hit.Item IsNot Nothing AndAlso hit.Item.Selected AndAlso MyBase.SelectedItems.Count = 1
         MyBase.OnMouseDown(e)
+        If e.Button <> MouseButtons.Left OrElse hit.Item Is Nothing Then Exit Sub
+        ' After the ListView has handled the press itself.
+        BeginInvoke(New MethodInvoker(Sub() ClickCell(hit, e.Clicks)))
+    End Sub
+
+    Private Sub ClickCell(hit As BetterListViewHitTestInfo, clicks As Integer)
+        If hit.Item.ListView IsNot Me Then Exit Sub
+        If clicks >= 2 AndAlso hit.SubItem IsNot Nothing Then
+            _clickWasOnSelected = False
+            BeginEdit(hit.SubItem, False)
+        End If
     End Sub
 
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
