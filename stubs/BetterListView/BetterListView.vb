@@ -363,7 +363,8 @@ Public Class BetterListView
                     Return New BetterListViewHitTestInfo(item, item.SubItems(i), HitLocations(item.SubItems(i)))
                 End If
             Next
-            Return New BetterListViewHitTestInfo(item, Nothing, BetterListViewHitTestLocations.Item)
+            ' On the row but past its cells: no cell, so no item location either.
+            Return New BetterListViewHitTestInfo(item, Nothing, BetterListViewHitTestLocations.None)
         Next
         Return New BetterListViewHitTestInfo(Nothing, Nothing, BetterListViewHitTestLocations.None)
     End Function
