@@ -623,7 +623,7 @@ Public Class BetterListView
     End Sub
 
     ''' <summary>Closes the open editor; on accept the editor writes the cell and AfterLabelEdit(EmbeddedControl) is raised.</summary>
-    Private Sub EndEdit(accept As Boolean)
+    Friend Sub EndEdit(accept As Boolean)
         Dim editor = _editControl
         Dim subItem = _editSubItem
         If editor Is Nothing Then Exit Sub

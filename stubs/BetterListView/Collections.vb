@@ -64,14 +64,17 @@ Public Class BetterListViewItemCollection
     End Function
 
     Public Sub Remove(item As BetterListViewItem)
+        _owner.EndEdit(False)
         Base.Remove(item.Lvi)
     End Sub
 
     Public Sub RemoveAt(index As Integer)
+        _owner.EndEdit(False)
         Base.RemoveAt(index)
     End Sub
 
     Public Sub Clear()
+        _owner.EndEdit(False)
         Base.Clear()
     End Sub
 
