@@ -12,3 +12,7 @@ Imports System.Runtime.InteropServices
 
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>
+
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("Vision.Tests")>
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("VisionScanner")>
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("VisionOccupancy")>
