@@ -57,10 +57,14 @@ Partial Public Class frmFileViewer
       pctrSpectrogram.Top = 0
 
       ' make the child window layered and click-through
-      Dim exStyle = CType(User32Wrappers.GetWindowLong(newform.Handle, User32Wrappers.GWL.ExStyle), User32Wrappers.WS_EX)
-      exStyle = exStyle Or User32Wrappers.WS_EX.LAYERED
-      exStyle = exStyle Or User32Wrappers.WS_EX.TRANSPARENT
-      User32Wrappers.SetWindowLong(newform.Handle, User32Wrappers.GWL.ExStyle, exStyle)
+      Try
+         Dim exStyle = CType(User32Wrappers.GetWindowLong(newform.Handle, User32Wrappers.GWL.ExStyle), User32Wrappers.WS_EX)
+         exStyle = exStyle Or User32Wrappers.WS_EX.LAYERED
+         exStyle = exStyle Or User32Wrappers.WS_EX.TRANSPARENT
+         User32Wrappers.SetWindowLong(newform.Handle, User32Wrappers.GWL.ExStyle, exStyle)
+      Catch ex As TypeLoadException
+         ' No user32 window styles here (Mono on Linux): the overlay keeps its plain style.
+      End Try
       newform.Owner = Me
       newform.Hide()
 
