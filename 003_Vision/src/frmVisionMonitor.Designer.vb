@@ -649,6 +649,7 @@ Partial Class frmVisionMonitor
         'ToolStrip1
         '
         Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PreviewToolStripButton, Me.MapToolStripButton, Me.ToolStripSeparator11, Me.LiveToolStripButton, Me.ToolStripSeparator12, Me.ToolStripTextBox1, Me.SourceHunterToolStripButton, Me.ToolStripSeparator13, Me.FilterToolStripDropDownButton, Me.ToolStripSeparator14, Me.ToolStripSeparator16, Me.ToolStripLabelActiveChannel, Me.toollabelCursor, Me.toolbttnFailedOnly, Me.lblSpacer, Me.CursorDisplayDropDownButton})
+        Me.ToolStrip1.CanOverflow = False
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 24)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(1180, 25)
@@ -687,6 +688,7 @@ Partial Class frmVisionMonitor
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(120, 25)
+        Me.ToolStripTextBox1.TextBox.MinimumSize = New System.Drawing.Size(120, 0)
         Me.ToolStripTextBox1.ToolTipText = "Find a base station"
         '
         'SourceHunterToolStripButton
@@ -756,26 +758,34 @@ Partial Class frmVisionMonitor
         '
         'toollabelCursor
         '
+        Me.toollabelCursor.AutoSize = False
         Me.toollabelCursor.Name = "toollabelCursor"
+        Me.toollabelCursor.Size = New System.Drawing.Size(180, 22)
         Me.toollabelCursor.Text = "[Frequency, Power]"
         '
         'toolbttnFailedOnly
         '
+        Me.toolbttnFailedOnly.AutoSize = False
         Me.toolbttnFailedOnly.Image = CType(resources.GetObject("toolbttnFailedOnly.Image"), System.Drawing.Image)
         Me.toolbttnFailedOnly.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.toolbttnFailedOnly.Name = "toolbttnFailedOnly"
+        Me.toolbttnFailedOnly.Size = New System.Drawing.Size(96, 22)
         Me.toolbttnFailedOnly.Text = "Failed Only"
         Me.toolbttnFailedOnly.ToolTipText = "Show failed traces only"
         '
         'lblSpacer
         '
+        Me.lblSpacer.AutoSize = False
         Me.lblSpacer.Name = "lblSpacer"
+        Me.lblSpacer.Size = New System.Drawing.Size(12, 22)
         Me.lblSpacer.Text = "   "
         '
         'CursorDisplayDropDownButton
         '
         Me.CursorDisplayDropDownButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FrequecnyAndPowerToolStripMenuItem, Me.ToolStripSeparator32, Me.OccupiedBandwidth3DBToolStripMenuItem, Me.OccupiedBandwidth6dBToolStripMenuItem, Me.OccupiedBandwidth9DBToolStripMenuItem, Me.OccupiedBandwidth12DBToolStripMenuItem, Me.OccupiedBandwidth16DBToolStripMenuItem, Me.OccupiedBandwidth20DBToolStripMenuItem, Me.OccupiedBandwidth25DBToolStripMenuItem, Me.OccupiedBandwidth30DBToolStripMenuItem, Me.OccupiedBandwidth40DBToolStripMenuItem, Me.OccupiedBandwidth50DBToolStripMenuItem, Me.OccupiedBandwidth60DBToolStripMenuItem})
+        Me.CursorDisplayDropDownButton.AutoSize = False
         Me.CursorDisplayDropDownButton.Name = "CursorDisplayDropDownButton"
+        Me.CursorDisplayDropDownButton.Size = New System.Drawing.Size(70, 22)
         Me.CursorDisplayDropDownButton.Text = "Cursor"
         '
         'FrequecnyAndPowerToolStripMenuItem
@@ -905,7 +915,7 @@ Partial Class frmVisionMonitor
         Me.SplitContainer1.Location = New System.Drawing.Point(0, 49)
         Me.SplitContainer1.Name = "SplitContainer1"
         Me.SplitContainer1.Size = New System.Drawing.Size(1180, 689)
-        Me.SplitContainer1.SplitterDistance = 440
+        Me.SplitContainer1.SplitterDistance = 460
         Me.SplitContainer1.TabIndex = 0
         '
         'SplitContainer4
@@ -1258,7 +1268,7 @@ Partial Class frmVisionMonitor
         Me.bttnColapseSweepParams.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.bttnColapseSweepParams.ImageKey = "Down"
         Me.bttnColapseSweepParams.ImageList = Me.ImgTools
-        Me.bttnColapseSweepParams.Location = New System.Drawing.Point(410, 4)
+        Me.bttnColapseSweepParams.Location = New System.Drawing.Point(366, 4)
         Me.bttnColapseSweepParams.Name = "bttnColapseSweepParams"
         Me.bttnColapseSweepParams.Size = New System.Drawing.Size(24, 24)
         Me.bttnColapseSweepParams.TabIndex = 3
@@ -1357,7 +1367,7 @@ Partial Class frmVisionMonitor
         Me.GroupBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.GroupBox2.Location = New System.Drawing.Point(6, 90)
         Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(428, 249)
+        Me.GroupBox2.Size = New System.Drawing.Size(386, 249)
         Me.GroupBox2.TabIndex = 4
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "Sweep Parameters"
@@ -1371,15 +1381,15 @@ Partial Class frmVisionMonitor
         '
         'txtStartFreq
         '
-        Me.txtStartFreq.Location = New System.Drawing.Point(82, 20)
+        Me.txtStartFreq.Location = New System.Drawing.Point(78, 20)
         Me.txtStartFreq.Name = "txtStartFreq"
-        Me.txtStartFreq.Size = New System.Drawing.Size(80, 21)
+        Me.txtStartFreq.Size = New System.Drawing.Size(70, 21)
         Me.txtStartFreq.TabIndex = 0
         '
         'lblStartFrequencyUnits
         '
         Me.lblStartFrequencyUnits.AutoSize = True
-        Me.lblStartFrequencyUnits.Location = New System.Drawing.Point(166, 24)
+        Me.lblStartFrequencyUnits.Location = New System.Drawing.Point(150, 24)
         Me.lblStartFrequencyUnits.Name = "lblStartFrequencyUnits"
         Me.lblStartFrequencyUnits.Tag = 1000000L
         Me.lblStartFrequencyUnits.Text = "MHz"
@@ -1387,21 +1397,21 @@ Partial Class frmVisionMonitor
         'Label18
         '
         Me.Label18.AutoSize = True
-        Me.Label18.Location = New System.Drawing.Point(214, 24)
+        Me.Label18.Location = New System.Drawing.Point(188, 24)
         Me.Label18.Name = "Label18"
         Me.Label18.Text = "Stop:"
         '
         'txtStopFreq
         '
-        Me.txtStopFreq.Location = New System.Drawing.Point(290, 20)
+        Me.txtStopFreq.Location = New System.Drawing.Point(260, 20)
         Me.txtStopFreq.Name = "txtStopFreq"
-        Me.txtStopFreq.Size = New System.Drawing.Size(80, 21)
+        Me.txtStopFreq.Size = New System.Drawing.Size(70, 21)
         Me.txtStopFreq.TabIndex = 1
         '
         'lblStopFrequencyUnits
         '
         Me.lblStopFrequencyUnits.AutoSize = True
-        Me.lblStopFrequencyUnits.Location = New System.Drawing.Point(374, 24)
+        Me.lblStopFrequencyUnits.Location = New System.Drawing.Point(332, 24)
         Me.lblStopFrequencyUnits.Name = "lblStopFrequencyUnits"
         Me.lblStopFrequencyUnits.Tag = 1000000L
         Me.lblStopFrequencyUnits.Text = "MHz"
@@ -1415,15 +1425,15 @@ Partial Class frmVisionMonitor
         '
         'txtFrequency
         '
-        Me.txtFrequency.Location = New System.Drawing.Point(82, 45)
+        Me.txtFrequency.Location = New System.Drawing.Point(78, 45)
         Me.txtFrequency.Name = "txtFrequency"
-        Me.txtFrequency.Size = New System.Drawing.Size(80, 21)
+        Me.txtFrequency.Size = New System.Drawing.Size(70, 21)
         Me.txtFrequency.TabIndex = 2
         '
         'lblFrequencyUnits
         '
         Me.lblFrequencyUnits.AutoSize = True
-        Me.lblFrequencyUnits.Location = New System.Drawing.Point(166, 49)
+        Me.lblFrequencyUnits.Location = New System.Drawing.Point(150, 49)
         Me.lblFrequencyUnits.Name = "lblFrequencyUnits"
         Me.lblFrequencyUnits.Tag = 1000000L
         Me.lblFrequencyUnits.Text = "MHz"
@@ -1431,15 +1441,15 @@ Partial Class frmVisionMonitor
         'Label5
         '
         Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(214, 49)
+        Me.Label5.Location = New System.Drawing.Point(188, 49)
         Me.Label5.Name = "Label5"
         Me.Label5.Text = "Sector:"
         '
         'txtSector
         '
-        Me.txtSector.Location = New System.Drawing.Point(290, 45)
+        Me.txtSector.Location = New System.Drawing.Point(260, 45)
         Me.txtSector.Name = "txtSector"
-        Me.txtSector.Size = New System.Drawing.Size(80, 21)
+        Me.txtSector.Size = New System.Drawing.Size(70, 21)
         Me.txtSector.TabIndex = 3
         '
         'Label19
@@ -1451,36 +1461,36 @@ Partial Class frmVisionMonitor
         '
         'txtRBW
         '
-        Me.txtRBW.Location = New System.Drawing.Point(82, 70)
+        Me.txtRBW.Location = New System.Drawing.Point(78, 70)
         Me.txtRBW.Name = "txtRBW"
-        Me.txtRBW.Size = New System.Drawing.Size(80, 21)
+        Me.txtRBW.Size = New System.Drawing.Size(70, 21)
         Me.txtRBW.TabIndex = 4
         '
         'Label23
         '
         Me.Label23.AutoSize = True
-        Me.Label23.Location = New System.Drawing.Point(166, 74)
+        Me.Label23.Location = New System.Drawing.Point(150, 74)
         Me.Label23.Name = "Label23"
         Me.Label23.Text = "kHz"
         '
         'Label20
         '
         Me.Label20.AutoSize = True
-        Me.Label20.Location = New System.Drawing.Point(214, 74)
+        Me.Label20.Location = New System.Drawing.Point(188, 74)
         Me.Label20.Name = "Label20"
         Me.Label20.Text = "VBW:"
         '
         'txtVBW
         '
-        Me.txtVBW.Location = New System.Drawing.Point(290, 70)
+        Me.txtVBW.Location = New System.Drawing.Point(260, 70)
         Me.txtVBW.Name = "txtVBW"
-        Me.txtVBW.Size = New System.Drawing.Size(80, 21)
+        Me.txtVBW.Size = New System.Drawing.Size(70, 21)
         Me.txtVBW.TabIndex = 5
         '
         'Label24
         '
         Me.Label24.AutoSize = True
-        Me.Label24.Location = New System.Drawing.Point(374, 74)
+        Me.Label24.Location = New System.Drawing.Point(332, 74)
         Me.Label24.Name = "Label24"
         Me.Label24.Text = "kHz"
         '
@@ -1493,36 +1503,36 @@ Partial Class frmVisionMonitor
         '
         'txtReferenceLevel
         '
-        Me.txtReferenceLevel.Location = New System.Drawing.Point(82, 95)
+        Me.txtReferenceLevel.Location = New System.Drawing.Point(78, 95)
         Me.txtReferenceLevel.Name = "txtReferenceLevel"
-        Me.txtReferenceLevel.Size = New System.Drawing.Size(80, 21)
+        Me.txtReferenceLevel.Size = New System.Drawing.Size(70, 21)
         Me.txtReferenceLevel.TabIndex = 6
         '
         'Label25
         '
         Me.Label25.AutoSize = True
-        Me.Label25.Location = New System.Drawing.Point(166, 99)
+        Me.Label25.Location = New System.Drawing.Point(150, 99)
         Me.Label25.Name = "Label25"
         Me.Label25.Text = "dBm"
         '
         'Label22
         '
         Me.Label22.AutoSize = True
-        Me.Label22.Location = New System.Drawing.Point(214, 99)
+        Me.Label22.Location = New System.Drawing.Point(188, 99)
         Me.Label22.Name = "Label22"
         Me.Label22.Text = "Offset:"
         '
         'txtRefLevelOffset
         '
-        Me.txtRefLevelOffset.Location = New System.Drawing.Point(290, 95)
+        Me.txtRefLevelOffset.Location = New System.Drawing.Point(260, 95)
         Me.txtRefLevelOffset.Name = "txtRefLevelOffset"
-        Me.txtRefLevelOffset.Size = New System.Drawing.Size(80, 21)
+        Me.txtRefLevelOffset.Size = New System.Drawing.Size(70, 21)
         Me.txtRefLevelOffset.TabIndex = 7
         '
         'Label26
         '
         Me.Label26.AutoSize = True
-        Me.Label26.Location = New System.Drawing.Point(374, 99)
+        Me.Label26.Location = New System.Drawing.Point(332, 99)
         Me.Label26.Name = "Label26"
         Me.Label26.Text = "dB"
         '
@@ -1535,36 +1545,36 @@ Partial Class frmVisionMonitor
         '
         'txtAttenuationLevel
         '
-        Me.txtAttenuationLevel.Location = New System.Drawing.Point(82, 120)
+        Me.txtAttenuationLevel.Location = New System.Drawing.Point(78, 120)
         Me.txtAttenuationLevel.Name = "txtAttenuationLevel"
-        Me.txtAttenuationLevel.Size = New System.Drawing.Size(80, 21)
+        Me.txtAttenuationLevel.Size = New System.Drawing.Size(70, 21)
         Me.txtAttenuationLevel.TabIndex = 8
         '
         'Label10
         '
         Me.Label10.AutoSize = True
-        Me.Label10.Location = New System.Drawing.Point(166, 124)
+        Me.Label10.Location = New System.Drawing.Point(150, 124)
         Me.Label10.Name = "Label10"
         Me.Label10.Text = "dB"
         '
         'Label8
         '
         Me.Label8.AutoSize = True
-        Me.Label8.Location = New System.Drawing.Point(214, 124)
+        Me.Label8.Location = New System.Drawing.Point(188, 124)
         Me.Label8.Name = "Label8"
         Me.Label8.Text = "Points:"
         '
         'txtTracePoints
         '
-        Me.txtTracePoints.Location = New System.Drawing.Point(290, 120)
+        Me.txtTracePoints.Location = New System.Drawing.Point(260, 120)
         Me.txtTracePoints.Name = "txtTracePoints"
-        Me.txtTracePoints.Size = New System.Drawing.Size(80, 21)
+        Me.txtTracePoints.Size = New System.Drawing.Size(70, 21)
         Me.txtTracePoints.TabIndex = 9
         '
         'Label9
         '
         Me.Label9.AutoSize = True
-        Me.Label9.Location = New System.Drawing.Point(374, 124)
+        Me.Label9.Location = New System.Drawing.Point(332, 124)
         Me.Label9.Name = "Label9"
         Me.Label9.Text = "pts"
         '
@@ -1580,25 +1590,25 @@ Partial Class frmVisionMonitor
         Me.cmboTraceMode.Items.AddRange(New Object() {"Normal", "Rolling Min Hold", "Rolling Max Hold", "Average", "Min Hold", "Max Hold"})
         Me.cmboTraceMode.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmboTraceMode.FormattingEnabled = True
-        Me.cmboTraceMode.Location = New System.Drawing.Point(82, 145)
+        Me.cmboTraceMode.Location = New System.Drawing.Point(78, 145)
         Me.cmboTraceMode.Name = "cmboTraceMode"
-        Me.cmboTraceMode.Size = New System.Drawing.Size(116, 21)
+        Me.cmboTraceMode.Size = New System.Drawing.Size(100, 21)
         Me.cmboTraceMode.TabIndex = 10
         '
         'Label6
         '
         Me.Label6.AutoSize = True
-        Me.Label6.Location = New System.Drawing.Point(214, 149)
+        Me.Label6.Location = New System.Drawing.Point(188, 149)
         Me.Label6.Name = "Label6"
         Me.Label6.Text = "Count:"
         '
         'updnTraceCount
         '
-        Me.updnTraceCount.Location = New System.Drawing.Point(290, 145)
+        Me.updnTraceCount.Location = New System.Drawing.Point(260, 145)
         Me.updnTraceCount.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
         Me.updnTraceCount.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.updnTraceCount.Name = "updnTraceCount"
-        Me.updnTraceCount.Size = New System.Drawing.Size(80, 21)
+        Me.updnTraceCount.Size = New System.Drawing.Size(70, 21)
         Me.updnTraceCount.TabIndex = 11
         Me.updnTraceCount.Value = New Decimal(New Integer() {20, 0, 0, 0})
         '
@@ -1611,36 +1621,36 @@ Partial Class frmVisionMonitor
         '
         'txtChannelDelay
         '
-        Me.txtChannelDelay.Location = New System.Drawing.Point(82, 170)
+        Me.txtChannelDelay.Location = New System.Drawing.Point(78, 170)
         Me.txtChannelDelay.Name = "txtChannelDelay"
-        Me.txtChannelDelay.Size = New System.Drawing.Size(80, 21)
+        Me.txtChannelDelay.Size = New System.Drawing.Size(70, 21)
         Me.txtChannelDelay.TabIndex = 12
         '
         'Label29
         '
         Me.Label29.AutoSize = True
-        Me.Label29.Location = New System.Drawing.Point(166, 174)
+        Me.Label29.Location = New System.Drawing.Point(150, 174)
         Me.Label29.Name = "Label29"
         Me.Label29.Text = "ms"
         '
         'Label12
         '
         Me.Label12.AutoSize = True
-        Me.Label12.Location = New System.Drawing.Point(214, 174)
+        Me.Label12.Location = New System.Drawing.Point(188, 174)
         Me.Label12.Name = "Label12"
         Me.Label12.Text = "Cable Loss:"
         '
         'txtCableLoss
         '
-        Me.txtCableLoss.Location = New System.Drawing.Point(290, 170)
+        Me.txtCableLoss.Location = New System.Drawing.Point(260, 170)
         Me.txtCableLoss.Name = "txtCableLoss"
-        Me.txtCableLoss.Size = New System.Drawing.Size(80, 21)
+        Me.txtCableLoss.Size = New System.Drawing.Size(70, 21)
         Me.txtCableLoss.TabIndex = 13
         '
         'Label15
         '
         Me.Label15.AutoSize = True
-        Me.Label15.Location = New System.Drawing.Point(374, 174)
+        Me.Label15.Location = New System.Drawing.Point(332, 174)
         Me.Label15.Name = "Label15"
         Me.Label15.Text = "dB"
         '
@@ -1653,16 +1663,16 @@ Partial Class frmVisionMonitor
         '
         'chkPreamp
         '
-        Me.chkPreamp.Location = New System.Drawing.Point(82, 195)
+        Me.chkPreamp.Location = New System.Drawing.Point(78, 195)
         Me.chkPreamp.Name = "chkPreamp"
-        Me.chkPreamp.Size = New System.Drawing.Size(80, 21)
+        Me.chkPreamp.Size = New System.Drawing.Size(76, 21)
         Me.chkPreamp.TabIndex = 14
         Me.chkPreamp.Text = "Preamp"
         Me.chkPreamp.UseVisualStyleBackColor = True
         '
         'chkFFT
         '
-        Me.chkFFT.Location = New System.Drawing.Point(166, 195)
+        Me.chkFFT.Location = New System.Drawing.Point(160, 195)
         Me.chkFFT.Name = "chkFFT"
         Me.chkFFT.Size = New System.Drawing.Size(60, 21)
         Me.chkFFT.TabIndex = 15
@@ -1680,25 +1690,25 @@ Partial Class frmVisionMonitor
         '
         Me.comboMaskList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.comboMaskList.FormattingEnabled = True
-        Me.comboMaskList.Location = New System.Drawing.Point(82, 220)
+        Me.comboMaskList.Location = New System.Drawing.Point(78, 220)
         Me.comboMaskList.Name = "comboMaskList"
-        Me.comboMaskList.Size = New System.Drawing.Size(194, 21)
+        Me.comboMaskList.Size = New System.Drawing.Size(160, 21)
         Me.comboMaskList.TabIndex = 16
         '
         'bttnMaskEditor
         '
-        Me.bttnMaskEditor.Location = New System.Drawing.Point(282, 219)
+        Me.bttnMaskEditor.Location = New System.Drawing.Point(244, 219)
         Me.bttnMaskEditor.Name = "bttnMaskEditor"
-        Me.bttnMaskEditor.Size = New System.Drawing.Size(68, 23)
+        Me.bttnMaskEditor.Size = New System.Drawing.Size(64, 23)
         Me.bttnMaskEditor.TabIndex = 17
         Me.bttnMaskEditor.Text = "Editor..."
         Me.bttnMaskEditor.UseVisualStyleBackColor = True
         '
         'bttnApply
         '
-        Me.bttnApply.Location = New System.Drawing.Point(354, 219)
+        Me.bttnApply.Location = New System.Drawing.Point(312, 219)
         Me.bttnApply.Name = "bttnApply"
-        Me.bttnApply.Size = New System.Drawing.Size(66, 23)
+        Me.bttnApply.Size = New System.Drawing.Size(64, 23)
         Me.bttnApply.TabIndex = 18
         Me.bttnApply.Text = "Apply..."
         Me.bttnApply.UseVisualStyleBackColor = True
@@ -2688,6 +2698,8 @@ Partial Class frmVisionMonitor
         'TimerFilterBSList
         '
         Me.TimerFilterBSList.Interval = 500
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
         '
         'frmVisionMonitor
         '
@@ -2715,8 +2727,6 @@ Partial Class frmVisionMonitor
         Me.BaseStationContextMenuStrip.ResumeLayout(False)
         Me.StatusStrip1.ResumeLayout(False)
         Me.StatusStrip1.PerformLayout()
-        Me.ToolStrip1.ResumeLayout(False)
-        Me.ToolStrip1.PerformLayout()
         Me.MenuStrip1.ResumeLayout(False)
         Me.MenuStrip1.PerformLayout()
         Me.pnlTimeChart.ResumeLayout(False)
