@@ -205,7 +205,7 @@ Partial Public Class frmVisionMonitor
                         Case "ViewLog"
 
                             'update UI element
-                            Me.bttnViewLog.PerformClick()
+                            PushAButton(Me.bttnViewLog)
 
                             'Return boolean
                             strRetVal = "True"
