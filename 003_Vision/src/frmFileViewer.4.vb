@@ -63,7 +63,10 @@ Partial Public Class frmFileViewer
          exStyle = exStyle Or User32Wrappers.WS_EX.TRANSPARENT
          User32Wrappers.SetWindowLong(newform.Handle, User32Wrappers.GWL.ExStyle, exStyle)
       Catch ex As TypeLoadException
-         ' No user32 window styles here (Mono on Linux): the overlay keeps its plain style.
+         ' No user32 window styles here (Mono on Linux): the overlay cannot be see-through, so it is
+         ' kept out of sight.
+         newform.StartPosition = FormStartPosition.Manual
+         newform.Location = New Point(-32000, -32000)
       End Try
       newform.Owner = Me
       newform.Hide()
@@ -102,11 +105,11 @@ Partial Public Class frmFileViewer
          Sam.ViewMode = RegistryKey.GetValue("ViewMode", Sam.ViewMode)
 
          ' A negative stored mode falls back to the first location entry.
-         If Sam.FileMode > -1 Then comboFileLocation.SelectedIndex = CInt(Sam.FileMode) Else : comboFileLocation.SelectedIndex = 0
+         If Sam.FileMode > -1 Then comboFileLocation.SelectedIndex = CInt(Sam.FileMode) Else comboFileLocation.SelectedIndex = 0
          Dim V As String = CStr(RegistryKey.GetValue("WindowState", "Normal"))
          ' Any stored state other than "Normal" hides the tool strip and forces
          ' TraceAndSpectrogram. SaveSettings always writes "Normal".
-         If V = "Normal" Then Me.ToolStrip1.Visible = True Else : Me.ToolStrip1.Visible = False : Sam.ViewMode = Sam.ViewModes.TraceAndSpectrogram
+         If V = "Normal" Then Me.ToolStrip1.Visible = True Else Me.ToolStrip1.Visible = False : Sam.ViewMode = Sam.ViewModes.TraceAndSpectrogram
 
          boolLockRemoteDelete = CBool(RegistryKey.GetValue("LockRemoteDelete", boolLockRemoteDelete))
          tmp = RegistryKey.GetValue("LockDeletePassword", "")
