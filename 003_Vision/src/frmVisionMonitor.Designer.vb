@@ -648,7 +648,7 @@ Partial Class frmVisionMonitor
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PreviewToolStripButton, Me.MapToolStripButton, Me.ToolStripSeparator11, Me.LiveToolStripButton, Me.ToolStripSeparator12, Me.ToolStripTextBox1, Me.SourceHunterToolStripButton, Me.ToolStripSeparator13, Me.FilterToolStripDropDownButton, Me.ToolStripSeparator14, Me.ToolStripSeparator16, Me.ToolStripLabelActiveChannel, Me.toollabelCursor, Me.toolbttnFailedOnly, Me.lblSpacer, Me.CursorDisplayDropDownButton})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PreviewToolStripButton, Me.MapToolStripButton, Me.ToolStripSeparator11, Me.LiveToolStripButton, Me.ToolStripSeparator12, Me.ToolStripTextBox1, Me.SourceHunterToolStripButton, Me.ToolStripSeparator13, Me.FilterToolStripDropDownButton, Me.ToolStripSeparator14, Me.ToolStripSeparator16, Me.ToolStripLabelActiveChannel, Me.CursorDisplayDropDownButton, Me.lblSpacer, Me.toolbttnFailedOnly, Me.toollabelCursor})
         Me.ToolStrip1.CanOverflow = False
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 24)
         Me.ToolStrip1.Name = "ToolStrip1"
@@ -750,42 +750,14 @@ Partial Class frmVisionMonitor
         '
         'ToolStripLabelActiveChannel
         '
-        Me.ToolStripLabelActiveChannel.AutoSize = False
         Me.ToolStripLabelActiveChannel.Name = "ToolStripLabelActiveChannel"
-        Me.ToolStripLabelActiveChannel.Size = New System.Drawing.Size(300, 22)
         Me.ToolStripLabelActiveChannel.Text = ""
-        Me.ToolStripLabelActiveChannel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        '
-        'toollabelCursor
-        '
-        Me.toollabelCursor.AutoSize = False
-        Me.toollabelCursor.Name = "toollabelCursor"
-        Me.toollabelCursor.Size = New System.Drawing.Size(180, 22)
-        Me.toollabelCursor.Text = "[Frequency, Power]"
-        '
-        'toolbttnFailedOnly
-        '
-        Me.toolbttnFailedOnly.AutoSize = False
-        Me.toolbttnFailedOnly.Image = CType(resources.GetObject("toolbttnFailedOnly.Image"), System.Drawing.Image)
-        Me.toolbttnFailedOnly.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.toolbttnFailedOnly.Name = "toolbttnFailedOnly"
-        Me.toolbttnFailedOnly.Size = New System.Drawing.Size(96, 22)
-        Me.toolbttnFailedOnly.Text = "Failed Only"
-        Me.toolbttnFailedOnly.ToolTipText = "Show failed traces only"
-        '
-        'lblSpacer
-        '
-        Me.lblSpacer.AutoSize = False
-        Me.lblSpacer.Name = "lblSpacer"
-        Me.lblSpacer.Size = New System.Drawing.Size(12, 22)
-        Me.lblSpacer.Text = "   "
         '
         'CursorDisplayDropDownButton
         '
         Me.CursorDisplayDropDownButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FrequecnyAndPowerToolStripMenuItem, Me.ToolStripSeparator32, Me.OccupiedBandwidth3DBToolStripMenuItem, Me.OccupiedBandwidth6dBToolStripMenuItem, Me.OccupiedBandwidth9DBToolStripMenuItem, Me.OccupiedBandwidth12DBToolStripMenuItem, Me.OccupiedBandwidth16DBToolStripMenuItem, Me.OccupiedBandwidth20DBToolStripMenuItem, Me.OccupiedBandwidth25DBToolStripMenuItem, Me.OccupiedBandwidth30DBToolStripMenuItem, Me.OccupiedBandwidth40DBToolStripMenuItem, Me.OccupiedBandwidth50DBToolStripMenuItem, Me.OccupiedBandwidth60DBToolStripMenuItem})
-        Me.CursorDisplayDropDownButton.AutoSize = False
+        Me.CursorDisplayDropDownButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
         Me.CursorDisplayDropDownButton.Name = "CursorDisplayDropDownButton"
-        Me.CursorDisplayDropDownButton.Size = New System.Drawing.Size(70, 22)
         Me.CursorDisplayDropDownButton.Text = "Cursor"
         '
         'FrequecnyAndPowerToolStripMenuItem
@@ -852,6 +824,33 @@ Partial Class frmVisionMonitor
         '
         Me.OccupiedBandwidth60DBToolStripMenuItem.Name = "OccupiedBandwidth60DBToolStripMenuItem"
         Me.OccupiedBandwidth60DBToolStripMenuItem.Text = "Occupied Bandwidth (-60 dB)"
+        '
+        'lblSpacer
+        '
+        Me.lblSpacer.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.lblSpacer.AutoSize = False
+        Me.lblSpacer.Name = "lblSpacer"
+        Me.lblSpacer.Size = New System.Drawing.Size(12, 22)
+        Me.lblSpacer.Text = "   "
+        '
+        'toolbttnFailedOnly
+        '
+        Me.toolbttnFailedOnly.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.toolbttnFailedOnly.AutoSize = False
+        Me.toolbttnFailedOnly.Image = CType(resources.GetObject("toolbttnFailedOnly.Image"), System.Drawing.Image)
+        Me.toolbttnFailedOnly.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.toolbttnFailedOnly.Name = "toolbttnFailedOnly"
+        Me.toolbttnFailedOnly.Size = New System.Drawing.Size(96, 22)
+        Me.toolbttnFailedOnly.Text = "Failed Only"
+        Me.toolbttnFailedOnly.ToolTipText = "Show failed traces only"
+        '
+        'toollabelCursor
+        '
+        Me.toollabelCursor.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.toollabelCursor.AutoSize = False
+        Me.toollabelCursor.Name = "toollabelCursor"
+        Me.toollabelCursor.Size = New System.Drawing.Size(180, 22)
+        Me.toollabelCursor.Text = "[Frequency, Power]"
         '
         'StatusStrip1
         '
