@@ -382,7 +382,9 @@ Partial Public Class frmFileViewer
                                                 "Enter Password")
             If strPwd.Length > 0 Then strDeleteRemotePassword = strPwd
         End If
-        Dim hMenu As IntPtr = GetSystemMenu(Me.Handle, False)
+        Dim hMenu As IntPtr = IntPtr.Zero
+        ' Without user32 (Mono on Linux) there is no system menu to mark; the lock itself still works.
+        Try : hMenu = GetSystemMenu(Me.Handle, False) : Catch ex As TypeLoadException : End Try
         If boolLockRemoteDelete = True Then
             If strDeleteRemotePassword.Length > 0 Then
                 Dim strPwd As String = InputBox("This feature is password protected." & vbCrLf & vbCrLf &
@@ -397,7 +399,7 @@ Partial Public Class frmFileViewer
             End If
             If boolLockRemoteDelete = False Then ' Password valid and unlocked > change 'menu item' text and enable the button
                 Dim NewCmdText As String = "Lock Remote File Delete"
-                ModifyMenu(hMenu, SystemMenus.LockDelete, MenuFlags.MF_BYCOMMAND, SystemMenus.LockDelete, NewCmdText)
+                If hMenu <> IntPtr.Zero Then ModifyMenu(hMenu, SystemMenus.LockDelete, MenuFlags.MF_BYCOMMAND, SystemMenus.LockDelete, NewCmdText)
                 bttnDeleteRMS.Enabled = True
             End If
         Else
@@ -405,7 +407,7 @@ Partial Public Class frmFileViewer
             Dim NewCmdText As String = "Unlock Remote File Delete"
             ' MF_CHECKED is set only in the locked state, so the system-menu check mark shows the
             ' lock.
-            ModifyMenu(hMenu, SystemMenus.LockDelete, MenuFlags.MF_BYCOMMAND Or MenuFlags.MF_CHECKED, SystemMenus.LockDelete, NewCmdText)
+            If hMenu <> IntPtr.Zero Then ModifyMenu(hMenu, SystemMenus.LockDelete, MenuFlags.MF_BYCOMMAND Or MenuFlags.MF_CHECKED, SystemMenus.LockDelete, NewCmdText)
             bttnDeleteRMS.Enabled = False
         End If
         ' Makes the button follow the flag on every path, including a wrong password that keeps it
