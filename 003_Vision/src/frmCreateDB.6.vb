@@ -95,7 +95,7 @@ Partial Public Class frmCreateDB
                         If ChannelReader.IsDBNull(6) = False Then MonitorList(i).Channels(k).VBW = CLng(ChannelReader.GetValue(6)) / 1000 'For kHz
                         If ChannelReader.IsDBNull(7) = False Then MonitorList(i).Channels(k).RefLevel = CSng(ChannelReader.GetValue(7))
                         If ChannelReader.IsDBNull(8) = False Then MonitorList(i).Channels(k).RefLevelOffset = CSng(ChannelReader.GetValue(8))
-                        If ChannelReader.IsDBNull(9) = False Then MonitorList(i).Channels(k).AttenuationLevel = CSng(ChannelReader.GetValue(9))
+                        If ChannelReader.FieldCount > 30 AndAlso ChannelReader.IsDBNull(30) = False Then MonitorList(i).Channels(k).AttenuationLevel = CSng(ChannelReader.GetValue(30))
                         If ChannelReader.IsDBNull(14) = False Then MonitorList(i).Channels(k).ScanStatus = CBool(ChannelReader.GetValue(14))
                         If ChannelReader.IsDBNull(15) = False Then MonitorList(i).Channels(k).MaskName = ChannelReader.GetString(15)
                         ' The stored code indexes ScanMode directly. A value outside 0 to 5 throws
@@ -104,7 +104,7 @@ Partial Public Class frmCreateDB
                         If ChannelReader.IsDBNull(17) = False Then MonitorList(i).Channels(k).Sector = CInt(ChannelReader.GetValue(17))
                         If ChannelReader.IsDBNull(18) = False Then MonitorList(i).Channels(k).CarrierFreq = CLng(ChannelReader.GetValue(18)) / 1000000
                         If ChannelReader.IsDBNull(19) = False Then MonitorList(i).Channels(k).Preamp = CBool(ChannelReader.GetValue(19))
-                        If ChannelReader.IsDBNull(20) = False Then MonitorList(i).Channels(k).Averaging = CBool(ChannelReader.GetValue(20))
+                        If ChannelReader.IsDBNull(20) = False Then MonitorList(i).Channels(k).Averaging = CInt(ChannelReader.GetValue(20))
                         If ChannelReader.IsDBNull(21) = False Then MonitorList(i).Channels(k).TracePoints = CInt(ChannelReader.GetValue(21))
                         If ChannelReader.IsDBNull(22) = False Then MonitorList(i).Channels(k).FFT = CBool(ChannelReader.GetValue(22))
                         ' Columns from 23 on are read only when the table has them. A Ports table
@@ -127,9 +127,9 @@ Partial Public Class frmCreateDB
                         If ChannelReader.FieldCount > 27 Then
                             If ChannelReader.IsDBNull(27) = False Then MonitorList(i).Channels(k).ViewStep = CInt(ChannelReader.GetValue(27))
                         End If
-                        ' Antenna
+                        ' Antenna: InsertBS writes the antenna port here and the channel's position to PortNumber.
                         If ChannelReader.FieldCount > 28 Then
-                            If ChannelReader.IsDBNull(28) = False Then MonitorList(i).Channels(k).Antenna = CInt(ChannelReader.GetValue(28))
+                            If ChannelReader.IsDBNull(28) = False Then MonitorList(i).Channels(k).AntennaPort = CInt(ChannelReader.GetValue(28))
                         End If
                         ' FailCount
                         If ChannelReader.FieldCount > 29 Then
