@@ -64,6 +64,8 @@ Partial Public Class frmWrapper
             Me.Left = My.Settings.Left : Me.Top = My.Settings.Top
             Me.Width = My.Settings.Width : Me.Height = My.Settings.Height
         End If
+        ' Windows holds the form to its MinimumSize (the first start has no saved size); Mono does not.
+        Me.Size = New Size(Math.Max(Me.Width, MinimumSize.Width), Math.Max(Me.Height, MinimumSize.Height))
 
         If (Not Directory.Exists(My.Settings.BrowserRoot)) Then
             My.Settings.BrowserRoot = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
@@ -140,7 +142,8 @@ Partial Public Class frmWrapper
         mdiDBUtilities.MdiParent = Me : mdiDBUtilities.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         If mdiDBUtilities.Tag Is Nothing Then mdiDBUtilities.Tag = "System Utilities"
 
-        mdiSimulator.MdiParent = Me : mdiSimulator.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+        ' The simulator starts outside the shell (below); Mono cannot take a form out of the MDI client.
+        mdiSimulator.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         If mdiSimulator.Tag Is Nothing Then mdiSimulator.Tag = "Monitor Simulator"
 
         mdiScripting.MdiParent = Me : mdiScripting.FormBorderStyle = Windows.Forms.FormBorderStyle.None
@@ -252,7 +255,7 @@ Partial Public Class frmWrapper
         ' The timer and watcher are stopped first, so no tick or device event arrives while
         ' windows close.
         DongleTimer.Stop()
-        pluggedInWatcher.Stop()
+        If pluggedInWatcher IsNot Nothing Then pluggedInWatcher.Stop()
 
         ' Temp files with this prefix are deleted. Files that cannot be deleted, such as ones
         ' still in use, are skipped silently.
