@@ -116,7 +116,7 @@ Module CPM_Module
                             Else
                                 frmMain.bttnSave_Click(New Object, New EventArgs)
                             End If
-                            strReply = (strFilename = frmMain.Save2Filename).ToString
+                            strReply = (strFilename = frmMain.strFilename).ToString
 
                         Case "SweepInterval"
                             If Integer.TryParse(strValue, intSetting) Then

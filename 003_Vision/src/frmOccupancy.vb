@@ -178,10 +178,10 @@ Public Class frmOccupancy
                 GPS = ""
                 Dim intProgress As Integer = 0
                 For Each itm As Object In ListView1.CheckedItems
-                    ' A name containing a drive colon is the root folder itself, which
+                    ' A rooted name is the root folder itself, which
                     ' OpenArchiveFolder lists as a full path. Every other name is relative to
                     ' RootFolder.
-                    If itm.text.contains(":") Then
+                    If Path.IsPathRooted(itm.text) Then
                         DBFile = itm.text & "\" & ComboFilename.Text
                     Else
                         DBFile = RootFolder & "\" & itm.text & "\" & ComboFilename.Text
@@ -861,7 +861,7 @@ Public Class frmOccupancy
                     End If
                 Next
 
-                ' The root folder is listed as a full path, which the ":" tests elsewhere rely on.
+                ' The root folder is listed as a full path, which the rooted-path tests elsewhere rely on.
                 ' Subfolders are listed relative to it, so Root\Site1 is shown as Site1.
                 If strFolder.Trim.ToUpper = RootFolder.Trim.ToUpper Then
                     With ListView1.Items.Add(strFolder).SubItems
@@ -879,7 +879,7 @@ Public Class frmOccupancy
             ComboChannel.Text = CStr(1)
 
             If ListView1.Items.Count > 0 Then
-                If ListView1.Items(0).Text.Contains(":") Then
+                If Path.IsPathRooted(ListView1.Items(0).Text) Then
                     LoadFrequencies(ListView1.Items(0).Text & "\" & ComboFilename.Text, ComboChannel.SelectedIndex + 1)
                 Else
                     LoadFrequencies(RootFolder & "\" & ListView1.Items(0).Text & "\" & ComboFilename.Text, ComboChannel.SelectedIndex + 1)
@@ -1296,7 +1296,7 @@ Public Class frmOccupancy
             MsgBox("Select (Check) one database in the database table to capture data from.", MsgBoxStyle.Information, "Occupancy Report")
         Else
             'Locate the IP address to use.
-            If ListView1.CheckedItems(0).Text.Contains(":") Then
+            If Path.IsPathRooted(ListView1.CheckedItems(0).Text) Then
                 Address = GetURLFromName(ListView1.CheckedItems(0).Text, ComboFilename.Text, ComboChannel.Text)
             Else
                 Address = GetURLFromName(RootFolder & "\" & ListView1.CheckedItems(0).Text, ComboFilename.Text, ComboChannel.Text)
@@ -1488,7 +1488,7 @@ Public Class frmOccupancy
     ''' </summary>
     Private Sub ComboChannel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboChannel.SelectedIndexChanged, ComboFilename.SelectedIndexChanged
         If ListView1.Items.Count > 0 Then
-            If ListView1.Items(0).Text.Contains(":") Then
+            If Path.IsPathRooted(ListView1.Items(0).Text) Then
                 LoadFrequencies(ListView1.Items(0).Text & "\" & ComboFilename.Text, ComboChannel.SelectedIndex + 1)
             Else
                 LoadFrequencies(RootFolder & "\" & ListView1.Items(0).Text & "\" & ComboFilename.Text, ComboChannel.SelectedIndex + 1)
