@@ -75,6 +75,7 @@ Partial Public Class frmCreateDB
             ' Skips "/create" (7 characters) plus one separator, e.g. "/create C:\DB" gives
             ' "C:\DB".
             DBDir = sArgument.Substring(8).Trim
+            DBPath = DBDir
             DatabaseName = DBDir & "\" & DBName
             ' Collapses the doubled separator when the folder already ends in a backslash, e.g.
             ' "C:\DB\" & "\" & name becomes "C:\DB\name".

@@ -197,7 +197,7 @@ Partial Public Class frmCreateDB
             ' Starts at 1 so MaxChannels is never stored as 0, even if every monitor has no
             ' channels.
             Dim maxchs As Integer = 1
-            For Each mon In MonitorList
+            For Each mon In If(MonitorList, New ProbeInfo() {})
                 If mon.Channels.Count > maxchs Then maxchs = mon.Channels.Count
             Next
 

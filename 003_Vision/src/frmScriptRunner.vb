@@ -1173,7 +1173,7 @@ Public Class frmScriptRunner
         Next
 
         'handle the precent functions
-        posn = RLine.IndexOf("{PERCENT")
+        posn = InStr(RLine, "{PERCENT")
         Do While posn > 0
             ln2 = InStr(posn, RLine, "}", CompareMethod.Text)
             ' locate the two numbers
@@ -1182,11 +1182,11 @@ Public Class frmScriptRunner
             dem = Val(Mid(RLine, plarg + 1))
             ' A zero or missing denominator removes the macro from the line instead of dividing.
             If dem <> 0 Then
-                RLine = RLine.Substring(0, posn - 1) & Format(num / dem, "##0.00%") & RLine.Substring(ln2 + 1)
+                RLine = RLine.Substring(0, posn - 1) & Format(num / dem, "##0.00%") & RLine.Substring(ln2)
             Else
-                RLine = RLine.Substring(0, posn - 1) & RLine.Substring(ln2 + 1)
+                RLine = RLine.Substring(0, posn - 1) & RLine.Substring(ln2)
             End If
-            posn = RLine.IndexOf("{PERCENT")
+            posn = InStr(RLine, "{PERCENT")
         Loop
 
     End Sub
