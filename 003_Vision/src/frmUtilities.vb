@@ -324,13 +324,13 @@ Public Class frmUtilities
                             Dim sPN As String = PortNumber.ToString("D", cinv)
                             TraceCount = CInt(New SQLiteCommand("SELECT COUNT(*) FROM Traces WHERE PortNumber=" & sPN, tdb).ExecuteScalar)
                             TracePass = CInt(New SQLiteCommand("SELECT COUNT(*) FROM Traces WHERE Status=1 AND PortNumber=" & sPN, tdb).ExecuteScalar)
-                            rdrTrace = New SQLiteCommand("SELECT TraceTime FROM Traces WHERE PortNumber=" & sPN & " ORDER BY TraceTime ASC LIMIT 1", tdb).ExecuteReader
+                            rdrTrace = New SQLiteCommand("SELECT TraceTime FROM Traces WHERE PortNumber=" & sPN & " ORDER BY TraceTime DESC LIMIT 1", tdb).ExecuteReader
                             ' If there is no trace or the stored text does not parse, the date
                             ' falls back to 2000-01-01 00:00:00. That is the same value the erase
                             ' and archive steps write into Ports.
                             If Not rdrTrace.Read OrElse Not Date.TryParse(CStr(rdrTrace.GetValue(0)), LastSweep) Then LastSweep = CDate("2000-01-01 00:00:00")
                             rdrTrace.Close()
-                            rdrTrace = New SQLiteCommand("SELECT TraceTime FROM Traces WHERE Status=0 AND PortNumber=" & sPN & " ORDER BY TraceTime ASC LIMIT 1", tdb).ExecuteReader
+                            rdrTrace = New SQLiteCommand("SELECT TraceTime FROM Traces WHERE Status=0 AND PortNumber=" & sPN & " ORDER BY TraceTime DESC LIMIT 1", tdb).ExecuteReader
                             If Not rdrTrace.Read OrElse Not Date.TryParse(CStr(rdrTrace.GetValue(0)), LastFail) Then LastFail = CDate("2000-01-01 00:00:00")
                             rdrTrace.Close()
                             ' Check when last fail trace captured and save failure fraction
