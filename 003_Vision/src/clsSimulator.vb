@@ -315,7 +315,7 @@ Friend Class clsSimulator
     Private Function UserFilePath(Name As String) As String
         Try
             Dim baseDir As String = Path.GetFullPath(StartUpPath & "\USER")
-            Dim full As String = Path.GetFullPath(Path.Combine(baseDir, Name))
+            Dim full As String = Path.GetFullPath(Path.Combine(baseDir, Name.TrimStart("/"c, "\"c)))
             If Not baseDir.EndsWith(Path.DirectorySeparatorChar.ToString()) Then baseDir &= Path.DirectorySeparatorChar
             If full.StartsWith(baseDir, StringComparison.OrdinalIgnoreCase) Then Return full
         Catch ex As Exception
@@ -905,6 +905,10 @@ Friend Class clsSimulator
                     If (t.Length > 2) AndAlso (t(2).StartsWith("fil")) Then
                         Dim FileName As String = UserFilePath(words(words.Length - 2).Replace("""", "").Replace(",", "").Trim)
                         If FileName IsNot Nothing AndAlso File.Exists(FileName) Then File.Delete(FileName)
+                        strResp = ""
+                    ElseIf (t.Length > 2) AndAlso (t(2).StartsWith("dir")) Then
+                        Dim DirPath As String = UserFilePath(words(words.Length - 2).Replace("""", "").Replace(",", "").Trim)
+                        If DirPath IsNot Nothing AndAlso Directory.Exists(DirPath) Then Directory.Delete(DirPath, True)
                         strResp = ""
                     End If
                 ElseIf (t.Length > 1) AndAlso (t(1).StartsWith("sto")) Then

@@ -24,7 +24,7 @@ Partial Public Class frmCreateDB
 
     Private DatabaseName As String = ""
     Private DBPath As String = ""
-    Private StartUpPath As String = System.IO.Path.GetDirectoryName([Assembly].GetExecutingAssembly().GetName().CodeBase).Substring(6)
+    Private StartUpPath As String = System.IO.Path.GetDirectoryName([Assembly].GetExecutingAssembly().Location)
     ''' <summary>
     ''' Field initializers run in declaration order, so this line must stay below StartUpPath. If it
     ''' moved above, StartUpPath would still be Nothing and the result would be just

@@ -61,7 +61,7 @@ Public Class Monitor
     ''' </summary>
     Private Function SendToServer(Command As String, Parameter As Object) As String
         'First create the Pipe
-        Dim pipe As New NamedPipeClientStream("localhost", strPipeName, PipeDirection.InOut, PipeOptions.None)
+        Dim pipe As New NamedPipeClientStream(".", strPipeName, PipeDirection.InOut, PipeOptions.None)
         Dim response As String = ""
 
         If NamedPipeDoesExist(strPipeName) Then
@@ -87,6 +87,13 @@ Public Class Monitor
         'See if the pipe already exists
         Try
             Dim nTimeout As Integer = 1000
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+                ' No kernel32 here: a connect that waits as long is the probe (the server sees an empty exchange).
+                Using probe As New NamedPipeClientStream(".", sPipeName, PipeDirection.InOut)
+                    probe.Connect(nTimeout)
+                End Using
+                Return True
+            End If
             Dim sFullPipeName As String = Path.GetFullPath(String.Format("\\.\pipe\{0}", sPipeName))
             ' False when the pipe does not exist or all instances stay busy for the full second.
             If Not WaitNamedPipe(sFullPipeName, nTimeout) Then
