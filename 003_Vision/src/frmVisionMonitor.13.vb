@@ -158,7 +158,7 @@ Partial Public Class frmVisionMonitor
 		' h), Day_7 is 28 x 90 x 240 = 604800 s (7 days), and the fallback is 30 x 72 x 3600 =
 		' 7776000 s.
 		Select Case TimeFrame
-			Case TimeChartTypes.Minutes_20
+			Case TimeChartTypes.Hour_1
 				TimeChartBlocksPerRow = 90
 				TimeChartRows = 40
 				TimeCellWidthInSecs = 1
