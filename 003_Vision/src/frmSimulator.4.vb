@@ -4,6 +4,8 @@ Partial Public Class frmSimulator
 
     '// This is function that activates to start the application
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' Mono raises Load again when the shown form is made an MDI child; the listeners already run.
+        If ResetRSM IsNot Nothing Then Return
         ' Added so that so the list box is a drop target.
         ListBox1.AllowDrop = True
         MenuStrip1.Visible = False
