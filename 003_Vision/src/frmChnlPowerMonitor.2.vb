@@ -178,7 +178,10 @@ Partial Public Class frmChnlPowerMonitor
             ' NumericUpDown throws if the stored interval lies outside its Minimum to Maximum
             ' range.
             updnInterval.Value = objreg.GetValue("SweepInterval", updnInterval.Value)
-            Delimiter = objreg.GetValue("Delimiter", Delimiter)
+            Dim strDelimiter As String = objreg.GetValue("Delimiter", Delimiter)
+            ' Mono's registry file gives a lone tab back as an empty string; the current delimiter
+            ' is then kept.
+            If strDelimiter.Length > 0 Then Delimiter = strDelimiter
             ' SetValue stores these enum values by their names, so the read-back compares names.
             ' Option Compare Text makes the match case-insensitive, and an unknown name keeps the
             ' current value.
