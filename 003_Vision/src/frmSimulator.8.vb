@@ -66,11 +66,11 @@ Partial Public Class frmSimulator
                             If Double.TryParse(sSplit(0), Globalization.NumberStyles.Any, cinv, dLatitude) AndAlso Double.TryParse(sSplit(1), Globalization.NumberStyles.Any, cinv, dLongitude) Then
                                 ' Parsed with cinv but written with ci to five decimals, so
                                 ' 12.3456789 becomes "12.34568".
-                                lstBox.Items.Add(dLatitude.ToString("F5", ci) & "," & dLongitude.ToString("F5", ci))
+                                lstBox.Items.Add(dLatitude.ToString("F5", ci) & "; " & dLongitude.ToString("F5", ci))
                             End If
                         ElseIf sSplit.Count = 3 Then
                             If Double.TryParse(sSplit(1), Globalization.NumberStyles.Any, cinv, dLatitude) AndAlso Double.TryParse(sSplit(2), Globalization.NumberStyles.Any, cinv, dLongitude) Then
-                                lstBox.Items.Add(dLatitude.ToString("F5", ci) & "," & dLongitude.ToString("F5", ci))
+                                lstBox.Items.Add(dLatitude.ToString("F5", ci) & "; " & dLongitude.ToString("F5", ci))
                             End If
                         End If
                     Next
