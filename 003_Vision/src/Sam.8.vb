@@ -255,6 +255,8 @@ Partial Module Sam
 		If IsNothing(RK) Then
 			RK = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Clients\StartMenuInternet")
 		End If
+		' No browser is registered there (or no such registry, as off Windows).
+		If IsNothing(RK) Then Return New String() {}
 		
 		GetBrowserList = RK.GetSubKeyNames
 		RK.Close()

@@ -1,0 +1,27 @@
+Imports Xunit
+
+' WinForms under Mono crashes when controls are made on several threads at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class SamFrequencyTests
+
+    <Fact>
+    Public Sub FormatFrequencyPicksTheUnitAboveItsStepAndKeepsItsDecimals()
+        Dim d As String = Vision.Sam.SystemDot
+        Assert.Equal("145" & d & "500 MHz", Vision.Sam.FormatFrequency(145500000))
+        ' Exactly 1 MHz is not above the MHz step, so it stays in kHz.
+        Assert.Equal("1000" & d & "0 kHz", Vision.Sam.FormatFrequency(1000000))
+        Assert.Equal("2" & d & "4 GHz", Vision.Sam.FormatFrequency(2400000000, "F3"))
+        Assert.Equal("999 Hz", Vision.Sam.FormatFrequency(999))
+    End Sub
+
+    ' The list comparers sort frequency columns by reading back the text FormatFrequency wrote.
+    <Fact>
+    Public Sub FrequencyValueReadsFormattedFrequenciesBackInHertz()
+        For Each f As Long In {145500000L, 25000L, 1850000000L}
+            Assert.Equal(CDbl(f), Vision.Sam.FrequencyValue(Vision.Sam.FormatFrequency(f), Nothing))
+        Next
+        ' Without a unit the number is taken as it is.
+        Assert.Equal(433.92, Vision.Sam.FrequencyValue("433.92", Nothing))
+    End Sub
+End Class
