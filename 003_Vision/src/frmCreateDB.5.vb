@@ -319,7 +319,7 @@ Partial Public Class frmCreateDB
         CaptureFromSingleRSMToolStripMenuItem.Enabled = (blvBaseStations.SelectedItems.Count = 1)
     End Sub
     Private Sub pnlMasks_Paint(sender As Object, e As PaintEventArgs) Handles SplitContainer1.Paint, pnlMasks.Paint
-        OutlinePanel(e.Graphics, CType(sender, Panel), 2, 2, 2, 2)
+        OutlinePanel(e.Graphics, CType(sender, Control), 2, 2, 2, 2)
     End Sub
     ''' <summary>
     ''' SendSCPI sends a scpi command to a Remote Spectrum Monitor possibly already using a
