@@ -14,11 +14,11 @@ Partial Public Class frmWrapper
 
     Private Sub frmWrapper_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        ' The command line is lower-cased and "/reset" is stripped, so the remainder can be tested
-        ' as a database path at 170.
-        Dim cmd = Command.ToLower
-        If cmd.Contains("/reset") Then
-            cmd = cmd.Replace("/reset", "").Trim
+        ' "/reset" (any case) is stripped, so the remainder can be tested as a database path
+        ' below; the path keeps its case for case-sensitive file systems.
+        Dim cmd = Command()
+        If cmd.ToLower.Contains("/reset") Then
+            cmd = cmd.Remove(cmd.ToLower.IndexOf("/reset"), 6).Trim
             ' Passing False makes the delete a no-op when the key does not exist.
             Registry.CurrentUser.DeleteSubKeyTree("Software\Vision", False)
             My.Settings.Reset()
