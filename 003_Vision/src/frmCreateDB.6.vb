@@ -499,7 +499,7 @@ Partial Public Class frmCreateDB
                             cmd.Parameters.AddWithValue("@TraceData", TraceSource(CInt(Rnd() * TraceLen)))
                             cmd.ExecuteNonQuery()
 
-                        Loop Until DateDiff(DateInterval.Minute, testDate, Now) >= 0
+                        Loop Until DateDiff(DateInterval.Minute, testDate, Now) <= 0
 
                     End If
                 End If
