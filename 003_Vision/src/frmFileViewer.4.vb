@@ -75,9 +75,10 @@ Partial Public Class frmFileViewer
       pnlHostname.Height = 160
       Dim argument As String
       ' Command() returns the whole command line. Quotes are stripped so a dropped path with
-      ' spaces resolves. More than one argument fails File.Exists and nothing opens.
+      ' spaces resolves. More than one argument fails File.Exists and nothing opens; the shell's own
+      ' argument, a database path, is not a .cpm file and is left to the shell.
       argument = Command().Replace(Chr(34), "")
-      If File.Exists(argument) Then
+      If File.Exists(argument) AndAlso argument.ToLower.EndsWith(".cpm") Then
          ' The file mode is set before opening, so the panels match a CPM file.
          Sam.FileMode = Sam.FileModes.CPMFile
          SetFileMode()

@@ -542,7 +542,7 @@ Partial Public Class frmLocator
                 Msg = "<LocationFile>" & vbCrLf & "  <Mode>Area</Mode>" & vbCrLf
                 ' The invariant culture keeps a decimal point in the file whatever the user's
                 ' locale is.
-                Msg &= "  <Latitude>" & Sam.GPSSrc.Latitude.ToString("F6", Sam.cinv) & "<Latitude>" & vbCrLf
+                Msg &= "  <Latitude>" & Sam.GPSSrc.Latitude.ToString("F6", Sam.cinv) & "</Latitude>" & vbCrLf
                 Msg &= "  <Longitude>" & Sam.GPSSrc.Longitude.ToString("F6", Sam.cinv) & "</Longitude>" & vbCrLf
                 Msg &= "  <Radius>200</Radius>" & vbCrLf
                 Msg &= "</LocationFile>"
@@ -556,7 +556,7 @@ Partial Public Class frmLocator
                 ' the HTML report shows the full width of 46.
                 Dim ConeWidth As Single = (60 - OffsetAngle0) / 2 + 3
                 Msg = "<LocationFile>" & vbCrLf & "  <Mode>Direction</Mode>" & vbCrLf
-                Msg &= "  <Latitude>" & Sam.GPSSrc.Latitude.ToString("F6", Sam.cinv) & "<Latitude>" & vbCrLf
+                Msg &= "  <Latitude>" & Sam.GPSSrc.Latitude.ToString("F6", Sam.cinv) & "</Latitude>" & vbCrLf
                 Msg &= "  <Longitude>" & Sam.GPSSrc.Longitude.ToString("F6", Sam.cinv) & "</Longitude>" & vbCrLf
                 Msg &= "  <Angle>" & OffsetAngle.ToString("F0") & "</Angle>" & vbCrLf
                 Msg &= "  <Width>" & ConeWidth.ToString("F0") & "</Width>" & vbCrLf
@@ -618,8 +618,9 @@ Partial Public Class frmLocator
         Filename = System.IO.Path.GetFileNameWithoutExtension(Filename)
         System.IO.File.WriteAllText(FilePath & "\" & Filename & ".htm", Msg)
 
-        ' Opens the report with whatever program Windows has for .htm files.
-        Process.Start(FilePath & "\" & Filename & ".htm")
+        ' Opens the report with whatever program Windows has for .htm files; where no program is
+        ' associated (Linux without a desktop) the report stays on disk unopened.
+        Try : Process.Start(FilePath & "\" & Filename & ".htm") : Catch ex As System.ComponentModel.Win32Exception : End Try
 
         imgSize = Nothing
         imgLocation = Nothing

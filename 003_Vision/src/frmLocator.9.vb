@@ -378,7 +378,7 @@ Partial Public Class frmLocator
             Tracking.Clear()
             If boolTracking = False Then
                 boolTracking = True
-                chkTracking.ImageKey = "TrackOn"
+                chkTracking.ImageIndex = ImageList1.Images.IndexOfKey("TrackOn")
             End If
 
             Dim ChannelData As ChannelData = pnlUnit1.Tag
@@ -485,7 +485,7 @@ Partial Public Class frmLocator
             End If
             ' CInt(True) is -1, so a checked box shows ImageKeys(0) and an unchecked one
             ' ImageKeys(1). With {"Zoom", "Expand"}, checked shows "Zoom".
-            chk.ImageKey = ImageKeys(1 + CInt(chk.Checked))
+            chk.ImageIndex = ImageList1.Images.IndexOfKey(ImageKeys(1 + CInt(chk.Checked)))
             If IsNothing(status) = False Then status.Enabled = chk.Checked
         ElseIf Control.GetType Is GetType(RadioButton) Then
             Dim rb As RadioButton = CType(Control, RadioButton)
@@ -497,7 +497,7 @@ Partial Public Class frmLocator
                 rb.BackColor = clrUnCheckedBackground
             End If
             ' Same index rule as for check boxes: a checked button uses ImageKeys(0).
-            rb.ImageKey = ImageKeys(1 + CInt(rb.Checked))
+            rb.ImageIndex = ImageList1.Images.IndexOfKey(ImageKeys(1 + CInt(rb.Checked)))
             If IsNothing(status) = False Then status.Enabled = rb.Checked
         End If
     End Sub

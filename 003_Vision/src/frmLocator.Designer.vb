@@ -254,7 +254,7 @@ Partial Class frmLocator
         Me.chkTracking.CheckAlign = System.Drawing.ContentAlignment.BottomLeft
         Me.chkTracking.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.chkTracking.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.chkTracking.ImageKey = "TrackOff"
+        Me.chkTracking.ImageIndex = 4
         Me.chkTracking.ImageList = Me.ImageList1
         Me.chkTracking.Location = New System.Drawing.Point(5, 30)
         Me.chkTracking.Name = "chkTracking"
@@ -306,7 +306,7 @@ Partial Class frmLocator
         Me.chkOverlapOnly.CheckAlign = System.Drawing.ContentAlignment.BottomLeft
         Me.chkOverlapOnly.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.chkOverlapOnly.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.chkOverlapOnly.ImageKey = "Expand"
+        Me.chkOverlapOnly.ImageIndex = 3
         Me.chkOverlapOnly.ImageList = Me.ImageList1
         Me.chkOverlapOnly.Location = New System.Drawing.Point(144, 51)
         Me.chkOverlapOnly.Name = "chkOverlapOnly"
@@ -339,7 +339,7 @@ Partial Class frmLocator
         Me.chkPeakTrack.CheckAlign = System.Drawing.ContentAlignment.BottomLeft
         Me.chkPeakTrack.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.chkPeakTrack.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.chkPeakTrack.ImageKey = "PeakTrack_Off"
+        Me.chkPeakTrack.ImageIndex = 12
         Me.chkPeakTrack.ImageList = Me.ImageList1
         Me.chkPeakTrack.Location = New System.Drawing.Point(144, 76)
         Me.chkPeakTrack.Name = "chkPeakTrack"
@@ -431,7 +431,7 @@ Partial Class frmLocator
         Me.chkSynchronize.CheckAlign = System.Drawing.ContentAlignment.BottomLeft
         Me.chkSynchronize.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.chkSynchronize.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.chkSynchronize.ImageKey = "Sync_Off"
+        Me.chkSynchronize.ImageIndex = 14
         Me.chkSynchronize.ImageList = Me.ImageList1
         Me.chkSynchronize.Location = New System.Drawing.Point(144, 26)
         Me.chkSynchronize.Name = "chkSynchronize"
@@ -855,7 +855,7 @@ Partial Class frmLocator
         Me.radioThreeMonitor.BackColor = System.Drawing.SystemColors.ButtonFace
         Me.radioThreeMonitor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.radioThreeMonitor.ImageAlign = System.Drawing.ContentAlignment.TopLeft
-        Me.radioThreeMonitor.ImageKey = "RadioButton_On"
+        Me.radioThreeMonitor.ImageIndex = 27
         Me.radioThreeMonitor.ImageList = Me.ImageList1
         Me.radioThreeMonitor.Location = New System.Drawing.Point(4, 22)
         Me.radioThreeMonitor.Name = "radioThreeMonitor"
@@ -872,7 +872,7 @@ Partial Class frmLocator
         Me.radioOneMonitor.BackColor = System.Drawing.SystemColors.ButtonFace
         Me.radioOneMonitor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.radioOneMonitor.ImageAlign = System.Drawing.ContentAlignment.TopLeft
-        Me.radioOneMonitor.ImageKey = "RadioButton_Off"
+        Me.radioOneMonitor.ImageIndex = 26
         Me.radioOneMonitor.ImageList = Me.ImageList1
         Me.radioOneMonitor.Location = New System.Drawing.Point(4, 76)
         Me.radioOneMonitor.Name = "radioOneMonitor"
@@ -890,7 +890,7 @@ Partial Class frmLocator
         Me.radioAMPoA.BackColor = System.Drawing.SystemColors.ButtonFace
         Me.radioAMPoA.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.radioAMPoA.ImageAlign = System.Drawing.ContentAlignment.TopLeft
-        Me.radioAMPoA.ImageKey = "RadioButton_Off"
+        Me.radioAMPoA.ImageIndex = 26
         Me.radioAMPoA.ImageList = Me.ImageList1
         Me.radioAMPoA.Location = New System.Drawing.Point(4, 49)
         Me.radioAMPoA.Name = "radioAMPoA"

@@ -216,7 +216,8 @@ Public Class frmRadio
 
         Dim sFile As String = CStr(lvfiles.Tag) & "\" & lvfiles.SelectedItems(0).SubItems(0).Text
         If Not System.IO.File.Exists(sFile) Then Exit Sub
-        Process.Start(sFile)
+        ' Without an associated program (Linux without a desktop) nothing opens.
+        Try : Process.Start(sFile) : Catch ex As System.ComponentModel.Win32Exception : End Try
     End Sub
     Private Const GB As Integer = 1073741824
     Private Const MB As Integer = 1048576
@@ -231,7 +232,7 @@ Public Class frmRadio
     Private Sub button1_Click(sender As Object, e As EventArgs) Handles button1.Click
         ' Opens AppData until streaming with Combine checked replaces OutputPath with the capture
         ' folder.
-        Process.Start(OutputPath)
+        Try : Process.Start(OutputPath) : Catch ex As System.ComponentModel.Win32Exception : End Try
     End Sub
 
     Private RunTest As Boolean = False
