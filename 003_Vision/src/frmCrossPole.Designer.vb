@@ -740,7 +740,7 @@ Partial Class frmCrossPole
         'bttnRun
         '
         Me.bttnRun.Dock = System.Windows.Forms.DockStyle.Left
-        Me.bttnRun.ImageKey = "Play"
+        Me.bttnRun.ImageIndex = 1
         Me.bttnRun.ImageList = Me.ImageList1
         Me.bttnRun.Location = New System.Drawing.Point(2, 1)
         Me.bttnRun.Name = "bttnRun"

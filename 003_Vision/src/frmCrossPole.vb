@@ -642,7 +642,7 @@ Public Class frmCrossPole
                     SendSCPI(comboHostname2.Text, "ROUTe:INPut:CLOSe:MODE STATic" & vbLf) 'For RF Port 2, send  "ROUTe:INPUT:CLOSe 2"
                     SendSCPI(comboHostname2.Text, "DISPlay:POINtcount 501" & vbLf)
                 End If
-                bttnRun.ImageKey = "Stop"
+                bttnRun.ImageIndex = bttnRun.ImageList.Images.IndexOfKey("Stop")
                 bttnRun.Text = " Stop"
             Else
                 MsgBox("Remote Spectrum Monitor did not respond." & vbCrLf & "Please verify connection parameters.", MsgBoxStyle.Information, "Connection Error")
@@ -663,7 +663,7 @@ Public Class frmCrossPole
         updnMarker3.Enabled = Not Running
         updnMarker4.Enabled = Not Running
 
-        bttnRun.ImageKey = "Play"
+        bttnRun.ImageIndex = bttnRun.ImageList.Images.IndexOfKey("Play")
         bttnRun.Text = " Run"
     End Sub
 

@@ -190,7 +190,7 @@ Partial Public Class frmDemodDisplay
 
             ' The LED and the mode list change only once both the model check and the sweep read
             ' have succeeded.
-            chkConnect.ImageKey = "GreenLED"
+            chkConnect.ImageIndex = chkConnect.ImageList.Images.IndexOfKey("GreenLED")
             comboDisplayMode.Enabled = True
 
             thrdSubscribe = New Thread(AddressOf Subscribe2Raptor)
@@ -205,7 +205,7 @@ Partial Public Class frmDemodDisplay
             Me.Cursor = Cursors.Default
         Else
             'disconnect
-            chkConnect.ImageKey = "OffLED"
+            chkConnect.ImageIndex = chkConnect.ImageList.Images.IndexOfKey("OffLED")
             ' The escape flag is set and Pause runs before any Abort, so a worker that reads
             ' boolEscape gets a chance to stop by itself.
             boolEscape = True

@@ -255,7 +255,7 @@ Partial Public Class frmDemodDisplay
             Sam.SendSCPI("mode LTE", txtIPAddress.Text, 10000)
             Sam.Pause(6)
 
-            radioLTE.ImageKey = "GreenLED"
+            radioLTE.ImageIndex = radioLTE.ImageList.Images.IndexOfKey("GreenLED")
             pnlSSBOffset.Visible = False
             pnlSubCarrierSpacing.Visible = False
             comboDisplayMode.Items.Clear()
@@ -267,7 +267,7 @@ Partial Public Class frmDemodDisplay
         Else
             comboDisplayMode.Items.Clear()
             comboDisplayMode.Items.AddRange(SystemModes)
-            radioLTE.ImageKey = "OffLED"
+            radioLTE.ImageIndex = radioLTE.ImageList.Images.IndexOfKey("OffLED")
         End If
         Me.Cursor = SaveCursor
     End Sub
@@ -283,7 +283,7 @@ Partial Public Class frmDemodDisplay
             ProgressWaiting(True)
             Sam.SendSCPI("mode NRAD", txtIPAddress.Text, 10000)
             Sam.Pause(6)
-            radio5G.ImageKey = "GreenLED"
+            radio5G.ImageIndex = radio5G.ImageList.Images.IndexOfKey("GreenLED")
             comboDisplayMode.Items.Clear()
             comboDisplayMode.Items.AddRange(NRADModes)
             comboDisplayMode.SelectedIndex = 0
@@ -293,7 +293,7 @@ Partial Public Class frmDemodDisplay
         Else
             comboDisplayMode.Items.Clear()
             comboDisplayMode.Items.AddRange(SystemModes)
-            radio5G.ImageKey = "OffLED"
+            radio5G.ImageIndex = radio5G.ImageList.Images.IndexOfKey("OffLED")
         End If
         Me.Cursor = SaveCursor
     End Sub
@@ -373,17 +373,17 @@ Partial Public Class frmDemodDisplay
         ' The auto flag is sent as 1 or 0 and the LED follows the checkbox. The reply is not
         ' checked and settings are not re-read.
         Sam.SendSCPI("BANDwidth:AUTO " & If(chkAutoRBW.Checked, 1, 0).ToString, txtIPAddress.Text, 5000)
-        chkAutoRBW.ImageKey = If(chkAutoRBW.Checked, "GreenLED", "OffLED")
+        chkAutoRBW.ImageIndex = chkAutoRBW.ImageList.Images.IndexOfKey(If(chkAutoRBW.Checked, "GreenLED", "OffLED"))
     End Sub
 
     Private Sub chkAutoVBW_CheckedChanged(sender As Object, e As EventArgs) Handles chkAutoVBW.CheckedChanged
         Sam.SendSCPI("BANDwidth:VID:AUTO " & If(chkAutoVBW.Checked, 1, 0).ToString, txtIPAddress.Text, 5000)
-        chkAutoVBW.ImageKey = If(chkAutoVBW.Checked, "GreenLED", "OffLED")
+        chkAutoVBW.ImageIndex = chkAutoVBW.ImageList.Images.IndexOfKey(If(chkAutoVBW.Checked, "GreenLED", "OffLED"))
     End Sub
 
     Private Sub chkSweepContinuous_CheckedChanged(sender As Object, e As EventArgs) Handles chkSweepContinuous.CheckedChanged
         Sam.SendSCPI("INIT:CONT " & If(chkSweepContinuous.Checked, 1, 0).ToString, txtIPAddress.Text, 5000)
-        chkSweepContinuous.ImageKey = If(chkSweepContinuous.Checked, "GreenLED", "OffLED")
+        chkSweepContinuous.ImageIndex = chkSweepContinuous.ImageList.Images.IndexOfKey(If(chkSweepContinuous.Checked, "GreenLED", "OffLED"))
     End Sub
 
     Private Sub bttnSweepOnce_Click(sender As Object, e As EventArgs) Handles bttnSweepOnce.Click

@@ -231,7 +231,7 @@ Partial Class frmDemodDisplay
         Me.chkAutoVBW.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkAutoVBW.ForeColor = System.Drawing.Color.Black
         Me.chkAutoVBW.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.chkAutoVBW.ImageKey = "OffLED"
+        Me.chkAutoVBW.ImageIndex = 2
         Me.chkAutoVBW.ImageList = Me.ImageList1
         Me.chkAutoVBW.Location = New System.Drawing.Point(92, 5)
         Me.chkAutoVBW.Name = "chkAutoVBW"
@@ -300,7 +300,7 @@ Partial Class frmDemodDisplay
         Me.chkAutoRBW.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkAutoRBW.ForeColor = System.Drawing.Color.Black
         Me.chkAutoRBW.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.chkAutoRBW.ImageKey = "OffLED"
+        Me.chkAutoRBW.ImageIndex = 2
         Me.chkAutoRBW.ImageList = Me.ImageList1
         Me.chkAutoRBW.Location = New System.Drawing.Point(92, 5)
         Me.chkAutoRBW.Name = "chkAutoRBW"
@@ -499,7 +499,7 @@ Partial Class frmDemodDisplay
         Me.chkSweepContinuous.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkSweepContinuous.ForeColor = System.Drawing.Color.Black
         Me.chkSweepContinuous.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.chkSweepContinuous.ImageKey = "OffLED"
+        Me.chkSweepContinuous.ImageIndex = 2
         Me.chkSweepContinuous.ImageList = Me.ImageList1
         Me.chkSweepContinuous.Location = New System.Drawing.Point(4, 6)
         Me.chkSweepContinuous.Name = "chkSweepContinuous"
@@ -571,7 +571,7 @@ Partial Class frmDemodDisplay
         Me.chkConnect.Appearance = System.Windows.Forms.Appearance.Button
         Me.chkConnect.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.chkConnect.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.chkConnect.ImageKey = "OffLED"
+        Me.chkConnect.ImageIndex = 2
         Me.chkConnect.ImageList = Me.ImageList1
         Me.chkConnect.Location = New System.Drawing.Point(254, 3)
         Me.chkConnect.Name = "chkConnect"
@@ -595,7 +595,7 @@ Partial Class frmDemodDisplay
         Me.radio5G.Enabled = False
         Me.radio5G.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.radio5G.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.radio5G.ImageKey = "OffLED"
+        Me.radio5G.ImageIndex = 2
         Me.radio5G.ImageList = Me.ImageList1
         Me.radio5G.Location = New System.Drawing.Point(428, 3)
         Me.radio5G.Name = "radio5G"
@@ -621,7 +621,7 @@ Partial Class frmDemodDisplay
         Me.radioLTE.Enabled = False
         Me.radioLTE.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.radioLTE.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.radioLTE.ImageKey = "OffLED"
+        Me.radioLTE.ImageIndex = 2
         Me.radioLTE.ImageList = Me.ImageList1
         Me.radioLTE.Location = New System.Drawing.Point(360, 3)
         Me.radioLTE.Name = "radioLTE"

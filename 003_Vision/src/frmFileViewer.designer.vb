@@ -1670,7 +1670,7 @@ Partial Class frmFileViewer
 		Me.bttnPlayTraces.FlatAppearance.MouseDownBackColor = System.Drawing.Color.Navy
 		Me.bttnPlayTraces.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(0,Byte),Integer), CType(CType(0,Byte),Integer), CType(CType(192,Byte),Integer))
 		Me.bttnPlayTraces.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-		Me.bttnPlayTraces.ImageKey = "PlayHS.png"
+		Me.bttnPlayTraces.ImageIndex = 0
 		Me.bttnPlayTraces.ImageList = Me.ImageList1
 		Me.bttnPlayTraces.Location = New System.Drawing.Point(141, 0)
 		Me.bttnPlayTraces.Name = "bttnPlayTraces"

@@ -480,7 +480,7 @@ Partial Class frmRadio
         'bttnRFSweep
         '
         Me.bttnRFSweep.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.bttnRFSweep.ImageKey = "PlayHS.png"
+        Me.bttnRFSweep.ImageIndex = 0
         Me.bttnRFSweep.ImageList = Me.imageList1
         Me.bttnRFSweep.Location = New System.Drawing.Point(265, 304)
         Me.bttnRFSweep.Name = "bttnRFSweep"

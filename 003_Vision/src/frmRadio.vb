@@ -490,12 +490,12 @@ Public Class frmRadio
         If SweepLoop Then
             SweepLoop = False
             EnableForSweep(True)
-            bttnRFSweep.ImageKey = "PlayHS.png"
+            bttnRFSweep.ImageIndex = bttnRFSweep.ImageList.Images.IndexOfKey("PlayHS.png")
         Else
             rsm.URL = txtHostname.Text
             SweepLoop = True
             EnableForSweep(False)
-            bttnRFSweep.ImageKey = "StopHS.png"
+            bttnRFSweep.ImageIndex = bttnRFSweep.ImageList.Images.IndexOfKey("StopHS.png")
             rsm.URL = txtHostname.Text
             rsm.AntennaPort = CType(updnAntennaPort.Value, Integer)
             While SweepLoop
@@ -512,7 +512,7 @@ Public Class frmRadio
                     If MessageBox.Show("No response from remote analyzer." & Chr(13) & "Please check hostname.", "Monitor not reachable", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Cancel Then
                         SweepLoop = False
                         EnableForSweep(True)
-                        bttnRFSweep.ImageKey = "PlayHS.png"
+                        bttnRFSweep.ImageIndex = bttnRFSweep.ImageList.Images.IndexOfKey("PlayHS.png")
                     End If
                 End If
                 Application.DoEvents()
