@@ -78,6 +78,9 @@ Public Class frmCrossPole
         Dim hostnames As String
         Dim i As Integer
 
+        ' A form closed without ever being shown never ran Form1_Load, so its lists are empty and
+        ' saving them would store -1 for RBW and VBW; the saved settings are left as they are.
+        If Not Created Then Exit Sub
         Registry.CurrentUser.CreateSubKey("Software\Vision\CrossPole")
         Key = Registry.CurrentUser.OpenSubKey("Software\Vision\CrossPole", True)
         hostnames = ""
