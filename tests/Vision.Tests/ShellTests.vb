@@ -1,0 +1,69 @@
+Imports System.Data.SQLite
+Imports System.Reflection
+Imports Xunit
+
+Public Class ShellTests
+
+    ' The shell's fields create the 15 tool windows, each reading its designer resources.
+    <Fact>
+    Public Sub ShellAndItsDialogsAreBuiltWithTheirResources()
+        Using shell As New Vision.frmWrapper(), splash As New Vision.SplashScreen1(), about As New Vision.frmAbout(), noDb As New Vision.frmNoDatabase()
+            Assert.Equal(10, shell.ImageList1.Images.Count)
+            Assert.True(shell.IsMdiContainer)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecentListKeepsNewestFirstUpToItsMaximumAndOpensAnItem()
+        Dim menu As New ToolStripMenuItem()
+        Dim recent As New Vision.clsMRU()
+        recent.Init("Vision.Tests", menu, 3, Nothing)
+        For Each name In {"a.db", "b.db", "c.db", "d.db", "a.db"}
+            recent.Add(name)
+        Next
+        Assert.Equal({"a.db", "d.db", "c.db"}, menu.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) CStr(i.Tag)).ToArray())
+
+        ' A new list with the same key reads the kept names back; a click opens one.
+        Dim menu2 As New ToolStripMenuItem()
+        Dim again As New Vision.clsMRU()
+        Dim opened As String = Nothing
+        AddHandler again.OpenFile, Sub(f) opened = f
+        again.Init("Vision.Tests", menu2, 3, Nothing)
+        menu2.DropDownItems(1).PerformClick()
+        Assert.Equal("d.db", opened)
+    End Sub
+
+    <Fact>
+    Public Sub OpeningADatabaseMakesItsFolderTheActiveDatabasePath()
+        Dim folder = Path.Combine(Path.GetTempPath(), "vshell-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim file = Path.Combine(folder, "BaseStationMonitor.db")
+        Using cn As New SQLiteConnection("Data Source=" & file & ";Version=3;")
+            cn.Open()
+            ' The tables as the DB Creator makes them (frmCreateDB.6.vb), empty but for Settings.
+            Dim masks = String.Concat(Enumerable.Range(1, 21).Select(Function(i) String.Format(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i))) &
+                        String.Concat(Enumerable.Range(1, 21).Select(Function(i) ", Lower_" & i & " REAL"))
+            For Each query In {"CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, Description TEXT, Longitude REAL, Latitude REAL, Height REAL, TracesDataBase TEXT, URL TEXT, Contact TEXT, LastFail TEXT, Status INTEGER, GroupName TEXT, Options TEXT, Port INTEGER, ErrorCount INTEGER, OffLine INTEGER)",
+                               "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT" & masks & ")",
+                               "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER, StartFrequency REAL, StopFrequency REAL, RBW REAL, VBW REAL, ReferenceLevel REAL, RefLevelOffset REAL, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL, Active INTEGER, MaskName TEXT, TraceMode INTEGER, Direction INTEGER, Frequency REAL, Preamp INTEGER, Averaging INTEGER, TracePoints INTEGER, FFT INTEGER, TimeOut INTEGER, ChannelDelay INTEGER, PowerOffset REAL, ViewTop REAL, ViewStep REAL, Antenna INTEGER, FailCount INTEGER, AttenuationLevel REAL)",
+                               "CREATE TABLE Groups (ID INTEGER PRIMARY KEY, GroupName TEXT)",
+                               "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
+                               "CREATE TABLE Tracking (TimeStamp TEXT, Duration INTEGER, Frequency INTEGER, ReportFile TEXT, TrackCount INTEGER, TrackMonitor TEXT, Channel INTEGER, Distance INTEGER, SigID TEXT)",
+                               "INSERT INTO Settings VALUES (4, 4, 1, 9, 0)"}
+                Using cmd As New SQLiteCommand(query, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Dim before = Vision.My.MySettings.Default.ActiveDBPath
+        Using shell As New Vision.frmWrapper()
+            ' As the shell's Load does before it opens a database.
+            Dim recent = CType(GetType(Vision.frmWrapper).GetField("_RecentDBList", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(shell), Vision.clsMRU)
+            recent.Init("Vision.Tests.Shell", shell.RecentIQFilesToolStripMenuItem, 12, Nothing)
+            shell.FileSelected(file, False)
+            Assert.Equal(folder, Vision.My.MySettings.Default.ActiveDBPath)
+            Assert.Equal(file, CStr(shell.RecentIQFilesToolStripMenuItem.DropDownItems(0).Tag))
+        End Using
+        Vision.My.MySettings.Default.ActiveDBPath = before
+    End Sub
+End Class
