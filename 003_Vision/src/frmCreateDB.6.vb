@@ -461,6 +461,7 @@ Partial Public Class frmCreateDB
 
                     If File.Exists(StartUpPath & "\" & aryMon(13).Trim) Then
                         ' Create data base monitor data
+                        ' The line gives MHz and kHz as for the channel; the Traces table holds Hz.
                         ' string aryMon at this point is split and has these values
                         ' The aryMon(13) contains the revised file name for trace source
                         Dim TraceSource = File.ReadAllLines(StartUpPath & "\" & aryMon(13).Trim)
@@ -480,18 +481,18 @@ Partial Public Class frmCreateDB
                             testDate = DateAdd(DateInterval.Second, Math.Round(840 + 120 * Rnd()), testDate)
 
                             Dim SqlCmd As String = "Insert Into Traces "
-                            SqlCmd &= "(PortNumber, BaseStationName, TraceTime, StartFrequency, StopFrequency, RBW, VBW, ReferenceLevel, RefLevelOffset, TraceData) "
-                            SqlCmd &= "Values (@PortNumber, @BaseStationName, " & Vals & ")"
+                            SqlCmd &= "(PortNumber, BaseStationName, TraceTime, StartFrequency, StopFrequency, RBW, VBW, ReferenceLevel, RefLevelOffset, TraceData, Status) "
+                            SqlCmd &= "Values (@PortNumber, @BaseStationName, " & Vals & ", 1)"
                             Dim cmd = New SQLiteCommand(SqlCmd, con)
                             cmd.Parameters.AddWithValue("@PortNumber", aryMon(0).Trim)
                             cmd.Parameters.AddWithValue("@BaseStationName", BSName)
                             ' The year-first, fixed-width text means sorting TraceTime as text
                             ' also sorts it by time.
                             cmd.Parameters.AddWithValue("@TraceTime", testDate.ToString("yyyy-MM-dd HH:mm:ss"))
-                            cmd.Parameters.AddWithValue("@StartFrequency", aryMon(1).Trim)
-                            cmd.Parameters.AddWithValue("@StopFrequency", aryMon(2).Trim)
-                            cmd.Parameters.AddWithValue("@RBW", aryMon(3).Trim)
-                            cmd.Parameters.AddWithValue("@VBW", aryMon(4).Trim)
+                            cmd.Parameters.AddWithValue("@StartFrequency", 1000000.0 * Val(aryMon(1)))
+                            cmd.Parameters.AddWithValue("@StopFrequency", 1000000.0 * Val(aryMon(2)))
+                            cmd.Parameters.AddWithValue("@RBW", 1000.0 * Val(aryMon(3)))
+                            cmd.Parameters.AddWithValue("@VBW", 1000.0 * Val(aryMon(4)))
                             cmd.Parameters.AddWithValue("@ReferenceLevel", aryMon(5).Trim)
                             cmd.Parameters.AddWithValue("@RefLevelOffset", aryMon(6).Trim)
                             ' CInt rounds Rnd() * TraceLen, so any index from 0 to TraceLen can be
