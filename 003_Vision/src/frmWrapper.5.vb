@@ -490,7 +490,7 @@ Handles menuFieldMasterProHomepage.Click, menuSleepyHollowHomepage.Click, menuFi
       If My.Settings.ScreenShotDestination = 1 OrElse My.Settings.ScreenShotDestination = 2 Then
         ' Colons are not allowed in Windows file names, so the time uses dots; two shots in the
         ' same second share a name and the later one overwrites the earlier.
-        bmp.Save(String.Format("{0}\{1:MM-dd-yyyy hh.mm.ss tt}.png", My.Settings.ScreenShotFolder, Now))
+        bmp.Save(Path.Combine(My.Settings.ScreenShotFolder, String.Format("{0:MM-dd-yyyy hh.mm.ss tt}.png", Now)))
       End If
       bmp.Dispose()
 
