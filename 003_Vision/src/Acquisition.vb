@@ -87,7 +87,7 @@ Module modMonitor
     End Sub
 
 
-    Public Sub OutlinePanel(ByVal g As Graphics, ByVal pnl As Panel, Optional ByVal LeftOffset As Integer = 0, Optional ByVal TopOffset As Integer = 0, Optional ByVal RightOffset As Integer = 0, Optional ByVal BottomOffset As Integer = 0)
+    Public Sub OutlinePanel(ByVal g As Graphics, ByVal pnl As Control, Optional ByVal LeftOffset As Integer = 0, Optional ByVal TopOffset As Integer = 0, Optional ByVal RightOffset As Integer = 0, Optional ByVal BottomOffset As Integer = 0)
         g.DrawLine(Pens.White, LeftOffset, TopOffset, LeftOffset, pnl.Height - BottomOffset - 1)
         g.DrawLine(Pens.White, LeftOffset, TopOffset, pnl.Width - RightOffset - 1, TopOffset)
         g.DrawLine(Pens.Gray, LeftOffset, pnl.Height - BottomOffset - 1, pnl.Width - RightOffset - 1, pnl.Height - BottomOffset - 1)

@@ -148,7 +148,7 @@ Partial Friend Module Sam
     Friend XMitterColor As Color = XmitterColorList(0)
 
     Public AppDataPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Vision"
-    Public StartUpPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).Substring(6)
+    Public StartUpPath As String = Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath)
     Public TraceArrayFile As String = StartUpPath & "\Traces.txt"
     Public DBCreatorPath As String = StartUpPath & "\CreateDB.exe"
     Public OccupancyGeneratorPath As String = StartUpPath & "\VisionOccupancy.exe"

@@ -479,10 +479,10 @@ Partial Public Class frmWrapper
         If Me.WindowState <> FormWindowState.Maximized Then
             Me.WindowState = FormWindowState.Maximized
             ' The image shows the action the next click will perform.
-            Me.bttnMaximizeApplication.ImageKey = "Restore"
+            Me.bttnMaximizeApplication.ImageIndex = ImageList1.Images.IndexOfKey("Restore")
         Else
             Me.WindowState = FormWindowState.Normal
-            Me.bttnMaximizeApplication.ImageKey = "Maximize"
+            Me.bttnMaximizeApplication.ImageIndex = ImageList1.Images.IndexOfKey("Maximize")
         End If
     End Sub
 

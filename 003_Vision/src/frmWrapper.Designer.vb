@@ -166,7 +166,6 @@ Partial Class frmWrapper
         Me.ToolTip1.SetToolTip(Me.bttnScriptRunner, "Monitor Simiulator - Simulate Rendalor remote monitors for testing and coverage ev" &
         "aluation")
         Me.bttnScriptRunner.UseVisualStyleBackColor = True
-        Me.bttnScriptRunner.Visible = False
         '
         'ContextMenuStrip1
         '
@@ -387,7 +386,6 @@ Partial Class frmWrapper
         Me.bttnDemodViewer.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.ToolTip1.SetToolTip(Me.bttnDemodViewer, "4G/5G Demodulation Viewer")
         Me.bttnDemodViewer.UseVisualStyleBackColor = True
-        Me.bttnDemodViewer.Visible = False
         '
         'bttnFMRadio
         '
@@ -788,7 +786,7 @@ Partial Class frmWrapper
         Me.bttnMaximizeApplication.FlatAppearance.MouseDownBackColor = System.Drawing.Color.Green
         Me.bttnMaximizeApplication.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.bttnMaximizeApplication.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.bttnMaximizeApplication.ImageKey = "Maximize"
+        Me.bttnMaximizeApplication.ImageIndex = 4
         Me.bttnMaximizeApplication.ImageList = Me.ImageList1
         Me.bttnMaximizeApplication.Location = New System.Drawing.Point(1120, -3)
         Me.bttnMaximizeApplication.Name = "bttnMaximizeApplication"
