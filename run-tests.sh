@@ -3,7 +3,7 @@
 # tests under Mono with the xunit console runner. Ends with the line "N passed, F failed".
 set -u
 cd "$(dirname "$0")"
-export MONO_IOMAP=all
+export MONO_IOMAP=all MONO_WINFORMS_XIM_STYLE=disabled
 projects=$(grep -v '^\s*#' .ci/projects | sed '/^\s*$/d')
 tests=$(ls tests/*/*.csproj tests/*/*.vbproj 2>/dev/null)
 mkdir -p obj/ci
