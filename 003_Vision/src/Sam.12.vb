@@ -909,7 +909,7 @@ End Module
         Private Function SendToServer(ByVal Command As String, ByVal Parameter As Object) As String
             ' Note: Set bi-directional communication
             Dim PipeClient As New System.IO.Pipes.NamedPipeClientStream(
-                    "localhost", strPipeName,
+                    ".", strPipeName,
                     PipeDirection.InOut, PipeOptions.None)
 
             ' Connect to server and send the two strings
@@ -929,6 +929,13 @@ End Module
         Private Function NamedPipeDoesExist(sPipeName As String) As Boolean
             Try
                 Const nNamedPipeTimeoutMilliSeconds As Integer = 1000 'Maximum time to wait for the named pipe, in milliseconds.
+                If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+                    ' No kernel32 here: a connect that waits as long is the probe (the server sees an empty exchange).
+                    Using probe As New NamedPipeClientStream(".", sPipeName, PipeDirection.InOut)
+                        probe.Connect(nNamedPipeTimeoutMilliSeconds)
+                    End Using
+                    Return True
+                End If
                 Dim bNamedPipeExists As Boolean = WaitNamedPipe(Path.GetFullPath(String.Format("\\.\pipe\{0}", sPipeName)), nNamedPipeTimeoutMilliSeconds)
                 If Not bNamedPipeExists Then
                     Dim nLastError As Integer = Marshal.GetLastWin32Error()

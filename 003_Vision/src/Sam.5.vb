@@ -487,7 +487,7 @@ Partial Module Sam
         ' DoEvents processes pending UI messages during the wait, so event handlers can run, and
         ' re-enter this code, before Pause returns.
         Do
-            Application.DoEvents()
+            If Threading.Thread.CurrentThread.GetApartmentState() = Threading.ApartmentState.STA Then Application.DoEvents()
         Loop Until sw.ElapsedMilliseconds >= iStopTime
     End Sub
 

@@ -191,7 +191,7 @@ Partial Friend Module Sam
         If Not Cmd.EndsWith(vbLf) Then Cmd += vbLf
 
         ' Pending UI messages are pumped before the call, which can block for up to TimeoutInMs.
-        System.Windows.Forms.Application.DoEvents()
+        If Threading.Thread.CurrentThread.GetApartmentState() = Threading.ApartmentState.STA Then System.Windows.Forms.Application.DoEvents()
         SendSCPI = ""
         '#############################################################################
         ' Try to send entire string to specified IP and Port number
