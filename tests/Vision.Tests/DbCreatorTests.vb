@@ -1,0 +1,218 @@
+Imports System.Data.SQLite
+Imports System.Reflection
+Imports System.Xml.Serialization
+Imports Vision
+Imports Xunit
+
+' The Database Creator (frmCreateDB) on a definition of two monitors, three channels and a mask.
+' Its loaders and writers are the private members its buttons call after their file dialogs.
+Public Class DbCreatorTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "v4db" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Forms As New List(Of frmCreateDB)
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Forms
+            f.Dispose()
+        Next
+        SQLiteConnection.ClearAllPools()
+        Directory.Delete(Folder, True)
+    End Sub
+
+    Private Shared Function Channel(port As Integer, startMHz As Double, stopMHz As Double, mode As String, mask As String) As frmCreateDB.ChannelDetails
+        Return New frmCreateDB.ChannelDetails With {.AntennaPort = port, .StartFreq = startMHz, .StopFreq = stopMHz, .RBW = 100, .VBW = 30,
+            .RefLevel = -20, .RefLevelOffset = 1.5, .AttenuationLevel = 10, .ScanStatus = True, .CarrierFreq = (startMHz + stopMHz) / 2,
+            .Preamp = True, .FFT = False, .TimeOut = 10, .Sector = 120, .TraceMode = mode, .Averaging = 20, .TracePoints = 551, .MaskName = mask}
+    End Function
+
+    Private Shared Function Definition() As frmCreateDB.ProbeInfo()
+        Dim north As New frmCreateDB.ProbeInfo With {.Name = "North Site", .Description = "roof", .Latitude = 38.5, .Longitude = -90.25, .Height = 30,
+            .URL = "127.0.0.1:9024", .Contact = "ops", .GroupName = "East", .WebPort = 80, .Model = "MS2710xA Simulator",
+            .Channels = {Channel(1, 740, 760, "Normal", "LTE700"), Channel(2, 850, 870, "Max Hold", "")}}
+        Dim south As New frmCreateDB.ProbeInfo With {.Name = "South Site", .Description = "mast", .Latitude = 38.4, .Longitude = -90.3, .Height = 20,
+            .URL = "127.0.0.1:9024", .Contact = "ops", .GroupName = "West", .WebPort = 80, .Model = "MS2710xA Simulator",
+            .Channels = {Channel(3, 1930, 1990, "Rolling Max Hold", "")}}
+        Return {north, south}
+    End Function
+
+    Private Function NewCreator() As frmCreateDB
+        Dim f As New frmCreateDB
+        Forms.Add(f)
+        f.Show()
+        Return f
+    End Function
+
+    Private Shared Function Run(frm As frmCreateDB, name As String, ParamArray args() As Object) As Object
+        Return GetType(frmCreateDB).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)
+    End Function
+
+    ' A designer control declared Private WithEvents (a property over the field).
+    Private Shared Function Member(frm As frmCreateDB, name As String) As Object
+        Return GetType(frmCreateDB).GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
+    End Function
+
+    Private Shared Function Field(frm As frmCreateDB, name As String) As FieldInfo
+        Return GetType(frmCreateDB).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic)
+    End Function
+
+    ' A .def file as bttnSave writes it: the serialized monitor array.
+    Private Function WriteDefinition(monitors As frmCreateDB.ProbeInfo()) As String
+        Dim file As String = Path.Combine(Folder, "sites.def")
+        Using fs = IO.File.Create(file)
+            Call New XmlSerializer(GetType(frmCreateDB.ProbeInfo())).Serialize(fs, monitors)
+        End Using
+        Return file
+    End Function
+
+    ' What bttnLoad does with a chosen .def, then bttnImportMasks with a chosen .msk.
+    Private Function LoadDefinition(defFile As String) As frmCreateDB
+        Dim frm = NewCreator()
+        Run(frm, "LoadFromXML", defFile)
+        Run(frm, "DisplayMonitors")
+        Dim msk As String = Path.Combine(Folder, "masks.msk")
+        IO.File.WriteAllLines(msk, {"Vision Masks Version 2", "LTE700" & vbTab & "0" & vbTab & "2" & vbTab & "740,750,-50,750,760,-60"})
+        Run(frm, "ImportMasks", msk)
+        Return frm
+    End Function
+
+    Private Function CreateDatabase(out As String) As String
+        Dim frm = LoadDefinition(WriteDefinition(Definition()))
+        ' Ping and Locate leave each monitor's model in its row; without it Create asks the monitor.
+        For Each item In Member(frm, "blvBaseStations").Items
+            item.SubItems(0).Tag = "MS2710xA Simulator"
+        Next
+        Field(frm, "DBPath").SetValue(frm, out)
+        Dim opened As String = Nothing
+        AddHandler frm.LoadDatabase, Sub(p, show) opened = p
+        frm.bttnCreate.PerformClick()
+        Return opened
+    End Function
+
+    Private Shared Function Scalar(db As String, sql As String) As Object
+        Using con As New SQLiteConnection("Data Source=" & db & ";Version=3;")
+            con.Open()
+            Using cmd As New SQLiteCommand(sql, con)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DefinitionCreatesTheMainDatabaseAndATraceDatabasePerMonitor()
+        Dim out As String = Path.Combine(Folder, "db")
+        Dim main As String = Path.Combine(out, "BaseStationMonitor.db")
+        Assert.Equal(out & "\BaseStationMonitor.db", CreateDatabase(out))
+        Assert.True(File.Exists(main))
+
+        Assert.Equal(2L, Scalar(main, "SELECT COUNT(*) FROM BaseStations"))
+        Assert.Equal(3L, Scalar(main, "SELECT COUNT(*) FROM Ports"))
+        Assert.Equal(2L, Scalar(main, "SELECT MaxChannels FROM Settings"))
+        Assert.Equal(2L, Scalar(main, "SELECT SegmentCount FROM LimitLines WHERE LimitLineName='LTE700'"))
+        Assert.Equal(2L, Scalar(main, "SELECT COUNT(*) FROM Groups"))
+        ' Hz in the database, MHz in the definition; the carrier is the Frequency column.
+        Assert.Equal(850000000.0, Scalar(main, "SELECT StartFrequency FROM Ports WHERE BaseStationName='North Site' AND PortNumber=2"))
+        Assert.Equal(5L, Scalar(main, "SELECT TraceMode FROM Ports WHERE BaseStationName='North Site' AND PortNumber=2"))
+
+        For Each site In {"North Site", "South Site"}
+            Dim traceDb As String = CStr(Scalar(main, "SELECT TracesDataBase FROM BaseStations WHERE BaseStationName='" & site & "'"))
+            Assert.Equal(site.Replace(" ", "") & ".db", traceDb)
+            Assert.Equal(0L, Scalar(Path.Combine(out, traceDb), "SELECT COUNT(*) FROM Traces"))
+        Next
+
+        ' Columns the Trace Monitor, Acquire and the utilities read from these tables.
+        For Each q In {"SELECT TracesDatabase, Longitude, Latitude, URL, Port, Options, GroupName, OffLine FROM BaseStations",
+                       "SELECT Frequency, Direction, PowerOffset, ViewTop, ViewStep, ChannelDelay, MaskName, TraceCount, LastSweep, FailRate, Antenna, AttenuationLevel FROM Ports",
+                       "SELECT TimeFrame, MaxChannels, Ping, Version, DoAutoCorrect FROM Settings",
+                       "SELECT TimeStamp, TrackMonitor, SigID FROM Tracking"}
+            Scalar(main, q)
+        Next
+        Scalar(Path.Combine(out, "NorthSite.db"), "SELECT ID, PortNumber, TraceTime, StartFrequency, StopFrequency, ReferenceLevel, RBW, VBW, Status, TraceData, FailFrequency, FailOverPower, AttenuationLevel FROM Traces")
+    End Sub
+
+    ' A text definition (its first line names Settings) whose channel line names a trace-sample
+    ' file beside the program: each trace database gets 30 days of traces, one every 14-16 minutes.
+    <Fact>
+    Public Sub TextDefinitionWithASampleFileFillsThirtyDaysOfDemoTraces()
+        Dim sample As String = Path.Combine(Path.GetDirectoryName(GetType(frmCreateDB).Assembly.Location), "v4demo.trc")
+        File.WriteAllLines(sample, {"-100.5,-90.25,-100.5", "-101.5,-91.25,-101.5"})
+        Try
+            Dim def As String = Path.Combine(Folder, "demo.def")
+            File.WriteAllLines(def, {"# Settings in the text format", "<BaseStations>", "Hill,Tower,38.62,-90.27,127.0.0.1:9024,North,ops,35,80", "</BaseStations>",
+                                     "<Channels>", "1,742,761,100,30,-30,0,True,,Normal,0,751,False,v4demo.trc", "</Channels>"})
+            Dim frm = NewCreator()
+            Run(frm, "OpenDBDefinition", def)
+            For Each item In Member(frm, "blvBaseStations").Items
+                item.SubItems(0).Tag = "MS2710xA Simulator"
+            Next
+            Dim out As String = Path.Combine(Folder, "db")
+            Field(frm, "DBPath").SetValue(frm, out)
+            frm.bttnCreate.PerformClick()
+
+            Dim traces As String = Path.Combine(out, "Hill.db")
+            Assert.InRange(CLng(Scalar(traces, "SELECT COUNT(*) FROM Traces")), 30L * 24 * 60 \ 16, 30L * 24 * 60 \ 14 + 1)
+            Assert.InRange(CDbl(Scalar(traces, "SELECT julianday('now', 'localtime') - julianday(MIN(TraceTime)) FROM Traces")), 29.9, 30.0)
+            Assert.Equal(0L, Scalar(traces, "SELECT COUNT(*) FROM Traces WHERE Status<>1 OR StartFrequency<>742000000 OR RBW<>100000 OR TraceData NOT LIKE '-10%'"))
+            Assert.Equal(742000000.0, Scalar(Path.Combine(out, "BaseStationMonitor.db"), "SELECT StartFrequency FROM Ports WHERE BaseStationName='Hill'"))
+        Finally
+            File.Delete(sample)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SavedDefinitionLoadsBackEqual()
+        Dim first = LoadDefinition(WriteDefinition(Definition()))
+        Dim saved As String = Path.Combine(Folder, "saved.def")
+        Run(first, "SaveToXml", saved)
+        Dim second = NewCreator()
+        Run(second, "LoadFromXML", saved)
+        AssertSameMonitors(Definition(), CType(Field(second, "MonitorList").GetValue(second), frmCreateDB.ProbeInfo()), True)
+    End Sub
+
+    ' "Load from database" reads the Ports columns back into the definition it was made from.
+    <Fact>
+    Public Sub CreatedDatabaseLoadsBackAsItsDefinition()
+        Dim out As String = Path.Combine(Folder, "db")
+        CreateDatabase(out)
+        Dim frm = NewCreator()
+        Run(frm, "OpenMDB4Definition", Path.Combine(out, "BaseStationMonitor.db"))
+        AssertSameMonitors(Definition(), CType(Field(frm, "MonitorList").GetValue(frm), frmCreateDB.ProbeInfo()), False)
+        Assert.Equal(1, Member(frm, "blvmasks").Items.Count)
+    End Sub
+
+    Private Shared Sub AssertSameMonitors(want As frmCreateDB.ProbeInfo(), got As frmCreateDB.ProbeInfo(), withModel As Boolean)
+        Assert.Equal(want.Length, got.Length)
+        For i = 0 To want.Length - 1
+            Assert.Equal(want(i).Name, got(i).Name)
+            Assert.Equal(want(i).URL, got(i).URL)
+            Assert.Equal(want(i).Latitude, got(i).Latitude, 5)
+            Assert.Equal(want(i).Longitude, got(i).Longitude, 5)
+            Assert.Equal(want(i).GroupName, got(i).GroupName)
+            Assert.Equal(want(i).Height, got(i).Height)
+            If withModel Then Assert.Equal(want(i).Model, got(i).Model)
+            Assert.Equal(want(i).Channels.Length, got(i).Channels.Length)
+            For c = 0 To want(i).Channels.Length - 1
+                Dim a = want(i).Channels(c), b = got(i).Channels(c)
+                Assert.Equal(a.AntennaPort, b.AntennaPort)
+                Assert.Equal(a.StartFreq, b.StartFreq)
+                Assert.Equal(a.StopFreq, b.StopFreq)
+                Assert.Equal(a.RBW, b.RBW)
+                Assert.Equal(a.VBW, b.VBW)
+                Assert.Equal(a.RefLevel, b.RefLevel)
+                Assert.Equal(a.RefLevelOffset, b.RefLevelOffset)
+                Assert.Equal(a.AttenuationLevel, b.AttenuationLevel)
+                Assert.Equal(a.TraceMode, b.TraceMode)
+                Assert.Equal(a.MaskName, b.MaskName)
+                Assert.Equal(a.Sector, b.Sector)
+                Assert.Equal(a.CarrierFreq, b.CarrierFreq)
+                Assert.Equal(a.Preamp, b.Preamp)
+                Assert.Equal(a.Averaging, b.Averaging)
+                Assert.Equal(a.TracePoints, b.TracePoints)
+            Next
+        Next
+    End Sub
+End Class

@@ -1,0 +1,94 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports Vision
+Imports Xunit
+
+' Scripts run by the Script Runner's interpreter (frmScriptRunner.RunSCL, what Run Script calls
+' with the editor's lines); the output pane is lstOutput.
+Public Class ScriptRunnerTests
+    Implements IDisposable
+
+    Private ReadOnly Runner As New frmScriptRunner
+
+    Public Sub New()
+        Runner.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Runner.Dispose()
+    End Sub
+
+    Private Function Run(ParamArray script() As String) As String()
+        Runner.txtEditor.Lines = script
+        Runner.RunSCL(Runner.txtEditor.Lines, 0)
+        Return Runner.lstOutput.Items.Cast(Of Object).Select(Function(o) o.ToString).ToArray
+    End Function
+
+    <Fact>
+    Public Sub ExpressionsFlowAndMacrosWithoutAnInstrument()
+        Dim out() As String = Run(
+            "SET X = 2",
+            "SET Y = X * 3 + 1",
+            "IF Y >= 7",
+            "  OUTPUT ""big"" {Y}",
+            "ELSE",
+            "  OUTPUT ""small""",
+            "END IF",
+            "IF Y < 7",
+            "  OUTPUT ""never""",
+            "END IF",
+            "SET N = 0",
+            "DO",
+            "  SET N = N + 1",
+            "  CALL TICK",
+            "LOOP WHILE N < 3",
+            "OUTPUT ""n="" {N} {PERCENT 1,4}",
+            "END",
+            "OUTPUT ""after end""",
+            "SUB TICK",
+            "  OUTPUT ""tick"" {N}",
+            "END SUB")
+        Assert.Equal({"big 7", "tick 1", "tick 2", "tick 3", "n= 3 25.00%"}, out)
+    End Sub
+
+    ' Raw SCPI lines and the named SCPI values go to the monitor the RSM list points at.
+    <Fact>
+    Public Sub RawScpiLineAndNamedValueAgainstAListener()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        Dim heard As New List(Of String)
+        Dim server As New Threading.Thread(
+            Sub()
+                Using c = listener.AcceptTcpClient(), s = c.GetStream()
+                    Dim buf(4095) As Byte
+                    Do
+                        Dim n As Integer = s.Read(buf, 0, buf.Length)
+                        If n = 0 Then Exit Do
+                        Dim cmd As String = Text.Encoding.ASCII.GetString(buf, 0, n).Trim
+                        SyncLock heard
+                            heard.Add(cmd)
+                        End SyncLock
+                        Dim reply As String = If(cmd = "*IDN?", "Maker,MS2710xA,1,1.0", "433920000")
+                        If cmd.Contains("?") Then
+                            Dim b = Text.Encoding.ASCII.GetBytes(reply & vbLf)
+                            s.Write(b, 0, b.Length)
+                        End If
+                    Loop
+                End Using
+            End Sub) With {.IsBackground = True}
+        server.Start()
+
+        Dim out() As String = Run(
+            "RSMLIST: {127.0.0.1:" & port & "}",
+            "FOREACH RSM",
+            ":SENSe:FREQuency:CENTer 433.92 MHz",
+            ":SENSe:FREQuency:CENTer?",
+            "OUTPUT ""id"" IDN",
+            "NEXT RSM")
+        listener.Stop()
+        ' Only quoted text keeps its case in OUTPUT.
+        Assert.Equal({"433920000", "id MAKER,MS2710XA,1,1.0"}, out)
+        Assert.Equal({"SENSE:FREQUENCY:CENTER 433.92 MHZ", "SENSE:FREQUENCY:CENTER?", "*IDN?"}, heard.ToArray)
+    End Sub
+End Class

@@ -1,0 +1,95 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports Vision
+Imports Xunit
+
+' One simulated monitor started as frmSimulator.StartASim starts each of its 24: a clsSimulator
+' listening on 127.0.0.1:9001 + index, answering while PortStatus(index) is True.
+Public Class SimulatorTests
+    Implements IDisposable
+
+    Private ReadOnly Index As Integer = FreeIndex()
+    Private ReadOnly Sim As New clsSimulator
+
+    Public Sub New()
+        Sim.Initialize(9001 + Index)
+        PortStatus(Index) = True
+    End Sub
+
+    ' The first of the simulator's ports that nothing listens on (other tests and a running Vision
+    ' hold some; the simulator would end this process on a failed bind).
+    Private Shared Function FreeIndex() As Integer
+        For i As Integer = 0 To 23
+            Try
+                Dim probe As New TcpListener(IPAddress.Loopback, 9001 + i)
+                probe.Start()
+                probe.Stop()
+                Return i
+            Catch ex As SocketException
+            End Try
+        Next
+        Throw New InvalidOperationException("All simulator ports 9001-9024 are taken.")
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Sim.Close()
+        PortStatus(Index) = False
+        Threading.Thread.Sleep(100)
+    End Sub
+
+    ' Each read is one request to the simulator, so a request waits for its reply (or for the
+    ' time a setter needs) before the next goes out.
+    Private Shared Function Ask(client As TcpClient, cmd As String) As String
+        Dim s As NetworkStream = client.GetStream()
+        Dim b() As Byte = Encoding.ASCII.GetBytes(cmd & vbLf)
+        s.Write(b, 0, b.Length)
+        If Not cmd.Contains("?") Then
+            Threading.Thread.Sleep(400)
+            Return ""
+        End If
+        Dim reply As New StringBuilder
+        Dim buf(65535) As Byte
+        s.ReadTimeout = 5000
+        Do
+            Dim n As Integer = s.Read(buf, 0, buf.Length)
+            If n = 0 Then Exit Do
+            reply.Append(Encoding.ASCII.GetString(buf, 0, n))
+        Loop Until reply.ToString.EndsWith(vbLf)
+        Return reply.ToString.TrimEnd(CChar(vbLf))
+    End Function
+
+    <Fact>
+    Public Sub AnswersIdnSetsFrequencyAndReturnsATraceOfTheConfiguredLength()
+        Using c As New TcpClient("127.0.0.1", 9001 + Index)
+            Dim idn() As String = Ask(c, "*IDN?").Split(","c)
+            Assert.Equal(4, idn.Length)
+            Assert.StartsWith("MS2710xA Simulator", idn(1))
+            Assert.Equal("VSIM" & (9001 + Index).ToString, idn(2))
+
+            ' Units are read by the simulator's frequency parser; the span is kept around the centre.
+            Ask(c, ":SENSe:FREQuency:CENTer 433.92 MHz")
+            Assert.Equal("433920000", Ask(c, ":SENSe:FREQuency:CENTer?"))
+            Ask(c, ":SENSe:FREQuency:SPAN 2 MHz")
+            Assert.Equal("432920000", Ask(c, ":SENS:FREQ:STAR?"))
+            Assert.Equal("434920000", Ask(c, ":SENS:FREQ:STOP?"))
+
+            Ask(c, ":DISPlay:POINtcount 301")
+            Assert.Equal("301", Ask(c, ":DISPlay:POINtcount?"))
+            Dim trace() As String = Ask(c, ":TRACe:DATA?").Split(","c)
+            Assert.Equal(301, trace.Length)
+            For Each v In trace
+                Assert.InRange(Double.Parse(v, Globalization.CultureInfo.InvariantCulture), -200.0, 20.0)
+            Next
+        End Using
+    End Sub
+
+    ' A port switched off in the simulator window stays silent.
+    <Fact>
+    Public Sub AnswersNothingWhileItsPortIsOff()
+        PortStatus(Index) = False
+        Using c As New TcpClient("127.0.0.1", 9001 + Index)
+            Assert.Throws(Of IO.IOException)(Function() Ask(c, "*IDN?"))
+        End Using
+    End Sub
+End Class
