@@ -1,0 +1,228 @@
+Imports System.IO
+Imports System.IO.Pipes
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports System.Threading
+Imports ComponentOwl.BetterListView
+Imports Vision
+Imports Xunit
+
+''' <summary>
+''' The Port Scanner (frmChnlPowerMonitor) through its own code: a .cpc loaded into the channel
+''' list, StartScanning sweeping a monitor that answers like the simulator, the results in the
+''' table and in the .cpm log, and the VisionScannerPipe. The form is not shown, so the sweep
+''' threads fill the list directly, as DisplayResults does when no window handle exists yet.
+''' </summary>
+Public Class ScannerTests
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "scan-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    ''' <summary>One ProbeConfig element; a limit is a number, None, or Segment lines.</summary>
+    Private Shared Function Probe(index As Integer, description As String, host As String, startMHz As String, stopMHz As String, rbw As String, upper As String, lower As String) As String
+        Return "	<ProbeConfig>" & vbCrLf &
+            "		<Index>" & index & "</Index>" & vbCrLf &
+            "		<Description>" & description & "</Description>" & vbCrLf &
+            "		<Hostname>" & host & "</Hostname>" & vbCrLf &
+            "		<Antenna>1</Antenna>" & vbCrLf &
+            "		<StartFreq>" & startMHz & "</StartFreq>" & vbCrLf &
+            "		<StopFreq>" & stopMHz & "</StopFreq>" & vbCrLf &
+            "		<RBW>" & rbw & "</RBW>" & vbCrLf &
+            "		<VBW>" & rbw & "</VBW>" & vbCrLf &
+            "		<RefLevel>-20</RefLevel>" & vbCrLf &
+            "		<dBPerDiv>10</dBPerDiv>" & vbCrLf &
+            "		<Preamp>Off</Preamp>" & vbCrLf &
+            "		<Points>101</Points>" & vbCrLf &
+            "		<TraceMode>Normal</TraceMode>" & vbCrLf &
+            "		<TraceCount>20</TraceCount>" & vbCrLf &
+            "		<UpperLimit>" & upper & "</UpperLimit>" & vbCrLf &
+            "		<LowerLimit>" & lower & "</LowerLimit>" & vbCrLf &
+            "		<Marker1>100.5</Marker1>" & vbCrLf &
+            "		<DeltaMarker1></DeltaMarker1>" & vbCrLf &
+            "		<Marker2></Marker2>" & vbCrLf &
+            "		<DeltaMarker2></DeltaMarker2>" & vbCrLf &
+            "	</ProbeConfig>" & vbCrLf
+    End Function
+
+    Private Shared Function Segment(startMHz As String, stopMHz As String, level As String) As String
+        Return vbCrLf & "			<Segment>" & vbCrLf & "				<StartFreq>" & startMHz & "</StartFreq>" & vbCrLf &
+            "				<StopFreq>" & stopMHz & "</StopFreq>" & vbCrLf & "				<Level>" & level & "</Level>" & vbCrLf & "			</Segment>" & vbCrLf & "		"
+    End Function
+
+    Private Function Cpc(name As String, ParamArray probes() As String) As String
+        Dim file As String = Path.Combine(Folder, name)
+        IO.File.WriteAllText(file, "<SweepMonitorConfig>" & vbCrLf & "	<Interval>1</Interval>" & vbCrLf & "	<Trigger>None</Trigger>" & vbCrLf &
+            "	<Delimiter>Tab</Delimiter>" & vbCrLf & "	<SaveTrace>False</SaveTrace>" & vbCrLf & "	<SaveGPS>True</SaveGPS>" & vbCrLf &
+            String.Concat(probes) & "</SweepMonitorConfig>" & vbCrLf)
+        Return file
+    End Function
+
+    Private Function Scanner(cpcFile As String) As frmChnlPowerMonitor
+        Dim form As New frmChnlPowerMonitor()
+        form.OutputPath = Folder & Path.DirectorySeparatorChar
+        form.LoadConfigFile(cpcFile)
+        Return form
+    End Function
+
+    ''' <summary>Scans until every channel has been swept at least Sweeps times, then pauses.</summary>
+    Private Shared Sub ScanUntil(form As frmChnlPowerMonitor, sweeps As Integer)
+        form.StartScanning()
+        Assert.True(form.boolRunning)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Try
+            Do Until form.blvChannelList.Items.Cast(Of BetterListViewItem)().All(Function(i) Val(i.SubItems(form.bcolPassCount.DisplayIndex).Text) >= sweeps)
+                Assert.True(sw.Elapsed.TotalSeconds < 30, "no sweep result within 30 s")
+                Application.DoEvents()
+                Thread.Sleep(50)
+            Loop
+        Finally
+            form.PauseScanning()
+        End Try
+    End Sub
+
+    Private Shared Function Channel(form As frmChnlPowerMonitor, row As Integer) As CMPSam.ChannelDefinition
+        Return CType(form.blvChannelList.Items(row).Tag, CMPSam.ChannelDefinition)
+    End Function
+
+    ' C3/C4: Run sweeps the monitor through the MS2710 strategy and fills the row with the result.
+    <Fact>
+    Public Sub StartScanning_FillsTheTableWithTheChannelPower()
+        Using monitor As New ScannerMonitor("/400/401/407", ScannerMonitor.Flat(101, -50))
+            Dim form = Scanner(Cpc("one.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
+            ScanUntil(form, 2)
+            Dim row As BetterListViewItem = form.blvChannelList.Items(0)
+            Assert.Equal("100.0%", row.SubItems(form.bcolPassRate.DisplayIndex).Text)
+            Assert.Equal("-50.00 dBm", row.SubItems(form.bcolMarker1Power.DisplayIndex).Text)
+            Assert.Equal(-29.52, Channel(form, 0).ChnlPower, 2)
+            Dim pt As CPM_Module.PowerTag = row.SubItems(form.bcolChannelPower.DisplayIndex).Tag
+            Assert.True(pt.Head >= 1)
+            Assert.Equal(-29.52, pt.Value(0).Power, 2)
+            ' The sweep string built from the row, and the MS2710 set-up before the first sweep.
+            Assert.True(monitor.Received(":DEB:SET:UNIT?1, 100.000000 MHz, 101.000000 MHz, 10 kHz, 10 kHz, -20.00, 0, 0, NORMal"))
+            Assert.True(monitor.Received(":SWEep:MODE FFT"))
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' The instrument option check stays in force: a host without option 407 is not swept.
+    <Fact>
+    Public Sub StartScanning_LeavesAHostWithoutOption407Unswept()
+        Using monitor As New ScannerMonitor("/400/401", ScannerMonitor.Flat(101, -50))
+            Dim form = Scanner(Cpc("noopt.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
+            form.StartScanning()
+            Thread.Sleep(1500)
+            Assert.False(form.boolRunning)
+            Assert.Contains("option 407 missing", form.lblFilename.Text)
+            Assert.False(monitor.Received("DEB:SET:UNIT?"))
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' Channel power sums the linear points times span/RBW and 1.128/points; the occupied
+    ' bandwidth lies between the points where 1% of that power is reached from either edge.
+    <Fact>
+    Public Sub ChannelPowerAndOccupiedBandwidthComeFromTheTrace()
+        ' Points 40..60 of 101 at -30 dBm over 100-101 MHz, the rest at -100 dBm.
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -100, 40, 60, -30))
+            Dim form = Scanner(Cpc("obw.cpc", Probe(1, "Carrier", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
+            ScanUntil(form, 2)
+            Assert.Equal(-16.3, Channel(form, 0).ChnlPower, 1)
+            Assert.Equal(198019.8, Channel(form, 0).OBW, 0)
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' Upper and lower limits test the channel power; a segmented mask tests every trace point in
+    ' its segments.
+    <Fact>
+    Public Sub LimitsAndSegmentedMasksDecidePassOrFail()
+        ' Flat -50 dBm gives a channel power of -29.52 dBm.
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
+            Dim form = Scanner(Cpc("limits.cpc",
+                Probe(1, "Upper -60", monitor.Host, "100.000000", "101.000000", "10 kHz", "-60", "None"),
+                Probe(2, "Upper -20", monitor.Host, "100.000000", "101.000000", "10 kHz", "-20", "None"),
+                Probe(3, "Lower -20", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "-20"),
+                Probe(4, "Mask -40", monitor.Host, "100.000000", "101.000000", "10 kHz", Segment("100", "101", "-40"), "None"),
+                Probe(5, "Mask -55 upper half", monitor.Host, "100.000000", "101.000000", "10 kHz", Segment("100", "100.5", "-40") & Segment("100.5", "101", "-55"), "None")))
+            ScanUntil(form, 2)
+            Dim rates = form.blvChannelList.Items.Cast(Of BetterListViewItem)().Select(Function(i) i.SubItems(form.bcolPassRate.DisplayIndex).Text).ToArray()
+            Assert.Equal({"0.0%", "100.0%", "0.0%", "100.0%", "0.0%"}, rates)
+            Assert.Equal("Segmented", form.blvChannelList.Items(4).SubItems(form.bcolUpperLimit.DisplayIndex).Text)
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' C2: a channel list saved to a .cpc and loaded back has the same cells and mask segments.
+    <Fact>
+    Public Sub ConfigurationSavedAndLoadedBackIsTheSame()
+        Dim form = Scanner(Cpc("in.cpc",
+            Probe(1, "Uplink A", "127.0.0.1:9005", "1920.000000", "1925.000000", "30 kHz", "-60", "None"),
+            Probe(2, "Uplink B", "127.0.0.1:9006", "700.000000", "710.000000", "100 kHz", Segment("700", "705", "-90") & Segment("705", "710", "-70"), "-130")))
+        Dim saved As String = Path.Combine(Folder, "out.cpc")
+        form.SaveConfigFile(saved)
+        Dim again = Scanner(saved)
+        Assert.Equal(2, again.blvChannelList.Items.Count)
+        For r As Integer = 0 To 1
+            Dim a As BetterListViewItem = form.blvChannelList.Items(r)
+            Dim b As BetterListViewItem = again.blvChannelList.Items(r)
+            Assert.Equal(a.SubItems.Count, b.SubItems.Count)
+            For c As Integer = 0 To a.SubItems.Count - 1
+                Assert.Equal(a.SubItems(c).Text, b.SubItems(c).Text)
+            Next
+        Next
+        Dim segments As Func(Of Object, String) = Function(tag) String.Join("|", Regex.Matches(CStr(tag), "<(StartFreq|StopFreq|Level)>([^<]*)<").Cast(Of Match)().Select(Function(m) m.Groups(2).Value))
+        Dim upper As Integer = form.bcolUpperLimit.DisplayIndex
+        Assert.Equal("700|705|-90|705|710|-70", segments(form.blvChannelList.Items(1).SubItems(upper).Tag))
+        Assert.Equal(segments(form.blvChannelList.Items(1).SubItems(upper).Tag), segments(again.blvChannelList.Items(1).SubItems(upper).Tag))
+        form.Dispose()
+        again.Dispose()
+    End Sub
+
+    ' C5: every result is logged to the day's .cpm with the chosen delimiter.
+    <Fact>
+    Public Sub ResultsAreLoggedWithTheChosenDelimiter()
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
+            Dim form = Scanner(Cpc("log.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "-60", "None")))
+            form.Delimiter = ";"c
+            form.Trigger = CMPSam.SaveTrigger.AllResults
+            ScanUntil(form, 2)
+            Dim lines() As String = File.ReadAllLines(form.Save2Filename)
+            Assert.StartsWith("Description;Hostname;Antenna #;TimeStamp;Chnl Pwr;Pass/Fail;Latitude;Longitude;OBW;Start Freq;Stop Freq", lines(0))
+            Dim fields() As String = lines.First(Function(l) l.StartsWith("Uplink;")).Split(";"c)
+            Assert.Equal({"Uplink", monitor.Host, "1"}, fields.Take(3).ToArray())
+            Assert.Equal({"-29.52", "Fail", "38.5", "-90.25"}, fields.Skip(4).Take(4).ToArray())
+            Assert.Equal({"100.000000", "101.000000"}, fields.Skip(9).Take(2).ToArray())
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' C10: a client on this machine asks the VisionScannerPipe and gets the form's answer.
+    <Fact>
+    Public Sub ScannerPipeAnswersACommand()
+        Dim form = Scanner(Cpc("pipe.cpc", Probe(1, "A", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None"),
+                               Probe(2, "B", "127.0.0.1:9005", "101.000000", "102.000000", "10 kHz", "None", "None")))
+        Dim modul As Type = GetType(CPM_Module)
+        modul.GetField("frmMain", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, form)
+        CPM_Module.CPMStopListening = False
+        Dim server As New Thread(Sub() modul.GetMethod("Pipe", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)) With {.IsBackground = True}
+        server.Start()
+        Assert.Equal("2", PipeExchange("VisionScannerPipe", "ChannelCount", ""))
+        Assert.Equal("Semicolon", PipeExchange("VisionScannerPipe", "FileDelimiter", "Semicolon"))
+        Assert.Equal(";"c, form.Delimiter)
+        PipeExchange("VisionScannerPipe", "Close", "")
+        Assert.True(server.Join(5000))
+    End Sub
+
+    ''' <summary>Writes a command and its value, reads the one reply line.</summary>
+    Friend Shared Function PipeExchange(pipe As String, command As String, value As String) As String
+        Using client As New NamedPipeClientStream(".", pipe, PipeDirection.InOut)
+            client.Connect(10000)
+            Dim w As New StreamWriter(client) With {.AutoFlush = True}
+            w.WriteLine(command)
+            w.WriteLine(value)
+            Return New StreamReader(client).ReadLine()
+        End Using
+    End Function
+End Class
