@@ -118,7 +118,7 @@ Partial Public Class frmDemodDisplay
             Return False
         Else
             Single.TryParse(sResp, TraceDisplay.VBW)
-            freqRBW.Value = CLng(TraceDisplay.VBW)
+            freqVBW.Value = CLng(TraceDisplay.VBW)
         End If
 
         '----- Get Integration Bandwidth -----

@@ -361,10 +361,12 @@ Partial Public Class frmDemodDisplay
                                 End If
                             End If
                         End If
-                        ' This loop runs on the UI thread, so pumping messages here is what lets
-                        ' the form repaint and react between messages. While blocked inside Read,
-                        ' nothing is pumped, for up to the receive timeout.
-                        Application.DoEvents()
+                        ' chkConnect starts this loop on a worker thread, which has no messages of
+                        ' its own to pump; the UI thread repaints on its own. Pumping from the
+                        ' worker would drive the display connection from two threads at once
+                        ' (Mono's X11 driver then corrupts its heap), so it is done only on the UI
+                        ' thread.
+                        If Not pnlDemodDisplay.InvokeRequired Then Application.DoEvents()
                         intIndex = strData.IndexOf(vbLf)
                         ' Stop is checked after every parsed line, and again below after every
                         ' read.
@@ -416,7 +418,9 @@ Partial Public Class frmDemodDisplay
                     TraceDisplay.TraceData = strResults.Substring(intPos + 2)
                 End If
             End If
-            Sam.Pause(0.05)
+            ' A plain sleep: this runs on a worker thread, where Sam.Pause's message pumping has
+            ' nothing to pump and would touch the display connection from a second thread.
+            Threading.Thread.Sleep(50)
         Loop Until boolEscape
 
     End Sub
