@@ -611,7 +611,7 @@ Public Class frmUtilities
     End Sub
     Private Function ResetSCPIPort(URL As String) As Boolean
         ' Sends the SCPI reset command
-        Return SendCMD(URL, "reset_scpi_connection", True) = "ok"
+        Return SendCMD(URL, "reset_scpi_connection", True).Trim = "ok"
     End Function
     Private Function RebootMonitor(URL As String) As Boolean
         Dim Success As Boolean = False
@@ -626,8 +626,14 @@ Public Class frmUtilities
             .StartInfo.CreateNoWindow = True
             .StartInfo.UseShellExecute = False
             .StartInfo.RedirectStandardOutput = True
-            .Start()
-            .WaitForExit()
+            Try
+                .Start()
+                .WaitForExit()
+            Catch ex As System.ComponentModel.Win32Exception
+                ' No arp program on this system: the MAC address stays unknown and the reboot fails.
+                Console.WriteLine(ex.Message)
+                Return Success
+            End Try
         End With
 
         ' Passing vbCrLf to Split converts it to a single Char, which is its first character, CR.
