@@ -1463,9 +1463,10 @@ Public Class frmScriptRunner
         Dim p1 As Integer = txtEditor.GetPositionFromCharIndex(t1).Y
         b1 = txtEditor.GetCharIndexFromPosition(New Point(1, txtEditor.ClientRectangle.Height - 4))
         Dim BottomLine As Integer = txtEditor.GetLineFromCharIndex(b1) + 1
-        ' When the text ends above the bottom edge, the last character gives the bottom line.
+        ' When the text ends above the bottom edge, the last character gives the bottom line (the
+        ' first position in an empty editor, which Mono does not accept as -1).
         If BottomLine <= TopLine Then
-            b1 = txtEditor.Text.Length - 1
+            b1 = Math.Max(0, txtEditor.Text.Length - 1)
             BottomLine = txtEditor.GetLineFromCharIndex(b1) + 1
         End If
         Dim p2 As Integer = txtEditor.GetPositionFromCharIndex(b1).Y
