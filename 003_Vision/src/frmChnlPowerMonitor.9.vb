@@ -67,7 +67,8 @@ Partial Public Class frmChnlPowerMonitor
     lblViewLog.BorderStyle = Border3DStyle.Flat
   End Sub
   Private Sub lblLogFolder_Click(sender As System.Object, e As System.EventArgs) Handles lblLogFolder.Click
-    Process.Start(OutputPath)
+    ' Without a program registered to open folders (Mono on Linux) the folder name is shown instead.
+    Try : Process.Start(OutputPath) : Catch ex As System.ComponentModel.Win32Exception : MsgBox(OutputPath, MsgBoxStyle.Information) : End Try
   End Sub
 
   Private Sub lblLogFolder_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblLogFolder.MouseDown
