@@ -261,6 +261,12 @@ Friend Class clsSimulator
                                 Threading.Thread.Sleep(100)
                                 'Process the command received.
                                 strResp = ProcessSCPICmd(strCmds)
+                                ' Only queries are answered; a reply to a command would be read as the
+                                ' answer to the client's next query.
+                                If strResp = "Command not found" AndAlso Not inString.Contains("?") Then
+                                    Console.WriteLine(inString & "-->" & strResp)
+                                    strResp = ""
+                                End If
                                 If strResp.Length > 0 Then
                                     If strResp = "Command not found" Then
                                         Console.WriteLine(inString & "-->" & strResp)
@@ -352,6 +358,8 @@ Friend Class clsSimulator
             Else
                 t = strCommand.Split(":")
             End If
+            ' [:SENSe] is an optional root in SCPI, so ":FREQuency:STARt?" is ":SENSe:FREQuency:STARt?".
+            If {"freq", "band", "pow", "aver", "det"}.Any(Function(k) t(0).StartsWith(k)) Then t = {"sense"}.Concat(t).ToArray()
 
             If t(0).StartsWith("!id") And strArg.Length > 1 Then
                 strResp = PortNumber.ToString  'This command now includes the TCP address "!ID 1".

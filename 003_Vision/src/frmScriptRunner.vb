@@ -664,6 +664,7 @@ Public Class frmScriptRunner
             Cmd = Replace(Cmd, "= <", "<=", 1, -1, CompareMethod.Text)
             Cmd = Replace(Cmd, "< =", "<=", 1, -1, CompareMethod.Text)
             Cmd = Replace(Cmd, "< >", "<>", 1, -1, CompareMethod.Text)
+            Cmd = Replace(Cmd, "= =", "==", 1, -1, CompareMethod.Text)
             Cmd = Replace(Cmd, "  ", " ", 1, -1, CompareMethod.Text)
 
             'fix negative sign on numbers
@@ -765,7 +766,7 @@ Public Class frmScriptRunner
         ElseIf Statement.Contains("<") Then    ' smaller than
             Return IsItTrue(Statement, "<")
         ElseIf Statement.Contains("==") Then    'Equal
-            Return IsItTrue(Statement, "=")
+            Return IsItTrue(Statement.Replace("==", "="), "=")
         End If
 
     End Function

@@ -34,8 +34,11 @@ Public Class ScriptRunnerTests
             "ELSE",
             "  OUTPUT ""small""",
             "END IF",
-            "IF Y < 7",
+            "IF Y == 8",
             "  OUTPUT ""never""",
+            "END IF",
+            "IF Y == 7",
+            "  OUTPUT ""seven""",
             "END IF",
             "SET N = 0",
             "DO",
@@ -48,7 +51,7 @@ Public Class ScriptRunnerTests
             "SUB TICK",
             "  OUTPUT ""tick"" {N}",
             "END SUB")
-        Assert.Equal({"big 7", "tick 1", "tick 2", "tick 3", "n= 3 25.00%"}, out)
+        Assert.Equal({"big 7", "seven", "tick 1", "tick 2", "tick 3", "n= 3 25.00%"}, out)
     End Sub
 
     ' Raw SCPI lines and the named SCPI values go to the monitor the RSM list points at.

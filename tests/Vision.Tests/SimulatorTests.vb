@@ -70,6 +70,10 @@ Public Class SimulatorTests
             ' Units are read by the simulator's frequency parser; the span is kept around the centre.
             Ask(c, ":SENSe:FREQuency:CENTer 433.92 MHz")
             Assert.Equal("433920000", Ask(c, ":SENSe:FREQuency:CENTer?"))
+            ' SENSe is an optional root; a command it does not know gets no reply, so the next
+            ' query's answer is its own.
+            Ask(c, ":TRACe1:TYPE MAX")
+            Assert.Equal("433920000", Ask(c, ":FREQuency:CENTer?"))
             Ask(c, ":SENSe:FREQuency:SPAN 2 MHz")
             Assert.Equal("432920000", Ask(c, ":SENS:FREQ:STAR?"))
             Assert.Equal("434920000", Ask(c, ":SENS:FREQ:STOP?"))
