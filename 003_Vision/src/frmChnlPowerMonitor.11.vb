@@ -316,7 +316,8 @@ Partial Public Class frmChnlPowerMonitor
 					X += blvChannelList.Columns(I).Bounds.BoundsOuter.Width
 				End If
 			Next
-			If X > prnDoc.PrinterSettings.DefaultPageSettings.PrintableArea.Height Then
+			' Mono leaves PrintableArea empty (0 x 0); the table is then printed unscaled.
+			If X > prnDoc.PrinterSettings.DefaultPageSettings.PrintableArea.Height AndAlso prnDoc.PrinterSettings.DefaultPageSettings.PrintableArea.Height > 0 Then
 				' Squeezes only X so the table fits the page width. Example: printable 1050
 				' against 1400 gives a factor of 0.75.
 				e.Graphics.ScaleTransform(CSng(prnDoc.PrinterSettings.DefaultPageSettings.PrintableArea.Height / X), 1)
