@@ -20,7 +20,7 @@ for proj in $tests; do
   name=$(basename "${proj%.*}")
   dll=$(ls "$(dirname "$proj")"/bin/Debug/net48/"$name".dll 2>/dev/null | head -1)
   [ -n "$dll" ] || { echo "no test assembly for $proj"; status=1; continue; }
-  out=$(cd "$(dirname "$dll")" && timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$(basename "$dll")" -noappdomain 2>&1)
+  out=$(cd "$(dirname "$dll")" && xvfb-run -a -s "-screen 0 1280x1024x24" timeout -k 10 1200 mono "$runner" "$(basename "$dll")" -noappdomain 2>&1)
   echo "$out"
   line=$(echo "$out" | grep -E "^\s*=== TEST EXECUTION SUMMARY|Total: [0-9]+" | grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)
   if [ -z "$line" ]; then echo "no summary from $name"; status=1; continue; fi
