@@ -240,6 +240,8 @@ Partial Public Class frmWrapper
 
     Private Sub bttnAcquisition_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnAcquisition.Click
         Dim AcqApps() As Object = Process.GetProcessesByName("TraceAcquire")
+        ' Under Mono the program runs as a mono process: its command line names TraceAcquire.exe.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then AcqApps = Process.GetProcesses().Where(Function(p) IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("TraceAcquire.exe")).ToArray()
         ' Exactly one running instance is asked to show itself. With more than one running,
         ' nothing happens.
         If AcqApps.Length = 1 Then
@@ -251,7 +253,7 @@ Partial Public Class frmWrapper
         Else
             If AcqApps.Length = 0 AndAlso IO.File.Exists(Application.StartupPath & "\TraceAcquire.exe") Then
                 'Acquire not running, get it running
-                Process.Start(Application.StartupPath & "\TraceAcquire.exe")
+                Process.Start(IO.Path.Combine(Application.StartupPath, "TraceAcquire.exe"))
             ElseIf AcqApps.Length = 0 Then
                 'Error message about missing Acquire application
                 MsgBox("Cannot locate the Vision Acquire application", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "Component Missing!")

@@ -490,6 +490,8 @@ Handles menuFieldMasterProHomepage.Click, menuSleepyHollowHomepage.Click, menuFi
       If My.Settings.ScreenShotDestination = 1 OrElse My.Settings.ScreenShotDestination = 2 Then
         ' Colons are not allowed in Windows file names, so the time uses dots; two shots in the
         ' same second share a name and the later one overwrites the earlier.
+        ' The default folder (My Pictures) need not exist on a new account outside Windows.
+        Directory.CreateDirectory(My.Settings.ScreenShotFolder)
         bmp.Save(Path.Combine(My.Settings.ScreenShotFolder, String.Format("{0:MM-dd-yyyy hh.mm.ss tt}.png", Now)))
       End If
       bmp.Dispose()

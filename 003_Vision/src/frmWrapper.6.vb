@@ -27,6 +27,7 @@ Partial Public Class frmWrapper
         If Not IsNothing(ActiveMdiChild) AndAlso chkDockChild.Checked Then
             frm = ActiveMdiChild
             If Not TypeOf frm Is frmSpectrogram Then
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then DropMdiHandlers(frm)
                 frm.MdiParent = Nothing
                 frm.FormBorderStyle = FormBorderStyle.Sizable
                 frm.ControlBox = False
@@ -76,6 +77,19 @@ Partial Public Class frmWrapper
                 RestoreMdiChildWindow(mdiSimulator, bttnMonitorSimulator)
             End If
         End If
+    End Sub
+
+    ' Mono leaves its MDI window manager's handlers on a form taken out of the MDI client; they read
+    ' the form's (then empty) MdiParent on every move, resize or close and throw, so they go first.
+    Private Shared Sub DropMdiHandlers(ByVal frm As Form)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim evs As System.ComponentModel.EventHandlerList = GetType(System.ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
+        For Each key In From fld In GetType(Control).GetFields(flags).Concat(GetType(Form).GetFields(flags)) Where fld.Name.EndsWith("Event") Select fld.GetValue(Nothing)
+            If evs(key) Is Nothing Then Continue For
+            For Each h In evs(key).GetInvocationList()
+                If h.Target IsNot Nothing AndAlso h.Target.GetType().Name = "MdiWindowManager" Then evs.RemoveHandler(key, h)
+            Next
+        Next
     End Sub
 
     Private Sub RestoreMdiChildWindow(ByVal frm As Form, ByVal bttn As Button)
