@@ -1566,12 +1566,15 @@ Public Class frmScriptRunner
             If pos < 1 Then
                 pos = txtEditor.Text.Length
             End If
-            txtEditor.Find(SearchText, 0, pos, Flags)
+            Dim at As Integer = txtEditor.Find(SearchText, 0, pos, Flags)
+            ' Find selects the match on Windows but not under Mono.
+            If at > -1 Then txtEditor.Select(at, SearchText.Length)
         Else
             If pos >= txtEditor.Text.Length Then
                 pos = 0
             End If
-            txtEditor.Find(SearchText, pos, Flags)
+            Dim at As Integer = txtEditor.Find(SearchText, pos, Flags)
+            If at > -1 Then txtEditor.Select(at, SearchText.Length)
         End If
         LastFindText = SearchText
         LastFlags = Flags
@@ -1585,7 +1588,9 @@ Public Class frmScriptRunner
         If pos >= txtEditor.Text.Length Then
             pos = 0
         End If
-        If txtEditor.Find(FindText, pos, Flags) > -1 Then
+        Dim at As Integer = txtEditor.Find(FindText, pos, Flags)
+        If at > -1 Then
+            txtEditor.Select(at, FindText.Length)
             txtEditor.SelectedText = ReplaceText
         End If
         LastFindText = FindText
@@ -1597,8 +1602,11 @@ Public Class frmScriptRunner
     ''' </summary>
     Private Sub ReplaceAll(FindText As String, ReplaceText As String, Flags As RichTextBoxFinds)
         Dim pos As Integer = txtEditor.SelectionStart + 1
-        While txtEditor.Find(FindText, 0, Flags) > -1
+        Dim at As Integer = txtEditor.Find(FindText, 0, Flags)
+        While at > -1
+            txtEditor.Select(at, FindText.Length)
             txtEditor.SelectedText = ReplaceText
+            at = txtEditor.Find(FindText, 0, Flags)
             pos = txtEditor.SelectionStart + ReplaceText.Length
         End While
         LastFindText = FindText
