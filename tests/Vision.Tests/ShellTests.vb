@@ -7,10 +7,28 @@ Public Class ShellTests
     ' The shell's fields create the 15 tool windows, each reading its designer resources.
     <Fact>
     Public Sub ShellAndItsDialogsAreBuiltWithTheirResources()
-        Using shell As New Vision.frmWrapper(), splash As New Vision.SplashScreen1(), about As New Vision.frmAbout(), noDb As New Vision.frmNoDatabase()
-            Assert.Equal(10, shell.ImageList1.Images.Count)
-            Assert.True(shell.IsMdiContainer)
+        Using splash As New Vision.SplashScreen1(), about As New Vision.frmAbout(), noDb As New Vision.frmNoDatabase()
+            Dim shell As New Vision.frmWrapper()
+            Try
+                Assert.Equal(10, shell.ImageList1.Images.Count)
+                Assert.True(shell.IsMdiContainer)
+            Finally
+                CloseShell(shell)
+            End Try
         End Using
+    End Sub
+
+    ' The shell's tool windows are its fields, not yet MDI children (Load makes them so): each is
+    ' disposed here, the Trace Monitor's timer stopped first, so no form or timer outlives a test.
+    Private Shared Sub CloseShell(shell As Vision.frmWrapper)
+        Dim fields = GetType(Vision.frmWrapper).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(f) GetType(Form).IsAssignableFrom(f.FieldType))
+        For Each tool In fields.Select(Function(f) CType(f.GetValue(shell), Form)).Where(Function(t) t IsNot Nothing)
+            If TypeOf tool Is Vision.frmVisionMonitor Then CType(tool, Vision.frmVisionMonitor).TimerMonitor.Stop()
+        Next
+        For Each tool In fields.Select(Function(f) CType(f.GetValue(shell), Form)).Where(Function(t) t IsNot Nothing)
+            tool.Dispose()
+        Next
+        shell.Dispose()
     End Sub
 
     <Fact>
@@ -56,14 +74,17 @@ Public Class ShellTests
             Next
         End Using
         Dim before = Vision.My.MySettings.Default.ActiveDBPath
-        Using shell As New Vision.frmWrapper()
+        Dim shell As New Vision.frmWrapper()
+        Try
             ' As the shell's Load does before it opens a database.
             Dim recent = CType(GetType(Vision.frmWrapper).GetField("_RecentDBList", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(shell), Vision.clsMRU)
             recent.Init("Vision.Tests.Shell", shell.RecentIQFilesToolStripMenuItem, 12, Nothing)
             shell.FileSelected(file, False)
             Assert.Equal(folder, Vision.My.MySettings.Default.ActiveDBPath)
             Assert.Equal(file, CStr(shell.RecentIQFilesToolStripMenuItem.DropDownItems(0).Tag))
-        End Using
+        Finally
+            CloseShell(shell)
+        End Try
         Vision.My.MySettings.Default.ActiveDBPath = before
     End Sub
 End Class
