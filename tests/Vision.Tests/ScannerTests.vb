@@ -116,6 +116,9 @@ Public Class ScannerTests
             Assert.False(form.boolRunning)
             Assert.Contains("option 407 missing", form.lblFilename.Text)
             Assert.False(monitor.Received("DEB:SET:UNIT?"))
+            ' The warning's clear timer is not part of the form's components; it is stopped here so
+            ' no tick reaches the disposed form during a later test.
+            CType(GetType(frmChnlPowerMonitor).GetProperty("timerLicenseWarningClear", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Windows.Forms.Timer).Stop()
             form.Dispose()
         End Using
     End Sub
@@ -213,6 +216,7 @@ Public Class ScannerTests
         Assert.Equal(";"c, form.Delimiter)
         PipeExchange("VisionScannerPipe", "Close", "")
         Assert.True(server.Join(5000))
+        form.Dispose()
     End Sub
 
     ''' <summary>Writes a command and its value, reads the one reply line.</summary>
