@@ -100,8 +100,9 @@ Partial Public Class frmCreateDB
                 Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)
             End Try
             ' The form always closes after a /create run, whether or not creation succeeded, so
-            ' unattended runs end here.
-            Me.Close()
+            ' unattended runs end here. The close waits until Load has returned (Mono's MDI manager
+            ' fails on a child closed inside its own Load).
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         End If
     End Sub
 
