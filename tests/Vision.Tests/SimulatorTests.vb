@@ -38,6 +38,18 @@ Public Class SimulatorTests
         Threading.Thread.Sleep(100)
     End Sub
 
+    ' The simulator's listener starts on its own thread, so the first connect may come before it listens.
+    Private Function Connect() As TcpClient
+        Dim until As Date = Now.AddSeconds(10)
+        Do
+            Try
+                Return New TcpClient("127.0.0.1", 9001 + Index)
+            Catch ex As SocketException When Now < until
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Function
+
     ' Each read is one request to the simulator, so a request waits for its reply (or for the
     ' time a setter needs) before the next goes out.
     Private Shared Function Ask(client As TcpClient, cmd As String) As String
@@ -61,7 +73,7 @@ Public Class SimulatorTests
 
     <Fact>
     Public Sub AnswersIdnSetsFrequencyAndReturnsATraceOfTheConfiguredLength()
-        Using c As New TcpClient("127.0.0.1", 9001 + Index)
+        Using c As TcpClient = Connect()
             Dim idn() As String = Ask(c, "*IDN?").Split(","c)
             Assert.Equal(4, idn.Length)
             Assert.StartsWith("MS2710xA Simulator", idn(1))
@@ -92,7 +104,7 @@ Public Class SimulatorTests
     <Fact>
     Public Sub AnswersNothingWhileItsPortIsOff()
         PortStatus(Index) = False
-        Using c As New TcpClient("127.0.0.1", 9001 + Index)
+        Using c As TcpClient = Connect()
             Assert.Throws(Of IO.IOException)(Function() Ask(c, "*IDN?"))
         End Using
     End Sub
