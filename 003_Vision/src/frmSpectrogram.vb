@@ -150,15 +150,26 @@ Public Class frmSpectrogram
     Private Sub frmSpectrogram_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Ids 1001, 1002, 1004 and 1020 are handled in WndProc. Separators reuse 1000, which
         ' WndProc ignores.
-        Dim SystemMenuHandle As IntPtr = Sam.GetSystemMenu(Me.Handle, False)
+        Try
+            Dim SystemMenuHandle As IntPtr = Sam.GetSystemMenu(Me.Handle, False)
 
-        Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_SEPARATOR, 1000, "")
-        Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1001, "Set Limit Line")
-        Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1002, "Clear Limit Line")
-        Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_SEPARATOR, 1000, "")
-        Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1004, "Copy to Clipboard")
-        Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_SEPARATOR, 1000, "")
-        Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1020, "Live Trace View")
+            Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_SEPARATOR, 1000, "")
+            Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1001, "Set Limit Line")
+            Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1002, "Clear Limit Line")
+            Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_SEPARATOR, 1000, "")
+            Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1004, "Copy to Clipboard")
+            Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_SEPARATOR, 1000, "")
+            Sam.AppendMenu(SystemMenuHandle, Sam.MenuFlags.MF_STRING, 1020, "Live Trace View")
+        Catch ex As TypeLoadException
+            ' Without the Windows system menu (no user32) the same commands go on the window's
+            ' context menu and reach WndProc as the same system commands.
+            Me.ContextMenuStrip = New ContextMenuStrip
+            For Each Entry In {New KeyValuePair(Of Integer, String)(1001, "Set Limit Line"), New KeyValuePair(Of Integer, String)(1002, "Clear Limit Line"),
+                                 New KeyValuePair(Of Integer, String)(1004, "Copy to Clipboard"), New KeyValuePair(Of Integer, String)(1020, "Live Trace View")}
+                Dim Id As Integer = Entry.Key
+                Me.ContextMenuStrip.Items.Add(Entry.Value, Nothing, Sub() WndProc(Message.Create(Handle, &H112, New IntPtr(Id), IntPtr.Zero)))
+            Next
+        End Try
 
         'Show trace mode by default
         SetDisplayMode(1)
@@ -248,10 +259,13 @@ Public Class frmSpectrogram
         ' Only the host part before the first colon is checked. For example, "myhost:5025" is
         ' checked as "myhost".
         If (TryCast(Me.MdiParent, frmWrapper).CanGoLive(TraceData.MonitorName)) AndAlso Uri.IsWellFormedUriString(Pinfo.URL.Split(":")(0), UriKind.RelativeOrAbsolute) Then
-            Dim SystemMenuHandle As IntPtr = Sam.GetSystemMenu(Me.Handle, False)
-            ' Position 15 has to be the index of the "Live Trace View" entry. Adding or removing
-            ' appended menu entries ahead of it shifts that index.
-            Sam.ModifyMenu(SystemMenuHandle, 15, Sam.MenuFlags.MF_BYPOSITION Or Sam.MenuFlags.MF_STRING, 1020, "Stop Live Trace")
+            Try
+                Dim SystemMenuHandle As IntPtr = Sam.GetSystemMenu(Me.Handle, False)
+                ' Position 15 has to be the index of the "Live Trace View" entry. Adding or removing
+                ' appended menu entries ahead of it shifts that index.
+                Sam.ModifyMenu(SystemMenuHandle, 15, Sam.MenuFlags.MF_BYPOSITION Or Sam.MenuFlags.MF_STRING, 1020, "Stop Live Trace")
+            Catch ex As TypeLoadException
+            End Try
 
             ' "*IDN?" is the standard identification query. Its reply only decides whether the
             ' input-switch command below is sent.
@@ -301,13 +315,16 @@ Public Class frmSpectrogram
     End Sub
 
     Public Sub StopLiveTrace()
-        Dim SystemMenuHandle As IntPtr = Sam.GetSystemMenu(Me.Handle, False)
         ' The flag is cleared before the timer stops, so a tick that is still inside DoEvents sees
         ' it and does not restart polling.
         bTraceIsLive = False
         TimerGetTrace.Stop()
 
-        Sam.ModifyMenu(SystemMenuHandle, 15, Sam.MenuFlags.MF_BYPOSITION Or Sam.MenuFlags.MF_STRING, 1020, "Start Live Trace")
+        Try
+            Dim SystemMenuHandle As IntPtr = Sam.GetSystemMenu(Me.Handle, False)
+            Sam.ModifyMenu(SystemMenuHandle, 15, Sam.MenuFlags.MF_BYPOSITION Or Sam.MenuFlags.MF_STRING, 1020, "Start Live Trace")
+        Catch ex As TypeLoadException
+        End Try
 
         Me.Text = TraceData.MonitorName & " - " & TraceData.Channel.ToString("Channel: #0")
         Me.PictureBox1.Visible = False

@@ -149,7 +149,8 @@ Partial Public Class frmVisionMonitor
             PortText = ":" & PortNum.ToString("F0")
         End If
         If File.Exists(My.Settings.PreferedBrowser) Then
-            Process.Start(My.Settings.PreferedBrowser, "http://" & SelectedBaseStation.URL & PortText)
+            ' Where no program can be started (Linux without a desktop) nothing opens.
+            Try : Process.Start(My.Settings.PreferedBrowser, "http://" & SelectedBaseStation.URL & PortText) : Catch ex As System.ComponentModel.Win32Exception : End Try
             Exit Sub
         End If
 
@@ -160,11 +161,11 @@ Partial Public Class frmVisionMonitor
                             "If you have other browsers installed, you can choose which to use with Vision from the configuration menu." & vbCrLf & vbCrLf &
                             "Do you want to continue with Internet Explorer?", CType(MsgBoxStyle.OkCancel + MsgBoxStyle.Question, MsgBoxStyle), "Browser Check")
                 Case Microsoft.VisualBasic.MsgBoxResult.Ok
-                    Process.Start("http://" & SelectedBaseStation.URL & PortText)
+                    Try : Process.Start("http://" & SelectedBaseStation.URL & PortText) : Catch ex As System.ComponentModel.Win32Exception : End Try
                 Case Else
             End Select
         Else
-            Process.Start("http://" & SelectedBaseStation.URL & PortText)
+            Try : Process.Start("http://" & SelectedBaseStation.URL & PortText) : Catch ex As System.ComponentModel.Win32Exception : End Try
         End If
     End Sub
 
@@ -176,6 +177,8 @@ Partial Public Class frmVisionMonitor
     Private Function DefaultBrowserISIE() As Boolean
 
         Dim RegKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\Shell\Associations\UrlAssociations\http\UserChoice", False)
+        ' Without that key (no Windows shell) no default browser is recorded.
+        If RegKey Is Nothing Then Return False
         Dim Browser As String = RegKey.GetValue("ProgId", "")
         RegKey.Close()
         Return Browser = "IE.HTTP"
@@ -224,6 +227,7 @@ Partial Public Class frmVisionMonitor
                     CMD.Parameters.AddWithValue("@Description", NewDescription)
                     CMD.ExecuteNonQuery()
                 End If
+                RDR.Close()
                 DBConnection.Close()
             End If
         Catch ex As Exception
@@ -262,6 +266,7 @@ Partial Public Class frmVisionMonitor
                     CMD.Parameters.AddWithValue("@Contact", NewContactEmail)
                     CMD.ExecuteNonQuery()
                 End If
+                RDR.Close()
                 DBConnection.Close()
             End If
         Catch ex As Exception

@@ -219,7 +219,9 @@ Partial Public Class frmVisionMonitor
                 strReportFilePath = ReportFolder & "\Vision Status " + Now.ToString("MM-dd-yyyy hh.mm.ss tt") & ".htm"
             End If
             System.IO.File.WriteAllText(strReportFilePath, strReportFile)
-            Process.Start(strReportFilePath)
+            ' Where no program is associated with .htm (Linux without a desktop) the report stays on
+            ' disk unopened.
+            Try : Process.Start(strReportFilePath) : Catch ex As System.ComponentModel.Win32Exception : End Try
         Else
             MsgBox("Could not create the file." + vbCrLf + vbCrLf + "The Application Data folder is missing, or you do not have permission to write to it.", MsgBoxStyle.Critical, Me.Tag)
         End If
@@ -472,7 +474,7 @@ Partial Public Class frmVisionMonitor
         ' registered for .htm files.
         Dim sFilename As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Monitor Health - " & Now.ToString("MM-dd-yyyy hh.mm.ss tt") & ".htm"
         System.IO.File.WriteAllText(sFilename, sReport)
-        Process.Start(sFilename)
+        Try : Process.Start(sFilename) : Catch ex As System.ComponentModel.Win32Exception : End Try
     End Sub
 
 
@@ -484,7 +486,7 @@ Partial Public Class frmVisionMonitor
     '
     Private Sub BrowseReportArchiveToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles BrowseReportArchiveToolStripMenuItem1.Click
         If System.IO.Directory.Exists(ReportFolder) = True Then
-            System.Diagnostics.Process.Start(ReportFolder)
+            Try : System.Diagnostics.Process.Start(ReportFolder) : Catch ex As System.ComponentModel.Win32Exception : End Try
         Else
             MsgBox("Report archive folder is not valid." + vbCrLf + "Nothing to show.", MsgBoxStyle.Critical, Me.Tag)
         End If

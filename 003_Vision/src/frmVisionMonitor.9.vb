@@ -87,6 +87,8 @@ Partial Public Class frmVisionMonitor
                         Dim something As String = CStr(rdr.GetValue(0))
                         blvBaseStations.Groups.Add(something, something)
                     End While
+                    ' A reader left open keeps its lock on the file after the connection closes.
+                    rdr.Close()
                 Catch ex As Exception
                     Console.WriteLine("{0} - {1}", MethodBase.GetCurrentMethod(), ex.Message)
                     Exit Sub
@@ -176,7 +178,7 @@ Partial Public Class frmVisionMonitor
 
                         If Not rdr.IsDBNull(6) Then
                             Try
-                                LastOK = DateValue(rdr.GetString(6))
+                                LastOK = CDate(rdr.GetString(6))
                                 HoursFromLastOK = DateDiff(DateInterval.Minute, LastOK, Now)
                             Catch ex As Exception
                                 HoursFromLastOK = 0
