@@ -15,6 +15,17 @@ Public Class SimulatorTests
     Public Sub New()
         Sim.Initialize(9001 + Index)
         PortStatus(Index) = True
+        ' The listener starts on its own thread.
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        Do
+            Try
+                Using c As New TcpClient("127.0.0.1", 9001 + Index)
+                End Using
+                Exit Do
+            Catch ex As SocketException When sw.ElapsedMilliseconds < 5000
+                Threading.Thread.Sleep(50)
+            End Try
+        Loop
     End Sub
 
     ' The first of the simulator's ports that nothing listens on (other tests and a running Vision
