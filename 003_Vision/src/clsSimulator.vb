@@ -189,8 +189,9 @@ Friend Class clsSimulator
                     Dim inString As String = System.Text.Encoding.ASCII.GetString(bytes)
                     ' The buffer is cleared first so stripping NULs removes the padding.
                     ' Lowercasing matters because the StartsWith calls below are case-sensitive;
-                    ' Option Compare Text affects only "=".
-                    inString = inString.Replace(vbNullChar, "").Replace(vbCr, "").Replace(vbLf, "").Trim
+                    ' Option Compare Text affects only "=". Commands that arrive in one read are
+                    ' split at their LFs like ";" commands.
+                    inString = inString.Replace(vbNullChar, "").Replace(vbCr, "").Replace(vbLf, ";").Trim(";"c, " "c)
                     inString = inString.ToLower
                     Dim LengthOfLineConnected As Integer = inString.Length
                     Dim strResp As String = ""

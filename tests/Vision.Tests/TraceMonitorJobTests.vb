@@ -1,0 +1,403 @@
+Imports System.Drawing
+Imports System.Globalization
+Imports System.IO.Pipes
+Imports Vision
+Imports Xunit
+
+''' <summary>
+''' The Trace Monitor's jobs, each through the form's own handlers and Module Sam, on the shared
+''' monitor of MonitorUi.
+''' </summary>
+<Collection("Trace Monitor")>
+Public Class TraceMonitorJobTests
+    Private ReadOnly Ui As MonitorUi = MonitorUi.Current
+
+    Private Shared Function Mhz(text As String) As Double
+        Return Double.Parse(text, Sam.ci)
+    End Function
+
+    ' J1: the database's stations fill the list, in their groups, with one pass/fail bar per port.
+    <Fact>
+    Public Sub OpenDatabase_ListsStationsWithPortBarsAndRowColours()
+        Ui.Run(Sub() CallOn(Ui.Monitor, "LoadBaseStationDetails"))
+        Ui.Run(Sub()
+                   Dim list = Ui.Monitor.blvBaseStations
+                   Assert.Equal(2, list.Items.Count)
+                   Assert.Equal(3, list.Columns.Count)
+                   Assert.Equal("North", list.Items(0).Group.Name)
+                   Dim alpha1 As Sam.ChannelInfo = list.Items(0).SubItems(1).Tag
+                   Assert.Equal(0.67F, alpha1.PassRate, 2)
+                   Assert.Equal("Wide", alpha1.MaskName)
+                   Assert.NotNull(list.Items(0).SubItems(1).Image)
+                   ' Beta has one recorded error: its name cell turns khaki.
+                   Assert.Equal(Color.Khaki, list.Items(1).SubItems(0).BackColor)
+               End Sub)
+        ' The monitors' options were read from the simulator and stored (encrypted).
+        Assert.False(IsDBNull(Ui.Scalar("BaseStationMonitor.db", "SELECT Options FROM BaseStations WHERE BaseStationName='Alpha'")))
+    End Sub
+
+    ' J2: a click on a channel loads its sweep parameters and draws trace, spectrogram and time chart.
+    <Fact>
+    Public Sub ChannelClick_LoadsParametersAndDrawsTheThreeViews()
+        Ui.ClickChannel(0, 1)
+        Ui.Run(Sub()
+                   Dim m = Ui.Monitor
+                   Assert.Equal(100.0, Mhz(m.txtStartFreq.Text))
+                   Assert.Equal("MHz", m.lblStopFrequencyUnits.Text)
+                   Assert.Equal("Wide", m.comboMaskList.Text)
+                   Dim data As Sam.ChannelData = GetOn(m, "SelectedChannelTraceData")
+                   Assert.Equal(MonitorUi.AlphaTraces, data.TraceCount)
+                   ' The spectrogram has one pixel row per trace; the newest trace is shown.
+                   Assert.Equal(MonitorUi.AlphaTraces, m.pctrSpectrogram.Height)
+                   Assert.Equal(MonitorUi.AlphaTraces - 1, m.HScrollBarPreview.Value)
+                   Assert.NotNull(m.pctrPreview.Image)
+                   Assert.NotNull(m.pctrTimeChart.Image)
+                   Assert.Equal("Alpha - 1", m.ToolStripLabelActiveChannel.Text)
+               End Sub)
+    End Sub
+
+    ' J3: unlocking, editing and locking again writes the sweep parameters to Ports.
+    <Fact>
+    Public Sub EditedParameters_AreSavedWhenLockedAgain()
+        Ui.ClickChannel(1, 2)
+        Ui.Run(Sub()
+                   Dim m = Ui.Monitor
+                   m.chkLockParams.Checked = True
+                   m.txtRBW.Text = "30"
+                   m.txtVBW.Text = "3"
+                   m.txtCableLoss.Text = (1.5).ToString(Sam.ci)
+                   m.txtStopFreq.Text = (420).ToString("F4", Sam.ci)
+                   m.chkLockParams.Checked = False
+               End Sub)
+        Dim row = Ui.Rows("BaseStationMonitor.db", "SELECT RBW, VBW, PowerOffset, StopFrequency FROM Ports WHERE BaseStationName='Beta' AND PortNumber=2")(0)
+        Assert.Equal(30000.0, CDbl(row(0)))
+        Assert.Equal(3000.0, CDbl(row(1)))
+        Assert.Equal(1.5, CDbl(row(2)))
+        Assert.Equal(420000000.0, CDbl(row(3)))
+    End Sub
+
+    ' J15: typing in the find box selects the first station whose name holds the text.
+    <Fact>
+    Public Sub FindBox_SelectsTheMatchingStation()
+        Ui.Run(Sub()
+                   Ui.Monitor.ToolStripTextBox1.Text = "bet"
+                   Assert.Equal("Beta", Ui.Monitor.blvBaseStations.SelectedItems(0).Text)
+                   Ui.Monitor.ToolStripTextBox1.Text = ""
+               End Sub)
+    End Sub
+
+    ' J16: the VisionMonitorPipe server answers for the trace under the preview scroll bar.
+    <Fact>
+    Public Sub Pipe_AnswersTraceQueriesAndTheDatabasePath()
+        Ui.ClickChannel(0, 1)
+        Assert.Equal(Sam.FormatFrequency(100000000), AskPipe("TraceStartFreq"))
+        Assert.Equal(Sam.FormatFrequency(110000000), AskPipe("TraceStopFreq"))
+        Assert.Equal(Sam.FormatFrequency(30000), AskPipe("TraceRBW"))
+        Assert.Equal(MonitorUi.Points, AskPipe("TraceData").Split(","c).Length)
+        Assert.Equal("No Reply", AskPipe("Violation"))
+        ' A database path reloads the list from that folder and is answered with the active path.
+        Assert.Equal(Ui.Db, AskPipe("DatabasePath", Ui.Db))
+        Ui.Settle()
+        Assert.Equal(2, Ui.Run(Function() Ui.Monitor.blvBaseStations.Items.Count))
+    End Sub
+
+    Private Shared Function AskPipe(command As String, Optional parameter As String = "") As String
+        Using client As New NamedPipeClientStream(".", "VisionMonitorPipe", PipeDirection.InOut)
+            client.Connect(5000)
+            Dim w As New StreamWriter(client) With {.AutoFlush = True}
+            w.WriteLine(command)
+            w.WriteLine(parameter)
+            Return New StreamReader(client).ReadToEnd()
+        End Using
+    End Function
+
+    ' J17: the Trace Viewer window takes a channel's traces and describes itself for the window list.
+    <Fact>
+    Public Sub TraceViewer_ShowsTheChannelsTracesAndItsConfiguration()
+        Ui.Run(Sub()
+                   Dim data = Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing)
+                   Dim mi As Sam.MonitorInfo = Ui.Monitor.blvBaseStations.Items(0).Tag
+                   Dim viewer As New frmSpectrogram With {.MdiParent = Ui.Host}
+                   viewer.SetMonitorInfo(mi)
+                   viewer.SetTraceData(data)
+                   viewer.Show()
+                   Application.DoEvents()
+                   Assert.Equal(MonitorUi.AlphaTraces - 1, viewer.HScrollBar1.Maximum)
+                   Assert.Equal("  <Monitor Name=""Alpha"" Channel=""1"" Mask=""Wide"" URL=""" & Ui.Urls(0) & """ />" & vbCrLf, viewer.GetConfiguration())
+                   ' Its window menu's "Clear Limit Line" drops the mask.
+                   Dim clear = viewer.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Clear Limit Line")
+                   clear.PerformClick()
+                   Assert.Contains("Mask="""" ", viewer.GetConfiguration())
+                   viewer.Close()
+               End Sub)
+    End Sub
+    ' J4: a channel's details copied from the Edit menu are pasted into another channel.
+    <Fact>
+    Public Sub CopiedChannelDetails_ArePastedIntoAnotherChannel()
+        Ui.ClickChannel(0, 1)
+        Ui.Run(Sub() Ui.Monitor.CopySelectedChannelDetailsToolStripMenuItem.PerformClick())
+        Assert.Equal(110000000L, Sam.MyClipboard(0).StopFreq)
+        ' The paste dialog is asked to paste the sweep parameters and the mask only.
+        Ui.Answers.AddDialog(Of frmPasteDetails)(Sub(d)
+                                                     For Each c In {d.chkPasteSweepParams, d.chkPasteMask, d.chkPasteTraceMode, d.chkPasteSectorDirection, d.chkPasteChannelDelay, d.chkPasteTimeOut, d.chkPasteCableLoss}
+                                                         c.Checked = c Is d.chkPasteSweepParams OrElse c Is d.chkPasteMask
+                                                     Next
+                                                 End Sub, Function(d) d.bttnPasteOK)
+        Ui.ClickChannel(1, 2)
+        Ui.Run(Sub() Ui.Monitor.PasteChannelDetailsToolStripMenuItem.PerformClick())
+        Dim row = Ui.Rows("BaseStationMonitor.db", "SELECT StartFrequency, StopFrequency, MaskName, Direction FROM Ports WHERE BaseStationName='Beta' AND PortNumber=2")(0)
+        Assert.Equal(100000000.0, CDbl(row(0)))
+        Assert.Equal(110000000.0, CDbl(row(1)))
+        Assert.Equal("Wide", CStr(row(2)))
+        ' The sector was not asked for and keeps its own value.
+        Assert.Equal(180, CInt(row(3)))
+        Assert.Equal(100.0, Ui.Run(Function() Mhz(Ui.Monitor.txtStartFreq.Text)))
+    End Sub
+
+    ' J5: Apply tests the stored traces of the channel against the chosen mask and recounts.
+    <Fact>
+    Public Sub ApplyingAMask_RecomputesTraceAndPortStatus()
+        Ui.ClickChannel(1, 1)
+        Ui.Answers.AddDialog(Of frmApplyTo)(Sub(d) d.RadioButton1.Checked = True, Function(d) d.bttnOk)
+        Ui.Run(Sub()
+                   Dim m = Ui.Monitor
+                   m.chkLockParams.Checked = True
+                   m.comboMaskList.SelectedIndex = m.comboMaskList.FindStringExact("Tight")
+                   m.bttnApply.PerformClick()
+               End Sub)
+        ' Every Beta trace has its -40 dBm carrier above the -90 dBm mask.
+        Assert.Equal(0L, CLng(Ui.Scalar("Beta.db", "SELECT SUM(Status) FROM Traces WHERE PortNumber=1")))
+        Dim port = Ui.Rows("BaseStationMonitor.db", "SELECT Status, FailRate, MaskName FROM Ports WHERE BaseStationName='Beta' AND PortNumber=1")(0)
+        Assert.Equal(0, CInt(port(0)))
+        Assert.Equal(1.0, CDbl(port(1)))
+        Assert.Equal("Tight", CStr(port(2)))
+        Assert.Equal(0, CInt(Ui.Scalar("BaseStationMonitor.db", "SELECT Status FROM BaseStations WHERE BaseStationName='Beta'")))
+        Ui.Run(Sub() Ui.Monitor.chkLockParams.Checked = False)
+    End Sub
+
+    ' J6: the mask editor makes a mask from the reference traces, writes all masks to a .msk file
+    ' and reads such a file back.
+    <Fact>
+    Public Sub MaskEditor_MakesAMaskAndExportsAndImportsMskFiles()
+        Dim file = Path.Combine(Ui.Root, "masks.msk")
+        Ui.Answers.AddDialog(Of frmNewMask)(Sub(d)
+                                                d.txtMaskName.Text = "Envelope"
+                                                d.radioSegmented.Checked = True
+                                            End Sub, Function(d) d.bttnOk)
+        Ui.Answers.AddFile(file)
+        Ui.Run(Sub()
+                   Dim ed As New frmMaskEditor
+                   ed.SetReferenceTraces(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
+                   ed.MaskName = "Wide"
+                   ed.Show()
+                   ed.bttnNewMask.PerformClick()
+                   ed.bttnExport.PerformClick()
+                   ed.Close()
+               End Sub)
+        Dim made = Ui.Rows("BaseStationMonitor.db", "SELECT SegmentCount, MaskType FROM LimitLines WHERE LimitLineName='Envelope'")
+        Assert.Single(made)
+        Assert.Equal(0, CInt(made(0)(1)))
+        Dim lines = IO.File.ReadAllLines(file)
+        Assert.Equal("Vision mask definition file. Version 2", lines(0))
+        Dim wide = lines.Single(Function(l) l.StartsWith("Wide" & vbTab))
+        Assert.Equal("Wide" & vbTab & "0" & vbTab & "1" & vbTab & "100000000" & vbTab & "110000000" & vbTab & "-3000" & vbTab & "0", wide)
+
+        ' The same line under a new name, read back through Import, is the same mask.
+        IO.File.WriteAllLines(file, {lines(0), wide.Replace("Wide" & vbTab, "Copy" & vbTab)})
+        Ui.Answers.AddFile(file)
+        Ui.Run(Sub()
+                   Dim ed As New frmMaskEditor
+                   ed.SetReferenceTraces(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
+                   ed.Show()
+                   ed.bttnImport.PerformClick()
+                   ed.Close()
+               End Sub)
+        Dim copy = Ui.Run(Function() Sam.LoadMaskFromDB("Copy"))
+        Assert.Equal(1, copy.SegCount)
+        Assert.Equal(100.0F, copy.Segments(0).Freq1)
+        Assert.Equal(110.0F, copy.Segments(0).Freq2)
+        Assert.Equal(-30.0F, copy.Segments(0).Amplitude)
+        Assert.False(copy.Segments(0).Lower)
+    End Sub
+
+    ' J7: base stations are added (with a trace file), renamed (file too) and deleted; groups and
+    ' channel delays are kept in the database.
+    <Fact>
+    Public Sub Stations_AreAddedRenamedAndDeletedWithTheirTraceFiles()
+        Ui.Answers.AddDialog(Of frmNewBS)(Sub(d)
+                                              d.txtBSName.Text = "Gamma"
+                                              d.txtBSURL.Text = Ui.Urls(0)
+                                              d.txtBSLatitude.Text = "51"
+                                              d.txtBSLongitude.Text = "0"
+                                          End Sub, Function(d) d.OK_Button)
+        Ui.Run(Sub()
+                   Ui.Monitor.blvBaseStations.Items(0).Selected = True
+                   Ui.Monitor.AddNewBaseStationToolStripMenuItem.PerformClick()
+               End Sub)
+        Ui.Settle()
+        Assert.Equal(2L, CLng(Ui.Scalar("BaseStationMonitor.db", "SELECT COUNT(*) FROM Ports WHERE BaseStationName='Gamma'")))
+        Assert.Equal(0L, CLng(Ui.Scalar("Gamma.db", "SELECT COUNT(*) FROM Traces")))
+
+        Ui.Answers.AddInput("Gamma 2")
+        Ui.Run(Sub()
+                   Dim list = Ui.Monitor.blvBaseStations
+                   list.SelectedItems.Clear()
+                   list.Items.First(Function(i) i.Text = "Gamma").Selected = True
+                   Ui.Monitor.RenameBaseStationToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.True(IO.File.Exists(Path.Combine(Ui.Db, "Gamma2.db")))
+        Assert.False(IO.File.Exists(Path.Combine(Ui.Db, "Gamma.db")))
+        Assert.Equal("Gamma2.db", CStr(Ui.Scalar("BaseStationMonitor.db", "SELECT TracesDatabase FROM BaseStations WHERE BaseStationName='Gamma 2'")))
+
+        Ui.Answers.AddMessage("OK")
+        Ui.Run(Sub() Ui.Monitor.DeleteBaseStationToolStripMenuItem.PerformClick())
+        Assert.Equal(0L, CLng(Ui.Scalar("BaseStationMonitor.db", "SELECT COUNT(*) FROM BaseStations WHERE BaseStationName LIKE 'Gamma%'")))
+        Assert.False(IO.File.Exists(Path.Combine(Ui.Db, "Gamma2.db")))
+
+        Ui.Answers.AddInput("South")
+        Ui.Run(Sub() Ui.Monitor.AddANewGroupToolStripMenuItem.PerformClick())
+        Assert.Equal(1L, CLng(Ui.Scalar("BaseStationMonitor.db", "SELECT COUNT(*) FROM Groups WHERE GroupName='South'")))
+
+        Ui.Answers.AddDialog(Of frmChannelDelay)(Sub(d) d.txt2.Text = "25", Function(d) d.bttnSave)
+        Ui.Run(Sub()
+                   Dim list = Ui.Monitor.blvBaseStations
+                   list.SelectedItems.Clear()
+                   list.Items(0).Selected = True
+                   Ui.Monitor.EditChannelDelayToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.Equal(25, CInt(Ui.Scalar("BaseStationMonitor.db", "SELECT ChannelDelay FROM Ports WHERE BaseStationName='Alpha' AND PortNumber=2")))
+        Ui.Settle()
+    End Sub
+
+    ' J8: options, GPS position and busy flag of a monitor, from the simulator.
+    <Fact>
+    Public Sub MonitorOptionsAndGps_AreReadFromTheMonitor()
+        Ui.Answers.AddMessage("OK")
+        Ui.Answers.AddMessage("OK")
+        Ui.Run(Sub()
+                   Dim list = Ui.Monitor.blvBaseStations
+                   list.SelectedItems.Clear()
+                   list.Items(0).Selected = True
+                   Ui.Monitor.UpdateSelectedMonitorToolStripMenuItem.PerformClick()
+                   Ui.Monitor.UpdateGPSLocationCurrentMonitorToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.Contains(Ui.Answers.Messages, Function(t) t.Contains("400:  Vision Monitor & Acquire") AndAlso t.Contains("401:  Vision Locator"))
+        Assert.Contains("Update successful.", Ui.Answers.Messages)
+        ' The simulator stands at its default position (38.64 N, 90.22 W).
+        Dim pos = Ui.Rows("BaseStationMonitor.db", "SELECT Latitude, Longitude FROM BaseStations WHERE BaseStationName='Alpha'")(0)
+        Assert.InRange(CDbl(pos(0)), 38.2, 39.1)
+        Assert.InRange(CDbl(pos(1)), -90.7, -89.8)
+        Assert.True(Ui.Run(Function() Sam.ClearRSMBusyStatus(Ui.Urls(0))))
+    End Sub
+
+    ' J9: the failure report export lists the failing ports in the report folder.
+    <Fact>
+    Public Sub FailureReportExport_ListsFailingPortsInTheReportFolder()
+        Dim reports = Path.Combine(Ui.Root, "reports")
+        For Each f In Directory.GetFiles(reports)
+            IO.File.Delete(f)
+        Next
+        MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET LastFail='" & DateTime.Now.AddMinutes(-5).ToString("yyyy-MM-dd HH:mm:ss") & "', Status=0 WHERE BaseStationName='Alpha' AND PortNumber=1")
+        Ui.Run(Sub()
+                   Sam.ReportInclude = 31
+                   Sam.ReportExportDelimiter = ";"c
+                   Ui.Monitor.ExportFailureReportToolStripMenuItem1.PerformClick()
+               End Sub)
+        Dim text = IO.File.ReadAllText(Directory.GetFiles(reports, "Vision Status *.txt").Single())
+        Dim hour = text.Substring(text.IndexOf("Past Hour Failures"))
+        Assert.Contains("Alpha;" & Ui.Urls(0) & ";Alpha roof;1;", hour.Substring(0, hour.IndexOf("Past Day Failures")))
+    End Sub
+
+    ' J10: Live opens the live trace window on the channel; a single sweep reads one trace.
+    <Fact>
+    Public Sub LiveTrace_SweepsTheChannelOnTheMonitor()
+        Ui.ClickChannel(0, 1)
+        Dim sweeps = Ui.Run(Function()
+                                CallOn(Ui.Monitor, "LiveToolStripButton_Click", Ui.Monitor.LiveToolStripButton, EventArgs.Empty)
+                                Dim live = Application.OpenForms.OfType(Of frmLiveTraces)().Single()
+                                live.bttnSweep.PerformClick()
+                                Dim text = live.lblSweepCount.Text
+                                live.Close()
+                                Return text
+                            End Function)
+        Assert.Equal("Sweeps: 1", sweeps)
+    End Sub
+
+    ' J11 and J12: known transmitters from a list file; a marker on the trace measures the signal
+    ' and names the known transmitters near it.
+    <Fact>
+    Public Sub KnownTransmittersAndSignalId_ForTheMarkedSignal()
+        Dim list = Path.Combine(Ui.Root, "known.lst")
+        IO.File.WriteAllLines(list, {"Radio 105" & vbTab & "City FM" & vbTab & "105 MHz" & vbTab & "200000" & vbTab & "10 kW" & vbTab & "51° 30' 00"" N;0° 07' 30"" W" & vbTab & "main",
+                                     "Far away" & vbTab & "Other" & vbTab & "900 MHz" & vbTab & "200000" & vbTab & "1 kW" & vbTab & "50° 00' 00"" N;1° 00' 00"" E" & vbTab & ""})
+        Ui.Answers.AddFile(list)
+        Ui.Run(Sub() Ui.Monitor.LoadFromFileToolStripMenuItem.PerformClick())
+        Assert.Equal(2, Sam.XmitterList.Count)
+        Assert.Equal(51.5, Sam.XmitterList(0).Latitude, 3)
+        Assert.Equal(-0.125, Sam.XmitterList(0).Longitude, 3)
+
+        Ui.ClickChannel(0, 1)
+        Dim shown = Ui.Run(Function()
+                               Dim m = Ui.Monitor
+                               ' Only the transmitter inside the channel's 100-110 MHz is active.
+                               Dim active = Sam.ActiveXmList.Count
+                               Dim g = Sam.GraphBounds
+                               Dim x = g.Left + g.Width \ 2, y = g.Top + g.Height \ 2
+                               CallOn(m, "pctrPreview_MouseMove", m.pctrPreview, New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
+                               CallOn(m, "pctrPreview_MouseDown", m.pctrPreview, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                               Return {active.ToString(), m.lblSigIDFrequency.Text, m.lblSigIDChannelPower.Text, String.Join("|", m.lbSigIDMatchKnownXmitter.Items.Cast(Of String)())}
+                           End Function)
+        Assert.Equal("1", shown(0))
+        Assert.Equal(105.0, Sam.FrequencyValue(shown(1), Nothing) / 1000000.0, 0)
+        Assert.EndsWith(" dBm", shown(2))
+        Assert.Equal("Radio 105  -  City FM", shown(3))
+        Ui.Run(Sub() Ui.Monitor.ClearListToolStripMenuItem.PerformClick())
+    End Sub
+
+    ' J13: the map gets one marker per station; the fail-time filter keeps the stations that failed.
+    <Fact>
+    Public Sub MapMarkersAndFailTimeFilter()
+        Dim markers = Ui.Run(Function()
+                                 CallOn(Ui.Monitor, "LoadMonitorMap", True)
+                                 Return CType(GetOn(Ui.Monitor.MapFileViewer, "Xmitters"), IList).Count
+                             End Function)
+        Assert.Equal(2, markers)
+        MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE BaseStations SET LastFail='" & DateTime.Now.AddMinutes(-10).ToString("yyyy-MM-dd HH:mm:ss") & "' WHERE BaseStationName='Alpha'",
+                       "UPDATE BaseStations SET LastFail='2000-01-01' WHERE BaseStationName='Beta'")
+        Dim names = Ui.Run(Function()
+                               Ui.Monitor.FilterByFailuresHourToolStripMenuItem.PerformClick()
+                               CallOn(Ui.Monitor, "TimerFilterBSList_Tick", Nothing, EventArgs.Empty)
+                               Dim kept = Ui.Monitor.blvBaseStations.Items.Select(Function(i) i.Text).ToArray()
+                               Ui.Monitor.NoFilterShowAllToolStripMenuItem.PerformClick()
+                               CallOn(Ui.Monitor, "TimerFilterBSList_Tick", Nothing, EventArgs.Empty)
+                               Return kept
+                           End Function)
+        Ui.Settle()
+        Assert.Equal({"Alpha"}, names)
+        Assert.Equal(2, Ui.Run(Function() Ui.Monitor.blvBaseStations.Items.Count))
+    End Sub
+
+    ' J14: the shown trace is copied as frequency/level lines and exported as a .spa file whose
+    ' checksum covers its text.
+    <Fact>
+    Public Sub TraceCopyAndSpaExport()
+        Ui.ClickChannel(0, 1)
+        Dim spa = Path.Combine(Ui.Root, "trace.spa")
+        Ui.Answers.AddFile(spa)
+        Dim copied = Ui.Run(Function()
+                                Ui.Monitor.CopyTraceDataToolStripMenuItem.PerformClick()
+                                Ui.Monitor.ExportTraceDataToolStripMenuItem.PerformClick()
+                                Return Clipboard.GetText()
+                            End Function)
+        Dim first = copied.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal(MonitorUi.Points, first.Length)
+        Assert.Equal("100000000" & vbTab & "-100.00", first(0))
+        Dim text = IO.File.ReadAllText(spa)
+        Assert.Contains("START_FREQ=100.000000", text)
+        Assert.Contains("UI_DATA_POINTS=" & MonitorUi.Points, text)
+        Dim sum = text.Split({vbCrLf}, StringSplitOptions.None)(1)
+        Assert.StartsWith("CHECKSUM=", sum)
+        Dim unsummed = text.Replace(sum, "CHECKSUM=0000000000")
+        Assert.Equal(sum.Substring(9), CStr(CallOn(Ui.Monitor, "CalcChecksum", unsummed)))
+    End Sub
+End Class

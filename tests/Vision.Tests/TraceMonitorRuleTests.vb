@@ -1,0 +1,72 @@
+Imports System.Globalization
+Imports Vision
+Imports Xunit
+
+''' <summary>
+''' The rules the Trace Monitor's jobs rest on: the mask test of a trace, the time-frame selection
+''' of traces, the .msk file and the .spa checksum.
+''' </summary>
+<Collection("Trace Monitor")>
+Public Class TraceMonitorRuleTests
+    Private ReadOnly Ui As MonitorUi = MonitorUi.Current
+
+    Private Shared Function Mask(level As Single, Optional lower As Boolean = False) As Sam.MaskDefinition
+        Dim m As New Sam.MaskDefinition With {.MaskName = "T", .MaskType = MaskTypes.Segmented, .SegCount = 2}
+        ReDim m.Segments(1)
+        ' Two segments in MHz: 100-102 and 102-110 at the same level.
+        m.Segments(0) = New Sam.Segment With {.Freq1 = 100, .Freq2 = 102, .Amplitude = level, .Lower = lower}
+        m.Segments(1) = New Sam.Segment With {.Freq1 = 102, .Freq2 = 110, .Amplitude = level, .Lower = lower}
+        Return m
+    End Function
+
+    <Fact>
+    Public Sub MaskTest_PassesBelowTheLimitAndFailsInTheSegmentOfTheViolation()
+        Dim clean As String = MonitorUi.MakeTrace(False)
+        Dim spur As String = MonitorUi.MakeTrace(True)
+        Dim m = Mask(-30)
+        Assert.True(Sam.TestTrace(clean, 100000000, 110000000, m))
+        ' The -20 dBm spur at 102.5 MHz breaks only the second segment (102-110 MHz).
+        Assert.False(Sam.TestTrace(spur, 100000000, 110000000, m))
+        Assert.True(m.Segments(0).Status)
+        Assert.False(m.Segments(1).Status)
+        ' A lower limit fails where the trace drops below it: the -100 dBm floor under -90 dBm.
+        Dim floor = Mask(-90, True)
+        Assert.False(Sam.TestTrace(clean, 100000000, 110000000, floor))
+        Assert.False(floor.Segments(0).Status)
+        ' A trace with no span passes whatever the mask.
+        Assert.True(Sam.TestTrace(spur, 100000000, 100000000, m))
+    End Sub
+
+    <Fact>
+    Public Sub TimeFrame_SetsTheChartGridAndPicksTheTracesOfACell()
+        Ui.Run(Sub()
+                   Dim m = Ui.Monitor
+                   CallOn(m, "SetTimeChartSize", Sam.TimeChartTypes.Hour_3, False)
+                   Assert.Equal(72, CInt(GetOn(m, "TimeChartBlocksPerRow")))
+                   Assert.Equal(30, CInt(GetOn(m, "TimeChartRows")))
+                   Assert.Equal(5, CInt(GetOn(m, "TimeCellWidthInSecs")))
+                   CallOn(m, "SetTimeChartSize", Sam.TimeChartTypes.Day_30, False)
+                   Assert.Equal(900, CInt(GetOn(m, "TimeCellWidthInSecs")))
+                   CallOn(m, "SetTimeChartSize", Sam.TimeChartTypes.Day_1, False)
+               End Sub)
+        Dim t0 As New DateTime(2024, 3, 1, 12, 0, 0)
+        Dim times() As String = {t0.ToString(), t0.AddSeconds(30).ToString(), t0.AddSeconds(50).ToString(), t0.AddSeconds(130).ToString()}
+        ' A 40 s cell from t0 holds the first two traces, the next cell the third.
+        Assert.Equal({0, 1}, Sam.GetTracesAtTime(times, t0, 40))
+        Assert.Equal({2}, Sam.GetTracesAtTime(times, t0.AddSeconds(40), 40))
+        ' Before the first or after the last trace nothing is picked.
+        Assert.Empty(Sam.GetTracesAtTime(times, t0.AddSeconds(-10), 40))
+        Assert.Empty(Sam.GetTracesAtTime(times, t0.AddSeconds(200), 40))
+    End Sub
+
+    <Fact>
+    Public Sub SpaChecksum_SumsFourCharacterWordsModulo2To32()
+        Dim m = Ui.Monitor
+        Assert.Equal("1094844416", CStr(CallOn(m, "CalcChecksum", "AB")))
+        Assert.Equal("0000000000", CStr(CallOn(m, "CalcChecksum", "")))
+        ' "ABCD" is one word, 0x41424344; two of them add up.
+        Assert.Equal((&H41424344L * 2).ToString("0000000000"), CStr(CallOn(m, "CalcChecksum", "ABCDABCD")))
+        ' Three words of "~~~~" (0x7E7E7E7E) pass 2^32 on the third addition and wrap below it.
+        Assert.Equal("2071690106", CStr(CallOn(m, "CalcChecksum", New String("~"c, 12))))
+    End Sub
+End Class
