@@ -655,6 +655,8 @@ Partial Public Class frmVisionMonitor
     End Sub
 
     Private Sub bttnPlayTraces_MouseEnter(sender As Object, e As EventArgs) Handles bttnPlayTraces.MouseEnter
+        ' The speed bar stands beside the play button, bottoms level (Mono does not anchor a hidden control).
+        Me.GTrackBar1.Top = bttnPlayTraces.Bottom - GTrackBar1.Height
         Me.GTrackBar1.Visible = True
     End Sub
 

@@ -911,6 +911,7 @@ Partial Class frmVisionMonitor
         Me.SplitContainer1.Panel1.Controls.Add(Me.pnlSweepParams)
         Me.SplitContainer1.Panel2.Controls.Add(Me.SplitContainer2)
         Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
         Me.SplitContainer1.Location = New System.Drawing.Point(0, 49)
         Me.SplitContainer1.Name = "SplitContainer1"
         Me.SplitContainer1.Size = New System.Drawing.Size(1180, 689)
@@ -1363,7 +1364,7 @@ Partial Class frmVisionMonitor
         Me.GroupBox2.Controls.Add(Me.comboMaskList)
         Me.GroupBox2.Controls.Add(Me.bttnMaskEditor)
         Me.GroupBox2.Controls.Add(Me.bttnApply)
-        Me.GroupBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.GroupBox2.Location = New System.Drawing.Point(6, 90)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(386, 249)
@@ -1804,6 +1805,7 @@ Partial Class frmVisionMonitor
         'GTrackBar1
         '
         Me.GTrackBar1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.GTrackBar1.ForeColor = System.Drawing.Color.White
         Me.GTrackBar1.Label = "Speed"
         Me.GTrackBar1.Location = New System.Drawing.Point(36, 190)
         Me.GTrackBar1.MaxValue = 10
@@ -1817,6 +1819,7 @@ Partial Class frmVisionMonitor
         'bttnPlayTraces
         '
         Me.bttnPlayTraces.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.bttnPlayTraces.ForeColor = System.Drawing.Color.White
         Me.bttnPlayTraces.Image = CType(resources.GetObject("bttnPlayTraces.Image"), System.Drawing.Image)
         Me.bttnPlayTraces.Location = New System.Drawing.Point(4, 212)
         Me.bttnPlayTraces.Name = "bttnPlayTraces"
