@@ -706,6 +706,7 @@ Public Class frmMaskEditor
                         Dim lvi As ListViewItem                         ' list view item
                         Dim iSegment As Segment
                         MaskType = MaskTypes.Segmented
+                        lvMaskSegments.Items.Clear()
                         AddMasktoDB(sName, MaskType)
                         Application.DoEvents()
                         lvMasks_SelectedIndexChanged(sender, e)

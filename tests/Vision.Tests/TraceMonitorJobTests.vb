@@ -218,6 +218,29 @@ Public Class TraceMonitorJobTests
         Assert.Equal(110.0F, copy.Segments(0).Freq2)
         Assert.Equal(-30.0F, copy.Segments(0).Amplitude)
         Assert.False(copy.Segments(0).Lower)
+
+        ' A new mask imported from a ;-separated text file holds the file's segments only, not a
+        ' segment of the mask shown before.
+        Dim txt = Path.Combine(Ui.Root, "segments.txt")
+        IO.File.WriteAllLines(txt, {"100;104;-45.5", "104;110;-60;1"})
+        Ui.Answers.AddDialog(Of frmNewMask)(Sub(d)
+                                                d.txtMaskName.Text = "FromText"
+                                                d.radioImportMask.Checked = True
+                                            End Sub, Function(d) d.bttnOk)
+        Ui.Answers.AddFile(txt)
+        Ui.Run(Sub()
+                   Dim ed As New frmMaskEditor
+                   ed.SetReferenceTraces(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
+                   ed.MaskName = "Wide"
+                   ed.Show()
+                   ed.bttnNewMask.PerformClick()
+                   ed.Close()
+               End Sub)
+        Dim fromText = Ui.Run(Function() Sam.LoadMaskFromDB("FromText"))
+        Assert.Equal(2, fromText.SegCount)
+        Assert.Equal(100.0F, fromText.Segments(0).Freq1)
+        Assert.Equal(-45.5F, fromText.Segments(0).Amplitude)
+        Assert.True(fromText.Segments(1).Lower)
     End Sub
 
     ' J7: base stations are added (with a trace file), renamed (file too) and deleted; groups and
