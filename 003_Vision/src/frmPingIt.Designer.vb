@@ -34,7 +34,7 @@ Partial Class frmPingIt
         '
         'lblResponse
         '
-        Me.lblResponse.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblResponse.BackColor = System.Drawing.Color.Black
         Me.lblResponse.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblResponse.ForeColor = System.Drawing.Color.White
         Me.lblResponse.Location = New System.Drawing.Point(2, 24)

@@ -55,6 +55,12 @@ Public Class frmPingIt
         Timer1.Enabled = True
     End Sub
 
+    Private Sub frmPingIt_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Mono raises Activated only when a window manager activates the dialog; without one the
+        ' pings start here.
+        If Form.ActiveForm IsNot Me Then frmPingIt_Activated(sender, e)
+    End Sub
+
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' Stopped first so a later tick cannot call Close again.
         Timer1.Stop()
