@@ -542,7 +542,7 @@ FetchRows:
                 If Not dbReader.IsDBNull(dbReader.GetOrdinal("FFT")) Then ChnlDetails.FFT = CByte(dbReader.GetValue(dbReader.GetOrdinal("FFT")))
                 If Not dbReader.IsDBNull(dbReader.GetOrdinal("TimeOut")) Then ChnlDetails.TimeOut = dbReader.GetValue(dbReader.GetOrdinal("TimeOut"))
                 If Not dbReader.IsDBNull(dbReader.GetOrdinal("ChannelDelay")) Then ChnlDetails.ChannelDelay = dbReader.GetValue(dbReader.GetOrdinal("ChannelDelay"))
-                If Not dbReader.IsDBNull(dbReader.GetOrdinal("PowerOffset")) Then ChnlDetails.CableLoss = CInt(dbReader.GetValue(dbReader.GetOrdinal("PowerOffset")))
+                If Not dbReader.IsDBNull(dbReader.GetOrdinal("PowerOffset")) Then ChnlDetails.CableLoss = CSng(dbReader.GetValue(dbReader.GetOrdinal("PowerOffset")))
             End If
             dbReader.Close()
             Cnn.Close()

@@ -55,6 +55,7 @@ Partial Public Class frmVisionMonitor
                 lblStopFrequencyUnits.Tag = 1000000000L
             End If
             ' VBW is stored in Hz but shown in kHz, so 300000 shows as "300.00".
+            txtRBW.Text = (MyClipboard(Index).RBW / 1000).ToString("F", Sam.ci)
             txtVBW.Text = (MyClipboard(Index).VBW / 1000).ToString("F", Sam.ci)
             txtReferenceLevel.Text = MyClipboard(Index).RefLevel.ToString("N1", Sam.ci)
             txtRefLevelOffset.Text = MyClipboard(Index).RefLevelOffset.ToString("N1", Sam.ci)
@@ -98,7 +99,7 @@ Partial Public Class frmVisionMonitor
             txtChannelDelay.Text = MyClipboard(Index).ChannelDelay.ToString("F0")
         End If
         If PasteWhat.CableLoss Then
-            txtCableLoss.Text = MyClipboard(Index).CableLoss.ToString("F0")
+            txtCableLoss.Text = MyClipboard(Index).CableLoss.ToString("F1", Sam.ci)
         End If
     End Sub
 

@@ -134,24 +134,31 @@ Public Class TraceMonitorJobTests
     ' J4: a channel's details copied from the Edit menu are pasted into another channel.
     <Fact>
     Public Sub CopiedChannelDetails_ArePastedIntoAnotherChannel()
+        MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET PowerOffset=2.5 WHERE BaseStationName='Alpha' AND PortNumber=1", "UPDATE Ports SET RBW=10000 WHERE BaseStationName='Beta' AND PortNumber=2")
         Ui.ClickChannel(0, 1)
         Ui.Run(Sub() Ui.Monitor.CopySelectedChannelDetailsToolStripMenuItem.PerformClick())
+        MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET PowerOffset=0 WHERE BaseStationName='Alpha' AND PortNumber=1")
         Assert.Equal(110000000L, Sam.MyClipboard(0).StopFreq)
-        ' The paste dialog is asked to paste the sweep parameters and the mask only.
+        Assert.Equal(2.5F, Sam.MyClipboard(0).CableLoss)
+        ' The paste dialog is asked to paste the sweep parameters, the mask and the cable loss only.
         Ui.Answers.AddDialog(Of frmPasteDetails)(Sub(d)
                                                      For Each c In {d.chkPasteSweepParams, d.chkPasteMask, d.chkPasteTraceMode, d.chkPasteSectorDirection, d.chkPasteChannelDelay, d.chkPasteTimeOut, d.chkPasteCableLoss}
-                                                         c.Checked = c Is d.chkPasteSweepParams OrElse c Is d.chkPasteMask
+                                                         c.Checked = c Is d.chkPasteSweepParams OrElse c Is d.chkPasteMask OrElse c Is d.chkPasteCableLoss
                                                      Next
                                                  End Sub, Function(d) d.bttnPasteOK)
         Ui.ClickChannel(1, 2)
         Ui.Run(Sub() Ui.Monitor.PasteChannelDetailsToolStripMenuItem.PerformClick())
-        Dim row = Ui.Rows("BaseStationMonitor.db", "SELECT StartFrequency, StopFrequency, MaskName, Direction FROM Ports WHERE BaseStationName='Beta' AND PortNumber=2")(0)
+        Dim row = Ui.Rows("BaseStationMonitor.db", "SELECT StartFrequency, StopFrequency, MaskName, Direction, PowerOffset FROM Ports WHERE BaseStationName='Beta' AND PortNumber=2")(0)
         Assert.Equal(100000000.0, CDbl(row(0)))
         Assert.Equal(110000000.0, CDbl(row(1)))
         Assert.Equal("Wide", CStr(row(2)))
         ' The sector was not asked for and keeps its own value.
         Assert.Equal(180, CInt(row(3)))
+        Assert.Equal(2.5, CDbl(row(4)))
+        ' The fields show what was pasted, so locking the parameters again writes the same values.
         Assert.Equal(100.0, Ui.Run(Function() Mhz(Ui.Monitor.txtStartFreq.Text)))
+        Assert.Equal(30.0, Ui.Run(Function() Mhz(Ui.Monitor.txtRBW.Text)))
+        Assert.Equal(2.5, Ui.Run(Function() Mhz(Ui.Monitor.txtCableLoss.Text)))
     End Sub
 
     ' J5: Apply tests the stored traces of the channel against the chosen mask and recounts.
