@@ -442,6 +442,9 @@ Partial Public Class frmVisionMonitor
 
     Private Sub FilterByMapToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles FilterByMapToolStripMenuItem.Click
         CurrentFilter = Sam.BSFilter.ByMap
+        ' The area shown on the map now, as the filter tests it: X = latitude, Y = longitude.
+        Dim b As VisionAPI.RectangleD = MapFileViewer.MapBounds
+        MapBounds = RectangleF.FromLTRB(CSng(Math.Min(b.Top, b.Bottom)), CSng(Math.Min(b.Left, b.Right)), CSng(Math.Max(b.Top, b.Bottom)), CSng(Math.Max(b.Left, b.Right)))
         FilterToolStripDropDownButton.Text = "Map"
         TimerFilterBSList.Start()
     End Sub

@@ -392,6 +392,16 @@ Public Class TraceMonitorJobTests
                                  Return CType(GetOn(Ui.Monitor.MapFileViewer, "Xmitters"), IList).Count
                              End Function)
         Assert.Equal(2, markers)
+        ' The map filter keeps the stations inside the area the map shows: both markers.
+        Dim onMap = Ui.Run(Function()
+                               Ui.Monitor.FilterByMapToolStripMenuItem.PerformClick()
+                               CallOn(Ui.Monitor, "TimerFilterBSList_Tick", Nothing, EventArgs.Empty)
+                               Dim kept = Ui.Monitor.blvBaseStations.Items.Count
+                               Ui.Monitor.NoFilterShowAllToolStripMenuItem.PerformClick()
+                               CallOn(Ui.Monitor, "TimerFilterBSList_Tick", Nothing, EventArgs.Empty)
+                               Return kept
+                           End Function)
+        Assert.Equal(2, onMap)
         MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE BaseStations SET LastFail='" & DateTime.Now.AddMinutes(-10).ToString("yyyy-MM-dd HH:mm:ss") & "' WHERE BaseStationName='Alpha'",
                        "UPDATE BaseStations SET LastFail='2000-01-01' WHERE BaseStationName='Beta'")
         Dim names = Ui.Run(Function()
