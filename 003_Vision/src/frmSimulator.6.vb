@@ -267,11 +267,11 @@ Partial Public Class frmSimulator
     ''' does nothing. The matching Sims entry must exist.
     ''' </summary>
     Friend Sub SetActiveStatus(Port As Integer, Status As Boolean)
-        ' Calls from other threads are marshalled to the UI thread. Invoke blocks the caller until
-        ' the update is done.
+        ' Calls from other threads are marshalled to the UI thread without waiting: the calling
+        ' client thread still has to answer Vision, whose UI thread may be waiting for that answer.
         If Panel1.InvokeRequired Then
             Dim d As New SetSimActiveStatus(AddressOf SetActiveStatus)
-            Invoke(d, New Object() {Port, Status})
+            BeginInvoke(d, New Object() {Port, Status})
         Else
             ' CInt(True) is -1 in VB, so True picks index 0 (Chartreuse) and False picks index 1
             ' (Control).

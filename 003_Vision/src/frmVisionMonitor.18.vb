@@ -295,10 +295,8 @@ Partial Public Class frmVisionMonitor
                                 ' values for nulls.
                                 bFlagProblems = CInt(SQLReader.GetValue(2)) = 1
                                 nUsage = CSng(SQLReader.GetValue(3))
-                                ' The export writes Frequency times 1000, while the HTML report
-                                ' passes the stored value unchanged. For example, a stored 915000
-                                ' is written as 915000000.
-                                nCenterFrequency = CLng(SQLReader.GetValue(4)) * 1000
+                                ' Frequency is stored in Hz, as in the HTML report.
+                                nCenterFrequency = CLng(SQLReader.GetValue(4))
 
                                 Dim MI As MonitorInfo = CType(BaseStationItem.Tag, MonitorInfo)
                                 If bFlagProblems = False Then

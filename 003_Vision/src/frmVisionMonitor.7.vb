@@ -102,6 +102,8 @@ Partial Public Class frmVisionMonitor
         If Not IsNothing(SelectedChannelTraceData) Then
             If SelectedChannelTraceData.TraceCount >= 1 Then
                 lvSignalList.Items.Clear()
+                ' Occupancy counts the sweeps of this list only; UpdateSignalList adds one per sweep.
+                ChannelSweepCount = 1
                 lvSignalList.BeginUpdate()
 
                 Dim SelectedTrace As Integer = HScrollBarPreview.Value
@@ -161,7 +163,7 @@ Partial Public Class frmVisionMonitor
                             Dim Sigtot As Integer = Sig1 + Sig2
                             X1.SubItems(colFrequency.DisplayIndex).Text = FormatFrequency(CLng((Sig1 * Freq1 + Sig2 * Freq2) / Sigtot))
                             X1.SubItems(colBandwidth.DisplayIndex).Text = FormatFrequency(CLng((Sig1 * Bw1 + Sig2 * Bw2) / Sigtot))
-                            X1.SubItems(colOccupancy.DisplayIndex).Text = caPercent(CDbl(Math.Min(Sig1 + Sig2, Sigtot)) / ChannelSweepCount, 2)
+                            X1.SubItems(colOccupancy.DisplayIndex).Text = caPercent(CDbl(Math.Min(Sig1 + Sig2, Sigtot)) / (ChannelSweepCount - 1), 2)
 
                             X1.SubItems(colChannelPower.DisplayIndex).Text = ((Sig1 * rVal(X1.SubItems(colChannelPower.DisplayIndex).Text) + Sig2 * rVal(X2.SubItems(colChannelPower.DisplayIndex).Text)) / Sigtot).ToString("F2", ci) & " dBm"
                             X1.SubItems(colAmplitude.DisplayIndex).Text = ((Sig1 * rVal(X1.SubItems(colAmplitude.DisplayIndex).Text) + Sig2 * rVal(X2.SubItems(colAmplitude.DisplayIndex).Text)) / Sigtot).ToString("F2", ci) & " dBm"
