@@ -261,6 +261,9 @@ Public Class frmLiveTraces
                 'this point is lower than threshold.  Consider this a new reference level
                 RefLevel = ss
                 Peak = ss
+                ' The highest point is counted from the new floor, so a peak lower than an earlier
+                ' one is still found.
+                ActualPeak = ss
                 LeftIndex = n
             ElseIf ss < Peak AndAlso ActualPeak >= (RefLevel + dBDown) AndAlso PeakIndex > LeftIndex Then
                 'this point is lower than the highest value found thus far
