@@ -211,7 +211,7 @@ Partial Public Class frmVisionMonitor
 
                 For I As Integer = 0 To s.Length - 1
                     If Single.TryParse(s(I), NumberStyles.Any, ci, t) Then
-                        SPA += "P_" & I.ToString("F0") & "=" & t.ToString("F6", cinv) & " , " & (StartFreq + I * ((StopFreq - StartFreq) / s.Length)).ToString("F6", cinv) & " MHz" & vbNewLine
+                        SPA += "P_" & I.ToString("F0") & "=" & t.ToString("F6", cinv) & " , " & (StartFreq + I * ((StopFreq - StartFreq) / (s.Length - 1))).ToString("F6", cinv) & " MHz" & vbNewLine
                     End If
                 Next
 

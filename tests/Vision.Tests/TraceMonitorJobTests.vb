@@ -435,6 +435,8 @@ Public Class TraceMonitorJobTests
         Dim text = IO.File.ReadAllText(spa)
         Assert.Contains("START_FREQ=100.000000", text)
         Assert.Contains("UI_DATA_POINTS=" & MonitorUi.Points, text)
+        ' The points span start to stop, as in the copied data: the last one lies at 110 MHz.
+        Assert.Matches("P_" & (MonitorUi.Points - 1) & "=-?[0-9.]+ , 110\.000000 MHz", text)
         Dim sum = text.Split({vbCrLf}, StringSplitOptions.None)(1)
         Assert.StartsWith("CHECKSUM=", sum)
         Dim unsummed = text.Replace(sum, "CHECKSUM=0000000000")
