@@ -335,7 +335,7 @@ Public Class TraceMonitorJobTests
                End Sub)
         Dim text = IO.File.ReadAllText(Directory.GetFiles(reports, "Vision Status *.txt").Single())
         Dim hour = text.Substring(text.IndexOf("Past Hour Failures"))
-        Assert.Contains("Alpha;" & Ui.Urls(0) & ";Alpha roof;1;", hour.Substring(0, hour.IndexOf("Past Day Failures")))
+        Assert.Contains("Alpha;" & Ui.Urls(0) & ";Alpha roof;1;" & Sam.FormatFrequency(105000000) & ";", hour.Substring(0, hour.IndexOf("Past Day Failures")))
     End Sub
 
     ' J10: Live opens the live trace window on the channel; a single sweep reads one trace.
@@ -347,10 +347,13 @@ Public Class TraceMonitorJobTests
                                 Dim live = Application.OpenForms.OfType(Of frmLiveTraces)().Single()
                                 live.bttnSweep.PerformClick()
                                 Dim text = live.lblSweepCount.Text
+                                Dim top = live.lvSignalList.Items.Cast(Of ListViewItem)().Max(Function(i) Sam.FrequencyValue(i.Text, Nothing))
                                 live.Close()
-                                Return text
+                                Return New Object() {text, top}
                             End Function)
-        Assert.Equal("Sweeps: 1", sweeps)
+        Assert.Equal("Sweeps: 1", sweeps(0))
+        ' Signals are found over the whole span, also those lower than an earlier peak.
+        Assert.True(CDbl(sweeps(1)) > 106000000.0, CStr(sweeps(1)))
     End Sub
 
     ' J11 and J12: known transmitters from a list file; a marker on the trace measures the signal
@@ -381,6 +384,19 @@ Public Class TraceMonitorJobTests
         Assert.Equal(105.0, Sam.FrequencyValue(shown(1), Nothing) / 1000000.0, 0)
         Assert.EndsWith(" dBm", shown(2))
         Assert.Equal("Radio 105  -  City FM", shown(3))
+        ' The channel list over all traces: the 105 MHz carrier is in every trace, the 102.5 MHz
+        ' spur in every third one.
+        Dim occupancy = Ui.Run(Function()
+                                   Dim m = Ui.Monitor
+                                   m.chkShow4AllTraces.Checked = True
+                                   Dim rows = m.lvSignalList.Items.Cast(Of ListViewItem)().ToList()
+                                   Dim near = Function(f As Double) rows.OrderBy(Function(i) Math.Abs(Sam.FrequencyValue(i.Text, Nothing) - f)).First().SubItems(m.colOccupancy.DisplayIndex).Text
+                                   Dim result = {near(105000000.0), near(102500000.0)}
+                                   m.chkShow4AllTraces.Checked = False
+                                   Return result
+                               End Function)
+        Assert.Equal(Sam.caPercent(1.0, 2), occupancy(0))
+        Assert.Equal(Sam.caPercent(1 / 3.0, 2), occupancy(1))
         Ui.Run(Sub() Ui.Monitor.ClearListToolStripMenuItem.PerformClick())
     End Sub
 
