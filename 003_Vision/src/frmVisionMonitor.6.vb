@@ -382,7 +382,12 @@ Partial Public Class frmVisionMonitor
             ' NaN, the test is false and 0 is stored.
             If lclRBW / lclVBW > 10 Then
                 lclVBW = lclRBW / 10
+                ' The monitor timer would reload the fields below from the table while the message
+                ' is up, so it waits until they are read.
+                Dim Ticking As Boolean = TimerMonitor.Enabled
+                TimerMonitor.Stop()
                 MsgBox("The RBW/VBW ratio cannot be larger than 10." & vbNewLine & vbNewLine & "VBW will be set to: " & FormatFrequency(lclVBW * 1000), MsgBoxStyle.Information, "Parameter Error")
+                TimerMonitor.Enabled = Ticking
                 txtVBW.Text = lclVBW.ToString
             End If
             value = value & ", VBW=" & CLng(1000 * lclVBW).ToString("F0", cinv)

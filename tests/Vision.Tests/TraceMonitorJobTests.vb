@@ -74,6 +74,23 @@ Public Class TraceMonitorJobTests
         Assert.Equal(3000.0, CDbl(row(1)))
         Assert.Equal(1.5, CDbl(row(2)))
         Assert.Equal(420000000.0, CDbl(row(3)))
+
+        ' A VBW under a tenth of the RBW is raised with a message; the monitor timer ticks while
+        ' the message is up, and the fields read after it still hold what was typed.
+        Ui.Answers.AddMessage("OK")
+        Ui.Run(Sub()
+                   Dim m = Ui.Monitor
+                   m.chkLockParams.Checked = True
+                   m.txtVBW.Text = "1"
+                   m.txtTracePoints.Text = "801"
+                   m.TimerMonitor.Interval = 50
+                   m.TimerMonitor.Start()
+                   m.chkLockParams.Checked = False
+                   m.TimerMonitor.Stop()
+               End Sub)
+        row = Ui.Rows("BaseStationMonitor.db", "SELECT VBW, TracePoints FROM Ports WHERE BaseStationName='Beta' AND PortNumber=2")(0)
+        Assert.Equal(3000.0, CDbl(row(0)))
+        Assert.Equal(801, CInt(row(1)))
     End Sub
 
     ' J15: typing in the find box selects the first station whose name holds the text.
