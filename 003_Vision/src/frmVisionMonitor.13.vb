@@ -51,6 +51,8 @@ Partial Public Class frmVisionMonitor
 			ReportArchiveReports = RKey.GetValue("ReportArchiveReports", ReportArchiveReports)
 			ReportFolder = RKey.GetValue("ReportArchiveFolder", ReportFolder)
 			ReportExportDelimiter = RKey.GetValue("ReportDelimiter", ReportExportDelimiter)
+			' Mono's registry reads a value of only white space back empty; the one such delimiter is Tab.
+			If ReportExportDelimiter = Chr(0) Then ReportExportDelimiter = Chr(9)
 			ReportUsageChannelWidth = RKey.GetValue("ReportChannelWidth", ReportUsageChannelWidth)
 			ReportUsageThreshold = RKey.GetValue("ReportPowerThreshold", ReportUsageThreshold)
 
