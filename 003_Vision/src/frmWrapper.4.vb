@@ -32,13 +32,15 @@ Partial Public Class frmWrapper
             mdiTraceMonitor.Enabled = True 'Make sure we can access the menus on this window
             mdiTraceMonitor.MapFileViewer.Filename = My.Settings.MapFile
             SetActiveButton(bttnTraceMonitor, mdiTraceMonitor, True, ViewMode.VisionMonitor)
-            ToolStripManager.Merge(mdiTraceMonitor.MenuStrip1, MenuStrip1)
+            ' Mono merges no strip that is merged already (with another tool's menu): that merge is undone first.
+            If Not ToolStripManager.Merge(mdiTraceMonitor.MenuStrip1, MenuStrip1) AndAlso ToolStripManager.RevertMerge(MenuStrip1) Then ToolStripManager.Merge(mdiTraceMonitor.MenuStrip1, MenuStrip1)
         Else
             'No DB...
             mdiTraceMonitor.Enabled = False 'Enforce DB Requirement of this menu
             mdiTraceMonitor.MapFileViewer.Filename = My.Settings.MapFile
             SetActiveButton(bttnTraceMonitor, mdiTraceMonitor, True, ViewMode.VisionMonitor)
-            ToolStripManager.Merge(mdiTraceMonitor.MenuStrip1, MenuStrip1)
+            ' Mono merges no strip that is merged already (with another tool's menu): that merge is undone first.
+            If Not ToolStripManager.Merge(mdiTraceMonitor.MenuStrip1, MenuStrip1) AndAlso ToolStripManager.RevertMerge(MenuStrip1) Then ToolStripManager.Merge(mdiTraceMonitor.MenuStrip1, MenuStrip1)
             'Reminder to the user to load an existing DB or create a new DB
             Dim NoMonDB As DialogResult
             NoMonDB = frmNoDatabase.ShowDialog
@@ -207,7 +209,8 @@ Partial Public Class frmWrapper
         mdiFileViewer.MyMaps.Filename = My.Settings.MapFile
         mdiFileViewer.MyMaps.Coordinates = GPSFormat(-CInt(My.Settings.DegMinSec))
         SetActiveButton(bttnFileViewer, mdiFileViewer, False, ViewMode.FileViewer)
-        ToolStripManager.Merge(mdiFileViewer.MenuStrip1, MenuStrip1)
+        ' Mono merges no strip that is merged already (with another tool's menu): that merge is undone first.
+        If Not ToolStripManager.Merge(mdiFileViewer.MenuStrip1, MenuStrip1) AndAlso ToolStripManager.RevertMerge(MenuStrip1) Then ToolStripManager.Merge(mdiFileViewer.MenuStrip1, MenuStrip1)
     End Sub
     Private Sub bttnCrossPole_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnCrossPole.Click
         SetActiveButton(bttnCrossPole, mdiCrossPole, False, ViewMode.CrossPole)
