@@ -24,7 +24,7 @@ Partial Module Sam
                 ' Traces has one line per trace(in other words, lines are traces). Get the z'th (for last 200) line, and make it into a bunch of values.
                 p = Traces(z).Split(",")
                 ' FreqBin is the point on that trace corresponding to the frequency of concern. 
-                For i2 = FreqBin To p.Length - 1
+                For i2 = 0 To p.Length - 1
 
                     ' The dot is swapped for SystemDot before parsing with ci, so trace text
                     ' written with dots still parses under a comma locale. A stored 0 counts as
@@ -48,19 +48,19 @@ Partial Module Sam
             Dim FreqBinActivePStop As Integer = FreqBin + CInt(1000 * ptsCount / (StopFreq - StartFreq))
             Dim PeakActive As Single = -200
             Dim PeakActiveP As Single = -200
-            For i3 = FreqBinActiveStart To FreqBinActiveStop
-                If PeakActive < TraceValue Then
-                    PeakActive = TraceValue
+            For i3 = Math.Max(FreqBinActiveStart, 0) To FreqBinActiveStop
+                If PeakActive < ptsAVG(i3) Then
+                    PeakActive = ptsAVG(i3)
                 End If
             Next
-            For i4 = FreqBinActiveStop To FreqBinActivePStart
-                If PeakActiveP < TraceValue Then
-                    PeakActiveP = TraceValue
+            For i4 = Math.Max(FreqBinActiveStop, 0) To Math.Min(FreqBinActivePStart, ptsCount - 1)
+                If PeakActiveP < ptsAVG(i4) Then
+                    PeakActiveP = ptsAVG(i4)
                 End If
             Next
-            For i5 = FreqBinActivePStart To FreqBinActivePStop
-                If PeakActive < TraceValue Then
-                    PeakActive = TraceValue
+            For i5 = FreqBinActivePStart To Math.Min(FreqBinActivePStop, ptsCount - 1)
+                If PeakActive < ptsAVG(i5) Then
+                    PeakActive = ptsAVG(i5)
                 End If
             Next
             ' Depth comes from the dB gap between the middle peak and the outer peak, treated as

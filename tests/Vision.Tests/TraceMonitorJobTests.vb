@@ -414,6 +414,9 @@ Public Class TraceMonitorJobTests
                                End Function)
         Assert.Equal(Sam.caPercent(1.0, 2), occupancy(0))
         Assert.Equal(Sam.caPercent(1 / 3.0, 2), occupancy(1))
+        ' AM depth from stored traces: sidebands 20 dB under the carrier are 20 % modulation.
+        Dim amTrace = Enumerable.Range(0, 1001).Select(Function(i) If(i = 500, "-30", If(Math.Abs(i - 500) = 12, "-50", "-100")))
+        Assert.Equal(0.2, Sam.AMModulation({String.Join(",", amTrace)}, 445000000, 444975000, 445025000), 3)
         Ui.Run(Sub() Ui.Monitor.ClearListToolStripMenuItem.PerformClick())
     End Sub
 
