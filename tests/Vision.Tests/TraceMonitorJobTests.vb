@@ -405,6 +405,8 @@ Public Class TraceMonitorJobTests
         ' spur in every third one.
         Dim occupancy = Ui.Run(Function()
                                    Dim m = Ui.Monitor
+                                   ' The list pumps events while it is built: pending ones run first.
+                                   Application.DoEvents()
                                    m.chkShow4AllTraces.Checked = True
                                    Dim rows = m.lvSignalList.Items.Cast(Of ListViewItem)().ToList()
                                    Dim near = Function(f As Double) rows.OrderBy(Function(i) Math.Abs(Sam.FrequencyValue(i.Text, Nothing) - f)).First().SubItems(m.colOccupancy.DisplayIndex).Text
