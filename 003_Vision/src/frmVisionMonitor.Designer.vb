@@ -908,6 +908,7 @@ Partial Class frmVisionMonitor
         'SplitContainer1
         '
         Me.SplitContainer1.Panel1.Controls.Add(Me.SplitContainer4)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Panel3)
         Me.SplitContainer1.Panel1.Controls.Add(Me.pnlSweepParams)
         Me.SplitContainer1.Panel2.Controls.Add(Me.SplitContainer2)
         Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
@@ -921,7 +922,6 @@ Partial Class frmVisionMonitor
         'SplitContainer4
         '
         Me.SplitContainer4.Panel1.Controls.Add(Me.blvBaseStations)
-        Me.SplitContainer4.Panel1.Controls.Add(Me.Panel3)
         Me.SplitContainer4.Panel2.Controls.Add(Me.MapFileViewer)
         Me.SplitContainer4.Panel2.Controls.Add(Me.tabSignalID)
         Me.SplitContainer4.Dock = System.Windows.Forms.DockStyle.Fill
