@@ -13,7 +13,7 @@ Public Class DbUtilitiesTests
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
-        Exec(Path.Combine(Folder, "BaseStationMonitor.db"),
+        MonitorUi.Exec(Path.Combine(Folder, "BaseStationMonitor.db"),
              "CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, TracesDataBase TEXT)",
              "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
              "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL)",
@@ -22,7 +22,7 @@ Public Class DbUtilitiesTests
              "INSERT INTO Ports (BaseStationName, PortNumber, TraceCount, LastSweep, LastFail, Status, FailRate) VALUES ('Hill', 1, 99, '1/1/2000', '1/1/2000', 0, 0.9)",
              "INSERT INTO Ports (BaseStationName, PortNumber, TraceCount, LastSweep, LastFail, Status, FailRate) VALUES ('Hill', 2, 99, '1/1/2000', '1/1/2000', 0, 0.9)")
         ' Status 1 is a pass.
-        Exec(Path.Combine(Folder, "Hill.db"),
+        MonitorUi.Exec(Path.Combine(Folder, "Hill.db"),
              "CREATE TABLE Traces (ID INTEGER PRIMARY KEY, PortNumber INTEGER, BaseStationName TEXT, TraceTime TEXT, Status INTEGER, TraceData TEXT)",
              "INSERT INTO Traces (PortNumber, TraceTime, Status) VALUES (1, '2024-01-10 08:00:00', 1)",
              "INSERT INTO Traces (PortNumber, TraceTime, Status) VALUES (1, '2024-02-10 08:00:00', 0)",
@@ -36,17 +36,6 @@ Public Class DbUtilitiesTests
         Utilities.Dispose()
         SQLiteConnection.ClearAllPools()
         Directory.Delete(Folder, True)
-    End Sub
-
-    Private Shared Sub Exec(db As String, ParamArray sql() As String)
-        Using con As New SQLiteConnection("Data Source=" & db & ";Version=3;")
-            con.Open()
-            For Each s In sql
-                Using cmd As New SQLiteCommand(s, con)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
     End Sub
 
     Private Function Port(n As Integer) As Object()

@@ -199,6 +199,18 @@ Public Class TraceMonitorJobTests
         Ui.Run(Sub() Ui.Monitor.chkLockParams.Checked = False)
     End Sub
 
+    ''' <summary>Opens the mask editor on Alpha 1's traces (showing Mask, if given), does Act, closes it.</summary>
+    Private Sub WithMaskEditor(mask As String, act As Action(Of frmMaskEditor))
+        Ui.Run(Sub()
+                   Dim ed As New frmMaskEditor
+                   ed.SetReferenceTraces(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
+                   If mask IsNot Nothing Then ed.MaskName = mask
+                   ed.Show()
+                   act(ed)
+                   ed.Close()
+               End Sub)
+    End Sub
+
     ' J6: the mask editor makes a mask from the reference traces, writes all masks to a .msk file
     ' and reads such a file back.
     <Fact>
@@ -209,15 +221,10 @@ Public Class TraceMonitorJobTests
                                                 d.radioSegmented.Checked = True
                                             End Sub, Function(d) d.bttnOk)
         Ui.Answers.AddFile(file)
-        Ui.Run(Sub()
-                   Dim ed As New frmMaskEditor
-                   ed.SetReferenceTraces(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
-                   ed.MaskName = "Wide"
-                   ed.Show()
-                   ed.bttnNewMask.PerformClick()
-                   ed.bttnExport.PerformClick()
-                   ed.Close()
-               End Sub)
+        WithMaskEditor("Wide", Sub(ed)
+                                   ed.bttnNewMask.PerformClick()
+                                   ed.bttnExport.PerformClick()
+                               End Sub)
         Dim made = Ui.Rows("BaseStationMonitor.db", "SELECT SegmentCount, MaskType FROM LimitLines WHERE LimitLineName='Envelope'")
         Assert.Single(made)
         Assert.Equal(0, CInt(made(0)(1)))
@@ -229,13 +236,7 @@ Public Class TraceMonitorJobTests
         ' The same line under a new name, read back through Import, is the same mask.
         IO.File.WriteAllLines(file, {lines(0), wide.Replace("Wide" & vbTab, "Copy" & vbTab)})
         Ui.Answers.AddFile(file)
-        Ui.Run(Sub()
-                   Dim ed As New frmMaskEditor
-                   ed.SetReferenceTraces(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
-                   ed.Show()
-                   ed.bttnImport.PerformClick()
-                   ed.Close()
-               End Sub)
+        WithMaskEditor(Nothing, Sub(ed) ed.bttnImport.PerformClick())
         Dim copy = Ui.Run(Function() Sam.LoadMaskFromDB("Copy"))
         Assert.Equal(1, copy.SegCount)
         Assert.Equal(100.0F, copy.Segments(0).Freq1)
@@ -252,14 +253,7 @@ Public Class TraceMonitorJobTests
                                                 d.radioImportMask.Checked = True
                                             End Sub, Function(d) d.bttnOk)
         Ui.Answers.AddFile(txt)
-        Ui.Run(Sub()
-                   Dim ed As New frmMaskEditor
-                   ed.SetReferenceTraces(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
-                   ed.MaskName = "Wide"
-                   ed.Show()
-                   ed.bttnNewMask.PerformClick()
-                   ed.Close()
-               End Sub)
+        WithMaskEditor("Wide", Sub(ed) ed.bttnNewMask.PerformClick())
         Dim fromText = Ui.Run(Function() Sam.LoadMaskFromDB("FromText"))
         Assert.Equal(2, fromText.SegCount)
         Assert.Equal(100.0F, fromText.Segments(0).Freq1)

@@ -105,7 +105,7 @@ Public Class ViewerLocatorTests
                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                             If Not f.GetType().FullName.Contains("CommonDialog") Then Continue For
                                             answer.Stop()
-                                            Dim all = AllControls(f)
+                                            Dim all = DialogAnswers.AllControls(f)
                                             ' The file name box holds the default name, "<frequency> MHz (<date>)".
                                             all.OfType(Of ComboBox)().First(Function(c) c.Text.Contains(" MHz (")).Text = target
                                             all.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
@@ -119,13 +119,4 @@ Public Class ViewerLocatorTests
         Assert.Equal({51.47, -0.091}, lines(0).Split(CChar(vbTab)).Select(Function(v) Double.Parse(v, CultureInfo.CurrentCulture)).ToArray())
         Assert.Equal({51.471, -0.0905}, lines(1).Split(CChar(vbTab)).Select(Function(v) Double.Parse(v, CultureInfo.CurrentCulture)).ToArray())
     End Sub
-
-    Private Shared Function AllControls(p As Control) As List(Of Control)
-        Dim l As New List(Of Control)
-        For Each c As Control In p.Controls
-            l.Add(c)
-            l.AddRange(AllControls(c))
-        Next
-        Return l
-    End Function
 End Class
