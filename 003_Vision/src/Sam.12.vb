@@ -209,38 +209,6 @@ Partial Module Sam
         Return SweepTime
     End Function
 
-    Public Function Decrypt(ByVal cipherText As String, Optional ByVal PassPhrase As String = "PASSPHRASE_PLACEHOLDER") As String
-        Dim SaltValue As String = "SALT_PLACEHOLDER"
-        Dim InitVector As String = "IV_PLACEHOLDER16"
-        Dim KeySize As Integer = 256
-        Dim PlainTextBytes(0) As Byte
-        Dim DecryptedByteCount As Integer = 0
-        Try
-            Dim InitVectorBytes As Byte() = Encoding.ASCII.GetBytes(InitVector)
-            Dim SaltValueBytes As Byte() = Encoding.ASCII.GetBytes(SaltValue)
-            Dim CipherTextBytes As Byte() = Convert.FromBase64String(cipherText)
-            Dim Password As New Rfc2898DeriveBytes(PassPhrase, SaltValueBytes, 3)
-            Dim KeyBytes As Byte() = Password.GetBytes(KeySize \ 8)
-            Dim SymmetricKey As New RijndaelManaged()
-            SymmetricKey.Mode = CipherMode.CBC
-            Dim Decryptor As ICryptoTransform = SymmetricKey.CreateDecryptor(KeyBytes, InitVectorBytes)
-            Dim MemStream As New MemoryStream(CipherTextBytes)
-            Dim CryptStream As New CryptoStream(MemStream, Decryptor, CryptoStreamMode.Read)
-            ReDim PlainTextBytes(CipherTextBytes.Length - 1)
-            DecryptedByteCount = CryptStream.Read(PlainTextBytes, 0, PlainTextBytes.Length)
-            MemStream.Close()
-            CryptStream.Close()
-            MemStream.Dispose()
-            CryptStream.Dispose()
-            Decryptor.Dispose()
-            SymmetricKey.Dispose()
-            Password.Dispose()
-        Catch ex As Exception
-            Console.WriteLine("{0} - {1}", Reflection.MethodBase.GetCurrentMethod(), ex.Message)
-        End Try
-        Return Encoding.UTF8.GetString(PlainTextBytes, 0, DecryptedByteCount)
-    End Function
-
 #End Region
 #Region "Group/Monitors"
 

@@ -131,8 +131,9 @@ Partial Module Sam
 	End Function
 	
 	''' <summary>
-	''' Passphrase, salt, IV, key size and the iteration count of 3 must stay identical to Decrypt;
-	''' changing any of them makes previously stored ciphertexts undecryptable.
+	''' Passphrase, salt, IV, key size and the iteration count of 3 must stay identical to Decrypt
+	''' with its default pass phrase; changing any of them makes previously stored ciphertexts
+	''' undecryptable.
 	''' </summary>
 	Public Function Encrypt(ByVal plainText As String) As String
 		Dim passPhrase As String = "<PASS_PHRASE>" ' can be any string
@@ -210,6 +211,93 @@ Partial Module Sam
 		cryptoStream.Dispose()
 		' Return encrypted string.
 		Return cipherText
+	End Function
+	
+	''' <summary>
+	''' Any failure, such as invalid Base64 or wrong padding, is swallowed and returns "".
+	''' </summary>
+	Public Function Decrypt(ByVal cipherText As String, Optional ByVal passPhrase As String = "<PASS_PHRASE>") As String
+		Dim saltValue As String = "<SALT_VALUE>" ' can be any string
+		Dim initVector As String = "<INIT_VECTOR_16>" ' must be 16 bytes
+		Dim keySize As Integer = 256 ' can be 192 or 128
+		Dim initVectorBytes As Byte()
+		Dim saltValueBytes As Byte()
+		Dim cipherTextBytes As Byte()
+		Dim password As Security.Cryptography.Rfc2898DeriveBytes
+		Dim keyBytes As Byte()
+		Dim symmetricKey As Security.Cryptography.RijndaelManaged
+		Dim decryptor As Security.Cryptography.ICryptoTransform
+		Dim memoryStream As System.IO.MemoryStream
+		Dim cryptoStream As Security.Cryptography.CryptoStream
+		Dim plainTextBytes As Byte() = {}
+		Dim decryptedByteCount As Integer = 0
+		Dim plainText As String = ""
+		
+		Try
+			' Convert strings into byte arrays.
+			' Let us assume that strings only contain ASCII codes.
+			' If strings include Unicode characters, use Unicode, UTF7, or UTF8
+			' encoding.
+			initVectorBytes = Text.Encoding.ASCII.GetBytes(initVector)
+			
+			saltValueBytes = Text.Encoding.ASCII.GetBytes(saltValue)
+			
+			' Convert our ciphertext into a byte array.
+			cipherTextBytes = Convert.FromBase64String(cipherText)
+			
+			' First, we must create a password, from which the key will be 
+			' derived. This password will be generated from the specified 
+			' passphrase and salt value. The password will be created using
+			' the specified hash algorithm. Password creation can be done in
+			' several iterations.
+			password = New Security.Cryptography.Rfc2898DeriveBytes(passPhrase, saltValueBytes, 3)
+			
+			' Use the password to generate pseudo-random bytes for the encryption
+			' key. Specify the size of the key in bytes (instead of bits).
+			keyBytes = password.GetBytes(keySize \ 8)
+			
+			' Create uninitialized Rijndael encryption object.
+			symmetricKey = New Security.Cryptography.RijndaelManaged
+			
+			' It is reasonable to set encryption mode to Cipher Block Chaining
+			' (CBC). Use default options for other symmetric key parameters.
+			symmetricKey.Mode = Security.Cryptography.CipherMode.CBC
+			
+			' Generate decryptor from the existing key bytes and initialization
+			' vector. Key size will be defined based on the number of the key
+			' bytes.
+			decryptor = symmetricKey.CreateDecryptor(keyBytes, initVectorBytes)
+			
+			' Define memory stream which will be used to hold encrypted data.
+			memoryStream = New System.IO.MemoryStream(cipherTextBytes)
+			
+			' Define the crypto stream that decrypts the data from the memory stream.
+			cryptoStream = New Security.Cryptography.CryptoStream(memoryStream, decryptor, Security.Cryptography.CryptoStreamMode.Read)
+			
+			' Since at this point we don't know what the size of decrypted data
+			' will be, allocate the buffer long enough to hold ciphertext;
+			' plaintext is never longer than ciphertext.
+			ReDim plainTextBytes(cipherTextBytes.Length - 1)
+			
+			' Start decrypting.
+			decryptedByteCount = cryptoStream.Read(plainTextBytes, 0, plainTextBytes.Length)
+			
+			' Close both streams.
+			memoryStream.Close()
+			cryptoStream.Close()
+			
+			memoryStream.Dispose()
+			cryptoStream.Dispose()
+			decryptor.Dispose()
+			symmetricKey.Dispose()
+			password.Dispose()
+			' Convert decrypted data into a string. 
+			' Let us assume that the original plaintext string was UTF8-encoded.
+			plainText = Text.Encoding.UTF8.GetString(plainTextBytes, 0, decryptedByteCount)
+		Catch ex As Exception
+		End Try
+		' Return decrypted string.
+		Return plainText
 	End Function
 	
 	''' <summary>
