@@ -23,7 +23,8 @@ Partial Module Sam
             For z = Math.Max(Traces.Length - 200, 0) To Traces.Length - 1
                 ' Traces has one line per trace(in other words, lines are traces). Get the z'th (for last 200) line, and make it into a bunch of values.
                 p = Traces(z).Split(",")
-                ' FreqBin is the point on that trace corresponding to the frequency of concern. 
+                ' Every point is read: the windows below reach up to 1 kHz either side of FreqBin (the
+                ' point for the frequency of concern) and stop at the trace's ends near its edges.
                 For i2 = 0 To p.Length - 1
 
                     ' The dot is swapped for SystemDot before parsing with ci, so trace text
