@@ -53,8 +53,9 @@ Public Class SchedulerImagePainter
 
                 'Find in a time t
                 'That matches with our blocks.
+                ' libgdiplus (Mono) fills nothing less than a pixel high: there each row is one pixel.
                 If Not IsNothing(CurrentScheduleSetup) Then
-                    g.FillRectangle(New SolidBrush(CurrentScheduleSetup.Color), n * RectDayW + ImgRectX, t + ImgRectY, RectDayW, ImgRectHeight / TOTAL_MINUTES)
+                    g.FillRectangle(New SolidBrush(CurrentScheduleSetup.Color), n * RectDayW + ImgRectX, t + ImgRectY, RectDayW, If(Type.GetType("Mono.Runtime") IsNot Nothing, 1, ImgRectHeight / TOTAL_MINUTES))
                 End If
             Next
         Next

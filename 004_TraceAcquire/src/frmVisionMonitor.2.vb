@@ -74,7 +74,9 @@ Partial Public Class frmVisionMonitor
             'start up the application without the ui
             boolHideUI = True
             WindowState = FormWindowState.Minimized
-            ShowInTaskbar = False
+            ' Under Mono, ShowInTaskbar set on a created window re-creates it (in Load, without end):
+            ' the window is hidden once it is shown instead.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then BeginInvoke(New MethodInvoker(AddressOf Hide)) Else ShowInTaskbar = False
             SystemTrayIcon.Dispose()
         End If
 
@@ -148,7 +150,8 @@ Partial Public Class frmVisionMonitor
         SaveSettings()
         If e.Cancel Then
             WindowState = FormWindowState.Minimized
-            ShowInTaskbar = False
+            ' Under Mono, ShowInTaskbar re-creates the window and runs Load again: it is hidden instead.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Hide() Else ShowInTaskbar = False
             Exit Sub
         End If
 
@@ -180,7 +183,8 @@ Partial Public Class frmVisionMonitor
             Exit Sub
         End If
         WindowState = FormWindowState.Normal
-        ShowInTaskbar = True
+        ' Under Mono the window hidden on close is shown again and raised over other windows.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Show() : BringToFront() Else ShowInTaskbar = True
         CenterToParent()
         Activate()
     End Sub

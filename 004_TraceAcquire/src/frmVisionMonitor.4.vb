@@ -45,7 +45,7 @@ Partial Public Class frmVisionMonitor
             End If
             DBReader.Close()
             'Second: Get each BaseStation's database then remove all traces older than Sweep Period
-            Dim MaxTraceAge As Integer = (4000 * SweepPeriod) 'x4 the Sweep period in milliseconds.
+            Dim MaxTraceAge As Integer = (4 * SweepPeriod) 'x4 the Sweep period in seconds.
 
             Dim cmdtxt As String = Now.ToString("yyyy-MM-dd HH:mm:ss")
             ' strftime('%s', ...) gives NULL for a TraceTime it cannot parse, the comparison is

@@ -548,7 +548,9 @@ Partial Public Class frmVisionMonitor
         If Me.InvokeRequired Then
             Invoke(New PushaButtonBoxDelegate(AddressOf PushAButton), bttn)
         Else
-            bttn.PerformClick()
+            ' Under Mono the window in the tray (or started with /API) is hidden, and PerformClick
+            ' ignores a hidden button: its click is raised directly.
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso bttn.Enabled Then InvokeOnClick(bttn, EventArgs.Empty) Else bttn.PerformClick()
         End If
     End Sub
     Private Delegate Sub PushaButtonBoxDelegate(bttn As Button)

@@ -102,9 +102,9 @@ Public Class JobTests
     <Fact>
     Public Sub Trim_DeletesOldTracesAndRecountsThePorts()
         Using folder As New VisionFolder(), form As New frmVisionMonitor()
-            ' The age limit is 4000 x SweepPeriod (900 s) = 41 2/3 days, compared in seconds.
-            AddTrace(folder, 1, TimeSpan.FromDays(42), 1)
-            AddTrace(folder, 1, TimeSpan.FromDays(41), 1)
+            ' The age limit is four sweep periods: 4 x 900 s = 1 h.
+            AddTrace(folder, 1, TimeSpan.FromMinutes(61), 1)
+            AddTrace(folder, 1, TimeSpan.FromMinutes(59), 1)
 
             Assert.True(CBool(CallOn(form, "RemoveStaleTraces")))
 
@@ -240,6 +240,26 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub SchedulerChart_ShowsTheScheduledHours()
+        Using folder As New VisionFolder()
+            File.WriteAllText(Path.Combine(folder.AppData, "DatabaseScheduler.json"),
+                "[{""Database"": """ & folder.Db & """, ""Color"": ""Blue"", ""Active"": true, ""StartTime"": ""08:00"", ""StartSchedule"": 2, ""ActiveStop"": true, ""StopTime"": ""18:00"", ""StopSchedule"": 2}]")
+            Using form As New frmVisionMonitor()
+                CallOn(form, "bttnScheduler_Click", form, EventArgs.Empty)
+                Dim chart As Control = GetOn(GetOn(form, "SchedulerDialog"), "TmpSchedulerImagePainter")
+                Using image As New Drawing.Bitmap(chart.Width, chart.Height)
+                    chart.DrawToBitmap(image, New Drawing.Rectangle(0, 0, chart.Width, chart.Height))
+                    ' Monday is the second of seven day columns right of the 39-pixel hour labels;
+                    ' 00:00 to 24:00 run down from y 21 to 5 pixels above the bottom.
+                    Dim x = 39 + (chart.Width - 44) * 3 \ 14
+                    Assert.Equal(Drawing.Color.Blue.ToArgb(), image.GetPixel(x, 21 + (chart.Height - 26) * 25 \ 48).ToArgb())
+                    Assert.Equal(Drawing.Color.WhiteSmoke.ToArgb(), image.GetPixel(x, 21 + (chart.Height - 26) * 13 \ 48).ToArgb())
+                End Using
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LogViewer_ShowsNewLinesAndSavesAndClearsTheLog()
         Using folder As New VisionFolder()
             LogMessage("Sweep of the roof site")
@@ -253,9 +273,9 @@ Public Class JobTests
         End Using
     End Sub
 
-    Private Shared Function Ask(command As String, parameter As String) As String
+    Private Shared Function Ask(command As String, parameter As String, Optional wait As Integer = 5000) As String
         Using pipe As New NamedPipeClientStream(".", "VisionAcquirePipe", PipeDirection.InOut)
-            pipe.Connect(5000)
+            pipe.Connect(wait)
             Dim writer As New StreamWriter(pipe) With {.AutoFlush = True}
             writer.WriteLine(command)
             writer.WriteLine(parameter)
@@ -289,6 +309,53 @@ Public Class JobTests
                 Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is TimeoutException
                 End Try
                 Assert.True(server.Join(5000))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Tray_CloseHidesTheWindowAndShowWindowBringsItBack()
+        Using folder As New VisionFolder(), form As New frmVisionMonitor()
+            form.Show()                                           ' Load starts the pipe server
+            CallOn(form, "AddContact", "ops@monitor.example", True, False)
+            form.Close()                                          ' without Ctrl: saved, to the tray
+            Application.DoEvents()
+            Assert.False(form.Visible)
+
+            Dim shown = Tasks.Task.Run(Function() Ask("ShowWindow", ""))
+            While Not shown.Wait(10)
+                Application.DoEvents()                            ' the pipe shows the window on this thread
+            End While
+            Assert.True(form.Visible)
+            Assert.Equal(1, form.emailAddressList.Items.Count)    ' Load ran once: the saved list was read once
+
+            SetOn(form, "StopListening", True)
+            Ask("DatabaseName", "")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApiStart_ServesThePipeWithTheWindowHidden()
+        Using folder As New VisionFolder()
+            Dim traces = Path.Combine(folder.Root, "VisionMonitor", "Station1.db")
+            VisionFolder.MakeDatabase(Path.GetDirectoryName(traces), "127.0.0.1:9001")
+            VisionFolder.Exec(traces, "INSERT INTO Traces (PortNumber, BaseStationName, TraceTime) VALUES (1, 'Station1', '2000-01-01 00:00:00')")
+            Dim start As New ProcessStartInfo("mono", """" & GetType(frmVisionMonitor).Assembly.Location & """ /API") With {.UseShellExecute = False}
+            start.EnvironmentVariables("HOME") = folder.Root               ' its database folder is ~/VisionMonitor
+            Using acquire = Process.Start(start)
+                Try
+                    Assert.Equal(folder.Root & "\VisionMonitor", Ask("DatabaseName", "", 30000))
+                    Assert.Equal("True", Ask("Trim", ""))                  ' the hidden window's Trim button
+                    For wait = 1 To 50
+                        If VisionFolder.Rows(traces, "SELECT ID FROM Traces").Count = 0 Then Exit For
+                        Thread.Sleep(100)
+                    Next
+                    Assert.Empty(VisionFolder.Rows(traces, "SELECT ID FROM Traces"))
+                    Ask("Exit", "")
+                    Assert.True(acquire.WaitForExit(10000))
+                Finally
+                    If Not acquire.HasExited Then acquire.Kill()
+                End Try
             End Using
         End Using
     End Sub
