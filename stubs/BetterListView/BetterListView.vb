@@ -283,7 +283,7 @@ Public Class BetterListView
 
     Protected Overrides Sub OnItemSelectionChanged(e As ListViewItemSelectionChangedEventArgs)
         MyBase.OnItemSelectionChanged(e)
-        RaiseEvent ItemSelectionChanged(Me, New BetterListViewItemSelectionChangedEventArgs(TryCast(e.Item.Tag, BetterListViewItem), e.ItemIndex, e.IsSelected))
+        RaiseEvent ItemSelectionChanged(Me, New BetterListViewItemSelectionChangedEventArgs(TryCast(e.Item.Tag, BetterListViewItem), e.ItemIndex))
     End Sub
 
 #End Region
@@ -576,10 +576,9 @@ Public Class BetterListView
         If before.CancelEdit Then Exit Sub
 
         subItem.Item.EnsureVisible()
-        Dim placement As New BetterListViewEmbeddedControlPlacement(GetSubItemBounds(subItem.Item, subItem.Index).BoundsCell)
         Dim editor As IBetterListViewEmbeddedControl
         If mode = BetterListViewLabelEditMode.CustomControl Then
-            editor = OnRequestEmbeddedControl(New BetterListViewRequestEmbeddedControlEventArgs(subItem, placement))
+            editor = OnRequestEmbeddedControl(New BetterListViewRequestEmbeddedControlEventArgs(subItem))
             If editor Is Nothing Then Exit Sub
         Else
             editor = New BetterListViewTextBoxEmbeddedControl With {.BorderStyle = BorderStyle.FixedSingle}

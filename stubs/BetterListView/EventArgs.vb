@@ -15,23 +15,16 @@ Public Class BetterListViewColumnWidthChangedEventArgs
         Me.ColumnHeader = columnHeader
     End Sub
     Public ReadOnly Property ColumnHeader As BetterListViewColumnHeader
-    Public ReadOnly Property NewWidth As Integer
-        Get
-            Return ColumnHeader.Width
-        End Get
-    End Property
 End Class
 
 Public Class BetterListViewItemSelectionChangedEventArgs
     Inherits EventArgs
-    Public Sub New(item As BetterListViewItem, itemIndex As Integer, isSelected As Boolean)
+    Public Sub New(item As BetterListViewItem, itemIndex As Integer)
         Me.Item = item
         Me.ItemIndex = itemIndex
-        Me.IsSelected = isSelected
     End Sub
     Public ReadOnly Property Item As BetterListViewItem
     Public ReadOnly Property ItemIndex As Integer
-    Public ReadOnly Property IsSelected As Boolean
 End Class
 
 ''' <summary>Data of BeforeLabelEdit; setting CancelEdit keeps the cell closed.</summary>
@@ -78,12 +71,10 @@ End Class
 
 Public Class BetterListViewRequestEmbeddedControlEventArgs
     Inherits EventArgs
-    Public Sub New(subItem As BetterListViewSubItem, placement As BetterListViewEmbeddedControlPlacement)
+    Public Sub New(subItem As BetterListViewSubItem)
         Me.SubItem = subItem
-        Me.ControlPlacement = placement
     End Sub
     Public ReadOnly Property SubItem As BetterListViewSubItem
-    Public ReadOnly Property ControlPlacement As BetterListViewEmbeddedControlPlacement
 End Class
 
 Public Class BetterListViewDrawColumnHeaderBackgroundEventArgs

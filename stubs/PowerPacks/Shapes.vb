@@ -28,17 +28,6 @@ Public MustInherit Class Shape
         End Set
     End Property
 
-    Private m_BorderWidth As Integer = 1
-    Public Property BorderWidth As Integer
-        Get
-            Return m_BorderWidth
-        End Get
-        Set(value As Integer)
-            m_BorderWidth = value
-            Invalidate()
-        End Set
-    End Property
-
     Protected Sub Invalidate()
         If Parent IsNot Nothing Then Parent.Invalidate()
     End Sub
@@ -92,7 +81,7 @@ Public Class LineShape
     End Property
 
     Friend Overrides Sub Draw(ByVal g As Graphics)
-        Using p As New Pen(BorderColor, Math.Max(1, BorderWidth))
+        Using p As New Pen(BorderColor)
             g.DrawLine(p, m_X1, m_Y1, m_X2, m_Y2)
         End Using
     End Sub
