@@ -626,14 +626,8 @@ Public Class frmUtilities
             .StartInfo.CreateNoWindow = True
             .StartInfo.UseShellExecute = False
             .StartInfo.RedirectStandardOutput = True
-            Try
-                .Start()
-                .WaitForExit()
-            Catch ex As System.ComponentModel.Win32Exception
-                ' No arp program on this system: the MAC address stays unknown and the reboot fails.
-                Console.WriteLine(ex.Message)
-                Return Success
-            End Try
+            .Start()
+            .WaitForExit()
         End With
 
         ' Passing vbCrLf to Split converts it to a single Char, which is its first character, CR.

@@ -150,8 +150,7 @@ Partial Public Class frmVisionMonitor
             PortText = ":" & PortNum.ToString("F0")
         End If
         If File.Exists(My.Settings.PreferedBrowser) Then
-            ' Where no program can be started (Linux without a desktop) nothing opens.
-            Try : Process.Start(My.Settings.PreferedBrowser, "http://" & SelectedBaseStation.URL & PortText) : Catch ex As System.ComponentModel.Win32Exception : End Try
+            Process.Start(My.Settings.PreferedBrowser, "http://" & SelectedBaseStation.URL & PortText)
             Exit Sub
         End If
 
@@ -162,10 +161,12 @@ Partial Public Class frmVisionMonitor
                             "If you have other browsers installed, you can choose which to use with Vision from the configuration menu." & vbCrLf & vbCrLf &
                             "Do you want to continue with Internet Explorer?", CType(MsgBoxStyle.OkCancel + MsgBoxStyle.Question, MsgBoxStyle), "Browser Check")
                 Case Microsoft.VisualBasic.MsgBoxResult.Ok
-                    Try : Process.Start("http://" & SelectedBaseStation.URL & PortText) : Catch ex As System.ComponentModel.Win32Exception : End Try
+                    Process.Start("http://" & SelectedBaseStation.URL & PortText)
                 Case Else
             End Select
         Else
+            ' Mono 6.8 (Debian 12) hands no URL, file or folder on to a desktop handler (xdg-open)
+            ' and throws instead; there nothing opens.
             Try : Process.Start("http://" & SelectedBaseStation.URL & PortText) : Catch ex As System.ComponentModel.Win32Exception : End Try
         End If
     End Sub

@@ -219,8 +219,8 @@ Partial Public Class frmVisionMonitor
                 strReportFilePath = ReportFolder & "\Vision Status " + Now.ToString("MM-dd-yyyy hh.mm.ss tt") & ".htm"
             End If
             System.IO.File.WriteAllText(strReportFilePath, strReportFile)
-            ' Where no program is associated with .htm (Linux without a desktop) the report stays on
-            ' disk unopened.
+            ' Under Mono 6.8, which hands no file on to a desktop handler, the report stays on disk
+            ' unopened.
             Try : Process.Start(strReportFilePath) : Catch ex As System.ComponentModel.Win32Exception : End Try
         Else
             MsgBox("Could not create the file." + vbCrLf + vbCrLf + "The Application Data folder is missing, or you do not have permission to write to it.", MsgBoxStyle.Critical, Me.Tag)
