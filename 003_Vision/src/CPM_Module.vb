@@ -31,6 +31,8 @@ Module CPM_Module
     Sub Main()
 
         frmMain = New frmChnlPowerMonitor
+        ' On its own there is no shell to hand Exit to: Exit closes the window, which ends Main.
+        AddHandler frmMain.ExitVision, Sub() frmMain.Close()
         sw.Start()
 
         Call frmMain.Form1_Load(New Object, New EventArgs)
@@ -142,7 +144,7 @@ Module CPM_Module
                                     strReply &= "<td>" & blvItem.SubItems(.bcolAntenna.Index).Text & "</td>"
                                     strReply &= "<td>" & blvItem.SubItems(.bcolPassCount.Index).Text & "</td>"
                                     strReply &= "<td>" & blvItem.SubItems(.bcolPassRate.Index).Text & "</td>"
-                                    strReply &= "<td>" & blvItem.SubItems(.bcolChannelPower.Index).Text & "</td>"
+                                    strReply &= "<td>" & If(IsNothing(blvItem.SubItems(.bcolChannelPower.Index).Tag), "", CType(blvItem.SubItems(.bcolChannelPower.Index).Tag, PowerTag).LastValue.ToString("F2")) & "</td>"
                                     strReply &= "</tr>"
                                 Next
                             End With
@@ -277,7 +279,7 @@ Module CPM_Module
                         Case "OutputFolder"
                             Dim strOutputPath As String = strValue
                             If System.IO.Directory.Exists(strOutputPath) Then
-                                frmMain.OutputPath = strOutputPath
+                                frmMain.OutputPath = strOutputPath & "\"
                             End If
                             strReply = frmMain.OutputPath
                         Case "MaxFileSize"

@@ -243,8 +243,10 @@ Partial Public Class frmChnlPowerMonitor
                     blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolChannelPower.DisplayIndex).Tag = pt
                     bttnScrollMax.Tag = Now.Ticks ' this tells the user (X button) that there is new data
                     If Trigger = SaveTrigger.AllResults OrElse (boolFailed AndAlso Trigger = SaveTrigger.FailsOnly) Then
-                        ' The file name is chosen on the first record to be saved.
-                        If Save2Filename.Length = 0 Then SetSaveFilename(True)
+                        ' The file is chosen and started with its header on the first record to be
+                        ' saved, and again when the chosen file does not exist yet (a new folder or
+                        ' New File picks a name without creating it).
+                        If Save2Filename.Length = 0 OrElse Not File.Exists(Save2Filename) Then SetSaveFilename(True)
                         Dim activityaction() As String = {"Pass", "Fail"}
                         ' Delimiters in the description are replaced so the columns stay aligned.
                         Dim strDelimitedLine As String = blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolDescription.DisplayIndex).Text.Replace(Delimiter, " ") & Delimiter

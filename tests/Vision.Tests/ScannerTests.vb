@@ -201,16 +201,94 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C10: a client on this machine asks the VisionScannerPipe and gets the form's answer.
+    ' C5/C8: a log file started after Settings > OK (which picks the file name) begins with
+    ' its header.
     <Fact>
-    Public Sub ScannerPipeAnswersACommand()
-        Dim form = Scanner(Cpc("pipe.cpc", Probe(1, "A", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None"),
-                               Probe(2, "B", "127.0.0.1:9005", "101.000000", "102.000000", "10 kHz", "None", "None")))
+    Public Sub LogStartedAfterSettingsOkBeginsWithItsHeader()
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
+            ' The settings dialog reads the column widths that the form's Load keeps.
+            Dim form As New frmChnlPowerMonitor()
+            form.Form1_Load(form, EventArgs.Empty)
+            form.OutputPath = Folder & Path.DirectorySeparatorChar
+            form.LoadConfigFile(Cpc("settings.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
+            form.Trigger = CMPSam.SaveTrigger.AllResults
+            Using ok As New Windows.Forms.Timer With {.Interval = 150}
+                AddHandler ok.Tick, Sub() Application.OpenForms.OfType(Of frmCPMSettings)().FirstOrDefault()?.bttnOk.PerformClick()
+                ok.Start()
+                CallOn(form, "bttnSettings_Click", form, EventArgs.Empty)
+            End Using
+            ScanUntil(form, 1)
+            Assert.StartsWith("Description" & vbTab & "Hostname", File.ReadAllLines(form.Save2Filename)(0))
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' File > Exit (Ctrl+X) ends the Port Scanner started on its own, as VisionScanner.exe starts it.
+    <Fact>
+    Public Sub ExitEndsTheScannerStartedOnItsOwn()
+        Dim field As FieldInfo = GetType(CPM_Module).GetField("frmMain", BindingFlags.NonPublic Or BindingFlags.Static)
+        field.SetValue(Nothing, Nothing)
+        Dim main As New Thread(AddressOf CPM_Module.Main) With {.IsBackground = True}
+        main.SetApartmentState(ApartmentState.STA)
+        main.Start()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Dim form As frmChnlPowerMonitor = Nothing
+        Do Until form IsNot Nothing AndAlso form.IsHandleCreated AndAlso form.Visible
+            Assert.True(sw.Elapsed.TotalSeconds < 30, "the scanner window did not open within 30 s")
+            Thread.Sleep(100)
+            form = CType(field.GetValue(Nothing), frmChnlPowerMonitor)
+        Loop
+        form.Invoke(Sub() form.ExitToolStripMenuItem.PerformClick())
+        Assert.True(main.Join(10000))
+    End Sub
+
+    ''' <summary>Serves the VisionScannerPipe for Form, as CPM_Module does for VisionScanner.exe /API.</summary>
+    Private Shared Function ServePipe(form As frmChnlPowerMonitor) As Thread
         Dim modul As Type = GetType(CPM_Module)
         modul.GetField("frmMain", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, form)
         CPM_Module.CPMStopListening = False
         Dim server As New Thread(Sub() modul.GetMethod("Pipe", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)) With {.IsBackground = True}
         server.Start()
+        Return server
+    End Function
+
+    ' C10: the pipe's OutputFolder puts the logs inside the given folder.
+    <Fact>
+    Public Sub ScannerPipeOutputFolderTakesTheLogs()
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
+            Dim form = Scanner(Cpc("folder.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
+            form.Trigger = CMPSam.SaveTrigger.AllResults
+            Dim logs As String = Directory.CreateDirectory(Path.Combine(Folder, "logs")).FullName
+            Dim server As Thread = ServePipe(form)
+            PipeExchange("VisionScannerPipe", "OutputFolder", logs)
+            ScanUntil(form, 1)
+            PipeExchange("VisionScannerPipe", "Close", "")
+            Assert.True(server.Join(5000))
+            Assert.Single(Directory.GetFiles(logs, "*.cpm"))
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' C10: the pipe's RunSummary gives each channel's last power.
+    <Fact>
+    Public Sub ScannerPipeRunSummaryGivesTheLastPower()
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
+            Dim form = Scanner(Cpc("summary.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
+            ScanUntil(form, 1)
+            Dim server As Thread = ServePipe(form)
+            Assert.EndsWith("<td>" & (-29.52).ToString("F2") & "</td></tr></table>", PipeExchange("VisionScannerPipe", "RunSummary", ""))
+            PipeExchange("VisionScannerPipe", "Close", "")
+            Assert.True(server.Join(5000))
+            form.Dispose()
+        End Using
+    End Sub
+
+    ' C10: a client on this machine asks the VisionScannerPipe and gets the form's answer.
+    <Fact>
+    Public Sub ScannerPipeAnswersACommand()
+        Dim form = Scanner(Cpc("pipe.cpc", Probe(1, "A", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None"),
+                               Probe(2, "B", "127.0.0.1:9005", "101.000000", "102.000000", "10 kHz", "None", "None")))
+        Dim server As Thread = ServePipe(form)
         Assert.Equal("2", PipeExchange("VisionScannerPipe", "ChannelCount", ""))
         Assert.Equal("Semicolon", PipeExchange("VisionScannerPipe", "FileDelimiter", "Semicolon"))
         Assert.Equal(";"c, form.Delimiter)
