@@ -1179,7 +1179,8 @@ Public Class frmOccupancy
     End Sub
 
     ''' <summary>
-    ''' Each line is "frequency,owner". Lines without exactly two fields, or with an unreadable
+    ''' Each line is "frequency,owner", or "frequency<Tab>owner" as Save writes it where the export
+    ''' delimiter is the number group separator. Lines without exactly two fields, or with an unreadable
     ''' frequency, are skipped. An owner goes to the first row within half a channel width; with 150
     ''' kHz, 450.03 matches a row at 450.00000. Returns Filename if any line matched, and an empty
     ''' string otherwise. The file is remembered either way so that Generate reapplies it.
@@ -1195,7 +1196,7 @@ Public Class frmOccupancy
         Dim Result As String = ""
 
         For x As Integer = 0 To OwnerList.Length - 1
-            Dim pts() As String = OwnerList(x).Split(","c)
+            Dim pts() As String = OwnerList(x).Split(If(OwnerList(x).Contains(vbTab), ControlChars.Tab, ","c))
             If pts.Length = 2 AndAlso Single.TryParse(pts(0), Globalization.NumberStyles.Any, ci, TestFreq) Then
                 For Each itm As BetterListViewItem In blvReport.Items
                     If Single.TryParse(itm.SubItems(1).Text, Globalization.NumberStyles.Any, ci, ListFreq) AndAlso

@@ -99,6 +99,34 @@ Public Class OccupancyTests
         form.Dispose()
     End Sub
 
+    ' O3/O4: the owner list saved from the report (Save Owner/Assignee List) loads back with its
+    ' owners.
+    <Fact>
+    Public Sub SavedOwnerListLoadsBackWithItsOwners()
+        Dim form = OpenReport()
+        form.GenerateOccupancyReport()
+        Dim owners As String = Path.Combine(Root, "owners.csv")
+        File.WriteAllText(owners, "701,Utility radio" & vbCrLf)
+        form.LoadOwnerList(owners)
+        Dim saved As String = Path.Combine(Root, "saved.csv")
+        Using answer As New Windows.Forms.Timer With {.Interval = 150}
+            AddHandler answer.Tick, Sub()
+                                        Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.GetType().FullName.Contains("CommonDialog"))
+                                        If dialog Is Nothing Then Return
+                                        DialogAnswers.AllControls(dialog).OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*")).Text = saved
+                                        DialogAnswers.AllControls(dialog).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                                    End Sub
+            answer.Start()
+            form.SaveFrequencyOwnersToolStripMenuItem.PerformClick()
+        End Using
+        form.Dispose()
+        Dim again = OpenReport()
+        again.GenerateOccupancyReport()
+        Assert.Equal(saved, again.LoadOwnerList(saved))
+        Assert.Equal("Utility radio", again.blvReport.Items(2).SubItems(again.blvReport.Columns.Count - 1).Text)
+        again.Dispose()
+    End Sub
+
     ' O7: a client on this machine sets the threshold through the VisionOccupancyPipe.
     <Fact>
     Public Sub OccupancyPipeAnswersACommand()
