@@ -10,7 +10,8 @@ Partial Public Class frmChnlPowerMonitor
 
 	Friend Sub DrawPvT(ByRef g As Drawing.Graphics, ChnlIndex As Integer, RefLevel As Single, dBmPerDiv As Integer, Annotation As String, HighMask As String, LowMask As String, Destination As ImageDestination)
 		g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-		g.CompositingMode = Drawing2D.CompositingMode.SourceOver	 'The tile is opaque; SourceCopy clears the rest of the target under libgdiplus (Mono).
+		g.CompositingMode = Drawing2D.CompositingMode.SourceCopy	 'Critical for drawing semi-transparent RBW filters.
+		If Type.GetType("Mono.Runtime") IsNot Nothing Then g.CompositingMode = Drawing2D.CompositingMode.SourceOver	 'Mono only: libgdiplus clears the rest of the target under SourceCopy; the tile is opaque.
 		g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
 		' Columns are the ceiling of the square root of the item count: 5 items give 3 columns, 4
