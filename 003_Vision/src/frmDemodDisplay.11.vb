@@ -207,9 +207,9 @@ Partial Public Class frmDemodDisplay
             'disconnect
             chkConnect.ImageIndex = chkConnect.ImageList.Images.IndexOfKey("OffLED")
             ' The escape flag is set and Pause runs before any Abort, so a worker that reads
-            ' boolEscape gets a chance to stop by itself.
+            ' boolEscape gets a chance to stop by itself (Pause takes seconds).
             boolEscape = True
-            Pause(100)
+            Pause(1)
             comboDisplayMode.Enabled = False
 
             ' The threads are Nothing if the box is unchecked before a connection was ever made,

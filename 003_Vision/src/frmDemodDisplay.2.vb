@@ -146,7 +146,7 @@ Partial Public Class frmDemodDisplay
                     Instrument.Firmware = Ls(3).Trim
 
                     '-- get the list of options
-                    Dim LOpts As String() = Sam.SendSCPI("SYSTem:OPTIons?", txtIPAddress.Text, 5000).Split("/")
+                    Dim LOpts As String() = Sam.SendSCPI("SYSTem:OPTIons?", txtIPAddress.Text, 5000).Trim.Split("/")
                     Dim OptionsDesc As Dictionary(Of String, String) = Sam.LoadRaptorOptions(txtIPAddress.Text)
                     For Each opt As String In LOpts
                         ' Option tokens are matched exactly as returned. Options with no

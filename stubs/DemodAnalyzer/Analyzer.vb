@@ -4,9 +4,9 @@
 '    (frequencies may carry Hz/kHz/MHz/GHz), "MODE LTE|NRAD" switches the standard, ":TRACe? 1"
 '    returns the current sweep as a definite-length block of comma-separated dBm values;
 '  - JSON events on port 24001: after the client's bind line and subscribe batch (each answered
-'    with one line) it sends, twice a second, one line per measurement event of the current
-'    standard ({"event":..,"id":..,"value":{..}}) and a SweepTime line, plus a SettingChange event
-'    for every setting changed over SCPI.
+'    with one line) it sends, one at a time over each half second, one line per measurement event
+'    of the current standard ({"event":..,"id":..,"value":{..}}) and a SweepTime line, plus a
+'    SettingChange event for every setting changed over SCPI.
 ' Start: DemodAnalyzer.exe [--address 127.0.0.1] [--mode NRAD|LTE] [--idn "maker,model,serial,fw"]
 ' The identity answers *IDN?; the viewer accepts only the maker it was written for.
 Imports System.Globalization
@@ -279,18 +279,21 @@ Module Analyzer
                     Clients.Add(queue)
                 End SyncLock
                 Do
-                    Dim lines As New StringBuilder
+                    Dim lines As New List(Of String)
                     SyncLock Clients
                         While queue.Count > 0
-                            lines.Append(queue.Dequeue())
+                            lines.Add(queue.Dequeue())
                         End While
                     End SyncLock
                     For Each ev As KeyValuePair(Of String, Object) In Measurements()
-                        lines.Append("{""event"":""" & ev.Key & """,""id"":""" & ev.Key & """,""value"":" & JsonSerializer.Serialize(ev.Value) & "}" & vbLf)
+                        lines.Add("{""event"":""" & ev.Key & """,""id"":""" & ev.Key & """,""value"":" & JsonSerializer.Serialize(ev.Value) & "}" & vbLf)
                     Next
-                    lines.Append("{""SweepTime"":""" & (0.2 + Rnd.NextDouble() * 0.05).ToString("F3", inv) & """,""event"":""SweepTime""}" & vbLf)
-                    Send(stream, lines.ToString())
-                    Thread.Sleep(500)
+                    lines.Add("{""SweepTime"":""" & (0.2 + Rnd.NextDouble() * 0.05).ToString("F3", inv) & """,""event"":""SweepTime""}" & vbLf)
+                    ' One measurement at a time over the half second, as the analyzer sends them.
+                    For Each line As String In lines
+                        Send(stream, line)
+                        Thread.Sleep(500 \ lines.Count)
+                    Next
                 Loop
             End Using
         Catch ex As IOException

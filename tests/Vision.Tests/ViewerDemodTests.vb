@@ -85,3 +85,99 @@ Public Class ViewerDemodTests
         End Using
     End Sub
 End Class
+
+''' <summary>
+''' Demod Viewer D1: the viewer, with the shell's progress bar as the shell's Load hands it on,
+''' connected to the analyzer stand-in (bin/DemodAnalyzer.exe) on a loopback address of its own.
+''' </summary>
+Public Class DemodConnection
+    Implements IDisposable
+
+    Friend Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+    Private ReadOnly Address As String = "127.0." & New Random().Next(1, 250).ToString & ".3"
+    Private ReadOnly Analyzer As Process
+    Friend ReadOnly Viewer As New frmDemodDisplay
+
+    Public Sub New()
+        ' The viewer accepts only the maker that Vision's own simulated monitors answer with.
+        Dim maker As String = CStr(GetType(clsSimulator).GetMethod("ProcessSCPICmd", Flags).Invoke(New clsSimulator, {New String() {"*idn?"}})).Split(","c)(0)
+        Dim exe As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(DemodConnection).Assembly.Location), "..", "..", "..", "..", "..", "bin", "DemodAnalyzer.exe"))
+        Analyzer = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" --address {1} --idn ""{2},MS2090A,000001,1.0""", exe, Address, maker)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Analyzer.BeginOutputReadLine()
+        Analyzer.BeginErrorReadLine()
+        Try
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Do
+                Try
+                    Using c As New TcpClient(Address, 9001)
+                    End Using
+                    Exit Do
+                Catch ex As SocketException When sw.ElapsedMilliseconds < 20000
+                    Thread.Sleep(200)
+                End Try
+            Loop
+            Dim shell As frmWrapper = Global.Vision.My.MyProject.Forms.frmWrapper
+            shell.mainProgressBar = shell.pbarWrapperProgress
+            GetType(frmDemodDisplay).GetMethod("frmDemodDisplay_Load", Flags).Invoke(Viewer, {Viewer, EventArgs.Empty})
+            Viewer.txtIPAddress.Text = Address
+            Viewer.chkConnect.Checked = True
+        Catch
+            Dispose()
+            Throw
+        End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Viewer.chkConnect.Checked = False
+        Viewer.Dispose()
+        Analyzer.Kill()
+    End Sub
+
+    Friend Function Field(name As String) As Object
+        Return GetType(frmDemodDisplay).GetField(name, Flags).GetValue(Viewer)
+    End Function
+End Class
+
+Public Class ViewerDemodConnectTests
+    Implements IClassFixture(Of DemodConnection)
+
+    Private ReadOnly Connection As DemodConnection
+
+    Public Sub New(connection As DemodConnection)
+        Me.Connection = connection
+    End Sub
+
+    <Fact>
+    Public Sub EveryOptionIsListed()
+        ' The last option of SYSTem:OPTIons? comes with the reply's line end.
+        Assert.Equal({"0199", "0883", "0888", "0891"}, CType(Connection.Field("Instrument"), clsIInstument).Options.Select(Function(o) o.Substring(0, 4)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SweepTimeOfTheAnalyzerIsShown()
+        Dim trace As clsTraceDisplay = CType(Connection.Field("TraceDisplay"), clsTraceDisplay)
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        Do Until trace.SweepTime <> Sam.sngMissingValue OrElse sw.ElapsedMilliseconds > 10000
+            Thread.Sleep(100)
+        Loop
+        Assert.InRange(trace.SweepTime, 0.2F, 0.25F)
+    End Sub
+End Class
+
+Public Class ViewerDemodDisconnectTests
+    Implements IClassFixture(Of DemodConnection)
+
+    Private ReadOnly Connection As DemodConnection
+
+    Public Sub New(connection As DemodConnection)
+        Me.Connection = connection
+    End Sub
+
+    <Fact>
+    Public Sub DisconnectStopsTheWorkersInAboutASecond()
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        Connection.Viewer.chkConnect.Checked = False
+        Assert.InRange(sw.ElapsedMilliseconds, 0L, 3000L)
+        Assert.True(CType(Connection.Field("thrdSweepTrace"), Thread).Join(2000))
+    End Sub
+End Class
