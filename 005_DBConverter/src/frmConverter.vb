@@ -39,11 +39,11 @@ Public Class frmConverter
 
         If File.Exists(txtDatabasePath.Text & "\" & OldDb) Then ProcessFolders = {txtDatabasePath.Text}
 
-        ' Every direct subfolder is added without checking for the old configuration database.
-        ' UpdatesubdirectoryCount counts only folders that have one.
+        ' Only the direct subfolders that hold the old configuration database are added, the
+        ' folders UpdatesubdirectoryCount counts.
         If chkConvertSubfolders.Checked Then
             Dim SizeBefore As Integer = ProcessFolders.Count
-            Dim Folders As String() = Directory.GetDirectories(txtDatabasePath.Text)
+            Dim Folders As String() = Directory.GetDirectories(txtDatabasePath.Text).Where(Function(f) File.Exists(f & "\" & OldDb)).ToArray
 
             ' This grows the array to hold the subfolders after the root entry. With the root
             ' present (1 entry) and 3 subfolders, the upper bound is 3, giving 4 slots. Without

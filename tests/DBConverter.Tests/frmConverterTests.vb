@@ -81,6 +81,30 @@ Public Class frmConverterTests
     End Sub
 
     <Fact>
+    Public Sub ConvertWithSubfoldersConvertsOnlyTheCountedFolders()
+        FakeMdb(Path.Combine(Root, "StationA"), "BaseStationMonitor.mdb")
+        FakeMdb(Path.Combine(Root, "StationB"), "Traces1.mdb")
+
+        Using form As New DBConverter.frmConverter(), answer As New Timer With {.Interval = 200}
+            ' Without Jet the row copy fails into a message box; its own message loop runs this
+            ' timer, which closes it.
+            AddHandler answer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                            f.Close()
+                                        Next
+                                    End Sub
+            answer.Start()
+            form.Show()
+            Find(Of CheckBox)(form, "chkConvertSubfolders").Checked = True
+            Find(Of TextBox)(form, "txtDatabasePath").Text = Root
+            Find(Of Button)(form, "bttnConvert").PerformClick()
+        End Using
+
+        Assert.True(File.Exists(Path.Combine(Root, "StationA", "BaseStationMonitor.db")))
+        Assert.False(File.Exists(Path.Combine(Root, "StationB", "BaseStationMonitor.db")))
+    End Sub
+
+    <Fact>
     Public Sub FolderWithoutBaseStationMonitorMdbDisablesConvert()
         FakeMdb(Root, "Traces1.mdb")
 
