@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Net.Sockets;
 
 namespace HfComm
 {
@@ -11,10 +12,6 @@ namespace HfComm
     {
         private readonly Dictionary<string, HfTcpEngine> _engines = new Dictionary<string, HfTcpEngine>();
         private readonly object _lock = new object();
-
-        public HfConnectionManager()
-        {
-        }
 
         /// <summary>
         /// Returns the connected engine for this address; a failed connection is thrown to the caller.
@@ -45,7 +42,10 @@ namespace HfComm
         {
             try
             {
-                return engine.IsConnected();
+                // Connected tells only of the last operation: a link the instrument has closed
+                // polls readable with nothing to read.
+                var socket = engine._tcpClient.Client;
+                return engine.IsConnected() && !(socket.Poll(0, SelectMode.SelectRead) && socket.Available == 0);
             }
             catch (Exception)
             {

@@ -207,6 +207,8 @@ namespace HfComm
                 if (request.ResponseExpected)
                 {
                     amountRead = this._stream.Read(bytes, 0, bytes.Length);
+                    // A read of 0 bytes is the instrument closing the link, not an empty reply.
+                    if (amountRead <= 0) throw new System.IO.IOException("Connection closed by the instrument.");
                     response += ASCIIEncoding.ASCII.GetString(bytes, 0, amountRead);
                     
                     // check to see if this looks like a block length / check sum block response.

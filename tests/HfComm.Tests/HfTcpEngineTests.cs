@@ -154,6 +154,24 @@ namespace HfComm.Tests
         }
 
         [Fact]
+        public void LinkDroppedByTheInstrumentIsReplacedOnTheNextCall()
+        {
+            using (var server = new TestServer())
+            {
+                // The first link answers once and is closed by the instrument; the second answers.
+                server.Serve((line, s) => { TestServer.Send(s, "SIM,1\n"); s.Close(); })
+                      .ContinueWith(t => server.Serve((line, s) => TestServer.Send(s, "SIM,2\n")));
+                var manager = new HfConnectionManager();
+
+                Assert.Equal("SIM,1\n", manager.GetConnection(server.Address).DequeueResponse("*IDN?", 5000));
+                Thread.Sleep(200);
+                var engine = manager.GetConnection(server.Address);
+                Assert.Equal("SIM,2\n", engine.DequeueResponse("*IDN?", 5000));
+                engine._tcpClient.Close();
+            }
+        }
+
+        [Fact]
         public void NothingListeningThrows()
         {
             int port;
