@@ -34,6 +34,8 @@ Public Class UserControl1Tests
             Assert.Equal(2500000000L, ctl.Value)
             Assert.Equal(2500000000L, reported)
             Assert.Equal("2.5 GHz", ctl.Text)
+            ' The flat, borderless unit button shows a picture, not the 1x1 blank.
+            Assert.True(DirectCast(ctl.Controls.Find("bttnFreqUnits", True)(0), Button).Image.Width > 1)
         End Using
     End Sub
 
