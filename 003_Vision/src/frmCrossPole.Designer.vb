@@ -242,7 +242,7 @@ Partial Class frmCrossPole
         '
         'lblPowerRatio
         '
-        Me.lblPowerRatio.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblPowerRatio.BackColor = System.Drawing.Color.Black
         Me.lblPowerRatio.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblPowerRatio.ForeColor = System.Drawing.Color.White
         Me.lblPowerRatio.Location = New System.Drawing.Point(195, 53)
@@ -294,7 +294,7 @@ Partial Class frmCrossPole
         '
         'lblChannelPower2
         '
-        Me.lblChannelPower2.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblChannelPower2.BackColor = System.Drawing.Color.Black
         Me.lblChannelPower2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblChannelPower2.ForeColor = System.Drawing.Color.White
         Me.lblChannelPower2.Location = New System.Drawing.Point(195, 31)
@@ -306,7 +306,7 @@ Partial Class frmCrossPole
         '
         'lblMarkerPower1
         '
-        Me.lblMarkerPower1.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblMarkerPower1.BackColor = System.Drawing.Color.Black
         Me.lblMarkerPower1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblMarkerPower1.ForeColor = System.Drawing.Color.White
         Me.lblMarkerPower1.Location = New System.Drawing.Point(207, 80)
@@ -336,7 +336,7 @@ Partial Class frmCrossPole
         '
         'lblChannelPower1
         '
-        Me.lblChannelPower1.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblChannelPower1.BackColor = System.Drawing.Color.Black
         Me.lblChannelPower1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblChannelPower1.ForeColor = System.Drawing.Color.White
         Me.lblChannelPower1.Location = New System.Drawing.Point(195, 9)
@@ -361,7 +361,7 @@ Partial Class frmCrossPole
         '
         'lblMarkerPower2
         '
-        Me.lblMarkerPower2.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblMarkerPower2.BackColor = System.Drawing.Color.Black
         Me.lblMarkerPower2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblMarkerPower2.ForeColor = System.Drawing.Color.White
         Me.lblMarkerPower2.Location = New System.Drawing.Point(207, 102)
@@ -428,7 +428,7 @@ Partial Class frmCrossPole
         '
         'lblMarkerPower3
         '
-        Me.lblMarkerPower3.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblMarkerPower3.BackColor = System.Drawing.Color.Black
         Me.lblMarkerPower3.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblMarkerPower3.ForeColor = System.Drawing.Color.White
         Me.lblMarkerPower3.Location = New System.Drawing.Point(207, 124)
@@ -460,7 +460,7 @@ Partial Class frmCrossPole
         '
         'lblMarkerPower4
         '
-        Me.lblMarkerPower4.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.lblMarkerPower4.BackColor = System.Drawing.Color.Black
         Me.lblMarkerPower4.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblMarkerPower4.ForeColor = System.Drawing.Color.White
         Me.lblMarkerPower4.Location = New System.Drawing.Point(207, 146)

@@ -156,8 +156,8 @@ Partial Public Class frmSimulator
         GpsTextBox.Text = GpsTextBox.Text.Replace("  ", " ")
         Dim GpsList As String() = GpsTextBox.Text.Split(";"c)
         Dim MonitorIndex As Integer = 0
-        ' AndAlso skips reading the Tag when the text is not a two-part coordinate.
-        If GpsList.Length = 2 AndAlso Integer.TryParse(GpsTextBox.Tag, MonitorIndex) Then
+        ' The Tag is read first, so a text that is not yet a two-part coordinate resets this box's monitor alone.
+        If Integer.TryParse(GpsTextBox.Tag, MonitorIndex) AndAlso GpsList.Length = 2 Then
             SetSimGPS(MonitorIndex, GpsTextBox.Text)
         Else
             SetSimGPS(MonitorIndex, "0; 0")

@@ -377,6 +377,18 @@ Partial Public Class frmWrapper
             ActiveView = NewMode
             chkDockChild.Enabled = True
         End If
+        ' Mono merges a tool's menu only when the tool is first shown, undoes no merge when another is
+        ' shown, and lets the shortcuts of every tool's menu act (Windows: the active tool's alone):
+        ' the shown tool's menu alone is merged and switched on.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            For Each Tool As Form In MdiChildren
+                For Each Strip As MenuStrip In Tool.Controls.OfType(Of MenuStrip)()
+                    ToolStripManager.RevertMerge(MenuStrip1, Strip)
+                    For Each Item As ToolStripMenuItem In Strip.Items.OfType(Of ToolStripMenuItem)() : Item.DropDown.Enabled = Tool Is mdiForm : Next
+                Next
+            Next
+            If mdiForm IsNot Nothing AndAlso mdiForm.MainMenuStrip IsNot Nothing Then ToolStripManager.Merge(mdiForm.MainMenuStrip, MenuStrip1)
+        End If
     End Sub
 #End Region
 End Class

@@ -18,17 +18,61 @@ Public Class ShellTests
         End Using
     End Sub
 
-    ' The shell's tool windows are its fields, not yet MDI children (Load makes them so): each is
-    ' disposed here, the Trace Monitor's timer stopped first, so no form or timer outlives a test.
-    Private Shared Sub CloseShell(shell As Vision.frmWrapper)
+    ' The shell's tool windows are its fields, not yet MDI children (Load makes them so).
+    Private Shared Function Tools(shell As Vision.frmWrapper) As Form()
         Dim fields = GetType(Vision.frmWrapper).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(f) GetType(Form).IsAssignableFrom(f.FieldType))
-        For Each tool In fields.Select(Function(f) CType(f.GetValue(shell), Form)).Where(Function(t) t IsNot Nothing)
+        Return fields.Select(Function(f) CType(f.GetValue(shell), Form)).Where(Function(t) t IsNot Nothing).ToArray()
+    End Function
+
+    ' Each tool is disposed here, the Trace Monitor's timer stopped first, so no form or timer outlives a test.
+    Private Shared Sub CloseShell(shell As Vision.frmWrapper)
+        For Each tool In Tools(shell)
             If TypeOf tool Is Vision.frmVisionMonitor Then CType(tool, Vision.frmVisionMonitor).TimerMonitor.Stop()
         Next
-        For Each tool In fields.Select(Function(f) CType(f.GetValue(shell), Form)).Where(Function(t) t IsNot Nothing)
+        For Each tool In Tools(shell)
             tool.Dispose()
         Next
         shell.Dispose()
+    End Sub
+
+    ' The shell shows a tool's menus only while that tool is shown, and a menu shortcut reaches the
+    ' shown tool alone: Ctrl+O in the Script Runner's editor opens its Open dialog (under Mono it
+    ' reached the unopened Occupancy window's folder dialog first).
+    <Fact>
+    Public Sub EachToolHasOnlyItsOwnMenusAndShortcuts()
+        Dim shell As New Vision.frmWrapper()
+        Dim opened As String = Nothing
+        Try
+            ' As the shell's Load does: the tools are its MDI children, each named by its Tag. The
+            ' tool buttons' handlers are called as a click on the shown shell would.
+            For Each tool In Tools(shell).Where(Function(t) TypeOf t IsNot Vision.frmSimulator)
+                tool.MdiParent = shell
+                If tool.Tag Is Nothing Then tool.Tag = tool.Name
+            Next
+            shell.mainProgressBar = shell.pbarWrapperProgress
+            Dim menus = Function() shell.MenuStrip1.Items.Cast(Of ToolStripItem)().Where(Function(i) i.Available).Select(Function(i) i.Text).ToArray()
+            CallOn(shell, "bttnScriptRunner_Click", shell.bttnScriptRunner, EventArgs.Empty)
+            Assert.Equal({"File", "Edit", "Run", "Help"}, menus())
+
+            ' The dialog that opens is noted and closed.
+            Dim editor = Tools(shell).OfType(Of Vision.frmScriptRunner)().Single().txtEditor
+            Using answer As New Timer With {.Interval = 100, .Enabled = True}
+                AddHandler answer.Tick, Sub()
+                                            For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                                opened = dialog.Text
+                                                dialog.Close()
+                                            Next
+                                        End Sub
+                Dim keyDown = Message.Create(editor.Handle, &H100, New IntPtr(Keys.O), IntPtr.Zero)
+                CallOn(editor, "ProcessCmdKey", keyDown, Keys.Control Or Keys.O)
+            End Using
+            Assert.Equal("Open", opened)
+
+            CallOn(shell, "bttnDBUtilities_Click", shell.bttnDBUtilities, EventArgs.Empty)
+            Assert.Equal({"File", "Map", "Help"}, menus())
+        Finally
+            CloseShell(shell)
+        End Try
     End Sub
 
     <Fact>

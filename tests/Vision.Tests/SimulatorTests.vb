@@ -1,5 +1,6 @@
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Reflection
 Imports System.Text
 Imports Vision
 Imports Xunit
@@ -108,6 +109,22 @@ Public Class SimulatorTests
             For Each v In trace
                 Assert.InRange(Double.Parse(v, Globalization.CultureInfo.InvariantCulture), -200.0, 20.0)
             Next
+        End Using
+    End Sub
+
+    ' A GPS box's text moves the monitor its Tag names, also while it is not yet "lat; lon" (each
+    ' keystroke): typing in the 9002 box left 9001 at 0, 0.
+    <Fact>
+    Public Sub TypingInAGpsBoxMovesOnlyItsOwnMonitor()
+        Using window As New frmSimulator
+            ' Two slots filled as StartASim fills them (without listening).
+            Dim sims = CType(GetType(frmSimulator).GetField("Sims", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(window), clsSimulator())
+            sims(0) = New clsSimulator
+            sims(1) = New clsSimulator
+            window.txt9002GPS.Text = "40.5"
+            Assert.Equal({38.641174F, 0F}, {sims(0).CenterLatitude, sims(1).CenterLatitude})
+            window.txt9002GPS.Text = "40.5; -75.25"
+            Assert.Equal({38.641174F, 40.5F, -75.25F}, {sims(0).CenterLatitude, sims(1).CenterLatitude, sims(1).CenterLongitude})
         End Using
     End Sub
 
