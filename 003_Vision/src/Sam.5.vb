@@ -522,8 +522,16 @@ Partial Module Sam
         Else
             ' Without the preferred browser, the file opens with whatever program Windows
             ' associates with it.
-            Process.Start(Filename)
+            OpenWithDesktop(Filename)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Open a file, folder or page with the program the desktop associates with it. Mono 6.8 hands
+    ''' none on to a desktop handler itself (its shell execute throws), so under Mono xdg-open gets it.
+    ''' </summary>
+    Public Sub OpenWithDesktop(Target As String)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", """" & Target.Replace("\", "/") & """") Else Process.Start(Target)
     End Sub
 
     Public Function GetVisionLimitLIneFile(Optional InitFolder As String = "") As String

@@ -38,7 +38,7 @@ Public Class frmCPMViewLog
                 ' The external program gets a temp copy, not the live log. Overwriting fails if an
                 ' earlier copy is still open, which the catch reports.
                 File.Copy(OpenFilename, TempFilename, True)
-                Process.Start(TempFilename)
+                OpenWithDesktop(TempFilename)
 
             Catch ex As Exception
                 MsgBox("There was an error copying or opening the save file." & vbNewLine &

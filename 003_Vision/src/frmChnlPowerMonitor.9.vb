@@ -67,8 +67,7 @@ Partial Public Class frmChnlPowerMonitor
     lblViewLog.BorderStyle = Border3DStyle.Flat
   End Sub
   Private Sub lblLogFolder_Click(sender As System.Object, e As System.EventArgs) Handles lblLogFolder.Click
-    ' Under Mono 6.8, which hands no folder on to a desktop handler (mono/mono#19836), the folder name is shown instead.
-    Try : Process.Start(OutputPath) : Catch ex As System.ComponentModel.Win32Exception : MsgBox(OutputPath, MsgBoxStyle.Information) : End Try
+    OpenWithDesktop(OutputPath)
   End Sub
 
   Private Sub lblLogFolder_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblLogFolder.MouseDown

@@ -400,9 +400,8 @@ Public Class frmDBBrowser
 
     Private Sub BrowseHereToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BrowseHereToolStripMenuItem.Click
         If lvDBBrowser.SelectedItems.Count > 0 Then
-            ' The shell opens the folder of the first selected row only; under Mono 6.8, which
-            ' hands no folder on to a desktop handler, nothing opens.
-            Try : System.Diagnostics.Process.Start(IO.Path.GetDirectoryName(lvDBBrowser.SelectedItems(0).SubItems(0).Text)) : Catch ex As System.ComponentModel.Win32Exception : End Try
+            ' The shell opens the folder of the first selected row only.
+            OpenWithDesktop(IO.Path.GetDirectoryName(lvDBBrowser.SelectedItems(0).SubItems(0).Text))
         End If
     End Sub
 End Class

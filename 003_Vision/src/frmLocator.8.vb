@@ -618,9 +618,8 @@ Partial Public Class frmLocator
         Filename = System.IO.Path.GetFileNameWithoutExtension(Filename)
         System.IO.File.WriteAllText(FilePath & "\" & Filename & ".htm", Msg)
 
-        ' Opens the report with whatever program Windows has for .htm files; under Mono 6.8,
-        ' which hands no file on to a desktop handler, the report stays on disk unopened.
-        Try : Process.Start(FilePath & "\" & Filename & ".htm") : Catch ex As System.ComponentModel.Win32Exception : End Try
+        ' Opens the report with whatever program Windows has for .htm files.
+        OpenWithDesktop(FilePath & "\" & Filename & ".htm")
 
         imgSize = Nothing
         imgLocation = Nothing

@@ -927,8 +927,7 @@ Public Class frmOccupancy
         dlgSaveFile.OverwritePrompt = True
         If dlgSaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then
             CreateHTMLReport(dlgSaveFile.FileName)
-            ' Under Mono 6.8, which hands no file on to a desktop handler (mono/mono#19836), the saved report's name is shown instead.
-            If File.Exists(dlgSaveFile.FileName) Then Try : Process.Start(dlgSaveFile.FileName) : Catch ex As System.ComponentModel.Win32Exception : MsgBox(dlgSaveFile.FileName, MsgBoxStyle.Information) : End Try
+            If File.Exists(dlgSaveFile.FileName) Then OpenWithDesktop(dlgSaveFile.FileName)
         End If
     End Sub
 

@@ -480,9 +480,8 @@ Public Class frmScriptRunner
 
                     ElseIf Cmd.StartsWith("REPORT.SHOW") Then    ' show the report if it was closed
                         If ReportStopped Then
-                            ' Opens the file with whatever handler is registered for .htm files; under Mono 6.8,
-                            ' which hands no file on to a desktop handler (mono/mono#19836), the report stays on disk unopened.
-                            Try : Process.Start(ReportFile) : Catch ex As System.ComponentModel.Win32Exception : End Try
+                            ' Opens the file with whatever handler is registered for .htm files.
+                            OpenWithDesktop(ReportFile)
                         End If
 
                     Else

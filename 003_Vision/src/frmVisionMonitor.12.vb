@@ -165,9 +165,7 @@ Partial Public Class frmVisionMonitor
                 Case Else
             End Select
         Else
-            ' Mono 6.8 (Debian 12) hands no URL, file or folder on to a desktop handler (xdg-open)
-            ' and throws instead; there nothing opens.
-            Try : Process.Start("http://" & SelectedBaseStation.URL & PortText) : Catch ex As System.ComponentModel.Win32Exception : End Try
+            OpenWithDesktop("http://" & SelectedBaseStation.URL & PortText)
         End If
     End Sub
 

@@ -219,9 +219,7 @@ Partial Public Class frmVisionMonitor
                 strReportFilePath = ReportFolder & "\Vision Status " + Now.ToString("MM-dd-yyyy hh.mm.ss tt") & ".htm"
             End If
             System.IO.File.WriteAllText(strReportFilePath, strReportFile)
-            ' Under Mono 6.8, which hands no file on to a desktop handler, the report stays on disk
-            ' unopened.
-            Try : Process.Start(strReportFilePath) : Catch ex As System.ComponentModel.Win32Exception : End Try
+            OpenWithDesktop(strReportFilePath)
         Else
             MsgBox("Could not create the file." + vbCrLf + vbCrLf + "The Application Data folder is missing, or you do not have permission to write to it.", MsgBoxStyle.Critical, Me.Tag)
         End If
@@ -472,7 +470,7 @@ Partial Public Class frmVisionMonitor
         ' registered for .htm files.
         Dim sFilename As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Monitor Health - " & Now.ToString("MM-dd-yyyy hh.mm.ss tt") & ".htm"
         System.IO.File.WriteAllText(sFilename, sReport)
-        Try : Process.Start(sFilename) : Catch ex As System.ComponentModel.Win32Exception : End Try
+        OpenWithDesktop(sFilename)
     End Sub
 
 
@@ -484,7 +482,7 @@ Partial Public Class frmVisionMonitor
     '
     Private Sub BrowseReportArchiveToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles BrowseReportArchiveToolStripMenuItem1.Click
         If System.IO.Directory.Exists(ReportFolder) = True Then
-            Try : System.Diagnostics.Process.Start(ReportFolder) : Catch ex As System.ComponentModel.Win32Exception : End Try
+            OpenWithDesktop(ReportFolder)
         Else
             MsgBox("Report archive folder is not valid." + vbCrLf + "Nothing to show.", MsgBoxStyle.Critical, Me.Tag)
         End If
