@@ -243,8 +243,9 @@ Partial Public Class frmWrapper
 
     Private Sub bttnAcquisition_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnAcquisition.Click
         Dim AcqApps() As Object = Process.GetProcessesByName("TraceAcquire")
-        ' Under Mono the program runs as a mono process: its command line names TraceAcquire.exe.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then AcqApps = Process.GetProcesses().Where(Function(p) IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("TraceAcquire.exe")).ToArray()
+        ' Under Mono the program runs as a mono process whose command line names TraceAcquire.exe
+        ' (a shell that started it, such as xvfb-run, names it too and is not counted).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then AcqApps = Process.GetProcesses().Where(Function(p) IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso IO.Path.GetFileName(IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0))(0)).StartsWith("mono") AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("TraceAcquire.exe")).ToArray()
         ' Exactly one running instance is asked to show itself. With more than one running,
         ' nothing happens.
         If AcqApps.Length = 1 Then

@@ -33,8 +33,9 @@ Module ReportManager
     ''' example, 524288 bytes gives "512.00 KB" and 1610612736 bytes gives "1.500 GB".
     ''' </summary>
     Private Function GetAvailableDiskSpace() As String
-        ' Reports the drive that holds MyDocs, which the reports also show as the database path.
-        Dim myDriveInfo As New DriveInfo(MyDocs)
+        ' Reports the drive that holds MyDocs, which the reports also show as the database path
+        ' (its root: Mono takes only a mount point as a drive name).
+        Dim myDriveInfo As New DriveInfo(Path.GetPathRoot(MyDocs))
         If myDriveInfo.AvailableFreeSpace <= 1073741824 Then
             If myDriveInfo.AvailableFreeSpace <= 1048576 Then
                 Return (myDriveInfo.AvailableFreeSpace / 1024).ToString("F2") & " KB"

@@ -173,7 +173,7 @@ Partial Public Class frmVisionMonitor
                               MsgBoxStyle.YesNo + MsgBoxStyle.Critical, Application.ProductName) = MsgBoxResult.Yes Then
 
                         If File.Exists(CompactLogFile) Then
-                            Process.Start(CompactLogFile)
+                            If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", """" & CompactLogFile.Replace("\", "/") & """") Else Process.Start(CompactLogFile)
                         End If
                     End If
                 End If
@@ -373,7 +373,7 @@ Partial Public Class frmVisionMonitor
             Dim Msg As String = "Not all database files were successfully copied." & vbCrLf & "Do you want to view the log file?"
             If Auto = False AndAlso MsgBox(Msg, MsgBoxStyle.YesNo + MsgBoxStyle.Critical) = MsgBoxResult.Yes Then
                 If File.Exists(ArchiveLogFile) Then
-                    Process.Start(ArchiveLogFile)
+                    If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", """" & ArchiveLogFile.Replace("\", "/") & """") Else Process.Start(ArchiveLogFile)
                 End If
             End If
         End If

@@ -280,8 +280,8 @@ Partial Public Class frmVisionMonitor
             File.WriteAllText(StatusReport, ReportManager.GenerateStatusReport)
             If Preview Then
                 ' Process.Start on a file path opens the report in the program associated with its
-                ' extension.
-                System.Diagnostics.Process.Start(StatusReport)
+                ' extension (under Mono, whose shell open throws, xdg-open does that).
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", """" & StatusReport.Replace("\", "/") & """") Else System.Diagnostics.Process.Start(StatusReport)
             End If
         Else
             statusReportErrorDialog.Show()
