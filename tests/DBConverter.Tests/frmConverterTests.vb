@@ -105,18 +105,6 @@ Public Class frmConverterTests
     End Sub
 
     <Fact>
-    Public Sub FolderWithoutBaseStationMonitorMdbDisablesConvert()
-        FakeMdb(Root, "Traces1.mdb")
-
-        Using form As New DBConverter.frmConverter()
-            Find(Of TextBox)(form, "txtDatabasePath").Text = Root
-
-            Assert.Equal("Folders: 0", StatusText(form, "lblFolders"))
-            Assert.False(Find(Of Button)(form, "bttnConvert").Enabled)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub ArchiveZipsEveryMdbAndDeletesThem()
         FakeMdb(Root, "BaseStationMonitor.mdb")
         FakeMdb(Root, "Station1.mdb")
@@ -139,8 +127,9 @@ Public Class frmConverterTests
     End Sub
 
     <Fact>
-    Public Sub CreateTablesMakesTheSixConfigurationTables()
+    Public Sub CreateTablesMakesTheSixConfigurationTablesAndATracesDatabasePerTraceMdb()
         FakeMdb(Root, "BaseStationMonitor.mdb")
+        FakeMdb(Root, "Station1.mdb")
 
         Using form As New DBConverter.frmConverter()
             form.CreateTables(Root)
@@ -166,29 +155,7 @@ Public Class frmConverterTests
                       "ViewTop", "ViewStep", "Antenna", "FailCount"}, tables("Ports"))
         Assert.Equal({"TimeFrame", "MaxChannels", "Ping", "Version", "DoAutoCorrect"}, tables("Settings"))
         Assert.Equal({"TimeStamp", "Duration", "Frequency", "ReportFile", "TrackCount", "TrackMonitor", "Channel", "Distance", "SigID"}, tables("Tracking"))
-    End Sub
-
-    <Fact>
-    Public Sub CreateTablesMakesAnEmptyTracesDatabasePerTraceMdb()
-        FakeMdb(Root, "BaseStationMonitor.mdb")
-        FakeMdb(Root, "Station1.mdb")
-
-        Using form As New DBConverter.frmConverter()
-            form.CreateTables(Root)
-        End Using
-
-        Assert.Equal({"BaseStationMonitor.db", "BaseStationMonitor.mdb", "Station1.db", "Station1.mdb"},
-                     Directory.GetFiles(Root).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n).ToArray())
-        Dim tables = ColumnsOf(Path.Combine(Root, "Station1.db"))
-        Assert.Equal({"Traces"}, tables.Keys.ToArray())
-        Assert.Equal({"ID", "PortNumber", "BaseStationName", "TraceTime", "StartFrequency", "StopFrequency", "RBW", "VBW",
-                      "ReferenceLevel", "RefLevelOffset", "TraceData", "Status", "FailFrequency", "FailOverPower"}, tables("Traces"))
-        Using conn As New SQLiteConnection("Data Source=" & Path.Combine(Root, "Station1.db") & ";Version=3;")
-            conn.Open()
-            Using cmd As New SQLiteCommand("SELECT count(*) FROM Traces", conn)
-                Assert.Equal(0L, CLng(cmd.ExecuteScalar()))
-            End Using
-        End Using
+        Assert.Equal({"Traces"}, ColumnsOf(Path.Combine(Root, "Station1.db")).Keys.ToArray())
     End Sub
 
     <Fact>

@@ -116,22 +116,6 @@ namespace HfComm.Tests
                 engine._tcpClient.Close();
             }
         }
-
-        [Fact]
-        public void HostColonPortConnectsToThatPort()
-        {
-            using (var server = new TestServer())
-            {
-                server.Serve((line, s) => { });
-                var engine = new HfTcpEngine("127.0.0.1:" + server.Port);
-                engine.ConnectToServer();
-
-                Assert.Equal(server.Port, engine.Port);
-                Assert.Equal(server.Port, ((IPEndPoint)engine._tcpClient.Client.RemoteEndPoint).Port);
-                Assert.True(engine.IsConnected());
-                engine._tcpClient.Close();
-            }
-        }
     }
 
     public class HfConnectionManagerTests

@@ -416,12 +416,18 @@ Public Class TraceMonitorJobTests
         Ui.Run(Sub() Ui.Monitor.ClearListToolStripMenuItem.PerformClick())
     End Sub
 
-    ' J13: the map gets one marker per station; the fail-time filter keeps the stations that failed.
+    ' J13: the map shows one marker per station; the fail-time filter keeps the stations that failed.
     <Fact>
     Public Sub MapMarkersAndFailTimeFilter()
+        ' The markers take the colour of an on-line station's row; the shown map is read for it.
         Dim markers = Ui.Run(Function()
                                  CallOn(Ui.Monitor, "LoadMonitorMap", True)
-                                 Return CType(GetOn(Ui.Monitor.MapFileViewer, "Xmitters"), IList).Count
+                                 Dim map = Ui.Monitor.MapFileViewer
+                                 Using shot As New Bitmap(map.Width, map.Height)
+                                     map.DrawToBitmap(shot, New Rectangle(Point.Empty, map.Size))
+                                     Dim columns = Enumerable.Range(0, shot.Width).Where(Function(x) Enumerable.Range(0, shot.Height).Any(Function(y) shot.GetPixel(x, y).ToArgb() = Color.Aquamarine.ToArgb())).ToList()
+                                     Return columns.Where(Function(x, i) i = 0 OrElse x - columns(i - 1) > 20).Count()
+                                 End Using
                              End Function)
         Assert.Equal(2, markers)
         ' The map filter keeps the stations inside the area the map shows: both markers.
