@@ -47,7 +47,7 @@ Public Class Monitor
 
     Public Property Database As String
         Get
-            ' vbNull is the VariantType constant 1, so the parameter line sent is "1".
+            ' vbNull is VariantType.Null, written as "Null": no folder, so Vision only answers its own.
             Return SendToServer("DatabasePath", vbNull)
         End Get
         Set(value As String)

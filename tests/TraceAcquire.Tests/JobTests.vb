@@ -334,6 +334,80 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>Presses Yes or OK on each modal window while Action runs (message boxes, folder dialog).</summary>
+    Private Shared Sub AnsweringYes(action As Action)
+        Dim answered As New HashSet(Of Form)
+        Using answer As New Windows.Forms.Timer With {.Interval = 150}
+            AddHandler answer.Tick, Sub()
+                                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso answered.Add(x)).ToList()
+                                            Dim buttons = AllButtons(f)
+                                            buttons.First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text = "OK").PerformClick()
+                                        Next
+                                    End Sub
+            answer.Start()
+            action()
+        End Using
+    End Sub
+
+    Private Shared Function AllButtons(c As Control) As List(Of Button)
+        Dim l = c.Controls.OfType(Of Button)().ToList()
+        For Each child As Control In c.Controls
+            l.AddRange(AllButtons(child))
+        Next
+        Return l
+    End Function
+
+    <Fact>
+    Public Sub RunAtStart_TrayItemSetsAndClearsTheRunEntry()
+        Using folder As New VisionFolder(), form As New frmVisionMonitor()
+            ' Mono keeps the machine registry in a folder; this one gets the Run key Windows has.
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", folder.Root)
+            Directory.CreateDirectory(Path.Combine(folder.Root, "LocalMachine", "software", "microsoft", "windows", "currentversion", "run"))
+            Dim item = form.LaunchVisionAcquireOnPCStartupToolStripMenuItem
+            Dim opening = Sub() CallOn(form, "SystemTrayContextMenuStrip_Opening", form, New ComponentModel.CancelEventArgs())
+
+            AnsweringYes(AddressOf item.PerformClick)                 ' "run automatically ...?" Yes
+            opening()
+            Assert.True(item.Checked)
+            Dim run = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+            Assert.Equal(Application.ExecutablePath, run.GetValue(Application.ProductName))
+
+            AnsweringYes(AddressOf item.PerformClick)                 ' "disable it?" Yes
+            opening()
+            Assert.False(item.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SetDatabaseFolder_OffersItToVisionOverVisionMonitorPipe()
+        Using folder As New VisionFolder(), form As New frmVisionMonitor()
+            ' Vision's side of the pipe: command and value in, its database folder out.
+            Dim received As New List(Of String)
+            Dim vision As New Thread(Sub()
+                                         Using server As New NamedPipeServerStream("VisionMonitorPipe", PipeDirection.InOut)
+                                             Do
+                                                 server.WaitForConnection()
+                                                 Dim reader As New StreamReader(server)
+                                                 Dim command = reader.ReadLine()
+                                                 If command IsNot Nothing Then                ' Nothing: the client's probe
+                                                     received.Add(command & " " & reader.ReadLine())
+                                                     Dim reply = Text.Encoding.ASCII.GetBytes(Path.Combine(folder.Root, "vision"))
+                                                     server.Write(reply, 0, reply.Length)
+                                                 End If
+                                                 server.Disconnect()
+                                             Loop Until received.Count = 2
+                                         End Using
+                                     End Sub) With {.IsBackground = True}
+            vision.Start()
+
+            ' The folder dialog opens on the database folder: OK; then Yes to "Load the same database in Monitor?"
+            AnsweringYes(Sub() CallOn(form, "bttnSetDBPath_Click", form, EventArgs.Empty))
+
+            Assert.True(vision.Join(5000))
+            Assert.Equal({"DatabasePath Null", "DatabasePath " & folder.Db}, received)   ' the query, then the folder chosen
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ApiStart_ServesThePipeWithTheWindowHidden()
         Using folder As New VisionFolder()

@@ -1,4 +1,5 @@
 Imports System.Data.SQLite
+Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
@@ -125,6 +126,25 @@ Public Class OccupancyTests
         Assert.Equal(saved, again.LoadOwnerList(saved))
         Assert.Equal("Utility radio", again.blvReport.Items(2).SubItems(again.blvReport.Columns.Count - 1).Text)
         again.Dispose()
+    End Sub
+
+    ' O5: a selected channel shows its power histogram (2 dB bins from -130 dBm, the cursor reading
+    ' the level under it) or its time-of-day histogram (15 min slots, red above the threshold).
+    <Fact>
+    Public Sub SelectedChannelShowsItsPowerAndTimeOfDayHistograms()
+        Dim form = OpenReport()
+        form.GenerateOccupancyReport()
+        form.Show()
+        form.blvReport.Items(2).Selected = True                          ' 701 MHz, -60 dBm in every trace
+        Dim power As New Bitmap(form.pctrDistribution.Image)
+        Assert.Equal(Color.DeepSkyBlue.ToArgb(), power.GetPixel(35 * 4 + 3, 10).ToArgb())   ' the tallest bar
+        CallOn(form, "pctrDistribution_MouseMove", form.pctrDistribution, New MouseEventArgs(MouseButtons.None, 0, 35 * 4 + 2, 50, 0))
+        Assert.Equal((-60).ToString("N2") & " dBm", form.lblCursorLocation.Text)
+        form.radioTimeOfDayGraph.Checked = True
+        Dim times As New Bitmap(form.pctrDistribution.Image)
+        Assert.Equal(Color.Red.ToArgb(), times.GetPixel(4 * 3 + 2, 10).ToArgb())          ' 01:00, every reading a fail
+        Assert.Equal(Color.FromArgb(34, 34, 34).ToArgb(), times.GetPixel(5 * 3 + 2, 10).ToArgb())   ' 01:15, no readings
+        form.Dispose()
     End Sub
 
     ' O7: a client on this machine sets the threshold through the VisionOccupancyPipe.

@@ -201,26 +201,79 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C5/C8: a log file started after Settings > OK (which picks the file name) begins with
-    ' its header.
+    ' C6: with auto-save on, every channel's power-vs-time chart is saved as an image once its
+    ' buffer of MaxRSSiCount sweeps is full (3600; 3 here), named by time and description.
     <Fact>
-    Public Sub LogStartedAfterSettingsOkBeginsWithItsHeader()
+    Public Sub PowerChartsAreSavedAsImagesAfterAFullBuffer()
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
+            CPM_Module.MaxRSSiCount = 3
+            Try
+                Dim form = Scanner(Cpc("images.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
+                form.updnInterval.Value = 0
+                form.AutoSaveRSSI = True
+                form.AutoSaveFormat = Drawing.Imaging.ImageFormat.Jpeg
+                ScanUntil(form, 4)                              ' the third sweep saved before the fourth
+                Using saved As Drawing.Image = Drawing.Image.FromFile(Directory.GetFiles(Folder, "*(Uplink).jpg").First())
+                    Assert.Equal(Drawing.Imaging.ImageFormat.Jpeg.Guid, saved.RawFormat.Guid)
+                    Assert.Equal(New Drawing.Size(1600, 800), saved.Size)
+                End Using
+                form.Dispose()
+            Finally
+                CPM_Module.MaxRSSiCount = 3600
+            End Try
+        End Using
+    End Sub
+
+    ' C8/C5: the delimiter and save trigger chosen in the Settings dialog take effect with OK,
+    ' and the log file it starts begins with its header.
+    <Fact>
+    Public Sub SettingsChosenInTheDialogShapeTheLog()
         Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
             ' The settings dialog reads the column widths that the form's Load keeps.
             Dim form As New frmChnlPowerMonitor()
             form.Form1_Load(form, EventArgs.Empty)
             form.OutputPath = Folder & Path.DirectorySeparatorChar
             form.LoadConfigFile(Cpc("settings.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
-            form.Trigger = CMPSam.SaveTrigger.AllResults
             Using ok As New Windows.Forms.Timer With {.Interval = 150}
-                AddHandler ok.Tick, Sub() Application.OpenForms.OfType(Of frmCPMSettings)().FirstOrDefault()?.bttnOk.PerformClick()
+                AddHandler ok.Tick, Sub()
+                                        Dim settings = Application.OpenForms.OfType(Of frmCPMSettings)().FirstOrDefault()
+                                        If settings Is Nothing Then Return
+                                        settings.radioDelimiterSemicolon.Checked = True
+                                        settings.radioSaveEvery.Checked = True
+                                        settings.bttnOk.PerformClick()
+                                    End Sub
                 ok.Start()
                 CallOn(form, "bttnSettings_Click", form, EventArgs.Empty)
             End Using
-            ScanUntil(form, 1)
-            Assert.StartsWith("Description" & vbTab & "Hostname", File.ReadAllLines(form.Save2Filename)(0))
+            ScanUntil(form, 2)
+            Dim lines() As String = File.ReadAllLines(form.Save2Filename)
+            Assert.StartsWith("Description;Hostname", lines(0))
+            Assert.StartsWith("Uplink;", lines(2))                        ' after the header's blank line
             form.Dispose()
         End Using
+    End Sub
+
+    ' C7: Print with no printer installed, as here, ends in the program's own message.
+    <Fact>
+    Public Sub PrintWithoutAPrinterEndsInTheProgramsMessage()
+        Dim form = Scanner(Cpc("print.cpc", Probe(1, "Uplink", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None")))
+        Dim messages As New List(Of String)
+        Dim answered As New HashSet(Of Form)
+        Using answer As New Windows.Forms.Timer With {.Interval = 150}
+            ' Yes to the table being too wide (Mono gives the page no printable area), OK to the
+            ' print dialog and to the message.
+            AddHandler answer.Tick, Sub()
+                                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso answered.Add(x)).ToList()
+                                            Dim text = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                            If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
+                                            DialogAnswers.AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text = "OK").PerformClick()
+                                        Next
+                                    End Sub
+            answer.Start()
+            CallOn(form, "bttnPrint_Click", form, EventArgs.Empty)
+        End Using
+        Assert.Equal("No printers are installed.", messages.Last())
+        form.Dispose()
     End Sub
 
     ' File > Exit (Ctrl+X) ends the Port Scanner started on its own, as VisionScanner.exe starts it.
