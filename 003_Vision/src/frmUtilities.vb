@@ -542,6 +542,8 @@ Public Class frmUtilities
         Next
         If Not Directory.Exists(AppDataPath) Then Directory.CreateDirectory(AppDataPath)
         frmWrapper.mainProgressBar.Value = 0
+        ' The shell's other users of the bar count to 100.
+        frmWrapper.mainProgressBar.Maximum = 100
         ' OKFlag is only cleared by exceptions while emptying a file. A file that OpenDB cannot
         ' open is skipped without clearing it.
         If OKFlag Then

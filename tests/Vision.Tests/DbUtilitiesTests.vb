@@ -164,6 +164,8 @@ Public Class DbUtilitiesTests
         Assert.Equal(0L, Traces())
         Assert.Equal(0L, Port(1)(0))
         Assert.Contains("Archive complete.", Log)
+        ' The shell's bar counts to 100 again for its other users (the Demod Viewer sets 100).
+        Assert.Equal(100, shell.mainProgressBar.Maximum)
     End Sub
 
     ' Trim keeps the newest 7500 traces (three quarters of 10000) of each channel and counts them.
