@@ -216,7 +216,7 @@ Public Class frmRadio
 
         Dim sFile As String = CStr(lvfiles.Tag) & "\" & lvfiles.SelectedItems(0).SubItems(0).Text
         If Not System.IO.File.Exists(sFile) Then Exit Sub
-        Process.Start(sFile)
+        OpenWithDesktop(sFile)
     End Sub
     Private Const GB As Integer = 1073741824
     Private Const MB As Integer = 1048576
@@ -231,7 +231,7 @@ Public Class frmRadio
     Private Sub button1_Click(sender As Object, e As EventArgs) Handles button1.Click
         ' Opens AppData until streaming with Combine checked replaces OutputPath with the capture
         ' folder.
-        Process.Start(OutputPath)
+        OpenWithDesktop(OutputPath)
     End Sub
 
     Private RunTest As Boolean = False

@@ -99,11 +99,15 @@ Public Class RSM
         End Try
     End Function
 
-    Private Function Read(<CallerMemberName> Optional ByVal Name As String = "") As String
-        Dim r As String = Scpi(Headers(Name) & "?")
-        ' A definite-length block ("#211" is 1 digit of length: "1") is given without its header.
+    ''' <summary>A query's reply; a definite-length block ("#111": 1 digit of length, then "1") without its header.</summary>
+    Private Function Answer(ByVal Query As String) As String
+        Dim r As String = Scpi(Query)
         If r.StartsWith("#") AndAlso r.Length > 2 Then r = r.Substring(2 + Val(r(1)))
         Return r
+    End Function
+
+    Private Function Read(<CallerMemberName> Optional ByVal Name As String = "") As String
+        Return Answer(Headers(Name) & "?")
     End Function
 
     Private Sub Write(ByVal Value As Object, <CallerMemberName> Optional ByVal Name As String = "")
@@ -127,8 +131,7 @@ Public Class RSM
 
     Public Property AntennaPort As Integer
         Get
-            Dim r As String = Scpi(":ROUTe:INPut:CLOSe:STATe?")
-            Return CInt(Val(If(r.StartsWith("#") AndAlso r.Length > 2, r.Substring(2 + Val(r(1))), r)))
+            Return CInt(Val(Answer(":ROUTe:INPut:CLOSe:STATe?")))
         End Get
         Set(value As Integer)
             Scpi(":ROUTe:INPut:CLOSe " & value.ToString(inv))
