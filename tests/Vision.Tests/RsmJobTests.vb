@@ -66,7 +66,7 @@ End Class
 ''' buttons, with the simulator of RsmSimulator as the monitor.
 ''' </summary>
 Public Class RsmJobTests
-    Implements IClassFixture(Of RsmSimulator)
+    Implements IClassFixture(Of RsmSimulator), IDisposable
 
     Private ReadOnly Sim As clsSimulator
     Private ReadOnly Url As String
@@ -77,13 +77,23 @@ Public Class RsmJobTests
         Url = monitor.Url
     End Sub
 
-    ''' <summary>Shows Radio; a message box it brings up is read and closed.</summary>
-    Private Shared Function Shown(radio As frmRadio) As frmRadio
-        radio.Show()
+    Private ReadOnly Answerers As New List(Of DialogAnswers)
+
+    ''' <summary>Answers Form's dialogs (a message box that nobody expects is read and closed) until the test ends.</summary>
+    Private Function Answering(form As Form) As DialogAnswers
+        form.Show()
         Dim answers As New DialogAnswers
-        answers.Start(radio)
-        Return radio
+        answers.Start(form)
+        Answerers.Add(answers)
+        Return answers
     End Function
+
+    ''' <summary>Stops the answering timers, which would otherwise take the next tests' dialogs on this thread.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each a In Answerers
+            CType(GetOn(a, "Tick"), Timer).Dispose()
+        Next
+    End Sub
 
     ''' <summary>Runs Click, then Stop once Done holds or 30 s have passed (checked while Click pumps messages).</summary>
     Private Shared Sub ClickUntil(click As Action, done As Func(Of Boolean), [stop] As Action)
@@ -102,7 +112,8 @@ Public Class RsmJobTests
     ' Radio R3: Play sweeps the monitor over the span typed in, and the graph shows its sweep.
     <Fact>
     Public Sub RadioSweep_GraphShowsTheMonitorsSweep()
-        Using radio = Shown(New frmRadio)
+        Using radio As New frmRadio
+            Answering(radio)
             GetOn(radio, "txtHostname").Text = Url
             GetOn(radio, "txtStartFreq").Text = "90"
             GetOn(radio, "txtStopFreq").Text = "100"
@@ -117,7 +128,8 @@ Public Class RsmJobTests
     ' monitor's IQ data at the frequency typed in (the simulator's carrier has a steady envelope).
     <Fact>
     Public Sub RadioMeasure_AmDepthAndFmDeviationFromTheMonitorsIQ()
-        Using radio = Shown(New frmRadio)
+        Using radio As New frmRadio
+            Answering(radio)
             GetOn(radio, "txtHostname").Text = Url
             GetOn(radio, "txtFrequency").Text = "98"
             GetOn(radio, "radioAMModulation").Checked = True
@@ -169,7 +181,7 @@ Public Class RsmJobTests
         Next
         Using form As New frmOccupancy
             form.frmOccupancy_Load(New Object, EventArgs.Empty)
-            form.Show()
+            Dim answers = Answering(form)
             Sam.RootFolder = root
             form.OpenArchiveFolder()
             form.txtStartFreq.Text = (700).ToString("F1", Sam.ci)
@@ -181,8 +193,6 @@ Public Class RsmJobTests
             form.ListView1.Items(0).Checked = True
             form.blvReport.Items(1).Selected = True
             form.radioIQ.Checked = True
-            Dim answers As New DialogAnswers
-            answers.Start(form)
             answers.AddInput("127.0.0.1")
             form.bttnCapture.PerformClick()
             Assert.True(form.bttnSave.Enabled, String.Join("|", answers.Messages))
