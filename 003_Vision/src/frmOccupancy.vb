@@ -1340,6 +1340,7 @@ Public Class frmOccupancy
                 RaiseEvent ShowProgress(-1)
 
                 If monitor.CaptureIQ Then
+                    Input_I = monitor.I : Input_Q = monitor.Q : RMSiq = monitor.RMS    ' the samples the I/Q plot draws
                     bttnPlayAM.Enabled = True
                     bttnPlayFM.Enabled = True
                     bttnSave.Enabled = True

@@ -197,6 +197,9 @@ Public Class RsmJobTests
             form.bttnCapture.PerformClick()
             Assert.True(form.bttnSave.Enabled, String.Join("|", answers.Messages))
             Assert.Equal(700500000L, Sim.CenterFreq)
+            form.pctrDistribution.Image = Nothing
+            form.UpdateHistogram()
+            Assert.NotNull(form.pctrDistribution.Image)
             Dim wav As String = IO.Path.Combine(root, "capture.wav")
             answers.AddFile(wav)
             form.bttnSave.PerformClick()
