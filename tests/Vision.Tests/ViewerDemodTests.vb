@@ -147,6 +147,19 @@ Public Class ViewerDemodConnectTests
         Me.Connection = connection
     End Sub
 
+    ' D1: once connected, the viewer holds the analyzer's identity and standard, and shows the
+    ' sweep it read back.
+    <Fact>
+    Public Sub SummaryShowsTheAnalyzerAndItsSweep()
+        Dim viewer As frmDemodDisplay = Connection.Viewer
+        Dim instrument As clsIInstument = CType(Connection.Field("Instrument"), clsIInstument)
+        Assert.Equal({"MS2090A", "000001", "1.0"}, {instrument.Model, instrument.SerialNumber, instrument.Firmware})
+        Assert.True(viewer.radio5G.Checked)
+        Assert.Equal(viewer.chkConnect.ImageList.Images.IndexOfKey("GreenLED"), viewer.chkConnect.ImageIndex)
+        Assert.Equal({3550000000L, 100000000L}, {viewer.freqCenter.Value, viewer.freqSpan.Value})
+        Assert.Equal("-10.00", viewer.txtRefLevel.Text)
+    End Sub
+
     <Fact>
     Public Sub EveryOptionIsListed()
         ' The last option of SYSTem:OPTIons? comes with the reply's line end.
@@ -179,5 +192,27 @@ Public Class ViewerDemodDisconnectTests
         Connection.Viewer.chkConnect.Checked = False
         Assert.InRange(sw.ElapsedMilliseconds, 0L, 3000L)
         Assert.True(CType(Connection.Field("thrdSweepTrace"), Thread).Join(2000))
+    End Sub
+End Class
+
+Public Class ViewerDemodSettingsTests
+    Implements IClassFixture(Of DemodConnection)
+
+    Private ReadOnly Connection As DemodConnection
+
+    Public Sub New(connection As DemodConnection)
+        Me.Connection = connection
+    End Sub
+
+    ' D3: a centre frequency typed in ("3600" then M) goes to the analyzer, and the sweep the viewer
+    ' reads back from it has moved with it.
+    <Fact>
+    Public Sub TypedCentreFrequencyMovesTheAnalyzerSweep()
+        Dim box As TextBox = CType(Connection.Viewer.freqCenter.Controls.Find("txtCenterFreq", True)(0), TextBox)
+        box.Text = "3600"
+        GetType(TextBox).GetMethod("OnKeyPress", DemodConnection.Flags).Invoke(box, {New KeyPressEventArgs("M"c)})
+        Dim trace As clsTraceDisplay = CType(Connection.Field("TraceDisplay"), clsTraceDisplay)
+        Assert.Equal({3550000000L, 3650000000L}, {trace.StartFreq, trace.StopFreq})
+        Assert.Equal("3600000000", Sam.SendSCPI("FREQ:CENT?", Connection.Viewer.txtIPAddress.Text).Trim())
     End Sub
 End Class
