@@ -1,6 +1,4 @@
 Imports System.Globalization
-Imports System.Net
-Imports System.Net.Sockets
 Imports Vision
 Imports Xunit
 
@@ -12,21 +10,16 @@ Public Class ViewerCrossPoleTests
     ' powers, their difference and its history.
     <Fact>
     Public Sub RunComparesTheTwoPortsUntilStopped()
-        ' A simulator of a test before may still be closing its listener on the port.
+        ' A simulator of a test before may still be closing on the port.
         Dim sw As Stopwatch = Stopwatch.StartNew
-        Do
-            Try
-                Dim probe As New TcpListener(IPAddress.Loopback, 9001)
-                probe.Start()
-                probe.Stop()
-                Exit Do
-            Catch ex As SocketException When sw.ElapsedMilliseconds < 5000
-                Threading.Thread.Sleep(100)
-            End Try
+        Do Until ViewerLocatorTests.Free(9001) OrElse sw.ElapsedMilliseconds > 5000
+            Threading.Thread.Sleep(50)
         Loop
+        Assert.True(ViewerLocatorTests.Free(9001), "127.0.0.1:9001 is held")
         Dim sim As New clsSimulator
         sim.Initialize(9001)
         PortStatus(0) = True
+        Dim before = (OmniMonitors, Interferer1Freq, Interferer1Width, Interferer1Lat, Interferer1Lng, Interferer1Pwr)
         ' As the simulator window's interferer boxes set it: a transmitter at 850 MHz 20 m south-west of
         ' the monitor, which its sectored ports 1 and 2 see at different levels.
         OmniMonitors = False
@@ -65,9 +58,13 @@ Public Class ViewerCrossPoleTests
                 Assert.InRange(history(sweeps) - difference, -0.0006, 0.0006)
             End Using
         Finally
-            Interferer1Pwr = 0
-            OmniMonitors = True
-            sim.Close()
+            OmniMonitors = before.OmniMonitors
+            Interferer1Freq = before.Interferer1Freq
+            Interferer1Width = before.Interferer1Width
+            Interferer1Lat = before.Interferer1Lat
+            Interferer1Lng = before.Interferer1Lng
+            Interferer1Pwr = before.Interferer1Pwr
+            ViewerLocatorTests.CloseSimulator(sim)
         End Try
     End Sub
 End Class

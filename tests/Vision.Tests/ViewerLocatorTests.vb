@@ -26,9 +26,7 @@ Public Class ViewerLocatorTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each sim In Sims
-            sim.Close()
-        Next
+        Sims.ForEach(AddressOf CloseSimulator)
         Sam.VisionMainForm = MainForm
         Vision.My.MySettings.Default.ActiveDBPath = DbPath
         Data.SQLite.SQLiteConnection.ClearAllPools()
@@ -49,18 +47,33 @@ Public Class ViewerLocatorTests
         CType(GetOn(answers, "Tick"), Timer).Dispose()
     End Sub
 
+    ''' <summary>Whether a listener can take this port of 127.0.0.1 now.</summary>
+    Friend Shared Function Free(port As Integer) As Boolean
+        Try
+            Dim probe As New TcpListener(IPAddress.Loopback, port)
+            probe.Start()
+            probe.Stop()
+            Return True
+        Catch ex As SocketException
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Closes a simulated monitor and waits until its port is free for the next test's.</summary>
+    Friend Shared Sub CloseSimulator(sim As clsSimulator)
+        sim.Close()
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        Do Until Free(sim.PortNumber) OrElse sw.ElapsedMilliseconds > 5000
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
     ''' <summary>Simulated monitors on free ports of the simulator's range; their URLs.</summary>
     Private Function StartSimulators(count As Integer) As String()
         Dim urls As New List(Of String)
         For port As Integer = 9001 To 9024
             If urls.Count = count Then Exit For
-            Try
-                Dim probe As New TcpListener(IPAddress.Loopback, port)
-                probe.Start()
-                probe.Stop()
-            Catch ex As SocketException
-                Continue For
-            End Try
+            If Not Free(port) Then Continue For
             Dim sim As New clsSimulator
             sim.Initialize(port)
             PortStatus(port - 9001) = True
