@@ -1,19 +1,23 @@
 Imports System.Globalization
 Imports System.Reflection
+Imports System.Drawing
 Imports System.Text
+Imports System.Xml.Linq
+Imports Microsoft.Win32
 Imports Vision
 Imports Xunit
 
 ''' <summary>
-''' File Viewer (frmFileViewer) jobs on files it reads and writes: a Port Scanner .cpm log (F1), an
-''' instrument .rsm trace (F3) and a folder of them combined into Combined.cpm (F4). The program
-''' joins paths with "\": run under MONO_IOMAP=all, as the program is.
+''' File Viewer (frmFileViewer) jobs on files it reads and writes: a Port Scanner .cpm log (F1) and
+''' its coverage exported to KML (F2), an instrument .rsm trace (F3), a folder of them combined into
+''' Combined.cpm (F4); and the lock on remote file delete (F8). The program joins paths with "\":
+''' run under MONO_IOMAP=all, as the program is.
 ''' </summary>
 Public Class ViewerFileTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "viewer-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly inv As CultureInfo = CultureInfo.InvariantCulture
+    Private Shared ReadOnly inv As CultureInfo = CultureInfo.InvariantCulture
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
@@ -91,7 +95,7 @@ Public Class ViewerFileTests
     End Sub
 
     ''' <summary>An instrument trace file; Extra goes in front of the XML, as some instruments send it.</summary>
-    Private Function Rsm(Optional extra As String = "", Optional second As Integer = 7, Optional peak As Single = -40) As String
+    Friend Shared Function Rsm(Optional extra As String = "", Optional second As Integer = 7, Optional peak As Single = -40) As String
         Dim sb As New StringBuilder(extra)
         sb.AppendLine("<?xml version=""1.0"" encoding=""utf-8""?>")
         sb.AppendLine("<Measurement><Instrument><Model value=""RSM-SIM""/><ExternalSerialNumber value=""1418017""/></Instrument>")
@@ -162,5 +166,92 @@ Public Class ViewerFileTests
             Assert.Equal(3, one.SweepCount)
             Assert.Equal(746000000.0F, one.StartFreq)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Shows a File Viewer and runs Job on it, with Answers taking the modal windows it opens. A
+    ''' window that no answer takes is closed after 5 to 10 s, so the job goes on to fail its checks.
+    ''' </summary>
+    Friend Shared Sub WithViewer(job As Action(Of frmFileViewer, DialogAnswers))
+        Using fv As New frmFileViewer With {.Size = New Size(1100, 750)}, unanswered As New Timer With {.Interval = 5000}
+            fv.Show()
+            Dim answers As New DialogAnswers
+            answers.Start(fv)
+            AddHandler unanswered.Tick, Sub()
+                                            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal AndAlso d.Tag IsNot "answered").ToList()
+                                                If f.Tag Is "waiting" Then f.Close() Else f.Tag = "waiting"
+                                            Next
+                                        End Sub
+            unanswered.Start()
+            Try
+                job(fv, answers)
+                Assert.Equal(0, answers.Pending)
+            Finally
+                CType(GetOn(answers, "Tick"), Timer).Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CoverageOfTheSelectedChannelIsExportedToKml()
+        Dim lines As New List(Of String) From {Header(vbTab), ""}
+        For s As Integer = 0 To 2
+            lines.Add(Record(vbTab, "LTE B13", "rsm1", 1, s, -50 - 20 * s, 746, 756, {-100, -60, -99}))
+        Next
+        Dim file As String = Path.Combine(Folder, "Drive.cpm")
+        IO.File.WriteAllLines(file, lines)
+        Dim kml As String = Path.Combine(Folder, "drive.kml")
+        WithViewer(Sub(fv, answers)
+                       fv.OpenCPMFile(file)
+                       fv.lvCPMFilelist.Items(0).Selected = True
+                       fv.ToolStripButtonCoverageMap.PerformClick()
+                       answers.AddFile(kml)
+                       CType(GetOn(fv, "ToolStripButtonExportKML"), ToolStripButton).PerformClick()
+                   End Sub)
+
+        Dim ns As XNamespace = "http://www.opengis.net/kml/2.2"
+        Dim marks = XDocument.Load(kml).Descendants(ns + "Placemark").ToList()
+        Assert.Equal(3, marks.Count)
+        ' Strongest green, weakest gray, the middle one half way up the nine styles.
+        Assert.Equal({"#GreenColor", "#LightOrangeColor", "#GrayColor"}, marks.Select(Function(m) m.Element(ns + "styleUrl").Value))
+        Dim lonLat = marks(1).Descendants(ns + "coordinates").Single().Value.Split(","c).Select(Function(v) Double.Parse(v, inv)).ToArray()
+        Assert.Equal(-77.03, lonLat(0), 4)
+        Assert.Equal(38.901, lonLat(1), 4)
+        Assert.Contains("Channel Power: -70.00dBm", marks(1).Element(ns + "description").Value)
+        Assert.Contains("data:image/png;base64,", marks(1).Element(ns + "description").Value)
+    End Sub
+
+    Private Shared Sub ForgetDeleteLock()
+        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer")
+            key.DeleteValue("LockRemoteDelete", False)
+            key.DeleteValue("LockDeletePassword", False)
+        End Using
+    End Sub
+
+    ' F8: locking asks for an optional password; the lock and the password outlast a restart, and
+    ' only the password unlocks.
+    <Fact>
+    Public Sub RemoteDeleteLockKeepsItsPasswordAcrossStarts()
+        ForgetDeleteLock()
+        Try
+            WithViewer(Sub(fv, answers)
+                           Assert.True(fv.bttnDeleteRMS.Enabled)
+                           answers.AddInput("Kestrel7")
+                           fv.LockRemoteFileDeleteToolStripMenuItem.PerformClick()
+                           Assert.False(fv.bttnDeleteRMS.Enabled)
+                           fv.Close()
+                       End Sub)
+            WithViewer(Sub(fv, answers)
+                           Assert.False(fv.bttnDeleteRMS.Enabled)
+                           answers.AddInput("guess")
+                           fv.LockRemoteFileDeleteToolStripMenuItem.PerformClick()
+                           Assert.False(fv.bttnDeleteRMS.Enabled)
+                           answers.AddInput("Kestrel7")
+                           fv.LockRemoteFileDeleteToolStripMenuItem.PerformClick()
+                           Assert.True(fv.bttnDeleteRMS.Enabled)
+                       End Sub)
+        Finally
+            ForgetDeleteLock()
+        End Try
     End Sub
 End Class
