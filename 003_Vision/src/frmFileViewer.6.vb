@@ -158,16 +158,13 @@ Partial Public Class frmFileViewer
                 Else
                     strSegments = Split(line, Chr(13) & Chr(10))
                     For cnt As Int32 = 0 To UBound(strSegments)
-                        ' The LIST output is read by fixed columns. Lines longer than 57
-                        ' characters that start with "d" are folders, with the name taken from
-                        ' column 56 unless the shifted layout below applies.
+                        ' Lines longer than 57 characters that start with "d" are folders. The
+                        ' name is read as in the file list, 22 characters after the offset that
+                        ' GetSizeOffset finds from the month, whatever the widths of the columns
+                        ' before it (column 56 in one layout, 62 in another, 55 in others).
                         If Len(strSegments(cnt)) > 57 Then
                             If strSegments(cnt).StartsWith("d") Then
-                                DirName = strSegments(cnt).Substring(56).Trim
-                                If DirName.Contains(":") OrElse (DirName.StartsWith("20") AndAlso DirName.Substring(4, 1) = " ") Then
-                                    ' Linux format / this dir name has a space in it.
-                                    DirName = strSegments(cnt).Substring(62).Trim
-                                End If
+                                DirName = strSegments(cnt).Substring(GetSizeOffset(strSegments(cnt)) + 22).Trim
                                 lstFolders.Add(DirName)
                             End If
                         End If

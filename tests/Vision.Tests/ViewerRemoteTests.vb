@@ -1,0 +1,184 @@
+Imports System.Drawing
+Imports System.Net.Sockets
+Imports System.Threading
+Imports Vision
+Imports Xunit
+
+''' <summary>
+''' File Viewer (frmFileViewer) jobs on a remote monitor: its files listed, previewed and deleted
+''' (F5), all downloaded and combined into a .cpm (F6), and its live trace (F7). The monitor is
+''' Vision's own simulator on 127.0.0.1:9001, the port that a host name without one reaches; its
+''' storage is the simulator's USER folder, which an FTP server on 127.0.0.1:21 (Debian's
+''' python3-pyftpdlib, standing in for the monitor's own) serves as "Internal" to user "ftp" with the
+''' monitor's serial number as password. Port 21 needs root, as CI and the sandbox run.
+''' </summary>
+Public Class ViewerRemoteTests
+    Implements IClassFixture(Of ViewerRemoteTests.Monitor)
+
+    Private Const Host As String = "127.0.0.1"
+    Private ReadOnly Folder As String
+
+    ''' <summary>The monitor, started once for these tests.</summary>
+    Public NotInheritable Class Monitor
+        Implements IDisposable
+
+        Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "monitor-" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly StartUpPath As String = Sam.StartUpPath
+        Private ReadOnly Sim As clsSimulator
+        Private ReadOnly Ftp As Process
+
+        Public Sub New()
+            Directory.CreateDirectory(Path.Combine(Root, "USER"))
+            Sam.StartUpPath = Root
+            Process.Start("ln", "-s USER """ & Path.Combine(Root, "Internal") & """").WaitForExit()
+            If Not Listens(9001) Then
+                Sim = New clsSimulator
+                Sim.Initialize(9001)
+                CType(GetOn(Sim, "clsSim"), Thread).IsBackground = True
+                PortStatus(0) = True
+                Listens(9001, True)
+            End If
+            Dim serial As String = Sam.SendSCPI("*IDN?", Host).Split(","c)(2)
+            Ftp = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 21 -w -u ftp -P " & serial & " -d """ & Root & """") With {
+                .UseShellExecute = False, .RedirectStandardError = True})
+            Ftp.BeginErrorReadLine()
+            Assert.True(Listens(21, True), "no FTP server on 127.0.0.1:21")
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Ftp.Kill()
+            Ftp.WaitForExit()
+            If Sim IsNot Nothing Then
+                Sim.Close()
+                PortStatus(0) = False
+            End If
+            Sam.StartUpPath = StartUpPath
+            Directory.Delete(Root, True)
+        End Sub
+
+        ''' <summary>Whether something listens on the port; Wait gives it up to 10 s to start.</summary>
+        Private Shared Function Listens(port As Integer, Optional wait As Boolean = False) As Boolean
+            Dim until As Date = Now.AddSeconds(If(wait, 10, 0))
+            Do
+                Try
+                    Using c As New TcpClient(Host, port)
+                    End Using
+                    Return True
+                Catch ex As SocketException
+                    If Now > until Then Return False
+                    Thread.Sleep(100)
+                End Try
+            Loop
+        End Function
+    End Class
+
+    ''' <summary>Each test has the monitor's folder 2024 to itself.</summary>
+    Public Sub New(monitor As Monitor)
+        Folder = Path.Combine(monitor.Root, "USER", "2024")
+        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    ''' <summary>Remote mode on the monitor, its folder tree listed and the folder 2024 chosen.</summary>
+    Private Shared Sub OpenFolder(fv As frmFileViewer)
+        fv.comboFileLocation.SelectedIndex = 0
+        fv.txtRemoteHostName.Text = Host
+        fv.bttnRefreshRemoteFileList.PerformClick()
+        Dim node As TreeNode = Assert.Single(fv.treeRemoteFolders.Nodes(0).Nodes.Cast(Of TreeNode)())
+        Assert.Equal("2024", node.Text)
+        fv.treeRemoteFolders.SelectedNode = node
+    End Sub
+
+    Private Shared Function Listed(fv As frmFileViewer) As String()
+        Return fv.lvRSMFileList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(n) n).ToArray()
+    End Function
+
+    ' F5: the folder's traces are listed (not its setups), one is previewed from the monitor, and a
+    ' checked one is deleted on it.
+    <Fact>
+    Public Sub MonitorFilesAreListedPreviewedAndDeleted()
+        File.WriteAllText(Path.Combine(Folder, "north.rsm"), ViewerFileTests.Rsm())
+        File.WriteAllText(Path.Combine(Folder, "south.rsm"), ViewerFileTests.Rsm(second:=9))
+        File.WriteAllText(Path.Combine(Folder, "setup1.stp"), "setup")
+        ViewerFileTests.WithViewer(
+            Sub(fv, answers)
+                OpenFolder(fv)
+                Assert.Equal({"north.rsm", "south.rsm"}, Listed(fv))
+
+                fv.lvRSMFileList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "north.rsm").Selected = True
+                Assert.Contains("Model" & vbTab & "RSM-SIM", fv.lstRSMFileDescription.Items.Cast(Of String)())
+                Assert.Contains("Start frequency" & vbTab & Sam.FormatFrequency(746000000), fv.lstRSMFileDescription.Items.Cast(Of String)())
+
+                fv.lvRSMFileList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "south.rsm").Checked = True
+                answers.AddMessage("OK")
+                fv.bttnDeleteRMS.PerformClick()
+                Assert.False(File.Exists(Path.Combine(Folder, "south.rsm")))
+                Assert.Equal({"north.rsm"}, Listed(fv))
+            End Sub)
+    End Sub
+
+    ' F6: every file of the folder is downloaded into a new time-stamped folder, kept on the monitor
+    ' when asked, combined into Combined.cpm, and that opens.
+    <Fact>
+    Public Sub MonitorFilesAreDownloadedAndCombinedIntoACpm()
+        For s As Integer = 1 To 3
+            File.WriteAllText(Path.Combine(Folder, "trace" & s & ".rsm"), ViewerFileTests.Rsm(second:=s, peak:=-30 - 10 * s))
+        Next
+        ViewerFileTests.WithViewer(
+            Sub(fv, answers)
+                OpenFolder(fv)
+                answers.Add(Function(f)
+                                If Not f.GetType().FullName.Contains("CommonDialog") Then Return False
+                                DialogAnswers.AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                Return True
+                            End Function)
+                answers.AddMessage("No")
+                fv.bttnDownloadAndConvert.PerformClick()
+                Dim local As String = fv.txtLocalFolder.Text
+                Try
+                    Assert.Contains("Rendalor Log Files", local)
+                    For s As Integer = 1 To 3
+                        Dim file As String = Path.Combine(local, "trace" & s & ".rsm")
+                        Assert.StartsWith("<?xml", IO.File.ReadAllText(file))
+                        ' The file's time is the trace's own.
+                        Assert.Equal(New Date(2024, 5, 2, 9, 30, s), IO.File.GetLastWriteTime(file))
+                        Assert.True(IO.File.Exists(Path.Combine(Folder, "trace" & s & ".rsm")))
+                    Next
+                    Assert.Equal(2, fv.comboFileLocation.SelectedIndex)
+                    Dim channel = CType(Assert.Single(fv.lvCPMFilelist.Items.Cast(Of ListViewItem)()).Tag, CPMSweepDefinition)
+                    Assert.Equal(3, channel.SweepCount)
+                Finally
+                    Directory.Delete(local, True)
+                End Try
+            End Sub)
+    End Sub
+
+    ' F7: live mode sets the monitor to the shown trace's span and bandwidths, then draws what it
+    ' sweeps once a second.
+    <Fact>
+    Public Sub LiveTraceSetsUpTheMonitorAndDrawsItsSweeps()
+        ViewerFileTests.WithViewer(
+            Sub(fv, answers)
+                fv.comboFileLocation.SelectedIndex = 0
+                fv.txtRemoteHostName.Text = Host
+                Sam.CurrentTrace = Sam.ParseRSMTrace(ViewerFileTests.Rsm())
+                fv.radioLiveTrace.Checked = True
+                Assert.Equal(Host, fv.txtLiveURL.Text)
+                fv.pctrTrace.BackgroundImage = Nothing
+                fv.bttnLiveOk.PerformClick()
+                Dim until As Date = Now.AddSeconds(10)
+                Do While fv.pctrTrace.BackgroundImage Is Nothing AndAlso Now < until
+                    Application.DoEvents()
+                    Thread.Sleep(20)
+                Loop
+                Assert.Equal("746000000", Sam.SendSCPI(":SENSe:FREQuency:STARt?", Host).Trim())
+                Assert.Equal("756000000", Sam.SendSCPI(":SENSe:FREQuency:STOP?", Host).Trim())
+                Assert.Equal("30000", Sam.SendSCPI(":SENSe:BANDwidth:RESolution?", Host).Trim())
+                ' The sweep is drawn in yellow from one end of the graph to the other.
+                Dim image As Bitmap = CType(fv.pctrTrace.BackgroundImage, Bitmap)
+                Dim columns = Enumerable.Range(0, image.Width).Where(Function(x) Enumerable.Range(0, image.Height).Any(Function(y) image.GetPixel(x, y).ToArgb() = Color.Yellow.ToArgb())).ToList()
+                Assert.InRange(columns.Min(), 0, image.Width \ 10)
+                Assert.InRange(columns.Max(), image.Width * 9 \ 10, image.Width)
+            End Sub)
+    End Sub
+End Class
