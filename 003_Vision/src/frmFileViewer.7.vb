@@ -500,6 +500,9 @@ Partial Public Class frmFileViewer
         DrawTraces(True)
 
         pnlMultiTraceControls.Visible = TraceSummary.Traces.Count > 1 And FileMode = FileModes.CPMFile
+        ' At the right edge, where its Top|Right anchor keeps it: Mono does not move a hidden
+        ' anchored panel when the window is scaled or resized, and it stayed beyond the right edge.
+        pnlMultiTraceControls.Left = ClientSize.Width - pnlMultiTraceControls.Width - 2
         If Not pnlMultiTraceControls.Visible Then timerLiveCapture.Stop()
         DisableEnableUI(True)
     End Sub

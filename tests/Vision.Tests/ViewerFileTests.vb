@@ -1,6 +1,6 @@
+Imports System.Drawing
 Imports System.Globalization
 Imports System.Reflection
-Imports System.Drawing
 Imports System.Text
 Imports System.Xml.Linq
 Imports Microsoft.Win32
@@ -28,7 +28,7 @@ Public Class ViewerFileTests
     End Sub
 
     ''' <summary>A record line as the Port Scanner writes it (frmChnlPowerMonitor.5.vb).</summary>
-    Private Function Record(d As String, desc As String, host As String, antenna As Integer, sweep As Integer, power As Single, startMHz As Double, stopMHz As Double, points As Single()) As String
+    Friend Shared Function Record(d As String, desc As String, host As String, antenna As Integer, sweep As Integer, power As Single, startMHz As Double, stopMHz As Double, points As Single()) As String
         Dim cells As New List(Of String) From {desc, host, antenna.ToString(inv), New Date(2024, 5, 1, 10, 0, sweep).ToString("yyyy'-'MM'-'dd HH':'mm':'ss.ff", inv),
             power.ToString("F2", inv), "Pass", (38.9 + sweep * 0.001).ToString("F5", inv), (-77.03).ToString("F5", inv), "4.50",
             startMHz.ToString("F6", inv), stopMHz.ToString("F6", inv), "-20.00"}
@@ -36,7 +36,7 @@ Public Class ViewerFileTests
         Return String.Join(d, cells)
     End Function
 
-    Private Function Header(d As String) As String
+    Friend Shared Function Header(d As String) As String
         Return String.Join(d, {"Description", "Hostname", "Antenna #", "TimeStamp", "Chnl Pwr", "Pass/Fail", "Latitude", "Longitude", "OBW", "Start Freq", "Stop Freq", "Ref Level", "Trace Data"})
     End Function
 
@@ -202,6 +202,7 @@ Public Class ViewerFileTests
         IO.File.WriteAllLines(file, lines)
         Dim kml As String = Path.Combine(Folder, "drive.kml")
         WithViewer(Sub(fv, answers)
+                       fv.comboFileLocation.SelectedIndex = 2
                        fv.OpenCPMFile(file)
                        fv.lvCPMFilelist.Items(0).Selected = True
                        fv.ToolStripButtonCoverageMap.PerformClick()
@@ -221,7 +222,7 @@ Public Class ViewerFileTests
         Assert.Contains("data:image/png;base64,", marks(1).Element(ns + "description").Value)
     End Sub
 
-    Private Shared Sub ForgetDeleteLock()
+    Friend Shared Sub ForgetDeleteLock()
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer")
             key.DeleteValue("LockRemoteDelete", False)
             key.DeleteValue("LockDeletePassword", False)

@@ -18,7 +18,7 @@ Public Class ViewerRemoteTests
     Private Const Host As String = "127.0.0.1"
     Private ReadOnly Folder As String
 
-    ''' <summary>The monitor, started once for these tests.</summary>
+    ''' <summary>The monitor, started once for these tests; the viewer's delete is unlocked.</summary>
     Public NotInheritable Class Monitor
         Implements IDisposable
 
@@ -28,6 +28,7 @@ Public Class ViewerRemoteTests
         Private ReadOnly Ftp As Process
 
         Public Sub New()
+            ViewerFileTests.ForgetDeleteLock()
             Directory.CreateDirectory(Path.Combine(Root, "USER"))
             Sam.StartUpPath = Root
             Process.Start("ln", "-s USER """ & Path.Combine(Root, "Internal") & """").WaitForExit()
@@ -39,6 +40,7 @@ Public Class ViewerRemoteTests
                 Listens(9001, True)
             End If
             Dim serial As String = Sam.SendSCPI("*IDN?", Host).Split(","c)(2)
+            Assert.False(Listens(21), "port 21 is taken")
             Ftp = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 21 -w -u ftp -P " & serial & " -d """ & Root & """") With {
                 .UseShellExecute = False, .RedirectStandardError = True})
             Ftp.BeginErrorReadLine()
@@ -46,7 +48,7 @@ Public Class ViewerRemoteTests
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Ftp.Kill()
+            If Not Ftp.HasExited Then Ftp.Kill()
             Ftp.WaitForExit()
             If Sim IsNot Nothing Then
                 Sim.Close()
@@ -153,15 +155,23 @@ Public Class ViewerRemoteTests
             End Sub)
     End Sub
 
-    ' F7: live mode sets the monitor to the shown trace's span and bandwidths, then draws what it
-    ' sweeps once a second.
+    ' F7: live mode on a channel of a .cpm file sets the monitor to the channel's span, with the
+    ' bandwidths that span gets, then draws what the monitor sweeps once a second.
     <Fact>
     Public Sub LiveTraceSetsUpTheMonitorAndDrawsItsSweeps()
+        Dim cpm As String = Path.Combine(Folder, "drive.cpm")
+        File.WriteAllLines(cpm, {ViewerFileTests.Header(vbTab), "",
+            ViewerFileTests.Record(vbTab, "LTE B13", Host, 1, 0, -50, 746, 756, {-100, -60, -99}),
+            ViewerFileTests.Record(vbTab, "LTE B13", Host, 1, 1, -52, 746, 756, {-100, -62, -99})})
         ViewerFileTests.WithViewer(
             Sub(fv, answers)
-                fv.comboFileLocation.SelectedIndex = 0
                 fv.txtRemoteHostName.Text = Host
-                Sam.CurrentTrace = Sam.ParseRSMTrace(ViewerFileTests.Rsm())
+                fv.comboFileLocation.SelectedIndex = 2
+                fv.OpenCPMFile(cpm)
+                fv.lvCPMFilelist.Items(0).Selected = True
+                ' The Live button shows, within the window.
+                Assert.True(fv.radioLiveTrace.Visible)
+                Assert.True(fv.ClientRectangle.Contains(fv.RectangleToClient(fv.pnlMultiTraceControls.RectangleToScreen(fv.radioLiveTrace.Bounds))))
                 fv.radioLiveTrace.Checked = True
                 Assert.Equal(Host, fv.txtLiveURL.Text)
                 fv.pctrTrace.BackgroundImage = Nothing
@@ -173,7 +183,7 @@ Public Class ViewerRemoteTests
                 Loop
                 Assert.Equal("746000000", Sam.SendSCPI(":SENSe:FREQuency:STARt?", Host).Trim())
                 Assert.Equal("756000000", Sam.SendSCPI(":SENSe:FREQuency:STOP?", Host).Trim())
-                Assert.Equal("30000", Sam.SendSCPI(":SENSe:BANDwidth:RESolution?", Host).Trim())
+                Assert.Equal("100000", Sam.SendSCPI(":SENSe:BANDwidth:RESolution?", Host).Trim())
                 ' The sweep is drawn in yellow from one end of the graph to the other.
                 Dim image As Bitmap = CType(fv.pctrTrace.BackgroundImage, Bitmap)
                 Dim columns = Enumerable.Range(0, image.Width).Where(Function(x) Enumerable.Range(0, image.Height).Any(Function(y) image.GetPixel(x, y).ToArgb() = Color.Yellow.ToArgb())).ToList()
