@@ -24,7 +24,7 @@ Public Class ViewerRemoteTests
 
         Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "monitor-" & Guid.NewGuid().ToString("N"))
         Private ReadOnly StartUpPath As String = Sam.StartUpPath
-        Private ReadOnly Sim As clsSimulator
+        Private ReadOnly Sim As New clsSimulator
         Private ReadOnly Ftp As Process
 
         Public Sub New()
@@ -32,46 +32,46 @@ Public Class ViewerRemoteTests
             Directory.CreateDirectory(Path.Combine(Root, "USER"))
             Sam.StartUpPath = Root
             Process.Start("ln", "-s USER """ & Path.Combine(Root, "Internal") & """").WaitForExit()
-            If Not Listens(9001) Then
-                Sim = New clsSimulator
-                Sim.Initialize(9001)
-                CType(GetOn(Sim, "clsSim"), Thread).IsBackground = True
-                PortStatus(0) = True
-                Listens(9001, True)
-            End If
+            ' A simulator of a test before may still be closing on the port.
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Do Until ViewerLocatorTests.Free(9001) OrElse sw.ElapsedMilliseconds > 5000
+                Thread.Sleep(50)
+            Loop
+            Assert.True(ViewerLocatorTests.Free(9001), "127.0.0.1:9001 is held")
+            Sim.Initialize(9001)
+            CType(GetOn(Sim, "clsSim"), Thread).IsBackground = True
+            PortStatus(0) = True
+            Listening(9001)
             Dim serial As String = Sam.SendSCPI("*IDN?", Host).Split(","c)(2)
-            Assert.False(Listens(21), "port 21 is taken")
+            Assert.True(ViewerLocatorTests.Free(21), "127.0.0.1:21 is held")
             Ftp = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 21 -w -u ftp -P " & serial & " -d """ & Root & """") With {
                 .UseShellExecute = False, .RedirectStandardError = True})
             Ftp.BeginErrorReadLine()
-            Assert.True(Listens(21, True), "no FTP server on 127.0.0.1:21")
+            Listening(21)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
             If Not Ftp.HasExited Then Ftp.Kill()
             Ftp.WaitForExit()
-            If Sim IsNot Nothing Then
-                Sim.Close()
-                PortStatus(0) = False
-            End If
+            ViewerLocatorTests.CloseSimulator(Sim)
+            PortStatus(0) = False
             Sam.StartUpPath = StartUpPath
             Directory.Delete(Root, True)
         End Sub
 
-        ''' <summary>Whether something listens on the port; Wait gives it up to 10 s to start.</summary>
-        Private Shared Function Listens(port As Integer, Optional wait As Boolean = False) As Boolean
-            Dim until As Date = Now.AddSeconds(If(wait, 10, 0))
+        ''' <summary>Waits up to 10 s for the port to accept a connection.</summary>
+        Private Shared Sub Listening(port As Integer)
+            Dim until As Date = Now.AddSeconds(10)
             Do
                 Try
                     Using c As New TcpClient(Host, port)
                     End Using
-                    Return True
-                Catch ex As SocketException
-                    If Now > until Then Return False
+                    Return
+                Catch ex As SocketException When Now < until
                     Thread.Sleep(100)
                 End Try
             Loop
-        End Function
+        End Sub
     End Class
 
     ''' <summary>Each test has the monitor's folder 2024 to itself.</summary>
