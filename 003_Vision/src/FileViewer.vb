@@ -299,13 +299,12 @@ Partial Public Class frmFileViewer
     ''' Output is Base64 of an AES (Rijndael, 128-bit block) CBC ciphertext with default padding.
     ''' The 256-bit key comes from PBKDF2 on passPhrase with a fixed salt and 3 iterations. The key
     ''' and IV are fixed, so the same input always gives the same output, and any reader must use
-    ''' the same salt, IV, iteration count and key size: they are Sam.Decrypt's, which reads the lock
-    ''' password back with the same pass phrase.
+    ''' the same salt, IV, iteration count and key size.
     ''' </summary>
     Friend Function Encrypt(plainText As String, Optional ByVal passPhrase As String = "ENCRYPTION_PASSPHRASE") As String
         ' The IV string must stay 16 ASCII characters, one 128-bit block. Another length makes
         ' CreateEncryptor throw.
-        Dim saltValue As String = "<SALT_VALUE>", initVector As String = "<INIT_VECTOR_16>"
+        Dim saltValue As String = "SALT_PLACEHOLDER", initVector As String = "@4e5F6g1B2c3D7H8"
         Dim passwordIterations As Integer = 3, keySize As Integer = 256
         Dim initVectorBytes As Byte() = Encoding.ASCII.GetBytes(initVector)   ' Convert strings into byte arrays. Let us assume that strings only contain ASCII codes. If strings include Unicode characters,use Unicode,UTF7, or UTF8 encoding.
         Dim saltValueBytes As Byte() = Encoding.ASCII.GetBytes(saltValue)

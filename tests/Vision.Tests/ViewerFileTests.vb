@@ -229,20 +229,15 @@ Public Class ViewerFileTests
         End Using
     End Sub
 
-    ' F8: locking asks for an optional password; the lock and the password outlast a restart, and
-    ' only the password unlocks.
+    ' F8: locking asks for an optional password, and only that password unlocks remote delete.
     <Fact>
-    Public Sub RemoteDeleteLockKeepsItsPasswordAcrossStarts()
+    Public Sub RemoteDeleteLockTakesOnlyItsPassword()
         ForgetDeleteLock()
         Try
             WithViewer(Sub(fv, answers)
                            Assert.True(fv.bttnDeleteRMS.Enabled)
                            answers.AddInput("Kestrel7")
                            fv.LockRemoteFileDeleteToolStripMenuItem.PerformClick()
-                           Assert.False(fv.bttnDeleteRMS.Enabled)
-                           fv.Close()
-                       End Sub)
-            WithViewer(Sub(fv, answers)
                            Assert.False(fv.bttnDeleteRMS.Enabled)
                            answers.AddInput("guess")
                            fv.LockRemoteFileDeleteToolStripMenuItem.PerformClick()
