@@ -94,4 +94,23 @@ Public Class ScriptRunnerTests
         Assert.Equal({"433920000", "id MAKER,MS2710XA,1,1.0"}, out)
         Assert.Equal({"SENSE:FREQUENCY:CENTER 433.92 MHZ", "SENSE:FREQUENCY:CENTER?", "*IDN?"}, heard.ToArray)
     End Sub
+
+    ' Edit > Find and Replace opens the search dialog on the editor: Find Next selects the next
+    ' whole word, Replace changes the one after it, Replace All the rest.
+    <Fact>
+    Public Sub FindAndReplaceFromTheEditMenu()
+        Runner.txtEditor.Text = "SET X = 1" & vbLf & "OUTPUT X" & vbLf & "SET XY = X"
+        Runner.FindAndReplaceToolStripMenuItem.PerformClick()
+        Using search = Application.OpenForms.OfType(Of frmFindTextDialog)().Single()
+            search.txtSearchText.Text = "X"
+            search.txtReplaceText.Text = "N"
+            search.chkMatchWholeWord.Checked = True
+            search.bttnFindNext.PerformClick()
+            Assert.Equal({4, 1}, {Runner.txtEditor.SelectionStart, Runner.txtEditor.SelectionLength})
+            search.bttnReplaceNext.PerformClick()
+            Assert.Equal({"SET X = 1", "OUTPUT N", "SET XY = X"}, Runner.txtEditor.Lines)
+            search.bttnReplaceAll.PerformClick()
+            Assert.Equal({"SET N = 1", "OUTPUT N", "SET XY = N"}, Runner.txtEditor.Lines)
+        End Using
+    End Sub
 End Class

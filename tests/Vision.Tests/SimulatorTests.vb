@@ -136,4 +136,89 @@ Public Class SimulatorTests
             Assert.Throws(Of IO.IOException)(Function() Ask(c, "*IDN?"))
         End Using
     End Sub
+
+    ' Loading a configuration sets the module fields that every simulated monitor reads; Restore
+    ' puts them back for the tests that follow.
+    Private Shared Function Snapshot() As Action
+        Dim fields = GetType(clsSimulator).Assembly.GetType("Vision.modSimulator").GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Where(Function(f) Not f.FieldType.IsArray)
+        Dim values = fields.Select(Function(f) (f, f.GetValue(Nothing))).ToList()
+        Dim traces = TraceList.ToList()
+        Return Sub()
+                   For Each v In values
+                       v.f.SetValue(Nothing, v.Item2)
+                   Next
+                   TraceList.Clear()
+                   TraceList.AddRange(traces)
+               End Sub
+    End Function
+
+    ' Runs Steps with a timer answering the file dialogs they open, stopped when they end.
+    Private Shared Sub Answering(steps As Action(Of DialogAnswers))
+        Using host As New Form
+            host.Show()
+            Dim answers As New DialogAnswers
+            answers.Start(host)
+            Try
+                steps(answers)
+            Finally
+                CType(GetOn(answers, "Tick"), Timer).Dispose()
+            End Try
+        End Using
+    End Sub
+
+    ' File > Save Configuration writes the monitors' places, the interferer and the track to a
+    ' .sim file; File > Open Configuration in another simulator window reads them back.
+    <Fact>
+    Public Sub ConfigurationSavedAndOpenedAgain()
+        Dim restore = Snapshot()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "vsim-" & Guid.NewGuid().ToString("N") & ".sim")
+        Try
+            Using saved As New frmSimulator, opened As New frmSimulator
+                Answering(Sub(answers)
+                              saved.txt9002GPS.Text = "40.5; -75.25"
+                              saved.updnInterfererFrequency1.Value = 433.92D
+                              saved.ListBox1.Items.AddRange({"40.100000; -75.100000", "40.200000; -75.200000"})
+                              answers.AddFile(file)
+                              saved.SaveConfigurationFileToolStripMenuItem.PerformClick()
+                              Assert.True(IO.File.Exists(file))
+                              answers.AddFile(file)
+                              opened.OpenConfiguratilonFileToolStripMenuItem.PerformClick()
+                          End Sub)
+                Assert.Equal("40.5; -75.25", opened.txt9002GPS.Text)
+                Assert.Equal(433.92D, opened.updnInterfererFrequency1.Value)
+                Assert.Equal({"40.100000; -75.100000", "40.200000; -75.200000"}, opened.ListBox1.Items.Cast(Of String)())
+            End Using
+        Finally
+            restore()
+        End Try
+        IO.File.Delete(file)
+    End Sub
+
+    ' Points double-clicked on the map go to the chosen track list; its menu sorts them by
+    ' nearest neighbour, doubles them with midpoints, reverses and halves them, and exports the
+    ' track as KML.
+    <Fact>
+    Public Sub TrackToolsReshapeAndExportTheTrack()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "vtrack-" & Guid.NewGuid().ToString("N") & ".kml")
+        Using window As New frmSimulator
+            CallOn(window, "ListBox1_MouseDown", window.ListBox1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            For Each lat In {40.0, 40.2, 40.1}
+                CallOn(window, "MapFileViewer_MapDoubleClick", New VisionAPI.PointD With {.X = -lat - 35, .Y = lat})
+            Next
+            Dim track = Function() window.ListBox1.Items.Cast(Of String)().Select(Function(p) p.Split(";"c)(0)).ToArray()
+            window.ReorderSortTrackPointsToolStripMenuItem.PerformClick()
+            Assert.Equal({"40.000000", "40.100000", "40.200000"}, track())
+            window.DoubleTrackPointsToolStripMenuItem.PerformClick()
+            Assert.Equal({"40.000000", "40.050000", "40.100000", "40.150000", "40.200000"}, track())
+            window.ReverseTrackPointsToolStripMenuItem.PerformClick()
+            window.HalfTrackPointsToolStripMenuItem.PerformClick()
+            Assert.Equal({"40.200000", "40.100000", "40.000000"}, track())
+            Answering(Sub(answers)
+                          answers.AddFile(file)
+                          window.ExportTracksToolStripMenuItem.PerformClick()
+                      End Sub)
+        End Using
+        Assert.Contains("-75.200000,40.200000,0,-75.100000,40.100000,0,-75.000000,40.000000,0", IO.File.ReadAllText(file))
+        IO.File.Delete(file)
+    End Sub
 End Class
