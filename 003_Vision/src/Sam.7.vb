@@ -480,7 +480,9 @@ Partial Module Sam
                 ' treated as holding one row.
                 cmdSQL = New SQLiteCommand("UPDATE Settings Set MapFile=@MapFile", conn)
                 cmdSQL.Parameters.AddWithValue("@MapFile", Filename)
-                UpdateTable(cmdSQL)
+                ' UpdateTable writes nothing until the Trace Monitor has loaded; a map chosen in the
+                ' shell before it is opened is kept with the database too.
+                If VisionMainForm Is Nothing Then cmdSQL.ExecuteNonQuery() Else UpdateTable(cmdSQL)
                 conn.Close()
             End If
         End If

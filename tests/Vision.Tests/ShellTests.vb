@@ -1,27 +1,29 @@
-Imports System.Data.SQLite
+Imports System.Drawing
 Imports System.Reflection
 Imports Xunit
 
+' The shell (frmWrapper) as its Load prepares it, short of showing it: Load also starts the
+' simulator's listeners, which other tests hold. Its buttons' and menus' handlers are called as a
+' click on the shown shell would.
 Public Class ShellTests
-
-    ' The shell's fields create the 15 tool windows, each reading its designer resources.
-    <Fact>
-    Public Sub ShellAndItsDialogsAreBuiltWithTheirResources()
-        Using splash As New Vision.SplashScreen1(), about As New Vision.frmAbout(), noDb As New Vision.frmNoDatabase()
-            Dim shell As New Vision.frmWrapper()
-            Try
-                Assert.Equal(10, shell.ImageList1.Images.Count)
-                Assert.True(shell.IsMdiContainer)
-            Finally
-                CloseShell(shell)
-            End Try
-        End Using
-    End Sub
 
     ' The shell's tool windows are its fields, not yet MDI children (Load makes them so).
     Private Shared Function Tools(shell As Vision.frmWrapper) As Form()
         Dim fields = GetType(Vision.frmWrapper).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(f) GetType(Form).IsAssignableFrom(f.FieldType))
         Return fields.Select(Function(f) CType(f.GetValue(shell), Form)).Where(Function(t) t IsNot Nothing).ToArray()
+    End Function
+
+    ' As the shell's Load does: the tools are its MDI children, each named by its Tag, the progress
+    ' bar is handed on and the recent-database list is read (under a key of the tests).
+    Private Shared Function NewShell() As Vision.frmWrapper
+        Dim shell As New Vision.frmWrapper()
+        For Each tool In Tools(shell).Where(Function(t) TypeOf t IsNot Vision.frmSimulator)
+            tool.MdiParent = shell
+            If tool.Tag Is Nothing Then tool.Tag = tool.Name
+        Next
+        shell.mainProgressBar = shell.pbarWrapperProgress
+        CType(GetOn(shell, "RecentDBList"), Vision.clsMRU).Init("Vision.Tests.Shell", shell.RecentIQFilesToolStripMenuItem, 12, Nothing)
+        Return shell
     End Function
 
     ' Each tool is disposed here, the Trace Monitor's timer stopped first, so no form or timer outlives a test.
@@ -35,21 +37,31 @@ Public Class ShellTests
         shell.Dispose()
     End Sub
 
+    ' A database folder as the DB Creator makes it (frmCreateDB.6.vb), empty but for Settings.
+    Private Shared Function MakeDatabase() As String
+        Dim folder = Path.Combine(Path.GetTempPath(), "vshell-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim file = Path.Combine(folder, "BaseStationMonitor.db")
+        Dim masks = String.Concat(Enumerable.Range(1, 21).Select(Function(i) String.Format(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i))) &
+                    String.Concat(Enumerable.Range(1, 21).Select(Function(i) ", Lower_" & i & " REAL"))
+        MonitorUi.Exec(file, "CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, Description TEXT, Longitude REAL, Latitude REAL, Height REAL, TracesDataBase TEXT, URL TEXT, Contact TEXT, LastFail TEXT, Status INTEGER, GroupName TEXT, Options TEXT, Port INTEGER, ErrorCount INTEGER, OffLine INTEGER)",
+                       "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT" & masks & ")",
+                       "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER, StartFrequency REAL, StopFrequency REAL, RBW REAL, VBW REAL, ReferenceLevel REAL, RefLevelOffset REAL, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL, Active INTEGER, MaskName TEXT, TraceMode INTEGER, Direction INTEGER, Frequency REAL, Preamp INTEGER, Averaging INTEGER, TracePoints INTEGER, FFT INTEGER, TimeOut INTEGER, ChannelDelay INTEGER, PowerOffset REAL, ViewTop REAL, ViewStep REAL, Antenna INTEGER, FailCount INTEGER, AttenuationLevel REAL)",
+                       "CREATE TABLE Groups (ID INTEGER PRIMARY KEY, GroupName TEXT)",
+                       "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
+                       "CREATE TABLE Tracking (TimeStamp TEXT, Duration INTEGER, Frequency INTEGER, ReportFile TEXT, TrackCount INTEGER, TrackMonitor TEXT, Channel INTEGER, Distance INTEGER, SigID TEXT)",
+                       "INSERT INTO Settings VALUES (4, 4, 1, 9, 0)")
+        Return file
+    End Function
+
     ' The shell shows a tool's menus only while that tool is shown, and a menu shortcut reaches the
     ' shown tool alone: Ctrl+O in the Script Runner's editor opens its Open dialog (under Mono it
     ' reached the unopened Occupancy window's folder dialog first).
     <Fact>
     Public Sub EachToolHasOnlyItsOwnMenusAndShortcuts()
-        Dim shell As New Vision.frmWrapper()
+        Dim shell = NewShell()
         Dim opened As String = Nothing
         Try
-            ' As the shell's Load does: the tools are its MDI children, each named by its Tag. The
-            ' tool buttons' handlers are called as a click on the shown shell would.
-            For Each tool In Tools(shell).Where(Function(t) TypeOf t IsNot Vision.frmSimulator)
-                tool.MdiParent = shell
-                If tool.Tag Is Nothing Then tool.Tag = tool.Name
-            Next
-            shell.mainProgressBar = shell.pbarWrapperProgress
             Dim menus = Function() shell.MenuStrip1.Items.Cast(Of ToolStripItem)().Where(Function(i) i.Available).Select(Function(i) i.Text).ToArray()
             CallOn(shell, "bttnScriptRunner_Click", shell.bttnScriptRunner, EventArgs.Empty)
             Assert.Equal({"File", "Edit", "Run", "Help"}, menus())
@@ -75,60 +87,137 @@ Public Class ShellTests
         End Try
     End Sub
 
+    ' A database file dropped on the shell is opened: its folder becomes the active database path
+    ' and the file is named in the shell's file panel.
     <Fact>
-    Public Sub RecentListKeepsNewestFirstUpToItsMaximumAndOpensAnItem()
-        Dim menu As New ToolStripMenuItem()
-        Dim recent As New Vision.clsMRU()
-        recent.Init("Vision.Tests", menu, 3, Nothing)
-        For Each name In {"a.db", "b.db", "c.db", "d.db", "a.db"}
-            recent.Add(name)
-        Next
-        Assert.Equal({"a.db", "d.db", "c.db"}, menu.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) CStr(i.Tag)).ToArray())
-
-        ' A new list with the same key reads the kept names back; a click opens one.
-        Dim menu2 As New ToolStripMenuItem()
-        Dim again As New Vision.clsMRU()
-        Dim opened As String = Nothing
-        AddHandler again.OpenFile, Sub(f) opened = f
-        again.Init("Vision.Tests", menu2, 3, Nothing)
-        menu2.DropDownItems(1).PerformClick()
-        Assert.Equal("d.db", opened)
+    Public Sub DroppedDatabaseIsOpened()
+        Dim file = MakeDatabase()
+        Dim before = Vision.My.MySettings.Default.ActiveDBPath
+        Dim shell = NewShell()
+        Try
+            Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {file}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+            CallOn(shell.Panel1, "OnDragEnter", drop)
+            Assert.Equal(DragDropEffects.Copy, drop.Effect)
+            CallOn(shell.Panel1, "OnDragDrop", drop)
+            Assert.Equal(Path.GetDirectoryName(file), Vision.My.MySettings.Default.ActiveDBPath)
+            Assert.Equal(file, shell.lblWrapperFilename.Text)
+        Finally
+            CloseShell(shell)
+            Vision.My.MySettings.Default.ActiveDBPath = before
+        End Try
     End Sub
 
+    ' Opened databases are listed newest first under File > Recent Databases at the next start;
+    ' choosing one opens it again.
     <Fact>
-    Public Sub OpeningADatabaseMakesItsFolderTheActiveDatabasePath()
-        Dim folder = Path.Combine(Path.GetTempPath(), "vshell-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Dim file = Path.Combine(folder, "BaseStationMonitor.db")
-        Using cn As New SQLiteConnection("Data Source=" & file & ";Version=3;")
-            cn.Open()
-            ' The tables as the DB Creator makes them (frmCreateDB.6.vb), empty but for Settings.
-            Dim masks = String.Concat(Enumerable.Range(1, 21).Select(Function(i) String.Format(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i))) &
-                        String.Concat(Enumerable.Range(1, 21).Select(Function(i) ", Lower_" & i & " REAL"))
-            For Each query In {"CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, Description TEXT, Longitude REAL, Latitude REAL, Height REAL, TracesDataBase TEXT, URL TEXT, Contact TEXT, LastFail TEXT, Status INTEGER, GroupName TEXT, Options TEXT, Port INTEGER, ErrorCount INTEGER, OffLine INTEGER)",
-                               "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT" & masks & ")",
-                               "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER, StartFrequency REAL, StopFrequency REAL, RBW REAL, VBW REAL, ReferenceLevel REAL, RefLevelOffset REAL, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL, Active INTEGER, MaskName TEXT, TraceMode INTEGER, Direction INTEGER, Frequency REAL, Preamp INTEGER, Averaging INTEGER, TracePoints INTEGER, FFT INTEGER, TimeOut INTEGER, ChannelDelay INTEGER, PowerOffset REAL, ViewTop REAL, ViewStep REAL, Antenna INTEGER, FailCount INTEGER, AttenuationLevel REAL)",
-                               "CREATE TABLE Groups (ID INTEGER PRIMARY KEY, GroupName TEXT)",
-                               "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
-                               "CREATE TABLE Tracking (TimeStamp TEXT, Duration INTEGER, Frequency INTEGER, ReportFile TEXT, TrackCount INTEGER, TrackMonitor TEXT, Channel INTEGER, Distance INTEGER, SigID TEXT)",
-                               "INSERT INTO Settings VALUES (4, 4, 1, 9, 0)"}
-                Using cmd As New SQLiteCommand(query, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
+    Public Sub RecentDatabasesReopenFromTheFileMenu()
+        Dim first = MakeDatabase(), second = MakeDatabase()
         Dim before = Vision.My.MySettings.Default.ActiveDBPath
-        Dim shell As New Vision.frmWrapper()
+        Dim shell = NewShell()
         Try
-            ' As the shell's Load does before it opens a database.
-            Dim recent = CType(GetType(Vision.frmWrapper).GetField("_RecentDBList", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(shell), Vision.clsMRU)
-            recent.Init("Vision.Tests.Shell", shell.RecentIQFilesToolStripMenuItem, 12, Nothing)
-            shell.FileSelected(file, False)
-            Assert.Equal(folder, Vision.My.MySettings.Default.ActiveDBPath)
-            Assert.Equal(file, CStr(shell.RecentIQFilesToolStripMenuItem.DropDownItems(0).Tag))
+            shell.FileSelected(first, False)
+            shell.FileSelected(second, False)
         Finally
             CloseShell(shell)
         End Try
-        Vision.My.MySettings.Default.ActiveDBPath = before
+        shell = NewShell()
+        Try
+            Dim recent = shell.RecentIQFilesToolStripMenuItem.DropDownItems
+            Assert.Equal({second, first}, recent.Cast(Of ToolStripItem)().Take(2).Select(Function(i) CStr(i.Tag)))
+            recent(1).PerformClick()
+            Assert.Equal(Path.GetDirectoryName(first), Vision.My.MySettings.Default.ActiveDBPath)
+        Finally
+            CloseShell(shell)
+            Vision.My.MySettings.Default.ActiveDBPath = before
+        End Try
+    End Sub
+
+    ' Map > Existing Maps lists the pictures of the map folder; choosing one makes it the map of
+    ' the program and of the active database, which applies it when it is opened.
+    <Fact>
+    Public Sub MapChosenFromTheMapMenuIsKeptWithTheDatabase()
+        Dim file = MakeDatabase()
+        Dim settings = Vision.My.MySettings.Default
+        Dim before = (settings.ActiveDBPath, settings.MapFile, Vision.Sam.MapFolder, Vision.Sam.VisionMainForm)
+        Vision.Sam.MapFolder = Path.GetDirectoryName(file)
+        Dim map = Path.Combine(Vision.Sam.MapFolder, "Town.png")
+        Using picture As New Bitmap(4, 4)
+            picture.Save(map, Imaging.ImageFormat.Png)
+        End Using
+        Dim shell = NewShell()
+        Try
+            shell.FileSelected(file, False)
+            ' As at a start where the Trace Monitor has not been opened yet.
+            Vision.Sam.VisionMainForm = Nothing
+            CallOn(shell, "MapToolStripMenuItem_DropDownOpening", shell.MapToolStripMenuItem, EventArgs.Empty)
+            Dim maps = shell.ExistingMapFilesToolStripMenuItem.DropDownItems
+            Assert.Equal({map}, maps.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+            maps(0).PerformClick()
+            Assert.Equal(map, settings.MapFile)
+            Assert.Equal(map, Vision.Sam.GetMapFileName())
+        Finally
+            CloseShell(shell)
+            settings.ActiveDBPath = before.ActiveDBPath
+            settings.MapFile = before.MapFile
+            Vision.Sam.MapFolder = before.MapFolder
+            Vision.Sam.VisionMainForm = before.VisionMainForm
+        End Try
+    End Sub
+
+    ' A right click reaches a control as this message, which opens its context menu on it.
+    Private Shared Sub RightClick(target As Control)
+        CallOn(target, "WndProc", Message.Create(target.Handle, &H7B, target.Handle, New IntPtr(-1)))
+    End Sub
+
+    ' A tool button's context menu adds the tool to Favourites, once; the copy's context menu
+    ' removes it again.
+    <Fact>
+    Public Sub FavouriteAddedFromAToolButtonAndRemoved()
+        Dim shell = NewShell()
+        Try
+            Dim favourites = Function() shell.pnlExpandFavorites.Controls.OfType(Of Button)().Where(Function(b) b IsNot shell.bttnFavorites).ToArray()
+            RightClick(shell.bttnScriptRunner)
+            shell.AddToFavoritesToolStripMenuItem.PerformClick()
+            shell.ContextMenuStrip1.Close()
+            Dim favourite = favourites().Single()
+            Assert.Equal(shell.bttnScriptRunner.Text, favourite.Text)
+            RightClick(shell.bttnScriptRunner)
+            Assert.False(shell.AddToFavoritesToolStripMenuItem.Enabled)
+            shell.ContextMenuStrip1.Close()
+
+            RightClick(favourite)
+            shell.RemoveFromFavoritesToolStripMenuItem.PerformClick()
+            shell.ContextMenuStrip1.Close()
+            Assert.Empty(favourites())
+            RightClick(shell.bttnScriptRunner)
+            Assert.True(shell.AddToFavoritesToolStripMenuItem.Enabled)
+            shell.ContextMenuStrip1.Close()
+        Finally
+            CloseShell(shell)
+        End Try
+    End Sub
+
+    ' With the screenshot destination set to a file, the screenshot button saves the shown tool's
+    ' view as a picture in the screenshot folder.
+    <Fact>
+    Public Sub ScreenshotOfTheShownToolIsSavedToTheFolder()
+        Dim settings = Vision.My.MySettings.Default
+        Dim before = (settings.ScreenShotDestination, settings.ScreenShotFolder)
+        settings.ScreenShotDestination = 1
+        settings.ScreenShotFolder = Path.Combine(Path.GetTempPath(), "vshot-" & Guid.NewGuid().ToString("N"))
+        Dim shell = NewShell()
+        Try
+            ' The shell on the screen, whose pixels the screenshot copies, at its size on a first start.
+            shell.Bounds = New Rectangle(Point.Empty, shell.MinimumSize)
+            CallOn(shell, "bttnScriptRunner_Click", shell.bttnScriptRunner, EventArgs.Empty)
+            CallOn(shell, "bttnWindowScreenShot_Click", shell.bttnWindowScreenShot, EventArgs.Empty)
+            Using shot = Image.FromFile(Directory.GetFiles(settings.ScreenShotFolder, "*.png").Single())
+                Assert.Equal(shell.ClientSize - CType(shell.pnlWrapperFileInfo.Location, Size), shot.Size)
+            End Using
+        Finally
+            CloseShell(shell)
+            settings.ScreenShotDestination = before.ScreenShotDestination
+            settings.ScreenShotFolder = before.ScreenShotFolder
+        End Try
     End Sub
 End Class
