@@ -3,36 +3,30 @@ Imports Xunit
 
 ' The Monitor Finder searches the address typed in (a loopback one here: its default is the local
 ' subnet) with the device stand-in bin/MonitorFinderDevice.exe answering for the simulated monitor
-' of RsmSimulator on 127.0.0.1:9001.
+' on 127.0.0.1:9001.
 Public Class MonitorFinderTests
-    Implements IClassFixture(Of RsmSimulator)
-
-    Private ReadOnly Url As String
-
-    Public Sub New(monitor As RsmSimulator)
-        monitor.Claim()
-        Url = monitor.Url
-    End Sub
 
     ' Search lists each monitor that answers and has option 400, with its serial number and options.
     <Fact>
     Public Sub SearchListsTheMonitorsThatAnswer()
-        Assert.Equal("127.0.0.1:9001", Url)
         Dim exe As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(MonitorFinderTests).Assembly.Location), "..", "..", "..", "..", "..", "bin", "MonitorFinderDevice.exe"))
-        Using device = Process.Start(New ProcessStartInfo("mono", """" & exe & """ 127.0.0.1 1") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Try
-                ' It prints one line once it listens.
-                device.StandardOutput.ReadLine()
-                Using finder As New frmMonitorFinder
-                    finder.comboSearchMask.Text = "127.0.0.1"
-                    ' A message (none found, a network error) is answered, so the test fails rather than waits.
-                    DbUtilitiesTests.Answer("OK", Sub() CallOn(finder, "bttnSearch_Click", finder.bttnSearch, EventArgs.Empty))
-                    Dim found = finder.lvMonitorsFound.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)).TrimEnd()).ToArray()
-                    Assert.Equal({"127.0.0.1:9001|127.0.0.1:9001|VSIM9001|" & OptionString}, found)
+        RadioStreamTests.OnPort9001(
+            Sub(monitor)
+                Using device = Process.Start(New ProcessStartInfo("mono", """" & exe & """ 127.0.0.1 1") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Try
+                        ' It prints one line once it listens.
+                        device.StandardOutput.ReadLine()
+                        Using finder As New frmMonitorFinder
+                            finder.comboSearchMask.Text = "127.0.0.1"
+                            ' A message (none found, a network error) is answered, so the test fails rather than waits.
+                            DbUtilitiesTests.Answer("OK", Sub() CallOn(finder, "bttnSearch_Click", finder.bttnSearch, EventArgs.Empty))
+                            Dim found = finder.lvMonitorsFound.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)).TrimEnd()).ToArray()
+                            Assert.Equal({"127.0.0.1:9001|127.0.0.1:9001|VSIM9001|" & OptionString}, found)
+                        End Using
+                    Finally
+                        device.Kill()
+                    End Try
                 End Using
-            Finally
-                device.Kill()
-            End Try
-        End Using
+            End Sub)
     End Sub
 End Class

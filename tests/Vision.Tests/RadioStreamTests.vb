@@ -1,16 +1,29 @@
 Imports Vision
 Imports Xunit
 
-' Radio R1 with the simulated monitor of RsmSimulator. The monitor's audio stream needs a sound
-' device, which the RSM client here lacks: it reports the stream stopped at once.
+' Radio R1. The monitor's audio stream needs a sound device, which the RSM client here lacks: it
+' reports the stream stopped at once.
 Public Class RadioStreamTests
-    Implements IClassFixture(Of RsmSimulator)
 
-    Private ReadOnly Url As String
-
-    Public Sub New(monitor As RsmSimulator)
-        monitor.Claim()
-        Url = monitor.Url
+    ''' <summary>
+    ''' Runs Test with the program's simulator of RsmSimulator as the monitor on 127.0.0.1:9001, the
+    ''' port a bare host name reaches, once a simulator of a test before has left the port; the port
+    ''' is left free for the tests after.
+    ''' </summary>
+    Friend Shared Sub OnPort9001(test As Action(Of RsmSimulator))
+        Dim free = Sub()
+                       Dim sw As Stopwatch = Stopwatch.StartNew
+                       Do Until ViewerLocatorTests.Free(9001) OrElse sw.ElapsedMilliseconds > 5000
+                           Threading.Thread.Sleep(50)
+                       Loop
+                   End Sub
+        free()
+        Using monitor As New RsmSimulator
+            monitor.Claim()
+            Assert.Equal(9001, monitor.Port)
+            test(monitor)
+        End Using
+        free()
     End Sub
 
     ' Stream asks the monitor for option 400 first and says when it lacks it; with it, streaming
@@ -19,39 +32,40 @@ Public Class RadioStreamTests
     <Fact>
     Public Sub StreamNeedsOption400AndStartsACapture()
         Dim options As String = OptionString
-        Using radio As New frmRadio
-            radio.Show()
-            Dim answers As New DialogAnswers
-            answers.Start(radio)
-            Dim stream = CType(GetOn(radio, "bttnStream"), Button)
-            Try
-                ' Stream takes a host name alone; the monitor answers on its port, 9001.
-                Assert.EndsWith(":9001", Url)
-                GetOn(radio, "txtHostname").Text = "127.0.0.1"
-                GetOn(radio, "txtFrequency").Text = "98"
-                GetOn(radio, "chkCombine").Checked = True
-                OptionString = "/401/407"
-                stream.PerformClick()
-                Assert.StartsWith("Required option 400 is missing on 127.0.0.1.", answers.Messages.Single())
-                Assert.Equal("Stream", stream.Text)
+        OnPort9001(
+            Sub(monitor)
+                Using radio As New frmRadio
+                    radio.Show()
+                    Dim answers As New DialogAnswers
+                    answers.Start(radio)
+                    Dim stream = CType(GetOn(radio, "bttnStream"), Button)
+                    Try
+                        GetOn(radio, "txtHostname").Text = "127.0.0.1"
+                        GetOn(radio, "txtFrequency").Text = "98"
+                        GetOn(radio, "chkCombine").Checked = True
+                        OptionString = "/401/407"
+                        stream.PerformClick()
+                        Assert.StartsWith("Required option 400 is missing on 127.0.0.1.", answers.Messages.Single())
+                        Assert.Equal("Stream", stream.Text)
 
-                OptionString = options
-                stream.PerformClick()
-                Assert.Equal("Stop", stream.Text)
-                Dim folder As String = GetOn(radio, "lblOutputPath").Text
-                Assert.True(Directory.Exists(folder))
-                Assert.EndsWith(" (98 MHz)", folder)
-                Dim until As Date = Now.AddSeconds(10)
-                While stream.Text = "Stop" AndAlso Now < until
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                End While
-                Assert.Equal("Stream", stream.Text)
-                Directory.Delete(folder, True)
-            Finally
-                OptionString = options
-                CType(GetOn(answers, "Tick"), Timer).Dispose()
-            End Try
-        End Using
+                        OptionString = options
+                        stream.PerformClick()
+                        Assert.Equal("Stop", stream.Text)
+                        Dim folder As String = GetOn(radio, "lblOutputPath").Text
+                        Assert.True(Directory.Exists(folder))
+                        Assert.EndsWith(" (98 MHz)", folder)
+                        Dim until As Date = Now.AddSeconds(10)
+                        While stream.Text = "Stop" AndAlso Now < until
+                            Application.DoEvents()
+                            Threading.Thread.Sleep(20)
+                        End While
+                        Assert.Equal("Stream", stream.Text)
+                        Directory.Delete(folder, True)
+                    Finally
+                        OptionString = options
+                        CType(GetOn(answers, "Tick"), Timer).Dispose()
+                    End Try
+                End Using
+            End Sub)
     End Sub
 End Class
