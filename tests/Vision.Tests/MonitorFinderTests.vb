@@ -21,7 +21,7 @@ Public Class MonitorFinderTests
                             ' A message (none found, a network error) is answered, so the test fails rather than waits.
                             DbUtilitiesTests.Answer("OK", Sub() CallOn(finder, "bttnSearch_Click", finder.bttnSearch, EventArgs.Empty))
                             Dim found = finder.lvMonitorsFound.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)).TrimEnd()).ToArray()
-                            Assert.Equal({"127.0.0.1:9001|127.0.0.1:9001|VSIM9001|" & OptionString}, found)
+                            Assert.Equal({"127.0.0.1:9001|127.0.0.1:9001|VSIM9001|/400/401/407"}, found)
                         End Using
                     Finally
                         device.Kill()

@@ -7,8 +7,9 @@ Public Class RadioStreamTests
 
     ''' <summary>
     ''' Runs Test with the program's simulator of RsmSimulator as the monitor on 127.0.0.1:9001, the
-    ''' port a bare host name reaches, once a simulator of a test before has left the port; the port
-    ''' is left free for the tests after.
+    ''' port a bare host name reaches, once a simulator of a test before has left the port, and with
+    ''' the options 400, 401 and 407 (a simulator window of another test may have set others); the
+    ''' port is left free for the tests after.
     ''' </summary>
     Friend Shared Sub OnPort9001(test As Action(Of RsmSimulator))
         Dim free = Sub()
@@ -18,10 +19,16 @@ Public Class RadioStreamTests
                        Loop
                    End Sub
         free()
+        Dim options As String = OptionString
         Using monitor As New RsmSimulator
             monitor.Claim()
             Assert.Equal(9001, monitor.Port)
-            test(monitor)
+            OptionString = "/400/401/407"
+            Try
+                test(monitor)
+            Finally
+                OptionString = options
+            End Try
         End Using
         free()
     End Sub
@@ -31,7 +38,6 @@ Public Class RadioStreamTests
     ' the button is back at Stream.
     <Fact>
     Public Sub StreamNeedsOption400AndStartsACapture()
-        Dim options As String = OptionString
         OnPort9001(
             Sub(monitor)
                 Using radio As New frmRadio
@@ -48,7 +54,7 @@ Public Class RadioStreamTests
                         Assert.StartsWith("Required option 400 is missing on 127.0.0.1.", answers.Messages.Single())
                         Assert.Equal("Stream", stream.Text)
 
-                        OptionString = options
+                        OptionString = "/400/401/407"
                         stream.PerformClick()
                         Assert.Equal("Stop", stream.Text)
                         Dim folder As String = GetOn(radio, "lblOutputPath").Text
@@ -62,7 +68,6 @@ Public Class RadioStreamTests
                         Assert.Equal("Stream", stream.Text)
                         Directory.Delete(folder, True)
                     Finally
-                        OptionString = options
                         CType(GetOn(answers, "Tick"), Timer).Dispose()
                     End Try
                 End Using
