@@ -13,7 +13,7 @@ Public NotInheritable Class RsmSimulator
     Implements IDisposable
 
     Friend ReadOnly Sim As New clsSimulator
-    Public ReadOnly Port As Integer = Enumerable.Range(9001, 24).First(Function(p) Free(p))
+    Public ReadOnly Port As Integer = FreePort()
     Public ReadOnly Url As String = "127.0.0.1:" & Port.ToString()
     Private ReadOnly Delay As Integer = intNetworkDelay
     Private ReadOnly Power As Single = Interferer1Pwr
@@ -35,15 +35,13 @@ Public NotInheritable Class RsmSimulator
         Loop
     End Sub
 
-    Private Shared Function Free(p As Integer) As Boolean
-        Try
-            Dim l As New TcpListener(IPAddress.Loopback, p)
-            l.Start()
-            l.Stop()
-            Return True
-        Catch ex As SocketException
-            Return False
-        End Try
+    ''' <summary>9001 once a simulator that another test closed has left it, else the first free port.</summary>
+    Private Shared Function FreePort() As Integer
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        Do Until ViewerLocatorTests.Free(9001) OrElse sw.ElapsedMilliseconds > 5000
+            Threading.Thread.Sleep(50)
+        Loop
+        Return Enumerable.Range(9001, 24).First(Function(p) ViewerLocatorTests.Free(p))
     End Function
 
     ''' <summary>Each test sets these again: a shell made by another test sets them from its simulator form.</summary>
@@ -54,7 +52,7 @@ Public NotInheritable Class RsmSimulator
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Sim.Close()
+        ViewerLocatorTests.CloseSimulator(Sim)
         PortStatus(Port - 9001) = False
         intNetworkDelay = Delay
         Interferer1Pwr = Power
