@@ -486,7 +486,7 @@ Partial Public Class frmFileViewer
         TrackBarFreqMarker.Value = iFreqMarker
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
 

@@ -388,7 +388,7 @@ Public Class frmRadio
         If RunTest AndAlso radioFMDeviation.Checked Then rsm.FMDeviationRestart()
     End Sub
 
-    Private Sub frmStreamer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmStreamer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         My.Settings.radioCombineInterval = CByte(comboCombineTime.SelectedIndex)
         My.Settings.radioHostname = txtHostname.Text
         My.Settings.radioFrequency = CLng(Sam.FrequencyValue(txtFrequency.Text & " " & lblFrequencyUnits.Text, Nothing))

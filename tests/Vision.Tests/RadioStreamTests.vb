@@ -35,11 +35,12 @@ Public Class RadioStreamTests
 
     ' Stream asks the monitor for option 400 first and says when it lacks it; with it, streaming
     ' starts into a new capture folder named by the frequency, and when the monitor's stream stops
-    ' the button is back at Stream.
+    ' the button is back at Stream. Closing keeps the antenna port in the settings.
     <Fact>
     Public Sub StreamNeedsOption400AndStartsACapture()
         OnPort9001(
             Sub(monitor)
+                Vision.My.MySettings.Default.radioAntPort = 1
                 Using radio As New frmRadio
                     radio.Show()
                     Dim answers As New DialogAnswers
@@ -49,6 +50,7 @@ Public Class RadioStreamTests
                         GetOn(radio, "txtHostname").Text = "127.0.0.1"
                         GetOn(radio, "txtFrequency").Text = "98"
                         GetOn(radio, "chkCombine").Checked = True
+                        GetOn(radio, "updnAntennaPort").Value = 2
                         OptionString = "/401/407"
                         stream.PerformClick()
                         Assert.StartsWith("Required option 400 is missing on 127.0.0.1.", answers.Messages.Single())
@@ -67,6 +69,8 @@ Public Class RadioStreamTests
                         End While
                         Assert.Equal("Stream", stream.Text)
                         Directory.Delete(folder, True)
+                        radio.Close()
+                        Assert.Equal(2, CInt(Vision.My.MySettings.Default.radioAntPort))
                     Finally
                         CType(GetOn(answers, "Tick"), Timer).Dispose()
                     End Try
