@@ -78,16 +78,7 @@ Public Class DbUtilitiesTests
 
     ' A simulated monitor on the first free port of the simulator's range; Hill points at it.
     Private Function StartSimulator() As String
-        SimIndex = Enumerable.Range(0, 24).First(Function(i)
-                                                     Try
-                                                         Dim probe As New TcpListener(IPAddress.Loopback, 9001 + i)
-                                                         probe.Start()
-                                                         probe.Stop()
-                                                         Return True
-                                                     Catch ex As SocketException
-                                                         Return False
-                                                     End Try
-                                                 End Function)
+        SimIndex = Enumerable.Range(0, 24).First(Function(i) ViewerLocatorTests.Free(9001 + i))
         Sim = New clsSimulator
         Sim.Initialize(9001 + SimIndex)
         PortStatus(SimIndex) = True

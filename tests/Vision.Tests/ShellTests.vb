@@ -42,15 +42,7 @@ Public Class ShellTests
         Dim folder = Path.Combine(Path.GetTempPath(), "vshell-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Dim file = Path.Combine(folder, "BaseStationMonitor.db")
-        Dim masks = String.Concat(Enumerable.Range(1, 21).Select(Function(i) String.Format(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i))) &
-                    String.Concat(Enumerable.Range(1, 21).Select(Function(i) ", Lower_" & i & " REAL"))
-        MonitorUi.Exec(file, "CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, Description TEXT, Longitude REAL, Latitude REAL, Height REAL, TracesDataBase TEXT, URL TEXT, Contact TEXT, LastFail TEXT, Status INTEGER, GroupName TEXT, Options TEXT, Port INTEGER, ErrorCount INTEGER, OffLine INTEGER)",
-                       "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT" & masks & ")",
-                       "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER, StartFrequency REAL, StopFrequency REAL, RBW REAL, VBW REAL, ReferenceLevel REAL, RefLevelOffset REAL, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL, Active INTEGER, MaskName TEXT, TraceMode INTEGER, Direction INTEGER, Frequency REAL, Preamp INTEGER, Averaging INTEGER, TracePoints INTEGER, FFT INTEGER, TimeOut INTEGER, ChannelDelay INTEGER, PowerOffset REAL, ViewTop REAL, ViewStep REAL, Antenna INTEGER, FailCount INTEGER, AttenuationLevel REAL)",
-                       "CREATE TABLE Groups (ID INTEGER PRIMARY KEY, GroupName TEXT)",
-                       "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
-                       "CREATE TABLE Tracking (TimeStamp TEXT, Duration INTEGER, Frequency INTEGER, ReportFile TEXT, TrackCount INTEGER, TrackMonitor TEXT, Channel INTEGER, Distance INTEGER, SigID TEXT)",
-                       "INSERT INTO Settings VALUES (4, 4, 1, 9, 0)")
+        ViewerLocatorTests.CreateTables(file, "(4, 4, 1, 9, 0)")
         Return file
     End Function
 

@@ -83,6 +83,19 @@ Public Class ViewerLocatorTests
         Return urls.ToArray()
     End Function
 
+    ''' <summary>The tables of a BaseStationMonitor.db as the DB Creator makes them (frmCreateDB.6.vb), with one Settings row.</summary>
+    Friend Shared Sub CreateTables(file As String, settings As String)
+        Dim masks As String = String.Concat(Enumerable.Range(1, 21).Select(Function(i) String.Format(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i))) &
+                              String.Concat(Enumerable.Range(1, 21).Select(Function(i) ", Lower_" & i & " REAL"))
+        MonitorUi.Exec(file, "CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, Description TEXT, Longitude REAL, Latitude REAL, Height REAL, TracesDataBase TEXT, URL TEXT, Contact TEXT, LastFail TEXT, Status INTEGER, GroupName TEXT, Options TEXT, Port INTEGER, ErrorCount INTEGER, OffLine INTEGER)",
+                     "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT" & masks & ")",
+                     "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER, StartFrequency REAL, StopFrequency REAL, RBW REAL, VBW REAL, ReferenceLevel REAL, RefLevelOffset REAL, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL, Active INTEGER, MaskName TEXT, TraceMode INTEGER, Direction INTEGER, Frequency REAL, Preamp INTEGER, Averaging INTEGER, TracePoints INTEGER, FFT INTEGER, TimeOut INTEGER, ChannelDelay INTEGER, PowerOffset REAL, ViewTop REAL, ViewStep REAL, Antenna INTEGER, FailCount INTEGER, AttenuationLevel REAL)",
+                     "CREATE TABLE Groups (ID INTEGER PRIMARY KEY, GroupName TEXT)",
+                     "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
+                     "CREATE TABLE Tracking (TimeStamp TEXT, Duration INTEGER, Frequency INTEGER, ReportFile TEXT, TrackCount INTEGER, TrackMonitor TEXT, Channel INTEGER, Distance INTEGER, SigID TEXT)",
+                     "INSERT INTO Settings VALUES " & settings)
+    End Sub
+
     ''' <summary>
     ''' A monitor database with the DB Creator's tables (frmCreateDB.6.vb) holding these stations,
     ''' each with ports 1 and 2 over 100-110 MHz (sectors 0 and 180, carrier 105 MHz) and one stored
@@ -90,15 +103,7 @@ Public Class ViewerLocatorTests
     ''' </summary>
     Private Sub MakeDatabase(ParamArray stations As (Name As String, Url As String, Level1 As Single, Level2 As Single)())
         Dim main As String = Path.Combine(Folder, "BaseStationMonitor.db")
-        Dim masks As String = String.Concat(Enumerable.Range(1, 21).Select(Function(i) String.Format(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i))) &
-                              String.Concat(Enumerable.Range(1, 21).Select(Function(i) ", Lower_" & i & " REAL"))
-        MonitorUi.Exec(main, "CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, Description TEXT, Longitude REAL, Latitude REAL, Height REAL, TracesDataBase TEXT, URL TEXT, Contact TEXT, LastFail TEXT, Status INTEGER, GroupName TEXT, Options TEXT, Port INTEGER, ErrorCount INTEGER, OffLine INTEGER)",
-                     "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT" & masks & ")",
-                     "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER, StartFrequency REAL, StopFrequency REAL, RBW REAL, VBW REAL, ReferenceLevel REAL, RefLevelOffset REAL, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL, Active INTEGER, MaskName TEXT, TraceMode INTEGER, Direction INTEGER, Frequency REAL, Preamp INTEGER, Averaging INTEGER, TracePoints INTEGER, FFT INTEGER, TimeOut INTEGER, ChannelDelay INTEGER, PowerOffset REAL, ViewTop REAL, ViewStep REAL, Antenna INTEGER, FailCount INTEGER, AttenuationLevel REAL)",
-                     "CREATE TABLE Groups (ID INTEGER PRIMARY KEY, GroupName TEXT)",
-                     "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
-                     "CREATE TABLE Tracking (TimeStamp TEXT, Duration INTEGER, Frequency INTEGER, ReportFile TEXT, TrackCount INTEGER, TrackMonitor TEXT, Channel INTEGER, Distance INTEGER, SigID TEXT)",
-                     "INSERT INTO Settings VALUES (4, 2, 0, 9, 0)")
+        CreateTables(main, "(4, 2, 0, 9, 0)")
         For k As Integer = 0 To stations.Length - 1
             Dim st = stations(k)
             MonitorUi.Exec(main, String.Format(CultureInfo.InvariantCulture, "INSERT INTO BaseStations (BaseStationName, Longitude, Latitude, TracesDataBase, URL, Status, OffLine) VALUES ('{0}', {1}, {2}, '{0}.db', '{3}', 1, 0)", st.Name, -0.1 + 0.05 * k, 51.5 + 0.03 * (k Mod 2), st.Url))
