@@ -104,7 +104,10 @@ Partial Public Class frmVisionMonitor
 
                                 If MapIsLoaded Then
                                     ' Markers are addressed by row index, so the map markers must
-                                    ' stay in the same order as the list rows.
+                                    ' stay in the same order as the list rows. The reader is closed
+                                    ' first: the marker is set on the UI thread, whose database
+                                    ' writes would otherwise wait on this reader's lock.
+                                    SQLReader.Close()
                                     SetMarkerColor(blviM.Index, OffLine)
                                 End If
                             End If
