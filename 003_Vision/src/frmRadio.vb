@@ -389,6 +389,9 @@ Public Class frmRadio
     End Sub
 
     Private Sub frmStreamer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' A Radio never opened in this run (its Load sets the interval) holds the designer's values,
+        ' not the user's, so it leaves the stored settings as they are.
+        If comboCombineTime.SelectedIndex < 0 Then Exit Sub
         My.Settings.radioCombineInterval = CByte(comboCombineTime.SelectedIndex)
         My.Settings.radioHostname = txtHostname.Text
         My.Settings.radioFrequency = CLng(Sam.FrequencyValue(txtFrequency.Text & " " & lblFrequencyUnits.Text, Nothing))

@@ -212,4 +212,37 @@ Public Class ShellTests
             settings.ScreenShotFolder = before.ScreenShotFolder
         End Try
     End Sub
+
+    ' Runs Exit and tells whether the shell's close goes on (nothing cancels it) to its FormClosed,
+    ' which ends the process (End); the close is stopped there, so the tests go on.
+    Private Shared Function EndsVision(shell As Vision.frmWrapper, [exit] As Action) As Boolean
+        Dim ends As Boolean = False
+        Dim window As IntPtr = shell.Handle     ' Exit closes the shell's window (a form without one is only disposed)
+        AddHandler shell.FormClosing, Sub(s, e)
+                                          ends = Not e.Cancel
+                                          e.Cancel = True
+                                      End Sub
+        [exit]()
+        Return ends
+    End Function
+
+    ' File > Exit ends Vision though the Radio, one of its windows, was never opened in this run;
+    ' the Radio's stored settings stay as they were.
+    <Fact>
+    Public Sub ExitEndsVisionAndKeepsTheSettingsOfAnUnopenedRadio()
+        Dim settings = Vision.My.MySettings.Default
+        Dim before = (settings.radioFrequency, settings.radioHostname)
+        settings.radioFrequency = 433920000
+        settings.radioHostname = "10.1.2.3"
+        Dim shell = NewShell()
+        Try
+            Assert.True(EndsVision(shell, Sub() shell.ExitToolStripMenuItem.PerformClick()))
+            Assert.Equal(433920000L, settings.radioFrequency)
+            Assert.Equal("10.1.2.3", settings.radioHostname)
+        Finally
+            CloseShell(shell)
+            settings.radioFrequency = before.radioFrequency
+            settings.radioHostname = before.radioHostname
+        End Try
+    End Sub
 End Class
