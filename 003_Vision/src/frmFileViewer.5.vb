@@ -486,8 +486,9 @@ Partial Public Class frmFileViewer
         TrackBarFreqMarker.Value = iFreqMarker
     End Sub
 
+    Public Event ExitVision(sender As Object, e As EventArgs)
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
-        Me.Close()
+        RaiseEvent ExitVision(sender, e)
     End Sub
 
     ''' <summary>

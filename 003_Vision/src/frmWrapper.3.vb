@@ -155,6 +155,7 @@ Partial Public Class frmWrapper
         AddHandler mdiPortScanner.ExitVision, AddressOf ExitToolStripMenuItem_Click
         AddHandler mdiScripting.ExitVision, AddressOf ExitToolStripMenuItem_Click
         AddHandler mdiSimulator.ExitVision, AddressOf ExitToolStripMenuItem_Click
+        AddHandler mdiFileViewer.ExitVision, AddressOf ExitToolStripMenuItem_Click
         AddHandler mdiChannelOccupancy.ShowProgress, AddressOf SetProgressBarStatus
         AddHandler mdiDBCreator.LoadDatabase, AddressOf FileSelected
         AddHandler mdiDBUtilities.LoadNewDatabase, AddressOf FileSelected

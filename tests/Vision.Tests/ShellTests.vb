@@ -14,7 +14,8 @@ Public Class ShellTests
     End Function
 
     ' As the shell's Load does: the tools are its MDI children, each named by its Tag, the progress
-    ' bar is handed on and the recent-database list is read (under a key of the tests).
+    ' bar is handed on, the recent-database list is read (under a key of the tests) and the Scan
+    ' Viewer's Exit is joined to the shell's.
     Private Shared Function NewShell() As Vision.frmWrapper
         Dim shell As New Vision.frmWrapper()
         For Each tool In Tools(shell).Where(Function(t) TypeOf t IsNot Vision.frmSimulator)
@@ -23,6 +24,7 @@ Public Class ShellTests
         Next
         shell.mainProgressBar = shell.pbarWrapperProgress
         CType(GetOn(shell, "RecentDBList"), Vision.clsMRU).Init("Vision.Tests.Shell", shell.RecentIQFilesToolStripMenuItem, 12, Nothing)
+        AddHandler Tools(shell).OfType(Of Vision.frmFileViewer)().Single().ExitVision, Sub(s, e) CallOn(shell, "ExitToolStripMenuItem_Click", s, e)
         Return shell
     End Function
 
@@ -243,6 +245,19 @@ Public Class ShellTests
             CloseShell(shell)
             settings.radioFrequency = before.radioFrequency
             settings.radioHostname = before.radioHostname
+        End Try
+    End Sub
+
+    ' The Scan Viewer's File menu replaces the shell's while it is shown: its Exit ends Vision.
+    <Fact>
+    Public Sub ScanViewersExitEndsVision()
+        Dim shell = NewShell()
+        Try
+            CallOn(shell, "bttnFileViewer_Click", shell.bttnFileViewer, EventArgs.Empty)
+            Dim viewer = Tools(shell).OfType(Of Vision.frmFileViewer)().Single()
+            Assert.True(EndsVision(shell, Sub() viewer.ExitToolStripMenuItem.PerformClick()))
+        Finally
+            CloseShell(shell)
         End Try
     End Sub
 End Class

@@ -229,7 +229,7 @@ Public Class ViewerFileTests
         End Using
     End Sub
 
-    ' F8: locking asks for an optional password, and only that password unlocks remote delete; File > Exit closes the viewer.
+    ' F8: locking asks for an optional password, and only that password unlocks remote delete.
     <Fact>
     Public Sub RemoteDeleteLockTakesOnlyItsPassword()
         ForgetDeleteLock()
@@ -245,8 +245,6 @@ Public Class ViewerFileTests
                            answers.AddInput("Kestrel7")
                            fv.LockRemoteFileDeleteToolStripMenuItem.PerformClick()
                            Assert.True(fv.bttnDeleteRMS.Enabled)
-                           fv.ExitToolStripMenuItem.PerformClick()
-                           Assert.False(fv.Visible)
                        End Sub)
         Finally
             ForgetDeleteLock()
