@@ -272,7 +272,7 @@ Public Class frmRadio
                 rsm.URL = txtHostname.Text
                 rsm.AntennaPort = CType(updnAntennaPort.Value, Integer)
                 If Double.TryParse(saSplit(0), System.Globalization.NumberStyles.Any, Sam.ci, dbl) Then
-                    Dim dblDL As Single = rsm.AMModulation(dbl * 1000000, 5)
+                    Dim dblDL As Single = rsm.AMModulation(Sam.FrequencyValue(txtFrequency.Text & " " & lblFrequencyUnits.Text, Nothing), 5)
                     If dblDL = -1 Then
                         MsgBox("Measurement failed!" & vbCrLf & "Check the RSM hostname and connection.", MsgBoxStyle.Critical)
                     Else
@@ -304,7 +304,7 @@ Public Class frmRadio
                 Dim brushHistogram As New SolidBrush(Color.Blue)
                 Dim bitmapHistogram As New Bitmap(pnlHistogram.Width, pnlHistogram.Height)
 
-                If rsm.StartFMDeviation(dblFc * 1000000, 300) Then
+                If rsm.StartFMDeviation(Sam.FrequencyValue(txtFrequency.Text & " " & lblFrequencyUnits.Text, Nothing), 300) Then
                     While RunTest
                         Application.DoEvents()
                         ' Stops the loop if the analyzer reports the measurement inactive while

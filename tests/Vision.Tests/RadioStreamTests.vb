@@ -1,8 +1,8 @@
 Imports Vision
 Imports Xunit
 
-' Radio R1. The monitor's audio stream needs a sound device, which the RSM client here lacks: it
-' reports the stream stopped at once.
+' Radio R1 and R2. The monitor's audio stream needs a sound device, which the RSM client here lacks:
+' it reports the stream stopped at once.
 Public Class RadioStreamTests
 
     ''' <summary>
@@ -76,5 +76,28 @@ Public Class RadioStreamTests
                     End Try
                 End Using
             End Sub)
+    End Sub
+
+    ' Radio R2 in kHz: 950 typed, then K, and the AM test measures 950 kHz on the monitor.
+    <Fact>
+    Public Sub AmTestMeasuresTheFrequencyInItsUnit()
+        Using monitor As New RsmSimulator, radio As New frmRadio
+            monitor.Claim()
+            radio.Show()
+            Dim answers As New DialogAnswers
+            answers.Start(radio)
+            Try
+                GetOn(radio, "txtHostname").Text = monitor.Url
+                Dim frequency = CType(GetOn(radio, "txtFrequency"), TextBox)
+                frequency.Text = "950"
+                CallOn(radio, "txtFrequency_KeyPress", frequency, New KeyPressEventArgs("K"c))
+                GetOn(radio, "radioAMModulation").Checked = True
+                GetOn(radio, "bttnRunStop").PerformClick()
+                Assert.Equal(950000L, monitor.Sim.CenterFreq)
+                Assert.Equal("950 kHz", CType(GetOn(radio, "lvMeasureResults"), ListView).Items.Cast(Of ListViewItem).Single().SubItems(1).Text)
+            Finally
+                CType(GetOn(answers, "Tick"), Timer).Dispose()
+            End Try
+        End Using
     End Sub
 End Class
