@@ -119,8 +119,9 @@ Public Class RSM
         Return If(f.Length > Field, f(Field).Trim, "")
     End Function
 
-    ''' <summary>"98.5 MHz", "280 khz" or "98500000" in Hz.</summary>
+    ''' <summary>"98.5 MHz", "280 khz" or "98500000" in Hz; 0 for no reply ("").</summary>
     Private Shared Function Hz(ByVal Text As String) As Double
+        If Text.Trim = "" Then Return 0
         Dim t() As String = (Text & " hz").Trim.ToLower.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
         Return Val(t(0)) * If(t(1) = "ghz", 1000000000.0, If(t(1) = "mhz", 1000000.0, If(t(1) = "khz", 1000.0, 1.0)))
     End Function

@@ -100,4 +100,23 @@ Public Class RadioStreamTests
             End Try
         End Using
     End Sub
+
+    ' Radio R2 with no monitor: the FM test says it could not start, and the Radio goes on.
+    <Fact>
+    Public Sub FmTestWithNoMonitorSaysItCouldNotStart()
+        Using radio As New frmRadio
+            radio.Show()
+            Dim answers As New DialogAnswers
+            answers.Start(radio)
+            Try
+                GetOn(radio, "txtHostname").Text = ""
+                GetOn(radio, "radioFMDeviation").Checked = True
+                GetOn(radio, "bttnRunStop").PerformClick()
+                Assert.StartsWith("Could not initialize the test.", answers.Messages.Single())
+                Assert.Equal("Run", GetOn(radio, "bttnRunStop").Text)
+            Finally
+                CType(GetOn(answers, "Tick"), Timer).Dispose()
+            End Try
+        End Using
+    End Sub
 End Class
