@@ -135,7 +135,9 @@ Partial Public Class frmVisionMonitor
 
     Private Sub ButtonLabel_MouseMove(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblSigIDAM.MouseMove, lblSigIDFM.MouseMove, lblSigIDChannelMatch.MouseMove, lblSigIDKnownFreq.MouseMove
         Dim lb As Label = sender
-        lb.BorderStyle = BorderStyle.FixedSingle
+        ' Not under Mono: a new border re-creates the label's window there, which raised MouseLeave and
+        ' MouseMove again and again while the pointer rested on it, and clicks reached a window gone.
+        If Type.GetType("Mono.Runtime") Is Nothing Then lb.BorderStyle = BorderStyle.FixedSingle
         lb.BackColor = Color.Gainsboro
     End Sub
 

@@ -416,6 +416,39 @@ Public Class TraceMonitorJobTests
         Ui.Run(Sub() Ui.Monitor.ClearListToolStripMenuItem.PerformClick())
     End Sub
 
+    ' J11 from Side Bar > Signal ID: with the pointer resting on Known Frequency, one click opens
+    ' its list file. The press reaches the window that was under the pointer a moment before (under
+    ' Mono the label's window was re-created again and again while the pointer rested on it).
+    <Fact>
+    Public Sub SignalIdLabel_TakesOneClickWhileThePointerRestsOnIt()
+        Dim list = Path.Combine(Ui.Root, "rest.lst")
+        IO.File.WriteAllLines(list, {"Radio 105" & vbTab & "City FM" & vbTab & "105 MHz" & vbTab & "200000" & vbTab & "10 kW" & vbTab & "51° 30' 00"" N;0° 07' 30"" W" & vbTab & "main"})
+        Dim side = Ui.Run(Function() GetOn(Ui.Monitor, "SideDisplay"))
+        Ui.Run(Sub()
+                   Ui.Monitor.SignalIDToolStripMenuItem.PerformClick()
+                   Dim l = Ui.Monitor.lblSigIDKnownFreq
+                   Cursor.Position = l.PointToScreen(New Point(l.Width \ 2, l.Height \ 2))
+               End Sub)
+        Threading.Thread.Sleep(500)
+        Dim window As IntPtr = Ui.Run(Function() Ui.Monitor.lblSigIDKnownFreq.Handle)
+        Threading.Thread.Sleep(100)
+        Ui.Answers.AddFile(list)
+        Ui.Run(Sub()
+                   Dim forms = GetType(Control).Assembly
+                   Dim post = forms.GetType("System.Windows.Forms.XplatUI").GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).First(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters().Length = 4)
+                   For Each msg In {&H201, &H202}    ' WM_LBUTTONDOWN, WM_LBUTTONUP
+                       post.Invoke(Nothing, {window, [Enum].ToObject(forms.GetType("System.Windows.Forms.Msg"), msg), New IntPtr(1), New IntPtr(&H50005)})
+                   Next
+               End Sub)
+        Dim until = Now.AddSeconds(5)
+        Do While Ui.Answers.Pending > 0 AndAlso Now < until
+            Threading.Thread.Sleep(100)
+        Loop
+        Ui.Run(Sub() CallOn(Ui.Monitor, "SetSideBar", side))
+        Assert.Equal(0, Ui.Answers.Pending)
+        Assert.Equal("Radio 105", Ui.Run(Function() Sam.XmitterList(0).Name))
+    End Sub
+
     ' J13: the map shows one marker per station; the fail-time filter keeps the stations that failed.
     <Fact>
     Public Sub MapMarkersAndFailTimeFilter()
