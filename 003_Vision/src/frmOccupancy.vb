@@ -1344,6 +1344,7 @@ Public Class frmOccupancy
                     bttnPlayAM.Enabled = True
                     bttnPlayFM.Enabled = True
                     bttnSave.Enabled = True
+                    UpdateHistogram()
 
                 Else
                     MsgBox("IQ Capture failed.", MsgBoxStyle.Critical, "Capture Failure")

@@ -157,8 +157,8 @@ Public Class RsmJobTests
         End Using
     End Sub
 
-    ' Channel Occupancy O6: Capture reads the monitor's IQ data at the selected channel, and Save
-    ' writes it as FM audio.
+    ' Channel Occupancy O6: Capture reads the monitor's IQ data at the selected channel and draws
+    ' its I/Q plot at once, and Save writes it as FM audio.
     <Fact>
     Public Sub OccupancyCapture_ReadsTheMonitorsIQ()
         Assert.EndsWith(":9001", Url)
@@ -192,11 +192,10 @@ Public Class RsmJobTests
             form.blvReport.Items(1).Selected = True
             form.radioIQ.Checked = True
             answers.AddInput("127.0.0.1")
+            form.pctrDistribution.Image = Nothing
             form.bttnCapture.PerformClick()
             Assert.True(form.bttnSave.Enabled, String.Join("|", answers.Messages))
             Assert.Equal(700500000L, Sim.CenterFreq)
-            form.pctrDistribution.Image = Nothing
-            form.UpdateHistogram()
             Assert.NotNull(form.pctrDistribution.Image)
             Dim wav As String = IO.Path.Combine(root, "capture.wav")
             answers.AddFile(wav)
