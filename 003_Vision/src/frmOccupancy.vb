@@ -622,6 +622,10 @@ Public Class frmOccupancy
         bttnPlayAM.Visible = GraphMode = 2
         bttnPlayFM.Visible = GraphMode = 2
         bttnSave.Visible = GraphMode = 2
+        ' On the plot, where their Bottom|Left anchor keeps them: Mono does not move these hidden
+        ' buttons when the window is scaled and sized, and inside Vision they stayed behind the folders.
+        Dim dy As Integer = pctrDistribution.Top + 7 - bttnCapture.Top
+        For Each b As Button In {bttnCapture, bttnPlayAM, bttnPlayFM, bttnSave} : b.Top += dy : Next
 
         If blvReport.SelectedItems.Count = 1 Then
             Dim Stats As HistogramData = blvReport.SelectedItems(0).Tag

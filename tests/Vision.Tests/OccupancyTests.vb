@@ -147,6 +147,33 @@ Public Class OccupancyTests
         form.Dispose()
     End Sub
 
+    ' O6 inside Vision (Measurements > Occupancy): in I/Q mode Capture, Play AM, Play FM and Save
+    ' lie on the plot (under Mono they stayed where they were before the window was scaled and
+    ' sized inside the shell, behind the folder list).
+    <Fact>
+    Public Sub IqButtonsLieOnThePlotInsideTheShell()
+        Dim shell As New frmWrapper With {.Bounds = New Rectangle(0, 0, 1280, 1020)}
+        ' Shown without its Load, which starts the simulator's listeners that other tests hold.
+        RemoveHandler shell.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), shell, "frmWrapper_Load"), EventHandler)
+        shell.mainProgressBar = shell.pbarWrapperProgress
+        Dim form As frmOccupancy = GetOn(shell, "mdiChannelOccupancy")
+        form.Tag = "Channel Occupancy"
+        Try
+            shell.Show()
+            CallOn(shell, "bttnChannelOccupancy_Click", shell.bttnChannelOccupancy, EventArgs.Empty)
+            form.radioIQ.Checked = True
+            For Each b In {form.bttnCapture, form.bttnPlayAM, form.bttnPlayFM, form.bttnSave}
+                Assert.True(b.Visible)
+                Assert.True(form.pctrDistribution.Bounds.Contains(b.Bounds), b.Name & " at " & b.Bounds.ToString())
+            Next
+        Finally
+            For Each tool In GetType(frmWrapper).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(f) GetType(Form).IsAssignableFrom(f.FieldType))
+                CType(tool.GetValue(shell), Form)?.Dispose()
+            Next
+            shell.Dispose()
+        End Try
+    End Sub
+
     ' O7: a client on this machine sets the threshold through the VisionOccupancyPipe.
     <Fact>
     Public Sub OccupancyPipeAnswersACommand()
