@@ -383,6 +383,9 @@ Partial Public Class frmWrapper
         ' the shown tool's menu alone is merged and switched on.
         If Type.GetType("Mono.Runtime") IsNot Nothing Then
             For Each Tool As Form In MdiChildren
+                ' A closing modal dialog enables the shell (which paints its menu bar at once) before the tool, from whose
+                ' own strip the merged menus take their Enabled: the bar is painted again once the tool is enabled.
+                RemoveHandler Tool.EnabledChanged, AddressOf Tool_EnabledChanged : AddHandler Tool.EnabledChanged, AddressOf Tool_EnabledChanged
                 For Each Strip As MenuStrip In Tool.Controls.OfType(Of MenuStrip)()
                     ToolStripManager.RevertMerge(MenuStrip1, Strip)
                     For Each Item As ToolStripMenuItem In Strip.Items.OfType(Of ToolStripMenuItem)() : Item.DropDown.Enabled = Tool Is mdiForm : Next
@@ -390,6 +393,9 @@ Partial Public Class frmWrapper
             Next
             If mdiForm IsNot Nothing AndAlso mdiForm.MainMenuStrip IsNot Nothing Then ToolStripManager.Merge(mdiForm.MainMenuStrip, MenuStrip1)
         End If
+    End Sub
+    Private Sub Tool_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs)
+        MenuStrip1.Invalidate()
     End Sub
 #End Region
 End Class

@@ -260,4 +260,28 @@ Public Class ShellTests
             CloseShell(shell)
         End Try
     End Sub
+
+    ' Once a modal dialog (here a message, as a tool shows one) has closed, the shell's menu bar is
+    ' painted with the shown tool's menus enabled (under Mono it was painted before the tool was
+    ' enabled again, and the tool's File and Report stayed grey).
+    <Fact>
+    Public Sub ToolMenusArePaintedEnabledAfterADialog()
+        Dim shell = NewShell()
+        ' Shown without its Load, which starts the simulator's listeners that other tests hold.
+        RemoveHandler shell.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), shell, "frmWrapper_Load"), EventHandler)
+        Dim answers As New DialogAnswers, grey As String() = Nothing
+        Try
+            shell.Show()
+            CallOn(shell, "bttnChannelOccupancy_Click", shell.bttnChannelOccupancy, EventArgs.Empty)
+            AddHandler shell.MenuStrip1.Paint, Sub() grey = shell.MenuStrip1.Items.Cast(Of ToolStripItem)().Where(Function(i) i.Available AndAlso Not i.Enabled).Select(Function(i) i.Text).ToArray()
+            answers.Start(shell)
+            answers.AddMessage("OK")
+            MsgBox("Capture")
+            Application.DoEvents()
+            Assert.Empty(grey)
+        Finally
+            CType(GetOn(answers, "Tick"), Timer).Dispose()
+            CloseShell(shell)
+        End Try
+    End Sub
 End Class
