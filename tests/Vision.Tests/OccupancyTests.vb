@@ -153,13 +153,11 @@ Public Class OccupancyTests
     <Fact>
     Public Sub IqButtonsLieOnThePlotInsideTheShell()
         Dim shell As New frmWrapper With {.Bounds = New Rectangle(0, 0, 1280, 1020)}
-        ' Shown without its Load, which starts the simulator's listeners that other tests hold.
-        RemoveHandler shell.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), shell, "frmWrapper_Load"), EventHandler)
         shell.mainProgressBar = shell.pbarWrapperProgress
         Dim form As frmOccupancy = GetOn(shell, "mdiChannelOccupancy")
         form.Tag = "Channel Occupancy"
         Try
-            shell.Show()
+            ShellTests.ShowWithoutLoad(shell)
             CallOn(shell, "bttnChannelOccupancy_Click", shell.bttnChannelOccupancy, EventArgs.Empty)
             form.radioIQ.Checked = True
             For Each b In {form.bttnCapture, form.bttnPlayAM, form.bttnPlayFM, form.bttnSave}
@@ -167,10 +165,7 @@ Public Class OccupancyTests
                 Assert.True(form.pctrDistribution.Bounds.Contains(b.Bounds), b.Name & " at " & b.Bounds.ToString())
             Next
         Finally
-            For Each tool In GetType(frmWrapper).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(f) GetType(Form).IsAssignableFrom(f.FieldType))
-                CType(tool.GetValue(shell), Form)?.Dispose()
-            Next
-            shell.Dispose()
+            ShellTests.CloseShell(shell)
         End Try
     End Sub
 

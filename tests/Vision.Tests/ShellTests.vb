@@ -28,8 +28,14 @@ Public Class ShellTests
         Return shell
     End Function
 
+    ' Shows the shell without its Load, which starts the simulator's listeners that other tests hold.
+    Friend Shared Sub ShowWithoutLoad(shell As Vision.frmWrapper)
+        RemoveHandler shell.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), shell, "frmWrapper_Load"), EventHandler)
+        shell.Show()
+    End Sub
+
     ' Each tool is disposed here, the Trace Monitor's timer stopped first, so no form or timer outlives a test.
-    Private Shared Sub CloseShell(shell As Vision.frmWrapper)
+    Friend Shared Sub CloseShell(shell As Vision.frmWrapper)
         For Each tool In Tools(shell)
             If TypeOf tool Is Vision.frmVisionMonitor Then CType(tool, Vision.frmVisionMonitor).TimerMonitor.Stop()
         Next
@@ -267,11 +273,9 @@ Public Class ShellTests
     <Fact>
     Public Sub ToolMenusArePaintedEnabledAfterADialog()
         Dim shell = NewShell()
-        ' Shown without its Load, which starts the simulator's listeners that other tests hold.
-        RemoveHandler shell.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), shell, "frmWrapper_Load"), EventHandler)
         Dim answers As New DialogAnswers, grey As String() = Nothing
         Try
-            shell.Show()
+            ShowWithoutLoad(shell)
             CallOn(shell, "bttnChannelOccupancy_Click", shell.bttnChannelOccupancy, EventArgs.Empty)
             AddHandler shell.MenuStrip1.Paint, Sub() grey = shell.MenuStrip1.Items.Cast(Of ToolStripItem)().Where(Function(i) i.Available AndAlso Not i.Enabled).Select(Function(i) i.Text).ToArray()
             answers.Start(shell)
