@@ -261,23 +261,28 @@ namespace HfComm
 
         public string DequeueResponse(string cmd, int timeoutInMs = 5000)
         {
-            var request = this.EnqueueCommand(cmd, timeoutInMs);
-            // This spins without sleeping until this request reaches the head of the response
-            // queue; it only returns once every earlier request has been dequeued.
-            while (true)
+            // Callers on other threads wait their turn, so a request still ahead of this one was
+            // left by a caller that never took it (a thread aborted), and is dequeued and discarded.
+            lock (this._responseQueue)
             {
-                if (this._responseQueue.Count > 0)
+                var request = this.EnqueueCommand(cmd, timeoutInMs);
+                // This spins without sleeping until this request reaches the head of the response queue.
+                while (true)
                 {
-                    if (this._responseQueue.Peek().Equals(request))
+                    if (this._responseQueue.Count > 0)
                     {
-                        break;
+                        if (this._responseQueue.Peek().Equals(request))
+                        {
+                            break;
+                        }
+                        this._responseQueue.Dequeue();
                     }
                 }
+
+                var response = _responseQueue.Dequeue();
+
+                return response.Response;
             }
-
-            var response = _responseQueue.Dequeue();
-
-            return response.Response;
         }
         /// <summary>
         /// Enqueues command while the driver is processing other requests
