@@ -97,6 +97,44 @@ namespace HfComm.Tests
         }
 
         [Fact]
+        public void QueriesFromTwoThreadsEachGetTheirOwnReply()
+        {
+            using (var server = new TestServer())
+            {
+                // A poller and the window share one engine per address, as the Demod Viewer's do.
+                server.Serve((line, s) => TestServer.Send(s, line + "\n"));
+                var engine = new HfTcpEngine(server.Address);
+                engine.ConnectToServer();
+                int wrong = 0;
+                var threads = new Thread[2];
+                for (int t = 0; t < threads.Length; t++)
+                {
+                    int id = t;
+                    threads[t] = new Thread(() =>
+                    {
+                        for (int i = 0; i < 300; i++)
+                        {
+                            string query = "Q" + id + "_" + i + "?";
+                            try
+                            {
+                                if (engine.DequeueResponse(query, 5000) != query + "\n") Interlocked.Increment(ref wrong);
+                            }
+                            catch (Exception)
+                            {
+                                Interlocked.Increment(ref wrong);
+                            }
+                        }
+                    }) { IsBackground = true };
+                    threads[t].Start();
+                }
+
+                foreach (var thread in threads) Assert.True(thread.Join(20000), "a caller never got its reply");
+                Assert.Equal(0, wrong);
+                engine._tcpClient.Close();
+            }
+        }
+
+        [Fact]
         public void BlockReplyInSeveralReadsIsJoinedWhole()
         {
             using (var server = new TestServer())
