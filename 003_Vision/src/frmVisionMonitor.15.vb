@@ -64,7 +64,7 @@ Partial Public Class frmVisionMonitor
                             If TraceDeltaMarker.X <> 0 Then
                                 TraceDeltaMarker.Y = GetNewDeltaMarkerPower(PeakIndx, MaxPwr)
                                 lblTraceMarker.Text &= ";  Δ: " & FormatFrequency(TraceDeltaMarker.X) & ", " & TraceDeltaMarker.Y.ToString("F2", ci) & " dB"
-                            Else    ' SAMN-13701
+                            Else
                                 lblTraceMarker.Text = FormatFrequency(Freq) & ", " & MaxPwr.ToString("F2", ci) & " dBm"
                             End If
                         Else
@@ -139,7 +139,6 @@ Partial Public Class frmVisionMonitor
             TraceDataLeftFreq += (TraceDataRightFreq - TraceDataLeftFreq) * (e.X - GraphBounds.Left) / GraphBounds.Width
             If CursorMode = SpectrumCursorMode.Marker Then
                 Dim TraceIndex As Integer = CInt(TraceData.Count * (e.X - GraphBounds.Left) / GraphBounds.Width)
-                ' SAMN-13618
                 If ZoomTraceGraph And ZoomBounds.Contains(New Point(e.X, e.Y)) Then
                     ' The zoom view covers 199 samples around the marker's index. A marker at
                     ' index 250 maps the zoom width onto indices 150 to 349.
@@ -158,7 +157,7 @@ Partial Public Class frmVisionMonitor
                     toollabelCursor.Tag = Nothing
                 End If
             Else
-                Dim BW As Single = 12.0              ' 12 FM SAMR2-4
+                Dim BW As Single = 12.0              ' 12 FM
                 ' The enum's numeric value is used directly as the dB drop that ends the bandwidth
                 ' search, so the 12 above is always overwritten.
                 BW = CInt(CursorMode)                ' Convert from enum type to single
@@ -166,7 +165,6 @@ Partial Public Class frmVisionMonitor
                 If TraceIndex < TraceData.Length Then
                     Dim ChannelPower As Double = 0.0
                     Dim Peak As Single = -200.0
-                    ' SAMS-1397
                     Dim PeakIndex As Integer = TraceIndex
                     ' The third argument receives the occupied bandwidth, so from here on Peak
                     ' holds a bandwidth in frequency units, not a power. "Peak > 0.0" below means
@@ -176,22 +174,19 @@ Partial Public Class frmVisionMonitor
                     Dim XmittShift As Integer = -1
                     ' -1 tells DrawTrace there is no transmitter line.
                     If boolShowXmitters And XMitterLineY > 0 Then XmittShift = XMitterLineY
-                    ' SAMN-12133
                     Dim GraticuleRightShift As Integer = 4 + (New VScrollBar).Width
-                    Dim TopVal As Single = SelectedChannelTraceData.RefLevel(TraceIndx) ' SAMS-1136  ' Mod SAMN-17719
+                    Dim TopVal As Single = SelectedChannelTraceData.RefLevel(TraceIndx)
                     ' -9999 means no user reference level, so the trace's own level is used.
                     If SelectedChannelTraceData.ViewTopdBm <> -9999 Then
                         TopVal = SelectedChannelTraceData.ViewTopdBm
                     End If
                     If Peak > 0.0 Then
                         TraceDataLeftFreq = SelectedChannelTraceData.StartFreq(TraceIndx)
-                        ' SAMS-1136
                         Dim ScaleX As Integer = CInt(GraphBounds.Width * (PeakIndex / TraceData.Count) + GraphBounds.Left)
                         TraceDataLeftFreq += (TraceDataRightFreq - TraceDataLeftFreq) * (ScaleX - GraphBounds.Left) / GraphBounds.Width
-                        'SAMS-1270 - display frequency is center of the trace
+                        'display frequency is center of the trace
                         toollabelCursor.Text = FormatFrequency(Peak) & ", " & ChannelPower.ToString("F2", ci) & " dBm"
-                        toollabelCursor.Tag = FormatFrequency(TraceDataLeftFreq)   ' SAMS-1135
-                        ' Mod SAMS-1136, SAMN-13618, SAMN-17719, SAMN-12133
+                        toollabelCursor.Tag = FormatFrequency(TraceDataLeftFreq)
                         pctrPreview.Image = DrawTrace(TraceData, SelectedChannelTraceData.StartFreq(TraceIndx), SelectedChannelTraceData.StopFreq(TraceIndx), TopVal, pctrPreview.Width, pctrPreview.Height, 80, GraticuleRightShift, SelectedChannelTraceData.Mask, TraceDataLeftFreq, SelectedChannelTraceData.Times(TraceIndx), False, "", "", True, Peak, XmittShift, SelectedChannelTraceData.ViewdBmPerDiv, ZoomTraceGraph, 0.0, Nothing, Nothing, Nothing, "")
                     Else
                         toollabelCursor.Text = ""
@@ -289,7 +284,7 @@ Partial Public Class frmVisionMonitor
         If TraceIndx < 0 Then TraceIndx = 0
         Dim TraceData() As String = SelectedChannelTraceData.Traces(TraceIndx).Split(CChar(","))
 
-        ' SAMS-1397 - cntr contains peak index on entry. It needs to be updated and returned
+        ' cntr contains peak index on entry. It needs to be updated and returned
         Dim Peak As Single = 0.0
         ' An out-of-range start leaves ChnlPwr and Cntr as the caller set them and reports zero
         ' bandwidth.
@@ -303,19 +298,18 @@ Partial Public Class frmVisionMonitor
         Dim IndexLeft As Integer = iX
         Dim IndexRight As Integer = iX
         Dim Pwr As Single = 0.0
-        Dim PeakLeft As Single = -999.0     ' SAMS-1473
-        Dim PeakRight As Single = -999.0    ' SAMS-1400
+        Dim PeakLeft As Single = -999.0
+        Dim PeakRight As Single = -999.0
         Dim PeakPwr As Single = -999.0
-        Single.TryParse(FixDotCharacter(TraceData(iX)), NumberStyles.Any, ci, PeakLeft)    ' SAMS-1400
+        Single.TryParse(FixDotCharacter(TraceData(iX)), NumberStyles.Any, ci, PeakLeft)
         ' Walks left from iX, keeping the highest power seen so far. It stops at the first sample
         ' lying more than OccBWThreshold dB under that running maximum, and that sample becomes
         ' the left edge. If no such drop occurs, IndexLeft stays at iX rather than 0.
         For i As Integer = iX - 1 To 0 Step -1
             Single.TryParse(FixDotCharacter(TraceData(i)), NumberStyles.Any, ci, Pwr)
-            ' SAMR2-46
             If Pwr > PeakLeft Then
                 PeakLeft = Pwr
-            ElseIf Pwr < PeakLeft - OccBWThreshold Then ' SAMS-1657
+            ElseIf Pwr < PeakLeft - OccBWThreshold Then
                 PeakRight = Pwr
                 IndexLeft = i
                 Exit For
@@ -326,10 +320,9 @@ Partial Public Class frmVisionMonitor
         ' side.
         For i As Integer = iX + 1 To TraceData.Length - 1
             Single.TryParse(FixDotCharacter(TraceData(i)), NumberStyles.Any, ci, Pwr)
-            ' SAMR2-46
             If Pwr > PeakLeft Then
                 PeakLeft = Pwr
-            ElseIf Pwr < PeakLeft - OccBWThreshold Then ' SAMS-1657
+            ElseIf Pwr < PeakLeft - OccBWThreshold Then
                 PeakPwr = Pwr
                 IndexRight = i
                 Exit For
@@ -351,8 +344,7 @@ Partial Public Class frmVisionMonitor
         ' caller passed in.
         Cntr = (IndexLeft + IndexRight) \ 2
         If Single.TryParse(TraceData(Cntr), NumberStyles.Any, ci, Peak) Then
-            ' SAMS-1006
-            If Peak > PeakRight + (0.35 * OccBWThreshold) AndAlso Peak > PeakPwr + (0.35 * OccBWThreshold / 2) Then    ' SAMS-1473
+            If Peak > PeakRight + (0.35 * OccBWThreshold) AndAlso Peak > PeakPwr + (0.35 * OccBWThreshold / 2) Then
                 TraceLeftFreq = SelectedChannelTraceData.StartFreq(TraceIndx)
                 ' Example: a 1 MHz span with 500 points and edges 20 samples apart gives 40 kHz.
                 OccBW = (TraceRightFreq - TraceLeftFreq) * (IndexRight - IndexLeft) / TraceData.Count
@@ -368,12 +360,11 @@ Partial Public Class frmVisionMonitor
     Private Sub SetSigIDFrequency(iX As Integer, Freq As Double)
         Dim ChnlPwr As Double = 0.0
         Dim OccBW As Single = -200.0
-        ' SAMS-1397
         Dim PeakIndex As Integer = iX
         Dim BW As Single = CInt(CursorMode)
         ' Enum values under 3 fall back to a 6 dB threshold.
         If BW < 3 Then BW = 6
-        CalcOccBWAndChnlPwr(iX, BW, OccBW, ChnlPwr, PeakIndex)   ' FM SAMR2-4
+        CalcOccBWAndChnlPwr(iX, BW, OccBW, ChnlPwr, PeakIndex)   ' FM
         Dim TraceIndx As Integer = HScrollBarPreview.Value
         If TraceIndx >= SelectedChannelTraceData.Traces.Count Then TraceIndx = SelectedChannelTraceData.Traces.Count - 1
         If TraceIndx < 0 Then TraceIndx = 0
@@ -399,7 +390,6 @@ Partial Public Class frmVisionMonitor
                 lblSigIDFMDeviation.Text = "N/A"
             End If
 
-            ' SAMS-1191
             Dim AmPm As Single = AMModulation(SelectedChannelTraceData.Traces, Freq, LeftFreq, RightFreq)
             If AmPm > 0 Then
                 lblSigIDAMModulation.Text = AmPm.ToString("F2", ci) & " dB"
