@@ -167,7 +167,7 @@ Public Class frmSpectrogram
             For Each Entry In {New KeyValuePair(Of Integer, String)(1001, "Set Limit Line"), New KeyValuePair(Of Integer, String)(1002, "Clear Limit Line"),
                                  New KeyValuePair(Of Integer, String)(1004, "Copy to Clipboard"), New KeyValuePair(Of Integer, String)(1020, "Live Trace View")}
                 Dim Id As Integer = Entry.Key
-                Me.ContextMenuStrip.Items.Add(Entry.Value, Nothing, Sub() WndProc(Message.Create(Handle, &H112, New IntPtr(Id), IntPtr.Zero)))
+                Me.ContextMenuStrip.Items.Add(Entry.Value, Nothing, Sub() WndProc(Message.Create(Handle, Sam.WM_SYSCOMMAND, New IntPtr(Id), IntPtr.Zero)))
             Next
         End Try
 
@@ -512,7 +512,7 @@ Public Class frmSpectrogram
         ' Key values 37, 39 and 32 are Left, Right and Space. KeyPreview is True, so the form sees
         ' these keys before its child controls do. Ctrl+Left and Ctrl+Right jump to the nearest
         ' earlier or later trace whose Status is False, and beep if there is none.
-        If (e.KeyValue = 37) And (e.Control = True) And (IsNothing(TraceData) = False) Then
+        If (e.KeyValue = Keys.Left) And (e.Control = True) And (IsNothing(TraceData) = False) Then
             For x = Me.HScrollBar1.Value - 1 To 0 Step -1
                 If (TraceData.Status(x) = False) Then
                     iNewLoc = x
@@ -526,7 +526,7 @@ Public Class frmSpectrogram
                 Me.localDrawTrace()
             End If
             e.Handled = True
-        ElseIf (e.KeyValue = 39) And (e.Control = True) And (IsNothing(TraceData) = False) Then
+        ElseIf (e.KeyValue = Keys.Right) And (e.Control = True) And (IsNothing(TraceData) = False) Then
             ' This assumes Status has one entry per scroll position.
             For x = Me.HScrollBar1.Value + 1 To TraceData.Status.Length - 1
                 If (TraceData.Status(x) = False) Then
@@ -541,7 +541,7 @@ Public Class frmSpectrogram
                 Me.localDrawTrace()
             End If
             e.Handled = True
-        ElseIf (e.KeyValue = 32) Then
+        ElseIf (e.KeyValue = Keys.Space) Then
             If e.Control = True Then
                 ' Ctrl+Space tiles every MDI child. Space alone makes this window fill its
                 ' parent's client area.

@@ -89,7 +89,7 @@ Partial Public Class frmVisionMonitor
 
         ' The count passed is the element count of myInts, here 5, so it always matches the array
         ' the pointer refers to.
-        SendMessage(Me.lbSigIDMatchKnownXmitter.Handle, 402, New System.IntPtr(myInts.Length), pinnedArray)
+        SendMessage(Me.lbSigIDMatchKnownXmitter.Handle, LB_SETTABSTOPS, New System.IntPtr(myInts.Length), pinnedArray)
 
 
         SetMainScreen(frmVisionMonitor.DisplayMode.Trace)
