@@ -935,7 +935,7 @@ Public Class frmMaskEditor
                 sSQL &= ", " & CLng(100 * CDbl(lvMaskSegments.Items(0).SubItems(2).Text))
                 sSQL &= ", " & CLng(1000000 * CDbl(lvMaskSegments.Items(0).SubItems(1).Text))
                 sSQL &= ", " & CLng(100 * CDbl(lvMaskSegments.Items(0).SubItems(2).Text))
-                sSQL &= ", " & If(CBool(lvMaskSegments.Items(0).SubItems(3).Text = "↓"), 1, 0)
+                sSQL &= ", " & If(lvMaskSegments.Items(0).SubItems(3).Text = "↓", 1, 0)
                 sSQL &= ")"
             Else
                 sSQL = "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType) VALUES (@MaskName, " & 0 & ", " & CInt(MaskType).ToString & ")"
@@ -1021,7 +1021,7 @@ Public Class frmMaskEditor
                     sFields &= ", StartPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
                     sFields &= ", StopFreq_" & sNumber & "=" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString
                     sFields &= ", StopPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
-                    sFields &= ", Lower_" & sNumber & "=" & If(CBool(lvMaskSegments.Items(i).SubItems(3).Text = "↓"), 1, 0).ToString
+                    sFields &= ", Lower_" & sNumber & "=" & If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString
                 Next
             ElseIf CurrentMask.MaskType = MaskTypes.Segmented Then
                 ' Packed layout used past 21 segments: one {start;stop;power;lower} group per row
@@ -1032,15 +1032,15 @@ Public Class frmMaskEditor
                     sTraceMask &= "{" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString & ";"
                     sTraceMask &= CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString & ";"
                     sTraceMask &= CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString & ";"
-                    sTraceMask &= If(CBool(lvMaskSegments.Items(i).SubItems(3).Text = "↓"), 1, 0).ToString & "}"
+                    sTraceMask &= If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString & "}"
                 Next
                 sFields &= ", TraceMask=" & Chr(34) & sTraceMask & Chr(34)
-                sFields &= ", StartFreq_1=" & CLng(1000000 * CSng(CurrentMask.StartFreq)).ToString("D", cinv)
-                sFields &= ", StopFreq_1=" & CLng(1000000 * CSng(CurrentMask.StopFreq)).ToString("D", cinv)
+                sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
+                sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
             ElseIf CurrentMask.MaskType = MaskTypes.TraceMask Then
                 sFields &= ", TraceMask=@TraceMask"
-                sFields &= ", StartFreq_1=" & CLng(1000000 * CSng(CurrentMask.StartFreq)).ToString("D", cinv)
-                sFields &= ", StopFreq_1=" & CLng(1000000 * CSng(CurrentMask.StopFreq)).ToString("D", cinv)
+                sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
+                sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
             End If
             RefCmd = New SQLite.SQLiteCommand("UPDATE LimitLines SET " & sFields & " WHERE LimitLineName=@MaskName", RefConn)
             RefCmd.Parameters.AddWithValue("@MaskName", MaskName)
@@ -1108,7 +1108,7 @@ Public Class frmMaskEditor
                         sFields &= ", StartPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
                         sFields &= ", StopFreq_" & sNumber & "=" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString
                         sFields &= ", StopPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
-                        sFields &= ", Lower_" & sNumber & "=" & If(CBool(lvMaskSegments.Items(i).SubItems(3).Text = "↓"), 1, 0).ToString
+                        sFields &= ", Lower_" & sNumber & "=" & If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString
                     Next
                 ElseIf CurrentMask.MaskType = MaskTypes.Segmented Then
                     Dim sTraceMask As String = ""
@@ -1116,15 +1116,15 @@ Public Class frmMaskEditor
                         sTraceMask &= "{" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString & ";"
                         sTraceMask &= CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString & ";"
                         sTraceMask &= CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString & ";"
-                        sTraceMask &= If(CBool(lvMaskSegments.Items(i).SubItems(3).Text = "↓"), 1, 0).ToString & "}"
+                        sTraceMask &= If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString & "}"
                     Next
                     sFields &= ", TraceMask=" & Chr(34) & sTraceMask & Chr(34)
-                    sFields &= ", StartFreq_1=" & CLng(1000000 * CSng(CurrentMask.StartFreq)).ToString("D", cinv)
-                    sFields &= ", StopFreq_1=" & CLng(1000000 * CSng(CurrentMask.StopFreq)).ToString("D", cinv)
+                    sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
+                    sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
                 ElseIf CurrentMask.MaskType = MaskTypes.TraceMask Then
                     sFields &= ", TraceMask=@TraceMask"
-                    sFields &= ", StartFreq_1=" & CLng(1000000 * CSng(CurrentMask.StartFreq)).ToString("D", cinv)
-                    sFields &= ", StopFreq_1=" & CLng(1000000 * CSng(CurrentMask.StopFreq)).ToString("D", cinv)
+                    sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
+                    sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
                 End If
                 RefCmd = New SQLite.SQLiteCommand("UPDATE LimitLines SET " & sFields & " WHERE LimitLineName=@MaskName", RefConn)
                 RefCmd.Parameters.AddWithValue("@MaskName", CurrentMask.MaskName)
@@ -1159,15 +1159,15 @@ Public Class frmMaskEditor
                     Next
                     sSegments = "(LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1)"
                     sValues = "(@MaskName, " & CurrentMask.SegCount.ToString("F0") & ", 0, " & Chr(34) & sTraceMask & Chr(34)
-                    sValues &= ", " & CLng(1000000 * CSng(CurrentMask.StartFreq)).ToString("F0", cinv)
-                    sValues &= ", " & CLng(1000000 * CSng(CurrentMask.StopFreq)).ToString("F0", cinv) & ")"
+                    sValues &= ", " & CLng(1000000 * CurrentMask.StartFreq).ToString("F0", cinv)
+                    sValues &= ", " & CLng(1000000 * CurrentMask.StopFreq).ToString("F0", cinv) & ")"
                     RefCmd = New SQLite.SQLiteCommand("INSERT INTO LimitLines " & sSegments & " VALUES " & sValues, RefConn)
                     RefCmd.Parameters.AddWithValue("@MaskName", CurrentMask.MaskName)
                 ElseIf CurrentMask.MaskType = MaskTypes.TraceMask Then
                     sSegments = "(LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1)"
                     sValues = "(@MaskName, 0, 1, @TraceMask"
-                    sValues &= ", " & CLng(1000000 * CSng(CurrentMask.StartFreq)).ToString("F0", cinv)
-                    sValues &= ", " & CLng(1000000 * CSng(CurrentMask.StopFreq)).ToString("F0", cinv) & ")"
+                    sValues &= ", " & CLng(1000000 * CurrentMask.StartFreq).ToString("F0", cinv)
+                    sValues &= ", " & CLng(1000000 * CurrentMask.StopFreq).ToString("F0", cinv) & ")"
                     RefCmd = New SQLite.SQLiteCommand("INSERT INTO LimitLines " & sSegments & " VALUES " & sValues, RefConn)
                     RefCmd.Parameters.AddWithValue("@MaskName", CurrentMask.MaskName)
                     RefCmd.Parameters.AddWithValue("@TraceMask", CurrentMask.TraceMask)

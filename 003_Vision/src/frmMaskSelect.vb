@@ -94,8 +94,8 @@ Public Class frmMaskSelect
       ' Offsets are measured in screen coordinates because e.Location is relative to the panel or
       ' label, which move with the form. Example: form Left 100, pressed at screen X 300, cursor
       ' now at 340, so Left = 100 - (300 - 340) = 140.
-      Left = CInt(FormLocation.Left - (MouseDwnScreen.X - MousePntScreen.X))
-      Top = CInt(FormLocation.Top - (MouseDwnScreen.Y - MousePntScreen.Y))
+      Left = FormLocation.Left - (MouseDwnScreen.X - MousePntScreen.X)
+      Top = FormLocation.Top - (MouseDwnScreen.Y - MousePntScreen.Y)
     End If
   End Sub
 

@@ -560,7 +560,7 @@ Partial Public Class frmVisionMonitor
         Dim RowTime As Date
         Dim BoxLable As String
         Y = e.Y
-        TimeNdx = CInt(Y)
+        TimeNdx = Y
         TimeNdx = Math.Max(Math.Min(TimeNdx, HScrollBarPreview.Maximum), 0)
 
         ' With no channel selected or no traces, the label is cleared instead of indexing Times.
