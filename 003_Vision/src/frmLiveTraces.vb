@@ -67,10 +67,9 @@ Public Class frmLiveTraces
     ''' <remarks></remarks>
     Friend Sub StartSweeping()
 
-        Dim strLst As String = SendSCPI("*IDN?" & vbCrLf, URL, 5000)
         ' Only instruments whose identification contains this text are sent the input route for
         ' Channel.
-        If strLst.Contains("MS2710") Then SendSCPI("ROUTe:INPut:CLOSe " & Channel.ToString("F0"), URL, 5000)
+        If SendSCPI("*IDN?" & vbCrLf, URL, 5000).Contains("MS2710") Then SendSCPI("ROUTe:INPut:CLOSe " & Channel.ToString("F0"), URL, 5000)
 
         Dim strGPS As String = SendSCPI("FETCh:GPS?" & vbCrLf, URL, 5000)
         If strGPS.Length > 0 Then

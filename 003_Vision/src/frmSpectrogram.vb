@@ -486,15 +486,13 @@ Public Class frmSpectrogram
     End Sub
 
     Public Function GetConfiguration() As String
-        Dim s As String
         ' This builds one element line. For example: <Monitor Name="A" Channel="3" Mask="m"
         ' URL="myhost:5025" />
-        s = "  <Monitor " & _
+        Return "  <Monitor " & _
             "Name=" & Chr(34) & TraceData.MonitorName & Chr(34) & " " & _
             "Channel=" & Chr(34) & TraceData.Channel.ToString & Chr(34) & " " & _
             "Mask=" & Chr(34) & TraceData.Mask.MaskName & Chr(34) & " " & _
             "URL=" & Chr(34) & Pinfo.URL & Chr(34) & " />" & vbCrLf
-        Return s
     End Function
 
     Private Sub frmSpectrogram_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize

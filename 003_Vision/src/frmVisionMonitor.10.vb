@@ -44,9 +44,8 @@ Partial Public Class frmVisionMonitor
                     ' reference level scale the whole display, including combined or overlaid
                     ' traces.
                     If TraceIndex = -1 Then TraceIndex = iTraceIndex
-                    Dim strCurrentTraceTime As String = SelectedChannelTraceData.Times(iTraceIndex)
                     ' Ends up holding the time of the last matched trace.
-                    TraceTime = strCurrentTraceTime
+                    TraceTime = SelectedChannelTraceData.Times(iTraceIndex)
                     Traces(TraceCount) = SelectedChannelTraceData.Traces(iTraceIndex)
                     ' A Nothing trace does not advance TraceCount, so the next trace overwrites
                     ' that slot.

@@ -555,12 +555,10 @@ Partial Public Class frmVisionMonitor
     ''' 199. Times must hold at least Maximum + 1 entries.
     ''' </summary>
     Private Sub pctrSpectrogram_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctrSpectrogram.MouseMove
-        Dim TimeNdx, Y As Integer
+        Dim TimeNdx As Integer
         Dim RowDate As Date
         Dim RowTime As Date
-        Dim BoxLable As String
-        Y = e.Y
-        TimeNdx = Y
+        TimeNdx = e.Y
         TimeNdx = Math.Max(Math.Min(TimeNdx, HScrollBarPreview.Maximum), 0)
 
         ' With no channel selected or no traces, the label is cleared instead of indexing Times.
@@ -571,8 +569,7 @@ Partial Public Class frmVisionMonitor
             RowTime = TimeValue(SelectedChannelTraceData.Times(TimeNdx))
             ' The label has three lines: the weekday name, the date as MM/dd/yyyy, and the 12-hour
             ' time with AM/PM. The weekday and AM/PM text follow the current culture.
-            BoxLable = RowDate.ToString("dddd") & vbCrLf & RowDate.ToString("MM/dd/yyyy") & vbCrLf & RowTime.ToString("hh:mm:ss tt")
-            lblSpectrogramMarker.Text = BoxLable
+            lblSpectrogramMarker.Text = RowDate.ToString("dddd") & vbCrLf & RowDate.ToString("MM/dd/yyyy") & vbCrLf & RowTime.ToString("hh:mm:ss tt")
         Else
             lblSpectrogramMarker.Text = ""
         End If

@@ -99,8 +99,7 @@ Partial Public Class frmVisionMonitor
                             If ((bFlagProblems = False) And (ReportIncludeTraces = False)) Then
                                 strReportLines.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
                             ElseIf (bFlagProblems = False) Then
-                                Dim cd As ChannelData = GetTracesFromDB(mi.Name, nPortNumber, Me.toolbttnFailedOnly.Checked, SQLReader.GetString(5), Nothing)
-                                strReportLines.Add(FormatReportWithImages(mi, cd))
+                                strReportLines.Add(FormatReportWithImages(mi, GetTracesFromDB(mi.Name, nPortNumber, Me.toolbttnFailedOnly.Checked, SQLReader.GetString(5), Nothing)))
                             End If
                             ' The windows are 60 minutes, 1440 (24 x 60), 10080 (7 x 1440) and
                             ' 43200 (30 x 1440). They nest, so a port that failed in the past hour

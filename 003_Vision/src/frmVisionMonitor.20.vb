@@ -223,9 +223,7 @@ Partial Public Class frmVisionMonitor
                 SPA += vbNewLine & "<APP_DATA_END>" & vbNewLine
 
                 ' Any text appended after this line would not be covered by the checksum.
-                Dim strChecksum As String = CalcChecksum(SPA)
-
-                SPA = SPA.Replace("0000000000", strChecksum)
+                SPA = SPA.Replace("0000000000", CalcChecksum(SPA))
                 ' This overload writes UTF-8 without a byte order mark and overwrites an existing
                 ' file. The dialog has already asked before overwriting.
                 File.WriteAllText(SFD.FileName, SPA)

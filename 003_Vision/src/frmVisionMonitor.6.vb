@@ -452,8 +452,7 @@ Partial Public Class frmVisionMonitor
             dbconnection.ConnectionString = String.Format(ConnectionString, My.Settings.ActiveDBPath, DBName)
             If Sam.OpenDB(dbconnection) Then
 
-                Dim txt As String = "UPDATE Ports SET " & value & " WHERE BaseStationName=@BaseStationName AND PortNumber=@PortNumber"
-                dbCommand = New SQLiteCommand(txt, dbconnection)
+                dbCommand = New SQLiteCommand("UPDATE Ports SET " & value & " WHERE BaseStationName=@BaseStationName AND PortNumber=@PortNumber", dbconnection)
                 dbCommand.Parameters.AddWithValue("@MaskName", maskName)
                 dbCommand.Parameters.AddWithValue("@Direction", direction)
                 dbCommand.Parameters.AddWithValue("@BaseStationName", queryName)
@@ -560,8 +559,7 @@ Partial Public Class frmVisionMonitor
     ''' </summary>
     Private Sub DrawPreviewSpectrogram(ByVal TraceData As Sam.ChannelData)
         If Not IsNothing(TraceData) AndAlso TraceData.TraceCount > 0 Then
-            Dim bitmap As Bitmap = Sam.CreateChannelSpectrogram(TraceData)
-            pctrSpectrogram.Image = bitmap
+            pctrSpectrogram.Image = Sam.CreateChannelSpectrogram(TraceData)
             ' The height is taken from SelectedChannelTraceData rather than TraceData;
             ' UpdateGraphs passes the same object.
             pctrSpectrogram.Height = SelectedChannelTraceData.TraceCount
