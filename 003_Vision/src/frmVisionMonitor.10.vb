@@ -155,20 +155,20 @@ Partial Public Class frmVisionMonitor
 
         ' Stays -1 unless transmitters are shown and a line position is set. The drawing routines
         ' take that position in this argument.
-        Dim NewCableLoss As Integer = -1
+        Dim CurrentXmitterY As Integer = -1
         If boolShowXmitters And XMitterLineY > 0 Then
-            NewCableLoss = XMitterLineY
+            CurrentXmitterY = XMitterLineY
         End If
 
         ' Leaves room for the Y axis labels: 4 plus the width of a standard vertical scroll bar.
         Dim YAxisChars As Integer = 4 + New VScrollBar().Width
-        Dim PlanningFrequency As Single = 0.0
-        Dim AntennaDirection As Long = -1
-        ' Direction and planning frequency come from the signal list only when exactly one row is
+        Dim SignalBandwidth As Single = 0.0
+        Dim SignalFrequency As Long = -1
+        ' Signal frequency and bandwidth come from the signal list only when exactly one row is
         ' selected.
         If lvSignalList.SelectedItems.Count = 1 Then
-            AntennaDirection = FrequencyValue(lvSignalList.SelectedItems(0).SubItems(0).Text, Nothing)
-            PlanningFrequency = FrequencyValue(lvSignalList.SelectedItems(0).SubItems(1).Text, Nothing)
+            SignalFrequency = FrequencyValue(lvSignalList.SelectedItems(0).SubItems(0).Text, Nothing)
+            SignalBandwidth = FrequencyValue(lvSignalList.SelectedItems(0).SubItems(1).Text, Nothing)
         End If
 
         If TraceCount = 1 And TraceIndex > -1 Then
@@ -186,7 +186,7 @@ Partial Public Class frmVisionMonitor
             pctrPreview.Image = DrawZoomedTrace(Traces(0).Split(","), _
                                 SelectedChannelTraceData.StartFreq(TraceIndex), SelectedChannelTraceData.StopFreq(TraceIndex), _
                                 reflevel, pctrPreview.Width, pctrPreview.Height, _
-                                80, YAxisChars, SelectedChannelTraceData.Mask, AntennaDirection, TraceTime, False, "", lblTraceMarker.Text, True, PlanningFrequency, NewCableLoss, SelectedChannelTraceData.ViewdBmPerDiv, ZoomTraceGraph, tempDouble)
+                                80, YAxisChars, SelectedChannelTraceData.Mask, SignalFrequency, TraceTime, False, "", lblTraceMarker.Text, True, SignalBandwidth, CurrentXmitterY, SelectedChannelTraceData.ViewdBmPerDiv, ZoomTraceGraph, tempDouble)
         ElseIf TraceCount > 1 And TraceIndex > -1 Then
             reflevel = SelectedChannelTraceData.RefLevel(TraceIndex)
             If SelectedChannelTraceData.ViewTopdBm <> -9999 Then
@@ -195,7 +195,7 @@ Partial Public Class frmVisionMonitor
             Dim objbitmap2 As Bitmap = DrawTrace(Traces(0).Split(","), _
                                 SelectedChannelTraceData.StartFreq(TraceIndex), SelectedChannelTraceData.StopFreq(TraceIndex), _
                                 reflevel, pctrPreview.Width, pctrPreview.Height, _
-                                80, YAxisChars, SelectedChannelTraceData.Mask, AntennaDirection, "", False, "", lblTraceMarker.Text, True, PlanningFrequency, NewCableLoss, SelectedChannelTraceData.ViewdBmPerDiv, False, 0, Nothing, Nothing, Nothing, "")
+                                80, YAxisChars, SelectedChannelTraceData.Mask, SignalFrequency, "", False, "", lblTraceMarker.Text, True, SignalBandwidth, CurrentXmitterY, SelectedChannelTraceData.ViewdBmPerDiv, False, 0, Nothing, Nothing, Nothing, "")
 
             For i As Integer = 1 To Traces.Count - 1
                 ' Added traces use the stored reference level of the first matched trace and an
@@ -306,7 +306,7 @@ Partial Public Class frmVisionMonitor
     ''' <summary>
     ''' Runs on button release, not press.
     ''' </summary>
-    Private Sub blvBaseStations_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles blvBaseStations.MouseUp
+    Private Sub blvBaseStations_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles blvBaseStations.MouseUp
         Dim hti As BetterListViewHitTestInfo = blvBaseStations.HitTest()
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim Shift As Boolean

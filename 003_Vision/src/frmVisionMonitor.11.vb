@@ -234,7 +234,7 @@ Partial Public Class frmVisionMonitor
     End Sub
 
     Private Shared Sub SetBaseStationLastFail()
-        Dim Material As String
+        Dim StationName As String
         Dim FailDate As String
         Dim UpdateStatement As String
         Dim DBConnection As New SQLiteConnection
@@ -255,20 +255,20 @@ Partial Public Class frmVisionMonitor
                 ' Each station has its own Try blocks, so an error is written to the console and
                 ' the next station is still processed.
                 Try
-                    Material = BSReader.GetString(0)
+                    StationName = BSReader.GetString(0)
                     ' MAX works on these text dates because LastFail is written as yyyy-MM-dd
                     ' HH:mm:ss, which sorts in time order. A station with no LastFail gives MAX
                     ' NULL, nothing matches, and its LastFail stays as it was.
                     UpdateStatement = "SELECT LastFail FROM Ports WHERE LastFail=(SELECT MAX(LastFail) FROM Ports WHERE BaseStationName=@BSName)"
                     PortReader = New SQLiteCommand(UpdateStatement, DBConnection)
-                    PortReader.Parameters.AddWithValue("@BSName", Material)
+                    PortReader.Parameters.AddWithValue("@BSName", StationName)
                     Dim RowsReader As SQLiteDataReader = PortReader.ExecuteReader
                     If RowsReader.Read Then
                         FailDate = RowsReader.GetString(0)
                         UpdateStatement = "UPDATE BaseStations SET LastFail=@LastFail WHERE BaseStationName=@BSName"
                         Dim UpdateCommand As New SQLiteCommand(UpdateStatement, DBConnection)
                         UpdateCommand.Parameters.AddWithValue("@LastFail", FailDate)
-                        UpdateCommand.Parameters.AddWithValue("@BSName", Material)
+                        UpdateCommand.Parameters.AddWithValue("@BSName", StationName)
                         UpdateCommand.ExecuteNonQuery()
                         UpdateCommand.Dispose()
                     End If
@@ -279,19 +279,19 @@ Partial Public Class frmVisionMonitor
                 End Try
                 Try
                     'now update the status
-                    Dim AllPass As Boolean = False
+                    Dim AnyFailed As Boolean = False
                     Dim BSName As String = BSReader.GetString(0)
                     PortReader = New SQLiteCommand("SELECT Status FROM Ports WHERE BaseStationName=@BSName", DBConnection)
                     PortReader.Parameters.AddWithValue("@BSName", BSName)
                     Dim RowsReader As SQLiteDataReader = PortReader.ExecuteReader
-                    While RowsReader.Read And Not AllPass
-                        ' AllPass turns True on the first port with Status 0, which is the stored
+                    While RowsReader.Read And Not AnyFailed
+                        ' AnyFailed turns True on the first port with Status 0, which is the stored
                         ' value for a failed port, and the loop stops there. The station then gets
                         ' Status 0. A station with no ports, or with every port at 1, gets Status
                         ' 1.
-                        If CInt(RowsReader.GetValue(0)) = 0 Then AllPass = True
+                        If CInt(RowsReader.GetValue(0)) = 0 Then AnyFailed = True
                     End While
-                    If AllPass Then
+                    If AnyFailed Then
                         UpdateStatement = "UPDATE BaseStations SET Status=0 WHERE BaseStationName=@BSName"
                     Else
                         UpdateStatement = "UPDATE BaseStations SET Status=1 WHERE BaseStationName=@BSName"
@@ -455,13 +455,13 @@ Partial Public Class frmVisionMonitor
         TimerFilterBSList.Start()
     End Sub
 
-    Private Sub FilterByFailuresTodayToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles FilterByFailuresHourToolStripMenuItem.Click
+    Private Sub FilterByFailuresHourToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles FilterByFailuresHourToolStripMenuItem.Click
         CurrentFilter = Sam.BSFilter.ByFailHour
         FilterToolStripDropDownButton.Text = "Hour"
         TimerFilterBSList.Start()
     End Sub
 
-    Private Sub FilterByFailRate95ToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles FilterByFaiTodayItem.Click
+    Private Sub FilterByFaiTodayItem_Click(sender As Object, e As System.EventArgs) Handles FilterByFaiTodayItem.Click
         CurrentFilter = Sam.BSFilter.ByFailDay
         FilterToolStripDropDownButton.Text = "Day"
         TimerFilterBSList.Start()

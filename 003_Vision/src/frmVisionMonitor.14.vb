@@ -322,20 +322,20 @@ Partial Public Class frmVisionMonitor
         Dim TData() As String
         Dim sFreq As Double
         Dim eFreq As Double
-        Dim BMD As Single
+        Dim ReferenceLevel As Single
         Dim ViewdBmPerDiv As Integer
         Dim TextTime As String
         ' TraceCount must be at least 1 from here on, because the image uses the last trace.
         TData = TraceData.Traces(TraceData.TraceCount - 1).Split(",")
         sFreq = TraceData.StartFreq(TraceData.TraceCount - 1)
         eFreq = TraceData.StopFreq(TraceData.TraceCount - 1)
-        BMD = TraceData.RefLevel(TraceData.TraceCount - 1)
+        ReferenceLevel = TraceData.RefLevel(TraceData.TraceCount - 1)
         ViewdBmPerDiv = TraceData.ViewdBmPerDiv
         ' -9999 marks that no view top is set. Any other value replaces the reference level for
         ' the image.
-        If TraceData.ViewTopdBm <> -9999 Then BMD = TraceData.ViewTopdBm
+        If TraceData.ViewTopdBm <> -9999 Then ReferenceLevel = TraceData.ViewTopdBm
         TextTime = TraceData.Times(TraceData.TraceCount - 1)
-        Dim bmp As Bitmap = DrawTrace(TData, sFreq, eFreq, BMD, 280, 160, 4, 4, TraceData.Mask, -1, TextTime, False, "", "", True, , , ViewdBmPerDiv)
+        Dim bmp As Bitmap = DrawTrace(TData, sFreq, eFreq, ReferenceLevel, 280, 160, 4, 4, TraceData.Mask, -1, TextTime, False, "", "", True, , , ViewdBmPerDiv)
         Dim ms As New IO.MemoryStream
         bmp.Save(ms, ImageFormat.Png)
         ' Images are embedded as base64 data URIs, so the report stays a single self-contained

@@ -298,19 +298,19 @@ Partial Public Class frmVisionMonitor
         Dim IndexLeft As Integer = iX
         Dim IndexRight As Integer = iX
         Dim Pwr As Single = 0.0
-        Dim PeakLeft As Single = -999.0
-        Dim PeakRight As Single = -999.0
-        Dim PeakPwr As Single = -999.0
-        Single.TryParse(FixDotCharacter(TraceData(iX)), NumberStyles.Any, ci, PeakLeft)
+        Dim RunningPeak As Single = -999.0
+        Dim LeftEdgePwr As Single = -999.0
+        Dim RightEdgePwr As Single = -999.0
+        Single.TryParse(FixDotCharacter(TraceData(iX)), NumberStyles.Any, ci, RunningPeak)
         ' Walks left from iX, keeping the highest power seen so far. It stops at the first sample
         ' lying more than OccBWThreshold dB under that running maximum, and that sample becomes
         ' the left edge. If no such drop occurs, IndexLeft stays at iX rather than 0.
         For i As Integer = iX - 1 To 0 Step -1
             Single.TryParse(FixDotCharacter(TraceData(i)), NumberStyles.Any, ci, Pwr)
-            If Pwr > PeakLeft Then
-                PeakLeft = Pwr
-            ElseIf Pwr < PeakLeft - OccBWThreshold Then
-                PeakRight = Pwr
+            If Pwr > RunningPeak Then
+                RunningPeak = Pwr
+            ElseIf Pwr < RunningPeak - OccBWThreshold Then
+                LeftEdgePwr = Pwr
                 IndexLeft = i
                 Exit For
             End If
@@ -320,10 +320,10 @@ Partial Public Class frmVisionMonitor
         ' side.
         For i As Integer = iX + 1 To TraceData.Length - 1
             Single.TryParse(FixDotCharacter(TraceData(i)), NumberStyles.Any, ci, Pwr)
-            If Pwr > PeakLeft Then
-                PeakLeft = Pwr
-            ElseIf Pwr < PeakLeft - OccBWThreshold Then
-                PeakPwr = Pwr
+            If Pwr > RunningPeak Then
+                RunningPeak = Pwr
+            ElseIf Pwr < RunningPeak - OccBWThreshold Then
+                RightEdgePwr = Pwr
                 IndexRight = i
                 Exit For
             End If
@@ -344,7 +344,7 @@ Partial Public Class frmVisionMonitor
         ' caller passed in.
         Cntr = (IndexLeft + IndexRight) \ 2
         If Single.TryParse(TraceData(Cntr), NumberStyles.Any, ci, Peak) Then
-            If Peak > PeakRight + (0.35 * OccBWThreshold) AndAlso Peak > PeakPwr + (0.35 * OccBWThreshold / 2) Then
+            If Peak > LeftEdgePwr + (0.35 * OccBWThreshold) AndAlso Peak > RightEdgePwr + (0.35 * OccBWThreshold / 2) Then
                 TraceLeftFreq = SelectedChannelTraceData.StartFreq(TraceIndx)
                 ' Example: a 1 MHz span with 500 points and edges 20 samples apart gives 40 kHz.
                 OccBW = (TraceRightFreq - TraceLeftFreq) * (IndexRight - IndexLeft) / TraceData.Count
@@ -390,9 +390,9 @@ Partial Public Class frmVisionMonitor
                 lblSigIDFMDeviation.Text = "N/A"
             End If
 
-            Dim AmPm As Single = AMModulation(SelectedChannelTraceData.Traces, Freq, LeftFreq, RightFreq)
-            If AmPm > 0 Then
-                lblSigIDAMModulation.Text = AmPm.ToString("F2", ci) & " dB"
+            Dim AMMod As Single = AMModulation(SelectedChannelTraceData.Traces, Freq, LeftFreq, RightFreq)
+            If AMMod > 0 Then
+                lblSigIDAMModulation.Text = AMMod.ToString("F2", ci) & " dB"
             Else
                 lblSigIDAMModulation.Text = "N/A"
             End If

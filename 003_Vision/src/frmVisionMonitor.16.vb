@@ -306,7 +306,7 @@ Partial Public Class frmVisionMonitor
                             Throw New Exception("An exception has occurred.")
                         End If
                     Next
-                    Dim BinaryData As Boolean = IsValid.IsMatch(Vals(0))
+                    Dim PlainText As Boolean = IsValid.IsMatch(Vals(0))
                     If Vals.Length > 6 Then
                         Xmitter.Name = Vals(0)
                         Xmitter.Owner = Vals(1)

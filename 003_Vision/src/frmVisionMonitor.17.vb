@@ -287,9 +287,9 @@ Partial Public Class frmVisionMonitor
     Private Sub DoAmplitudeModulation()
 
         Dim AMResults As String = "N/A"
-        Dim SelectedFrequencyHz As Double = 0
+        Dim SelectedFrequencyMHz As Double = 0
 
-        If Double.TryParse(lblSigIDFrequency.Text.Split(" ")(0), Globalization.NumberStyles.Any, ci, SelectedFrequencyHz) _
+        If Double.TryParse(lblSigIDFrequency.Text.Split(" ")(0), Globalization.NumberStyles.Any, ci, SelectedFrequencyMHz) _
             AndAlso blvBaseStations.SelectedItems.Count = 1 Then
 
             Dim Monitor As MonitorInfo = CType(blvBaseStations.SelectedItems(0).Tag, MonitorInfo)
@@ -303,7 +303,7 @@ Partial Public Class frmVisionMonitor
                 pbSigIDProgress.Style = ProgressBarStyle.Continuous
                 ' The call returns the result itself, while progress arrives through rsm_AMUpdate.
                 ' The full bar is held for a quarter second before it is reset.
-                AMResults = (rsm.AMModulation(SelectedFrequencyHz * 1000000, 5)).ToString("F2", ci) & "%"
+                AMResults = (rsm.AMModulation(SelectedFrequencyMHz * 1000000, 5)).ToString("F2", ci) & "%"
                 pbSigIDProgress.Value = 100
                 Pause(0.25)
                 pbSigIDProgress.Value = 0
@@ -317,8 +317,8 @@ Partial Public Class frmVisionMonitor
     Private Sub DoFrequencyDeviation()
 
         Dim FMDev As String = "N/A"
-        Dim SelectedFrequencyHz As Double = 0
-        If Double.TryParse(lblSigIDFrequency.Text.Split(" ")(0), Globalization.NumberStyles.Any, ci, SelectedFrequencyHz) _
+        Dim SelectedFrequencyMHz As Double = 0
+        If Double.TryParse(lblSigIDFrequency.Text.Split(" ")(0), Globalization.NumberStyles.Any, ci, SelectedFrequencyMHz) _
             AndAlso blvBaseStations.SelectedItems.Count = 1 Then
 
             Dim Monitor As MonitorInfo = CType(blvBaseStations.SelectedItems(0).Tag, MonitorInfo)
@@ -327,7 +327,7 @@ Partial Public Class frmVisionMonitor
                 rsm.URL = Monitor.URL
                 ' Capture runs for the ten seconds of WaitWithProgressBar and is stopped before
                 ' the deviation is read.
-                rsm.StartFMDeviation((SelectedFrequencyHz) * 1000000, 300)
+                rsm.StartFMDeviation((SelectedFrequencyMHz) * 1000000, 300)
                 pbSigIDProgress.Style = ProgressBarStyle.Continuous
                 WaitWithProgressBar(10)
                 rsm.StopFMDeviation()

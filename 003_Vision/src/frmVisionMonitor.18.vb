@@ -24,13 +24,13 @@ Partial Public Class frmVisionMonitor
         Dim strReportLines1Month As New List(Of String)
 
         Dim DTPortLastFailure As DateTime
-        Dim nUsage As Single
+        Dim nFailRate As Single
         Dim nCenterFrequency As Long
         Dim objConnection As New SQLiteConnection
         Dim MySQLCmd As New SQLiteCommand
         Dim SQLReader As SQLiteDataReader
         Dim sHeader, strReportFile As String
-        Dim bFlagProblems As Boolean = False
+        Dim bPassed As Boolean = False
 
         ' Check that the mdb file exists... if not, cancel (primarily for testing with no devices)...
         ' Create the database connection.    
@@ -80,15 +80,15 @@ Partial Public Class frmVisionMonitor
                             DateTime.TryParse(SQLReader.GetString(0), DTPortLastFailure)
                             Dim nElapsedFailureTimeMinutes As Long = DateDiff(DateInterval.Minute, DTPortLastFailure, Now)
                             If SQLReader.IsDBNull(2) = False Then
-                                bFlagProblems = CInt(SQLReader.GetValue(2)) = 1
+                                bPassed = CInt(SQLReader.GetValue(2)) = 1
                             Else
-                                bFlagProblems = True
+                                bPassed = True
                             End If
                             ' A null FailRate is reported as 0.
                             If SQLReader.IsDBNull(3) = False Then
-                                nUsage = SQLReader.GetValue(3)
+                                nFailRate = SQLReader.GetValue(3)
                             Else
-                                nUsage = 0.0F
+                                nFailRate = 0.0F
                             End If
                             nCenterFrequency = SQLReader.GetValue(4)
                             Dim mi As MonitorInfo = CType(BaseStationItem.Tag, MonitorInfo)
@@ -96,9 +96,9 @@ Partial Public Class frmVisionMonitor
                             ' list. A null Status is treated the same as 1 and left out. With
                             ' traces on, the row is built from the stored traces instead of the
                             ' plain text line.
-                            If ((bFlagProblems = False) And (ReportIncludeTraces = False)) Then
-                                strReportLines.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
-                            ElseIf (bFlagProblems = False) Then
+                            If ((bPassed = False) And (ReportIncludeTraces = False)) Then
+                                strReportLines.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
+                            ElseIf (bPassed = False) Then
                                 strReportLines.Add(FormatReportWithImages(mi, GetTracesFromDB(mi.Name, nPortNumber, Me.toolbttnFailedOnly.Checked, SQLReader.GetString(5), Nothing)))
                             End If
                             ' The windows are 60 minutes, 1440 (24 x 60), 10080 (7 x 1440) and
@@ -106,16 +106,16 @@ Partial Public Class frmVisionMonitor
                             ' is also listed under day, week and month. They are filled whatever
                             ' the port's Status is.
                             If nElapsedFailureTimeMinutes < 60 Then
-                                strReportLines1Hour.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                strReportLines1Hour.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                             End If
                             If nElapsedFailureTimeMinutes < 1440 Then
-                                strReportLines1Day.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                strReportLines1Day.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                             End If
                             If nElapsedFailureTimeMinutes < 10080 Then
-                                strReportLines1Week.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                strReportLines1Week.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                             End If
                             If nElapsedFailureTimeMinutes < 43200 Then
-                                strReportLines1Month.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                strReportLines1Month.Add(FormatReportLine(mi, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                             End If
                         End If
                         SQLReader.Close()
@@ -243,7 +243,7 @@ Partial Public Class frmVisionMonitor
         Dim strReportLines1Month As New List(Of String)
 
         Dim DTPortLastFailure As DateTime
-        Dim nUsage As Single
+        Dim nFailRate As Single
         Dim nCenterFrequency As Long
         Dim MonitorInfo As New MonitorInfo
         Dim strSQL As String
@@ -251,7 +251,7 @@ Partial Public Class frmVisionMonitor
         Dim MySQLCmd As New SQLiteCommand
         Dim SQLReader As SQLiteDataReader
         Dim sReportFile As String
-        Dim bFlagProblems As Boolean
+        Dim bPassed As Boolean
 
         ' Check that the mdb file exists... if not, cancel (primarily for testing with no devices)...
         ' Create the database connection.    
@@ -290,26 +290,26 @@ Partial Public Class frmVisionMonitor
                                 ' Here a null Status or FailRate makes the conversion throw, and
                                 ' the catch skips the port. The HTML report instead substitutes
                                 ' values for nulls.
-                                bFlagProblems = CInt(SQLReader.GetValue(2)) = 1
-                                nUsage = CSng(SQLReader.GetValue(3))
+                                bPassed = CInt(SQLReader.GetValue(2)) = 1
+                                nFailRate = CSng(SQLReader.GetValue(3))
                                 ' Frequency is stored in Hz, as in the HTML report.
                                 nCenterFrequency = CLng(SQLReader.GetValue(4))
 
                                 Dim MI As MonitorInfo = CType(BaseStationItem.Tag, MonitorInfo)
-                                If bFlagProblems = False Then
-                                    strReportLines.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                If bPassed = False Then
+                                    strReportLines.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                                 End If
                                 If nElapsedFailureTimeMinutes < 60 Then
-                                    strReportLines1Hour.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                    strReportLines1Hour.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                                 End If
                                 If nElapsedFailureTimeMinutes < 1440 Then
-                                    strReportLines1Day.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                    strReportLines1Day.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                                 End If
                                 If nElapsedFailureTimeMinutes < 10080 Then
-                                    strReportLines1Week.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                    strReportLines1Week.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                                 End If
                                 If nElapsedFailureTimeMinutes < 43200 Then
-                                    strReportLines1Month.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nUsage, DTPortLastFailure))
+                                    strReportLines1Month.Add(FormatExportLine(MI, nPortNumber, nCenterFrequency, nFailRate, DTPortLastFailure))
                                 End If
                             End If
                         End If

@@ -483,16 +483,16 @@ Partial Public Class frmVisionMonitor
 
     Private Sub CopyTraceDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyTraceDataToolStripMenuItem.Click
         If SelectedChannelTraceData.TraceCount > 0 Then
-            Dim XX As Integer = HScrollBarPreview.Value
+            Dim TraceIndx As Integer = HScrollBarPreview.Value
             ' The scroll position is clamped to a valid trace index, first against the upper end
             ' and then against zero.
-            If XX >= SelectedChannelTraceData.Traces.Count Then XX = SelectedChannelTraceData.Traces.Count - 1
-            If XX < 0 Then XX = 0
-            Dim levels() As String = SelectedChannelTraceData.Traces(XX).Split(","c)
+            If TraceIndx >= SelectedChannelTraceData.Traces.Count Then TraceIndx = SelectedChannelTraceData.Traces.Count - 1
+            If TraceIndx < 0 Then TraceIndx = 0
+            Dim levels() As String = SelectedChannelTraceData.Traces(TraceIndx).Split(","c)
             Dim sF, eF As Double
             Dim strText As String = ""
-            sF = SelectedChannelTraceData.StartFreq(XX)
-            eF = SelectedChannelTraceData.StopFreq(XX)
+            sF = SelectedChannelTraceData.StartFreq(TraceIndx)
+            eF = SelectedChannelTraceData.StopFreq(TraceIndx)
             For J As Integer = 0 To levels.Length - 1
                 ' Each point's frequency is spread evenly from sF to eF. For example, sF =
                 ' 800000000, eF = 900000000 and 5 levels give 800000000, 825000000, 850000000,

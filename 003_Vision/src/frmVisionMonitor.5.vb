@@ -16,7 +16,7 @@ Partial Public Class frmVisionMonitor
 
 
 
-    Private Sub frmDB_Traces_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmVisionMonitor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The form is registered first, so helpers that test Sam.VisionMainForm see this instance
         ' from here on.
         Sam.VisionMainForm = Me
@@ -82,14 +82,14 @@ Partial Public Class frmVisionMonitor
 
         MapIsLoaded = False
 
-        Dim myInts() As Integer = {42, 72, 80, 100, 112}
+        Dim TabStops() As Integer = {42, 72, 80, 100, 112}
         ' The array is pinned so the garbage collector cannot move it while the native call below
         ' reads it through this raw address.
-        Dim pinnedArray As IntPtr = System.Runtime.InteropServices.GCHandle.Alloc(myInts, System.Runtime.InteropServices.GCHandleType.Pinned).AddrOfPinnedObject()
+        Dim pinnedArray As IntPtr = System.Runtime.InteropServices.GCHandle.Alloc(TabStops, System.Runtime.InteropServices.GCHandleType.Pinned).AddrOfPinnedObject()
 
-        ' The count passed is the element count of myInts, here 5, so it always matches the array
+        ' The count passed is the element count of TabStops, here 5, so it always matches the array
         ' the pointer refers to.
-        SendMessage(Me.lbSigIDMatchKnownXmitter.Handle, LB_SETTABSTOPS, New System.IntPtr(myInts.Length), pinnedArray)
+        SendMessage(Me.lbSigIDMatchKnownXmitter.Handle, LB_SETTABSTOPS, New System.IntPtr(TabStops.Length), pinnedArray)
 
 
         SetMainScreen(frmVisionMonitor.DisplayMode.Trace)
@@ -111,7 +111,7 @@ Partial Public Class frmVisionMonitor
     End Sub
 
 
-    Private Sub frmDB_Traces_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmVisionMonitor_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         CloseDownMonitor()
 
     End Sub

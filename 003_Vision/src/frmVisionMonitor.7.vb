@@ -41,9 +41,9 @@ Partial Public Class frmVisionMonitor
             ' placed at a positive Y.
             If boolShowXmitters And XMitterLineY > 0 Then CurrentXmitterY = XMitterLineY
 
-            Dim ThresholdVolt As Single = 0
+            Dim SignalBandwidth As Single = 0
             ' Zero unless exactly one signal row is selected.
-            If lvSignalList.SelectedItems.Count = 1 Then ThresholdVolt = rVal(lvSignalList.SelectedItems(0).SubItems(1).Text)
+            If lvSignalList.SelectedItems.Count = 1 Then SignalBandwidth = rVal(lvSignalList.SelectedItems(0).SubItems(1).Text)
 
             Dim CursorXFreq As Double = TraceMarker.X
             ' A marker below the span is replaced by the span's centre. A 100 to 110 MHz trace
@@ -55,7 +55,7 @@ Partial Public Class frmVisionMonitor
             Dim bmpGraph As Bitmap = DrawZoomedTrace(SweepData, iStartFrequency, iStopFrequency,
                                                      CurrentRefLevel, pctrPreview.Width, pctrPreview.Height,
                                                      80, RightMargin, TraceData.Mask, -1, CaptureTime,
-                                                     False, "", lblTraceMarker.Text, True, ThresholdVolt, CurrentXmitterY,
+                                                     False, "", lblTraceMarker.Text, True, SignalBandwidth, CurrentXmitterY,
                                                      CurrentdBmPerDiv, ZoomTraceGraph, CursorXFreq)
             CurrentTraceTime = CaptureTime
             pctrPreview.Image = bmpGraph

@@ -175,13 +175,13 @@ Partial Public Class frmVisionMonitor
                                         g.DrawRectangle(BlackPen, 1, 25, BarWidth + 1, 14)
 
                                         'set colors based on %
-                                        Dim i As Single = SQLReader.GetValue(4)
+                                        Dim FailRate As Single = SQLReader.GetValue(4)
                                         ' The stored value is a fail rate. Under 10% is green,
                                         ' under 35% is dark goldenrod, and anything higher is red.
-                                        If i < 0.1 Then
+                                        If FailRate < 0.1 Then
                                             NoMaskBrush = New SolidBrush(Color.Green)
                                             passTextBrush = New SolidBrush(Color.Green)
-                                        ElseIf i < 0.35 Then
+                                        ElseIf FailRate < 0.35 Then
                                             NoMaskBrush = New SolidBrush(Color.DarkGoldenrod)
                                             passTextBrush = New SolidBrush(Color.DarkGoldenrod)
                                         Else
@@ -192,12 +192,12 @@ Partial Public Class frmVisionMonitor
                                         ' The filled length is the pass share of the bar. BarWidth
                                         ' 84 with a fail rate of 0.25 fills 63 pixels.
                                         g.FillRectangle(NoMaskBrush, 2, 26, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 13)
-                                        g.DrawString(caPercent(1 - i, 0), FontSweeps16, passTextBrush, 30, 2, passStringFormat)
+                                        g.DrawString(caPercent(1 - FailRate, 0), FontSweeps16, passTextBrush, 30, 2, passStringFormat)
 
                                         Sweeps = SQLReader.GetValue(2)
                                         ' Assigning to an Integer rounds the product. 200 sweeps
                                         ' at a 0.25 fail rate gives 150, shown as "150/200".
-                                        Dim passCount As Integer = (1 - i) * Sweeps
+                                        Dim passCount As Integer = (1 - FailRate) * Sweeps
                                         ' Counts of 10000 or more switch to the 9-point font so
                                         ' the longer text fits.
                                         If Sweeps < 10000 Then

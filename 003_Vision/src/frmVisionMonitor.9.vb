@@ -38,7 +38,7 @@ Partial Public Class frmVisionMonitor
             Dim strSQL As String
             Dim i As Integer
             Dim intMonitorIndex As Integer = 0
-            Dim HoursFromLastOK As Long
+            Dim MinutesFromLastOK As Long
             Dim Monitor As MonitorInfo = Nothing
             Dim LastOK As DateTime
             Dim p As New Pen(Color.Black)
@@ -84,8 +84,8 @@ Partial Public Class frmVisionMonitor
                 Try
                     rdr = cmd.ExecuteReader
                     While rdr.Read()
-                        Dim something As String = CStr(rdr.GetValue(0))
-                        blvBaseStations.Groups.Add(something, something)
+                        Dim GroupName As String = CStr(rdr.GetValue(0))
+                        blvBaseStations.Groups.Add(GroupName, GroupName)
                     End While
                     ' A reader left open keeps its lock on the file after the connection closes.
                     rdr.Close()
@@ -95,19 +95,19 @@ Partial Public Class frmVisionMonitor
                 End Try
 
                 'Load the chart type from the settings table
-                Dim Temp As Integer
-                Temp = 4 '(default)
+                Dim ChartType As Integer
+                ChartType = 4 '(default)
                 cmd = New SQLiteCommand("SELECT * FROM Settings", db)
                 rdr = cmd.ExecuteReader
                 If rdr.Read() Then
-                    Temp = rdr.GetValue(0)
+                    ChartType = rdr.GetValue(0)
                     MaxChannelsPerBS = rdr.GetValue(1)
                     If rdr.FieldCount > 2 Then
                         boolDontPing = rdr.GetValue(2)
                     End If
                 End If
                 rdr.Close()
-                SetTimeChartSize(CType(Temp, TimeChartTypes), False)
+                SetTimeChartSize(CType(ChartType, TimeChartTypes), False)
 
                 'Then, create as many columns as necessary...
                 blvBaseStations.Columns.Add("Base Station", 104)
@@ -179,9 +179,9 @@ Partial Public Class frmVisionMonitor
                         If Not rdr.IsDBNull(6) Then
                             Try
                                 LastOK = CDate(rdr.GetString(6))
-                                HoursFromLastOK = DateDiff(DateInterval.Minute, LastOK, Now)
+                                MinutesFromLastOK = DateDiff(DateInterval.Minute, LastOK, Now)
                             Catch ex As Exception
-                                HoursFromLastOK = 0
+                                MinutesFromLastOK = 0
                             End Try
                         End If
                         If Not rdr.IsDBNull(7) Then LastOnline = (rdr.GetByte(7) = 0)
@@ -197,7 +197,7 @@ Partial Public Class frmVisionMonitor
                                     'First check if lat, long, URL and tracedb are present. If not, skip this BS
 
                                     'Then check if it matches 'visible on map' criterium, fail since criteriums, if needed
-                                    If CurrentFilter = BSFilter.None OrElse (CurrentFilter = BSFilter.ByMap AndAlso MapBounds.Contains(New PointF(CType(Monitor.Latitude, Single), CType(Monitor.Longitude, Single)))) OrElse (CurrentFilter = BSFilter.ByFailLast AndAlso LastOnline) OrElse (CurrentFilter = BSFilter.ByFailHour AndAlso HoursFromLastOK <= 60L) OrElse (CurrentFilter = BSFilter.ByFailDay AndAlso HoursFromLastOK <= 1440) Then
+                                    If CurrentFilter = BSFilter.None OrElse (CurrentFilter = BSFilter.ByMap AndAlso MapBounds.Contains(New PointF(CType(Monitor.Latitude, Single), CType(Monitor.Longitude, Single)))) OrElse (CurrentFilter = BSFilter.ByFailLast AndAlso LastOnline) OrElse (CurrentFilter = BSFilter.ByFailHour AndAlso MinutesFromLastOK <= 60L) OrElse (CurrentFilter = BSFilter.ByFailDay AndAlso MinutesFromLastOK <= 1440) Then
                                         'Then just load a dummy trace into the tracebar column(s) and have the program run ForceCacheRebuild to generate real ones
                                         Monitor.Name = rdr.GetString(0)                 'Store the name for the BS
                                         SetMonitorToolstripLabelText(lblStatus, "Loading traces for " & Monitor.Name, Me.BackColor, Color.Black)

@@ -279,7 +279,7 @@ Friend NotInheritable Class MonitorUi
                 list.SelectedItems.Clear()
                 item.Selected = True
                 Cursor.Position = list.PointToScreen(New Point(x, y))
-                CallOn(Monitor, "blvBaseStations_MouseDown", list, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                CallOn(Monitor, "blvBaseStations_MouseUp", list, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
             End Sub)
     End Sub
 End Class
