@@ -74,11 +74,11 @@ Public Class frmLiveTraces
         Dim strGPS As String = SendSCPI("FETCh:GPS?" & vbCrLf, URL, 5000)
         If strGPS.Length > 0 Then
             Dim strData As String() = strGPS.Split(",")
-            Dim lat As Double, log As Double
+            Dim lat As Double, lon As Double
             ' Fields 2 and 3 of the GPS reply are read as latitude and longitude. With fewer
             ' fields, or a failed parse, the transmitter form's position is left unchanged.
-            If strData.Length > 3 AndAlso Double.TryParse(strData(2), NumberStyles.Any, Sam.cinv, lat) AndAlso Double.TryParse(strData(3), NumberStyles.Any, Sam.cinv, log) Then
-                XMittDetails.SetMonitorPosition(lat, log)
+            If strData.Length > 3 AndAlso Double.TryParse(strData(2), NumberStyles.Any, Sam.cinv, lat) AndAlso Double.TryParse(strData(3), NumberStyles.Any, Sam.cinv, lon) Then
+                XMittDetails.SetMonitorPosition(lat, lon)
             End If
         End If
 
@@ -774,7 +774,7 @@ Public Class frmLiveTraces
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnSave.Click
+    Private Sub bttnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnSave.Click
         'write trace data file to disk in readable form
         Dim sdg As New SaveFileDialog
         With sdg

@@ -1320,7 +1320,7 @@ Public Class frmMaskEditor
         Dim env As Single = 0
         Dim count As Integer
         Dim rawValue As Single
-        Dim foo(Trace.Length - 1) As Single
+        Dim Peaks(Trace.Length - 1) As Single
         CurrentMask.StartFreq = RefStartFreq
         CurrentMask.StopFreq = RefStopFreq
         CurrentMask.MaskType = MaskTypes.TraceMask
@@ -1337,7 +1337,7 @@ Public Class frmMaskEditor
             For j As Integer = Math.Max(0, i - TraceSmoothing) To Math.Min(i + TraceSmoothing, Trace.Length - 1)
                 If rawValue < Trace(j) Then rawValue = Trace(j)
             Next
-            foo(i) = rawValue
+            Peaks(i) = rawValue
         Next
         Dim diff As Integer = TraceSmoothing \ 2
         For i = 0 To Trace.Length - 1
@@ -1345,7 +1345,7 @@ Public Class frmMaskEditor
             count = 0
             For j = Math.Max(0, i - diff) To Math.Min(i + diff, Trace.Length - 1)
                 count += 1
-                env += foo(j)
+                env += Peaks(j)
             Next
             CurrentMask.TraceMask &= (env / count + MaxHoldOffset).ToString("N2", cinv) & ","
         Next

@@ -243,13 +243,13 @@ Public Class frmSpectrogram
             Return Nothing
         End If
 
-        Dim TimeIndex As DateTime = Now
+        Dim TraceTime As DateTime = Now
         Try
-            DateTime.TryParse(TraceData.Times(Me.HScrollBar1.Value), TimeIndex)
+            DateTime.TryParse(TraceData.Times(Me.HScrollBar1.Value), TraceTime)
         Catch ex As Exception
 
         End Try
-        Return TimeIndex
+        Return TraceTime
     End Function
 
     Public Sub StartLiveTrace()
