@@ -82,8 +82,8 @@ Partial Module Sam
   ''' mean and max labelled below. Count must not exceed pnts.Length.
   ''' </summary>
   Friend Sub DrawTimeChart(ByVal pnts() As Single, ByVal Count As Integer, ByVal Width As Integer, ByVal Height As Integer, ByRef Target As PictureBox)
-    If Height < CPM_StopFreq Then Exit Sub
-    If Width < CPM_StopFreq Then Exit Sub
+    If Height < 10 Then Exit Sub
+    If Width < 10 Then Exit Sub
     If Count < 2 Then Exit Sub
 
     Dim MaxLevel As Single = Single.MinValue
@@ -117,12 +117,12 @@ Partial Module Sam
     AxisFormat.Alignment = StringAlignment.Far
     Dim LabelFormat As New StringFormat
     LabelFormat.Alignment = StringAlignment.Center
-    For i As Integer = 0 To CPM_StopFreq
-      y = start_y + i * height_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      y = start_y + i * height_axis \ 10
       gr.DrawLine(penGrid, start_x, y, start_x + width_axis, y)
     Next
-    For i As Integer = 0 To CPM_StopFreq
-      x = start_x + i * width_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      x = start_x + i * width_axis \ 10
       gr.DrawLine(penGrid, x, start_y, x, start_y + height_axis)
     Next
     Dim dummy As SizeF = gr.MeasureString("0", gridfont)
@@ -135,9 +135,9 @@ Partial Module Sam
     Dim UnderLevel As Single = MinLevel - Math.Abs(0.2 * (MaxLevel - MinLevel))
     Dim fy_step As Single = (UpperLevel - UnderLevel) / 10
     Dim last_y As Single = -90
-    For i As Integer = 0 To CPM_StopFreq
+    For i As Integer = 0 To 10
       ' first_y lifts each label by half the text height so it centres on its grid line.
-      y = start_y + i * height_axis \ CPM_StopFreq - first_y
+      y = start_y + i * height_axis \ 10 - first_y
       ' A label is skipped when it would land within one text height plus 4 pixels of the previous
       ' one. The starting last_y of -90 makes the first label always draw.
       If y > last_y + act_y Then
@@ -204,21 +204,21 @@ Partial Module Sam
 
     ' A too-small size returns a blank 10×10 bitmap rather than Nothing. The caller owns whatever
     ' bitmap comes back.
-    If Height < CPM_StopFreq Then Return New Bitmap(CPM_StopFreq, CPM_StopFreq)
-    If Width < CPM_StopFreq Then Return New Bitmap(CPM_StopFreq, CPM_StopFreq)
+    If Height < 10 Then Return New Bitmap(10, 10)
+    If Width < 10 Then Return New Bitmap(10, 10)
 
     Dim draw As New Bitmap(Width, Height)
     Dim gr As Graphics = Graphics.FromImage(draw)
     gr.Clear(Color.Black)
 
-    Dim dB_PerStep As Integer = CPM_StopFreq
+    Dim dB_PerStep As Integer = 10
     Dim gridfont As New Font("Arial", 9)
     Dim start_str As String = FormatFrequency(Trace.StartFreq)
     Dim stop_str As String = FormatFrequency(Trace.StopFreq)
     Dim center_str As String = FormatFrequency(Trace.CenterFreq)
     ' Fixed scale of 10 dB per division over ten divisions, so the chart runs from RefLevel down
     ' to RefLevel - 100. Example: a RefLevel of -20 gives an UnderLevel of -120.
-    Dim UnderLevel As Single = Trace.RefLevel - dB_PerStep * CPM_StopFreq
+    Dim UnderLevel As Single = Trace.RefLevel - dB_PerStep * 10
     Dim penTrace As New Pen(Color.Yellow)
     Dim penGrid As New Pen(Color.Gray)
 
@@ -240,12 +240,12 @@ Partial Module Sam
     AxisFormat.Alignment = StringAlignment.Far
     Dim LabelFormat As New StringFormat
     LabelFormat.Alignment = StringAlignment.Center
-    For i As Integer = 0 To CPM_StopFreq
-      y = start_y + i * height_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      y = start_y + i * height_axis \ 10
       gr.DrawLine(penGrid, start_x, y, start_x + width_axis, y)
     Next
-    For i As Integer = 0 To CPM_StopFreq
-      x_old = start_x + i * width_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      x_old = start_x + i * width_axis \ 10
       gr.DrawLine(penGrid, x_old, start_y, x_old, start_y + height_axis)
     Next
     Dim dummy As SizeF = gr.MeasureString("0", gridfont)
@@ -253,8 +253,8 @@ Partial Module Sam
     dummy = gr.MeasureString("0", gridfont)
     Dim act_y As Integer = CInt(dummy.Height + 4)
     Dim last_y As Integer = -90
-    For i As Integer = 0 To CPM_StopFreq
-      y = start_y + i * height_axis \ CPM_StopFreq - first_y
+    For i As Integer = 0 To 10
+      y = start_y + i * height_axis \ 10 - first_y
       If y > last_y + act_y Then
         ' These labels use ci, while the time chart and multi-sweep labels use the current
         ' culture.
@@ -386,8 +386,8 @@ Partial Module Sam
     Dim y_old As Single = 999.0!
     Dim x_old As Integer = 0
     Dim x As Integer
-    Dim dB_PerStep As Integer = CPM_StopFreq
-    Dim UnderLevel As Single = Trace.RefLevel - dB_PerStep * CPM_StopFreq
+    Dim dB_PerStep As Integer = 10
+    Dim UnderLevel As Single = Trace.RefLevel - dB_PerStep * 10
     Dim height_axis As Integer = bmp.Height - 30
     Dim start_y As Integer = 8
     Dim start_x As Integer = 48
@@ -418,8 +418,8 @@ Partial Module Sam
   ''' is only 8 pixels.
   ''' </summary>
   Friend Function DrawRawTrace(ByVal Trace As String, ByVal Width As Integer, ByVal Height As Integer) As Bitmap
-    If Height < CPM_StopFreq Then Return New Bitmap(CPM_StopFreq, CPM_StopFreq)
-    If Width < CPM_StopFreq Then Return New Bitmap(CPM_StopFreq, CPM_StopFreq)
+    If Height < 10 Then Return New Bitmap(10, 10)
+    If Width < 10 Then Return New Bitmap(10, 10)
 
     Dim draw As New Bitmap(Width, Height)
     Dim gr As Graphics = Graphics.FromImage(draw)
@@ -438,7 +438,7 @@ Partial Module Sam
     ' -3, so RefLevel is -10 and UnderLevel is -110.
     Dim RefLevel As Integer = CInt(10 * (MaxLevel \ 10 + 2))
     ' The raw view always spans 100 dB below RefLevel, in ten 10 dB divisions.
-    Dim UnderLevel As Single = RefLevel - MAX_GROUP_COUNT
+    Dim UnderLevel As Single = RefLevel - 100
 
     Dim penTrace As New Pen(Color.Yellow)
     Dim penGrid As New Pen(Color.Gray)
@@ -451,12 +451,12 @@ Partial Module Sam
     Dim start_x As Integer = 8
     Dim width_axis As Integer = Width - 2 * start_x
 
-    For i As Integer = 0 To CPM_StopFreq
-      y = start_y + i * height_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      y = start_y + i * height_axis \ 10
       gr.DrawLine(penGrid, start_x, y, start_x + width_axis, y)
     Next
-    For i As Integer = 0 To CPM_StopFreq
-      x_old = start_x + i * width_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      x_old = start_x + i * width_axis \ 10
       gr.DrawLine(penGrid, x_old, start_y, x_old, start_y + height_axis)
     Next
     For i As Integer = 1 To TraceAmpl.Length - 2
@@ -482,12 +482,12 @@ Partial Module Sam
     Dim draw As New Bitmap(Width, Height)
     Dim gr As Graphics = Graphics.FromImage(draw)
     gr.Clear(Color.Black)
-    Dim dB_PerStep As Integer = CPM_StopFreq
+    Dim dB_PerStep As Integer = 10
     Dim gridfont As New Font("Arial", 9)
     Dim start_str As String = FormatFrequency(CLng(Sweeps.StartFreq))
     Dim stop_str As String = FormatFrequency(CLng(Sweeps.StopFreq))
     Dim center_str As String = FormatFrequency(CLng((Sweeps.StartFreq + Sweeps.StopFreq) / 2))
-    Dim UnderLevel As Single = Sweeps.RefLevel - dB_PerStep * CPM_StopFreq
+    Dim UnderLevel As Single = Sweeps.RefLevel - dB_PerStep * 10
     ' Alpha falls as the sweep count rises, so overlapping sweeps build brightness where they
     ' agree. One sweep gives 255, ten give 125, a hundred give 67.
     Dim penTrace As New Pen(Color.FromArgb(CInt(20 + 235 * (1 / Sweeps.Traces.Count) ^ 0.35), 255, 255, 0))
@@ -508,12 +508,12 @@ Partial Module Sam
     AxisFormat.Alignment = StringAlignment.Far
     Dim LabelFormat As New StringFormat
     LabelFormat.Alignment = StringAlignment.Center
-    For i As Integer = 0 To CPM_StopFreq
-      y = start_y + i * height_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      y = start_y + i * height_axis \ 10
       gr.DrawLine(penGrid, start_x, y, start_x + width_axis, y)
     Next
-    For i As Integer = 0 To CPM_StopFreq
-      x_old = start_x + i * width_axis \ CPM_StopFreq
+    For i As Integer = 0 To 10
+      x_old = start_x + i * width_axis \ 10
       gr.DrawLine(penGrid, x_old, start_y, x_old, start_y + height_axis)
     Next
 
@@ -522,8 +522,8 @@ Partial Module Sam
     dummy = gr.MeasureString("0", gridfont)
     Dim act_y As Integer = CInt(dummy.Height + 4)
     Dim last_y As Integer = -90
-    For i As Integer = 0 To CPM_StopFreq
-      y = start_y + i * height_axis \ CPM_StopFreq - first_y
+    For i As Integer = 0 To 10
+      y = start_y + i * height_axis \ 10 - first_y
       If y > last_y + act_y Then
         gr.DrawString(CStr((Sweeps.RefLevel - i * dB_PerStep).ToString("#0.0")), gridfont, Brushes.White, CSng(start_x), CSng(y), AxisFormat)
         last_y = CInt(y)

@@ -194,11 +194,11 @@ Partial Module Sam
     ' A zoom is drawn only when there are more points than graph pixels.
     If ZoomOnMouse AndAlso TraceData.Length > GraphWidth Then
       Dim GraphHeight As Integer = Height - 40
-      Dim dBmperDivision2 As Integer = CPM_StopFreq
+      Dim dBmperDivision2 As Integer = 10
       ' The dB per division is capped at 20, and the level range spans 10 divisions below
       ' RefLevel.
       If Not dBmPerDivision = -1 Then dBmperDivision2 = Math.Min(20, dBmPerDivision)
-      Dim ZoomStopLevel As Single = RefLevel - CPM_StopFreq * dBmperDivision2
+      Dim ZoomStopLevel As Single = RefLevel - 10 * dBmperDivision2
       ' This is the span per trace point. For example, 10 MHz over 2000 points gives 5 kHz.
       Dim PointsPerFrequency As Double = (StopFreq - StartFreq) / (TraceData.Length)
       ' This image is one pixel per trace point, so copying a 199 pixel window from it gives full

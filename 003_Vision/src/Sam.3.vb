@@ -23,7 +23,7 @@ Partial Module Sam
         Dim TraceImage As New Bitmap(Width, Height)
         ' With fewer than ten points the image is returned without being cleared, so it stays
         ' transparent.
-        If IsNothing(TraceData) OrElse TraceData.Length < CPM_StopFreq Then Return TraceImage
+        If IsNothing(TraceData) OrElse TraceData.Length < 10 Then Return TraceImage
         Dim g As Graphics = Graphics.FromImage(TraceImage)
         If Selected Then
             g.Clear(Color.FromArgb(0, 120, 120))
@@ -64,7 +64,7 @@ Partial Module Sam
         End If
         ' There are always ten grid divisions. This sets the dB per division, which defaults to 10
         ' and is capped at 20.
-        Dim nGridMult As Integer = CPM_StopFreq
+        Dim nGridMult As Integer = 10
         If dBmPerDivision <> -1 Then
             nGridMult = Math.Min(20, dBmPerDivision)
         End If
@@ -73,7 +73,7 @@ Partial Module Sam
         Dim strCentFreq As String = FormatFrequency((StopFreq + StartFreq) / 2)
         ' This is the bottom of the grid. For example, RefLevel -20 at 10 dB per division gives
         ' -120.
-        Dim RefLevelMin As Single = RefLevel - nGridMult * CPM_StopFreq
+        Dim RefLevelMin As Single = RefLevel - nGridMult * 10
         Dim pr As New Pen(Color.Yellow)
         Dim pb2 As New Pen(Color.Turquoise)
         Dim pb As New Pen(Color.Blue)
@@ -107,13 +107,13 @@ Partial Module Sam
 
 
         ' horizontal lines
-        For s1 As Integer = 0 To CPM_StopFreq
-            Y1 = Top + s1 * GraphHeight \ CPM_StopFreq
+        For s1 As Integer = 0 To 10
+            Y1 = Top + s1 * GraphHeight \ 10
 
             g.DrawLine(pg, GraphLeft, Y1, GraphLeft + GraphWidth, Y1)
             ' Every line is labelled if a row is taller than the text. Otherwise only every other
             ' line is labelled, so the labels do not overlap.
-            If GraphHeight \ CPM_StopFreq > gf.Height + 2 Then
+            If GraphHeight \ 10 > gf.Height + 2 Then
                 g.DrawString((RefLevel - s1 * nGridMult).ToString(strdBmFormat, ci),
                             gf, brTextColor, GraphLeft - 4, Y1 - 6, draw_format)
             ElseIf s1 Mod 2 = 0 Then
@@ -123,8 +123,8 @@ Partial Module Sam
         Next
 
         ' vertical lines
-        For s1 As Integer = 0 To CPM_StopFreq
-            X0 = GraphLeft + s1 * GraphWidth \ CPM_StopFreq
+        For s1 As Integer = 0 To 10
+            X0 = GraphLeft + s1 * GraphWidth \ 10
             g.DrawLine(pg, X0, Top, X0, Top + GraphHeight)
         Next
 
@@ -166,7 +166,7 @@ Partial Module Sam
         Dim nBins As Double = t2 - t1
         ' The extra traces are indexed up to t2. They must therefore be at least as long as
         ' TraceData, not just longer than ten.
-        If Not IsNothing(MaxTrace) AndAlso MaxTrace.Count > CPM_StopFreq Then
+        If Not IsNothing(MaxTrace) AndAlso MaxTrace.Count > 10 Then
             For t As Integer = t1 To t2
                 If IsNothing(MaxTrace(t)) Then Exit For
                 X1 = CInt(GraphLeft + (t - t1) * GraphWidth / nBins)
@@ -175,9 +175,9 @@ Partial Module Sam
                 If t = TraceData.Length - 1 AndAlso t > 0 AndAlso MaxTrace(t) >= 0 Then    ' last value, just use previous.
                     ' For example, RefLevel -20, a value of -70, 10 dB per division and
                     ' GraphHeight 250 place the point 125 px below Top.
-                    Y1 = Top + GraphHeight * (RefLevel - MaxTrace(t - 1)) / (CPM_StopFreq * nGridMult)
+                    Y1 = Top + GraphHeight * (RefLevel - MaxTrace(t - 1)) / (10 * nGridMult)
                 Else
-                    Y1 = Top + GraphHeight * (RefLevel - MaxTrace(t)) / (CPM_StopFreq * nGridMult)
+                    Y1 = Top + GraphHeight * (RefLevel - MaxTrace(t)) / (10 * nGridMult)
                 End If
                 ' Out-of-range values are pinned just inside the grid instead of being drawn over
                 ' the labels.
@@ -194,15 +194,15 @@ Partial Module Sam
         ' The sentinel is reset so this trace does not start with a line from the previous trace's
         ' last point.
         Y0 = 999
-        If Not IsNothing(MinTrace) AndAlso MinTrace.Count > CPM_StopFreq Then
+        If Not IsNothing(MinTrace) AndAlso MinTrace.Count > 10 Then
             For t As Integer = t1 To t2
                 If IsNothing(MinTrace(t)) Then Exit For
                 X1 = CInt(GraphLeft + (t - t1) * GraphWidth / nBins)
 
                 If t = TraceData.Length - 1 AndAlso t > 0 AndAlso MinTrace(t) >= 0 Then    ' last value, just use previous.
-                    Y1 = Top + GraphHeight * (RefLevel - MinTrace(t - 1)) / (CPM_StopFreq * nGridMult)
+                    Y1 = Top + GraphHeight * (RefLevel - MinTrace(t - 1)) / (10 * nGridMult)
                 Else
-                    Y1 = Top + GraphHeight * (RefLevel - MinTrace(t)) / (CPM_StopFreq * nGridMult)
+                    Y1 = Top + GraphHeight * (RefLevel - MinTrace(t)) / (10 * nGridMult)
                 End If
                 If Y1 <= Top Then Y1 = Top + 1
                 If Y1 >= Top + GraphHeight Then Y1 = Top + GraphHeight - 1
@@ -212,15 +212,15 @@ Partial Module Sam
             Next
         End If
         Y0 = 999
-        If Not IsNothing(AverageTrace) AndAlso AverageTrace.Count > CPM_StopFreq Then
+        If Not IsNothing(AverageTrace) AndAlso AverageTrace.Count > 10 Then
             For t As Integer = t1 To t2
                 If IsNothing(AverageTrace(t)) Then Exit For
                 X1 = CInt(GraphLeft + (t - t1) * GraphWidth / nBins)
 
                 If t = TraceData.Length - 1 AndAlso t > 0 AndAlso AverageTrace(t) >= 0 Then    ' last value, just use previous.
-                    Y1 = Top + GraphHeight * (RefLevel - AverageTrace(t - 1)) / (CPM_StopFreq * nGridMult)
+                    Y1 = Top + GraphHeight * (RefLevel - AverageTrace(t - 1)) / (10 * nGridMult)
                 Else
-                    Y1 = Top + GraphHeight * (RefLevel - AverageTrace(t)) / (CPM_StopFreq * nGridMult)
+                    Y1 = Top + GraphHeight * (RefLevel - AverageTrace(t)) / (10 * nGridMult)
                 End If
                 If Y1 <= Top Then Y1 = Top + 1
                 If Y1 >= Top + GraphHeight Then Y1 = Top + GraphHeight - 1
@@ -239,9 +239,9 @@ Partial Module Sam
             X1 = CInt(GraphLeft + (t - t1) * GraphWidth / nBins)
 
             If t = TraceData.Length - 1 AndAlso t > 0 AndAlso rVal(TraceData(t)) >= 0 Then    ' last value, just use previous.
-                Y1 = Top + GraphHeight * (RefLevel - rVal(TraceData(t - 1))) / (CPM_StopFreq * nGridMult)
+                Y1 = Top + GraphHeight * (RefLevel - rVal(TraceData(t - 1))) / (10 * nGridMult)
             Else
-                Y1 = Top + GraphHeight * (RefLevel - rVal(TraceData(t))) / (CPM_StopFreq * nGridMult)
+                Y1 = Top + GraphHeight * (RefLevel - rVal(TraceData(t))) / (10 * nGridMult)
             End If
             If Y1 <= Top Then Y1 = Top + 1
             If Y1 >= Top + GraphHeight Then Y1 = Top + GraphHeight - 1
@@ -340,7 +340,7 @@ Partial Module Sam
                                 If Single.TryParse(FixDotCharacter(sa(MaskIndex)).Replace(".", SystemDot), NumberStyles.Any, ci, Val) Then
                                     pr.Color = Color.White
                                     X1 = CInt(GraphLeft + ((Freq - Mfreq1) / (Mfreq2 - Mfreq1) * GraphWidth))
-                                    Y1 = Top + GraphHeight * (RefLevel - rVal(sa(MaskIndex))) / (CPM_StopFreq * nGridMult)
+                                    Y1 = Top + GraphHeight * (RefLevel - rVal(sa(MaskIndex))) / (10 * nGridMult)
                                     If Y1 <= Top Then Y1 = Top + 1
                                     If Y1 >= Top + GraphHeight Then Y1 = Top + GraphHeight - 1
                                     If Y0 < 999 Then g.DrawLine(pr, X0, Y0, X1, Y1)
@@ -377,7 +377,7 @@ Partial Module Sam
                 ' is translucent, so the trace stays visible.
                 X0 = CInt(GraphLeft + (Frequency - OccBW / 2 - StartFreq) / (StopFreq - StartFreq) * GraphWidth)
                 X2 = CInt(GraphLeft + (Frequency + OccBW / 2 - StartFreq) / (StopFreq - StartFreq) * GraphWidth)
-                Dim brOcc As New SolidBrush(Color.FromArgb(94, MAX_GROUP_COUNT, MAX_GROUP_COUNT, 255))
+                Dim brOcc As New SolidBrush(Color.FromArgb(94, 100, 100, 255))
                 g.FillRectangle(brOcc, X0, Top, X2 - X0, GraphHeight)
                 brOcc.Dispose()
             End If

@@ -502,11 +502,11 @@ Partial Module Sam
         sw.Start()
         Do
             ' Value runs from 0 to 100 over the wait, so the progress bar's Maximum must be at
-            ' least 100, the value MAX_GROUP_COUNT sets below.
+            ' least 100, the value set below.
             frmWrapper.mainProgressBar.Value = CInt(100.0 * (sw.ElapsedMilliseconds / iStopTime))
             Pause(0.1)
         Loop Until sw.ElapsedMilliseconds >= iStopTime
-        frmWrapper.mainProgressBar.Value = MAX_GROUP_COUNT
+        frmWrapper.mainProgressBar.Value = 100
         Pause(0.35)
         frmWrapper.mainProgressBar.Value = 0
     End Sub

@@ -632,7 +632,7 @@ Partial Module Sam
 		Dim cmdMSQLite As New SQLiteCommand
 		Dim y As String
 		Dim MTD As Integer
-		Dim MaxChannels As Integer = Vision.CPM_Trace
+		Dim MaxChannels As Integer = 12
 		Dim StartRow As Long
 		Dim DeleteCommand As New SQLiteCommand
 		
