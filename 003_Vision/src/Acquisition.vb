@@ -252,11 +252,11 @@ Module modSimulator
             Dim strUnit As String = Arg.Substring(intIndex).Trim
             If Double.TryParse(strNum, NumberStyles.Any, Sam.ci, dblFreq) Then
                 If strUnit = "ghz" Then
-                    dblFreq *= 1000000000
+                    dblFreq *= GHz
                 ElseIf strUnit = "mhz" Then
-                    dblFreq *= 1000000
+                    dblFreq *= MHz
                 ElseIf strUnit = "khz" Then
-                    dblFreq *= 1000
+                    dblFreq *= kHz
                 End If
             End If
             ' F0 rounds to a whole number and uses no group separators.

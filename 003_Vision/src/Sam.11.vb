@@ -283,11 +283,11 @@ Partial Module Sam
 
     ' -9999999 means no marker. The span check keeps the divisions below from dividing by zero.
     ' The delta marker is placed relative to the main marker.
-    If Trace.Marker <> -9999999 AndAlso Trace.StopFreq > Trace.StartFreq Then
+    If Trace.Marker <> NoMarker AndAlso Trace.StopFreq > Trace.StartFreq Then
       penGrid.Color = Color.Lime
       x_old = CInt(start_x + (Trace.Marker - Trace.StartFreq) / (Trace.StopFreq - Trace.StartFreq) * width_axis)
       gr.DrawLine(penGrid, x_old, start_y, x_old, start_y + height_axis)
-      If Trace.DeltaMarker <> -9999999 Then
+      If Trace.DeltaMarker <> NoMarker Then
         penGrid.Color = Color.Cyan
         x_new = CInt(start_x + (Trace.Marker + Trace.DeltaMarker - Trace.StartFreq) / (Trace.StopFreq - Trace.StartFreq) * width_axis)
         gr.DrawLine(penGrid, x_new, start_y, x_new, start_y + height_axis)

@@ -105,8 +105,8 @@ Partial Module Sam
       Trace(Pnt) = rVal(TraceArray(Pnt))
     Next
     '  Make fStop and Stop more significant
-    SegLow = CSng(StartFreq / 1000000)
-    SegHigh = CSng(StopFreq / 1000000)
+    SegLow = CSng(StartFreq / MHz)
+    SegHigh = CSng(StopFreq / MHz)
     '  Make certain we have a control Segment and it is valid, else pass the trace regardless
     If Not (SegHigh > SegLow) Then Exit Function
 

@@ -46,8 +46,8 @@ Partial Module Sam
 
                 Dim GrayPen As New Pen(Color.Gray)
 
-                Dim StartMHz As Single = StartF / 1000000
-                Dim StopMHz As Single = StopF / 1000000
+                Dim StartMHz As Single = StartF / MHz
+                Dim StopMHz As Single = StopF / MHz
 
                 If StopMHz > StartMHz Then
                     If Mask.MaskType = MaskTypes.Segmented AndAlso Mask.SegCount > 0 Then

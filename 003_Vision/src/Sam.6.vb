@@ -119,13 +119,13 @@ Partial Module Sam
                     If Not dbReader.IsDBNull(3) Then
                         TracesData.ViewTopdBm = dbReader.GetValue(3)
                     Else
-                        TracesData.ViewTopdBm = -9999
+                        TracesData.ViewTopdBm = NoUserDefinedReferenceLevel
                     End If
 
                     If Not dbReader.IsDBNull(4) Then
                         TracesData.ViewdBmPerDiv = dbReader.GetValue(4)
                     Else
-                        TracesData.ViewdBmPerDiv = -1
+                        TracesData.ViewdBmPerDiv = NoUserDefineddBmStep
                     End If
 
                 End If

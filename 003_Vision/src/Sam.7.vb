@@ -164,10 +164,10 @@ Partial Module Sam
                         ' becomes -25. A field that fails to parse stays 0 from the ReDim above.
                         ' Each segment needs at least four fields, or the index into Parts throws.
                         If Single.TryParse(Parts(0).Replace(".", SystemDot), NumberStyles.Any, ci, Value) Then
-                            Mask.Segments(Index).Freq1 = Value / 1000000
+                            Mask.Segments(Index).Freq1 = Value / MHz
                         End If
                         If Single.TryParse(Parts(1).Replace(".", SystemDot), NumberStyles.Any, ci, Value) Then
-                            Mask.Segments(Index).Freq2 = Value / 1000000
+                            Mask.Segments(Index).Freq2 = Value / MHz
                         End If
                         If Single.TryParse(Parts(2).Replace(".", SystemDot), NumberStyles.Any, ci, Value) Then
                             Mask.Segments(Index).Amplitude = Value / 100
@@ -187,10 +187,10 @@ Partial Module Sam
                         ' positions depend on the table's column order. At Index 21 the start
                         ' column would be 89, which means the layout holds at most 21 segments.
                         If Not IsDBNull(reader(4 * Index + 5)) Then
-                            Mask.Segments(Index).Freq1 = CSng(reader.GetValue(4 * Index + 5)) / 1000000
+                            Mask.Segments(Index).Freq1 = CSng(reader.GetValue(4 * Index + 5)) / MHz
                         End If
                         If Not IsDBNull(reader(4 * Index + 7)) Then
-                            Mask.Segments(Index).Freq2 = CSng(reader.GetValue(4 * Index + 7)) / 1000000
+                            Mask.Segments(Index).Freq2 = CSng(reader.GetValue(4 * Index + 7)) / MHz
                         End If
                         If Not IsDBNull(reader(4 * Index + 6)) Then
                             Mask.Segments(Index).Amplitude = CSng(reader.GetValue(4 * Index + 6)) / 100
@@ -203,10 +203,10 @@ Partial Module Sam
                     ' there are more segments. The trace path above uses the last segment's Freq2
                     ' instead.
                     If Not IsDBNull(reader(5)) Then
-                        Mask.StartFreq = CSng(reader.GetValue(5)) / 1000000
+                        Mask.StartFreq = CSng(reader.GetValue(5)) / MHz
                     End If
                     If Not IsDBNull(reader(7)) Then
-                        Mask.StopFreq = CSng(reader.GetValue(7)) / 1000000
+                        Mask.StopFreq = CSng(reader.GetValue(7)) / MHz
                     End If
                 End If
                 MaskList.Add(Mask)
@@ -298,10 +298,10 @@ Partial Module Sam
                             ' TryParse writes straight into the field, so a failed parse leaves it
                             ' 0 and skips the scaling.
                             If Single.TryParse(Parts(0).Replace(".", SystemDot), NumberStyles.Any, ci, Mask.Segments(Index).Freq1) Then
-                                Mask.Segments(Index).Freq1 /= 1000000
+                                Mask.Segments(Index).Freq1 /= MHz
                             End If
                             If Single.TryParse(Parts(1).Replace(".", SystemDot), NumberStyles.Any, ci, Mask.Segments(Index).Freq2) Then
-                                Mask.Segments(Index).Freq2 /= 1000000
+                                Mask.Segments(Index).Freq2 /= MHz
                             End If
                             If Single.TryParse(Parts(2).Replace(".", SystemDot), NumberStyles.Any, ci, Mask.Segments(Index).Amplitude) Then
                                 Mask.Segments(Index).Amplitude /= 100
@@ -314,10 +314,10 @@ Partial Module Sam
                         ReDim Mask.Segments(SegCount - 1)
                         For Index As Integer = 0 To SegCount - 1
                             If Not IsDBNull(reader(4 * Index + 5)) Then
-                                Mask.Segments(Index).Freq1 = CSng(reader.GetValue(4 * Index + 5)) / 1000000
+                                Mask.Segments(Index).Freq1 = CSng(reader.GetValue(4 * Index + 5)) / MHz
                             End If
                             If Not IsDBNull(reader(4 * Index + 7)) Then
-                                Mask.Segments(Index).Freq2 = CSng(reader.GetValue(4 * Index + 7)) / 1000000
+                                Mask.Segments(Index).Freq2 = CSng(reader.GetValue(4 * Index + 7)) / MHz
                             End If
                             If Not IsDBNull(reader(4 * Index + 6)) Then
                                 Mask.Segments(Index).Amplitude = CSng(reader.GetValue(4 * Index + 6)) / 100
@@ -336,10 +336,10 @@ Partial Module Sam
                     ' On both paths, start and stop come from columns 5 and 7. StopFreq is
                     ' therefore the first segment's stop column, not the last segment's.
                     If Not IsDBNull(reader(5)) Then
-                        Mask.StartFreq = CSng(reader.GetValue(5)) / 1000000
+                        Mask.StartFreq = CSng(reader.GetValue(5)) / MHz
                     End If
                     If Not IsDBNull(reader(7)) Then
-                        Mask.StopFreq = CSng(reader.GetValue(7)) / 1000000
+                        Mask.StopFreq = CSng(reader.GetValue(7)) / MHz
                     End If
                 End If
             Else
@@ -374,7 +374,7 @@ Partial Module Sam
                 ' Overwriting sets SegmentCount to 0, so any old per-segment columns are no longer
                 ' read. Lower_1 is only set on insert.
                 Dim sSet As String = "SegmentCount=0"
-                sSet = sSet & ", MaskType = " & (1).ToString()
+                sSet = sSet & ", MaskType = " & CInt(MaskTypes.TraceMask).ToString()
                 sSet = sSet & ", TraceMask = @MaskData"
                 sSet = sSet & ", StartFreq_1=" & StartFreq.ToString("F6", cinv)
                 sSet = sSet & ", StopFreq_1=" & StopFreq.ToString("F6", cinv)

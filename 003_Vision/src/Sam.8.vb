@@ -850,12 +850,12 @@ Partial Module Sam
 		If S.Length > 0 Then
 			If Double.TryParse(S(0), NumberStyles.Any, ci, nF) Then
 				If S.Length = 1 Then
-					nF *= 1000000.0
+					nF *= MHz
 				Else
 					If S(1).Trim.ToLower = "mhz" Then
-						nF *= 1000000.0
+						nF *= MHz
 					ElseIf S(1).Trim.ToLower = "khz" Then
-						nF *= 1000
+						nF *= kHz
 					End If
 				End If
 			End If

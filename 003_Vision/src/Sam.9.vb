@@ -506,11 +506,11 @@ Partial Module Sam
 			If Double.TryParse(A(0), NumberStyles.Any, culture, temp) Then
 				Dim B As String = A(A.Length - 1).Trim.ToLower
 				If B = "ghz" Then
-					temp *= (10 ^ 9)
+					temp *= GHz
 				ElseIf B = "mhz" Then
-					temp *= (10 ^ 6)
+					temp *= MHz
 				ElseIf B = "khz" Then
-					temp *= 10 ^ 3
+					temp *= kHz
 				End If
 			End If
 		Else
@@ -532,11 +532,11 @@ Partial Module Sam
 			If Double.TryParse(A(0), NumberStyles.Any, ci, temp) Then
 				Dim B As String = A(A.Length - 1).Trim.ToLower
 				If B = "gb" Then
-					temp *= (2 ^ 30)
+					temp *= GB
 				ElseIf B = "mb" Then
-					temp *= (2 ^ 20)
+					temp *= MB
 				ElseIf B = "kb" Then
-					temp *= 2 ^ 10
+					temp *= KB
 				End If
 			End If
 		Else

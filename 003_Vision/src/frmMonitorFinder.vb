@@ -90,7 +90,7 @@ Public Class frmMonitorFinder
             'Enabling broadcast on the sending UDP client
             udpSndr.EnableBroadcast = True
             'Initializing the receiving UDP client
-            UdpListener = New UdpClient(10778)
+            UdpListener = New UdpClient(rcvPort)
             'Creating and starting the listener thread
             Dim t As New Thread(AddressOf UdpListen) With {.IsBackground = True}
             t.Start()
