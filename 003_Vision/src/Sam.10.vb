@@ -545,7 +545,7 @@ Partial Module Sam
                 MeanPower /= s.TracePoints
                 ' Mean linear power times span/RBW. A mean of 1e-6 over a 1 MHz span at 10 kHz RBW
                 ' gives 1e-4, i.e. -40 dB.
-                MeanPower = CSng(MeanPower * (s.StopFreq - s.StartFreq) / s.RBW)
+                MeanPower = MeanPower * (s.StopFreq - s.StartFreq) / s.RBW
                 Dim OBW As Single = 0
                 ' OBWPercent is a fraction: 0.99 leaves 0.5 % of the power outside each edge.
                 Dim OBWThresh As Single = MeanPower * (1 - OBWPercent) / 2

@@ -141,7 +141,7 @@ Partial Module Sam
       ' A label is skipped when it would land within one text height plus 4 pixels of the previous
       ' one. The starting last_y of -90 makes the first label always draw.
       If y > last_y + act_y Then
-        gr.DrawString(CStr((UpperLevel - i * fy_step).ToString("#0.0")), gridfont, Brushes.White, CSng(start_x - 2), CSng(y), AxisFormat)
+        gr.DrawString((UpperLevel - i * fy_step).ToString("#0.0"), gridfont, Brushes.White, CSng(start_x - 2), y, AxisFormat)
         last_y = y
       End If
     Next
@@ -176,7 +176,7 @@ Partial Module Sam
     ' show.
     For i As Integer = Count - 1 To 0 Step -1
       last_x -= 1
-      y = CSng(start_y + height_axis * (UpperLevel - pnts(i)) / (UpperLevel - UnderLevel))
+      y = start_y + height_axis * (UpperLevel - pnts(i)) / (UpperLevel - UnderLevel)
       If y <= start_y Then y = start_y + 1
       If y >= start_y + height_axis Then y = start_y + height_axis - 1
       ' 999 marks that there is no previous point, so the first sample only sets the start of the
@@ -258,7 +258,7 @@ Partial Module Sam
       If y > last_y + act_y Then
         ' These labels use ci, while the time chart and multi-sweep labels use the current
         ' culture.
-        gr.DrawString(CStr((Trace.RefLevel - i * dB_PerStep).ToString("#0.0", ci)), gridfont, Brushes.White, start_x, y, AxisFormat)
+        gr.DrawString((Trace.RefLevel - i * dB_PerStep).ToString("#0.0", ci), gridfont, Brushes.White, start_x, y, AxisFormat)
         last_y = CInt(y)
       End If
     Next
@@ -525,7 +525,7 @@ Partial Module Sam
     For i As Integer = 0 To 10
       y = start_y + i * height_axis \ 10 - first_y
       If y > last_y + act_y Then
-        gr.DrawString(CStr((Sweeps.RefLevel - i * dB_PerStep).ToString("#0.0")), gridfont, Brushes.White, CSng(start_x), CSng(y), AxisFormat)
+        gr.DrawString((Sweeps.RefLevel - i * dB_PerStep).ToString("#0.0"), gridfont, Brushes.White, CSng(start_x), y, AxisFormat)
         last_y = CInt(y)
       End If
     Next

@@ -128,11 +128,11 @@ Partial Module Sam
             For A As Long = Math.Max(DataLow, 1) To Math.Min(DataHigh, Trace.Length - 2)
               ' A Lower segment fails when the trace goes below its amplitude, and any other
               ' segment fails when the trace goes above it.
-              If (Trace(A) > CType(Seg.Amplitude, Single)) And (Seg.Lower = False) Then
+              If (Trace(A) > Seg.Amplitude) And (Seg.Lower = False) Then
                 Mask.Segments(SegmentCount).Status = False
                 TestTrace = False
                 Exit For
-              ElseIf (Trace(A) < CType(Seg.Amplitude, Single)) And Seg.Lower = True Then
+              ElseIf (Trace(A) < Seg.Amplitude) And Seg.Lower = True Then
                 Mask.Segments(SegmentCount).Status = False
                 TestTrace = False
                 Exit For

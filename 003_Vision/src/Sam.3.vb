@@ -327,7 +327,7 @@ Partial Module Sam
                     Y0 = 1000
                     Dim brMaskFail As New SolidBrush(Color.FromArgb(60, 255, 0, 0))
                     For t As Integer = 1 To TraceData.Length - 2
-                        Dim Freq As Single = CSng(Mfreq1 + ((Mfreq2 - Mfreq1) * t) / (TraceData.Length - 1))
+                        Dim Freq As Single = Mfreq1 + ((Mfreq2 - Mfreq1) * t) / (TraceData.Length - 1)
                         Freq = Mfreq1 + ((Mfreq2 - Mfreq1) * t) / (TraceData.Length - 1)
                         ' For example, a mask from 100 to 200 MHz with 101 values maps 150 MHz to
                         ' index 50.

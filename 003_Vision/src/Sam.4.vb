@@ -432,7 +432,7 @@ Partial Module Sam
             x = BlockSize * i
             ' CInt(True) is -1 in Visual Basic, so ticks are 3 px on odd blocks, 6 px on even ones
             ' and 9 px on every fourth.
-            r = 3 - (3 * CType(CInt(i Mod 2 = 0), Integer)) - (3 * CType(CInt(i Mod 4 = 0), Integer))
+            r = 3 - (3 * CInt(i Mod 2 = 0)) - (3 * CInt(i Mod 4 = 0))
             e.DrawLine(BorderPen, x, (Rows * BlockSize) - r + 10, x, (Rows * BlockSize) + 10)
         Next
 

@@ -20,7 +20,7 @@ Partial Module Sam
             If OpenDB(conn) Then
                 ' Assigning a Boolean to an Integer gives -1 for True and 0 for False. The
                 ' negation on the next line therefore stores 1 or 0.
-                MyActive = CBool(Active)
+                MyActive = Active
                 sCmd = "UPDATE Ports SET Active=" & (-MyActive).ToString & " WHERE " & _
                     "BaseStationName=@MonitorName" & " AND " & _
                     "PortNumber=" & Channel.ToString

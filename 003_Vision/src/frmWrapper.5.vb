@@ -129,7 +129,7 @@ Partial Public Class frmWrapper
       'Trace Index = Tack used by Vision Locate
       mdiVisionLocate.SetChannels(aChnlInfo, True)
       ' The source frequency is only replaced when the trace marker text parses.
-      If Sam.ParseTraceMarker(CStr(mdiTraceMonitor.lblTraceMarker.Text)) Then
+      If Sam.ParseTraceMarker(mdiTraceMonitor.lblTraceMarker.Text) Then
         mdiVisionLocate.SourceFrequency = CLng(Sam.TraceMarker.X)
       End If
       mdiVisionLocate.TraceIndex = mdiTraceMonitor.HScrollBarPreview.Value
