@@ -815,8 +815,7 @@ End Module
         ' passing y,x instead of x,y reverses the sort order.
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer _
             Implements IComparer.Compare
-            Dim d As IComparer = New CaseInsensitiveComparer
-            Return d.Compare(y, x)
+            Return New CaseInsensitiveComparer().Compare(y, x)
         End Function
     End Class
 

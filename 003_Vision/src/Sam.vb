@@ -540,14 +540,12 @@ Partial Friend Module Sam
             '+----------------
             ' |GPS Position |
             '+----------------
-            Dim GPS As String = SendSCPI("fetch:gps?", URL, 3000).Trim
-            Monitor &= vbTab & GPS
+            Monitor &= vbTab & SendSCPI("fetch:gps?", URL, 3000).Trim
 
             '+------------------------------
             '|Active Instrument State Check|
             '+------------------------------
-            Dim AISC As String = SendSCPI(":INSTRument:ACTive:STATe?", URL, 3000).Trim
-            Monitor &= vbTab & AISC
+            Monitor &= vbTab & SendSCPI(":INSTRument:ACTive:STATe?", URL, 3000).Trim
         Else
             ' "-1" plus three empty fields keeps the five-column layout when the ping fails. No
             ' SCPI command is sent in that case.
