@@ -321,24 +321,24 @@ Partial Module Sam
     ''' Returns, in order, the number inside each line's value="..." attribute.
     ''' </summary>
     Friend Function ParseOutTraceFromFile(FileContents As String) As Single()
-        Dim oldval As String = "value=" & Chr(34)
+        Dim ValuePrefix As String = "value=" & Chr(34)
         ' Split on LF only. A trailing CR does no harm because the value is cut at the quote.
         Dim lines As String() = FileContents.Split(vbLf)
-        Dim counter As Single() = New Single(lines.Count - 1) {}
-        Dim stage As Integer = 0
+        Dim Values As Single() = New Single(lines.Count - 1) {}
+        Dim ValueCount As Integer = 0
         For Each s In lines
-            If s.Contains(oldval) Then
-                s = s.Substring(s.IndexOf(oldval) + oldval.Length)
+            If s.Contains(ValuePrefix) Then
+                s = s.Substring(s.IndexOf(ValuePrefix) + ValuePrefix.Length)
                 s = s.Substring(0, s.IndexOf(""""))
                 ' A value that fails to parse leaves 0 but still takes a slot, so positions stay
                 ' aligned with the matching lines.
-                Single.TryParse(s, Globalization.NumberStyles.Any, ci, counter(stage))
-                stage += 1
+                Single.TryParse(s, Globalization.NumberStyles.Any, ci, Values(ValueCount))
+                ValueCount += 1
             End If
         Next
         ' With no match, the array keeps one zero per line instead of being emptied.
-        If stage > 0 Then ReDim Preserve counter(0 To stage - 1)
-        Return counter
+        If ValueCount > 0 Then ReDim Preserve Values(0 To ValueCount - 1)
+        Return Values
     End Function
     Friend Function ExtractOption(Name As String, strOpt As String) As String
         ' The value starts two characters after Name, skipping =". The closing quote is searched

@@ -630,13 +630,13 @@ Partial Module Sam
 		Dim cmdPSQLite As New SQLiteCommand
 		Dim cmdUSQLite As New SQLiteCommand
 		Dim cmdMSQLite As New SQLiteCommand
-		Dim y As String
-		Dim MTD As Integer
+		Dim CountUpdateSql As String
+		Dim TrimmedCount As Integer
 		Dim MaxChannels As Integer = 12
 		Dim StartRow As Long
 		Dim DeleteCommand As New SQLiteCommand
 		
-		MTD = 0
+		TrimmedCount = 0
 		If Not Check4MonitorDB() Then Return 0
 		cnnPSQLite.ConnectionString = String.Format(ConnectionString, My.Settings.ActiveDBPath, DBName)
 		If OpenDB(cnnPSQLite) Then
@@ -644,7 +644,7 @@ Partial Module Sam
 			rdrSQLite = cmdPSQLite.ExecuteReader
 			If rdrSQLite.Read Then MaxChannels = CInt(rdrSQLite.GetValue(0))
 			rdrSQLite.Close()
-			y = "UPDATE Ports Set TraceCount=%N% WHERE BaseStationName=@BSName And PortNumber=%P%"
+			CountUpdateSql = "UPDATE Ports Set TraceCount=%N% WHERE BaseStationName=@BSName And PortNumber=%P%"
 			cmdPSQLite = New SQLiteCommand("SELECT BaseStationName, TracesDataBase FROM BaseStations", cnnPSQLite)
 			Try
 				rdrSQLite = cmdPSQLite.ExecuteReader
@@ -694,11 +694,11 @@ Partial Module Sam
 						Dim iCount2 As Integer = cmdMSQLite.ExecuteScalar
 						
 						' Update database count
-						cmdUSQLite = New SQLiteCommand(y.Replace("%N%", iCount2.ToString("D", cinv)).Replace("%P%", S), cnnPSQLite)
+						cmdUSQLite = New SQLiteCommand(CountUpdateSql.Replace("%N%", iCount2.ToString("D", cinv)).Replace("%P%", S), cnnPSQLite)
 						cmdUSQLite.Parameters.AddWithValue("@BSName", BSName)
 						cmdUSQLite.ExecuteNonQuery()
-						MTD = iCount - iCount2
-						RaiseEvent ProcessText(String.Format("Trimming Channel {0} of {1}. Max count: {2}; Current count: {3}; Trimmed by: {4}", a, BSName, MaxRows, iCount2, MTD))
+						TrimmedCount = iCount - iCount2
+						RaiseEvent ProcessText(String.Format("Trimming Channel {0} of {1}. Max count: {2}; Current count: {3}; Trimmed by: {4}", a, BSName, MaxRows, iCount2, TrimmedCount))
 					Next
 					cnnMSQLite.Close()
 					' Lets the label and form repaint between base stations during a long trim.
@@ -706,7 +706,7 @@ Partial Module Sam
 				Loop
 				rdrSQLite.Close()
 			Catch ex As Exception
-				MTD = 0
+				TrimmedCount = 0
 			End Try
 			cnnPSQLite.Close()
 		End If
@@ -716,7 +716,7 @@ Partial Module Sam
 		cnnMSQLite.Dispose()
 		DeleteCommand.Dispose()
 		cmdMSQLite.Dispose()
-		Return MTD
+		Return TrimmedCount
 	End Function
 	
 	'This sub will analize a trace line and get the parameter Name first,

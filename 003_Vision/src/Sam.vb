@@ -178,7 +178,7 @@ Partial Friend Module Sam
     Public OverFlowWarning As Boolean = False
 
     Friend Function SendSCPI(Cmd As String, URL As String, Optional TimeoutInMs As Int32 = 5000) As String
-        Static wCount As Integer = 0
+        Static FailedTracePolls As Integer = 0
 
         ' The three replacements turn the local decimal separator into "." without touching
         ' argument separators, because ", " is parked as "!!" first. With SystemDot "," the
@@ -198,12 +198,12 @@ Partial Friend Module Sam
         '#############################################################################
 
         Try
-            Dim bgw As HfComm.HfTcpEngine = ConnectionManager.GetConnection(URL)
+            Dim Engine As HfComm.HfTcpEngine = ConnectionManager.GetConnection(URL)
             ' The 256 KB (262144 byte) receive buffer is set on every call, before the request is
             ' queued.
-            bgw._tcpClient.ReceiveBufferSize = 262144
-            SendSCPI = bgw.DequeueResponse(Cmd, TimeoutInMs)
-            wCount = 0
+            Engine._tcpClient.ReceiveBufferSize = 262144
+            SendSCPI = Engine.DequeueResponse(Cmd, TimeoutInMs)
+            FailedTracePolls = 0
         Catch ex As Exception
             Console.WriteLine(String.Format("{0} {1} {2}:{3}{4}", System.Reflection.MethodBase.GetCurrentMethod(), Cmd, ex.HResult, vbNewLine, ex))
             ' Timeouts return "" with no dialog. Other failures show a dialog and return
@@ -213,13 +213,13 @@ Partial Friend Module Sam
                     Return ""
                 Case -2146232800 'System.IO.IOException: Unable to read data from the transport connection:
                     ' Trace polls tolerate transport errors. No dialog is shown until the third
-                    ' consecutive failure, and they return "" rather than SCPIError. wCount is
+                    ' consecutive failure, and they return "" rather than SCPIError. FailedTracePolls is
                     ' Static, so the count is shared by every URL and any successful call resets
                     ' it.
                     If Cmd.StartsWith(":Trace?") Then
                         'This can be reported to the user is some kind of indicator
-                        wCount += 1
-                        If wCount > 2 Then MsgBox("Failed to communicate with the Remote Spectrum Monitor." & vbNewLine & vbNewLine & ex.Message, vbCritical, "Connection failure")
+                        FailedTracePolls += 1
+                        If FailedTracePolls > 2 Then MsgBox("Failed to communicate with the Remote Spectrum Monitor." & vbNewLine & vbNewLine & ex.Message, vbCritical, "Connection failure")
                         Return ""
                     Else
                         MsgBox("Failed to communicate with the Remote Spectrum Monitor." & vbNewLine & vbNewLine & ex.Message, vbCritical, "Connection failure")
