@@ -106,12 +106,12 @@ Partial Public Class frmWrapper
             End If
             Call LayoutWindows(ChannelResults.Count())
             ''Create the "Windows" and fill them
-            Dim MonitorName As Sam.MonitorInfo
+            Dim Monitor As Sam.MonitorInfo
             For i As Integer = 0 To ChannelResults.Count - 1
-                MonitorName.Name = ChannelResults(i).MonitorName
-                MonitorName.URL = ChannelResults(i).URL
+                Monitor.Name = ChannelResults(i).MonitorName
+                Monitor.URL = ChannelResults(i).URL
                 Dim TraceData As Sam.ChannelData = Sam.GetTracesFromDB(ChannelResults(i).MonitorName, ChannelResults(i).Channel, False, Sam.GetMaskNameFromDB(ChannelResults(i).MonitorName, ChannelResults(i).Channel), Nothing)
-                Call CreateWindow(TraceData, MonitorName, i)
+                Call CreateWindow(TraceData, Monitor, i)
             Next
         End If
         pnlWrapperFileInfo.Visible = True
@@ -250,9 +250,9 @@ Partial Public Class frmWrapper
         ' nothing happens.
         If AcqApps.Length = 1 Then
             'Acquire already running, bring it to the front
-            Dim FinAPI As New Acquire()
-            If FinAPI.Connected Then
-                FinAPI.NotifyAcquire("ShowWindow", "")
+            Dim AcquireServer As New Acquire()
+            If AcquireServer.Connected Then
+                AcquireServer.NotifyAcquire("ShowWindow", "")
             End If
         Else
             If AcqApps.Length = 0 AndAlso IO.File.Exists(Application.StartupPath & "\TraceAcquire.exe") Then

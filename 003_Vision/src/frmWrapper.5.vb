@@ -450,7 +450,7 @@ Handles menuFieldMasterProHomepage.Click, menuSleepyHollowHomepage.Click, menuFi
     e.Graphics.DrawLine(Pens.LightGray, 0, MenuStrip1.Height - 1, MenuStrip1.Width - 2, MenuStrip1.Height - 1)
   End Sub
 
-  Private Sub m_MruList_OpenFile(ByVal Filename As String) Handles RecentDBList.OpenFile
+  Private Sub RecentDBList_OpenFile(ByVal Filename As String) Handles RecentDBList.OpenFile
     FileSelected(Filename, True)
   End Sub
 

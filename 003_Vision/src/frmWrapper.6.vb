@@ -93,16 +93,16 @@ Partial Public Class frmWrapper
     End Sub
 
     Private Sub RestoreMdiChildWindow(ByVal frm As Form, ByVal bttn As Button)
-        Dim NewButt As Form
-        Dim sync As Boolean = True
+        Dim NoForm As Form
+        Dim ShowFileInfo As Boolean = True
 
         frm.FormBorderStyle = FormBorderStyle.None
         frm.MdiParent = Me
         frm.Dock = DockStyle.Fill
         frm.BringToFront()
 
-        NewButt = Nothing
-        SetActiveButton(bttn, NewButt, sync, ViewMode.None)
+        NoForm = Nothing
+        SetActiveButton(bttn, NoForm, ShowFileInfo, ViewMode.None)
 
     End Sub
 
