@@ -75,7 +75,7 @@ Partial Public Class frmWrapper
         End If
 
         ' The menu and side panel stay disabled until loading finishes, when they are re-enabled
-        ' at 199.
+        ' at the end of this handler.
         MenuStrip1.Enabled = False
         Panel1.Enabled = False
         Pause(0.1)
