@@ -92,10 +92,10 @@ Partial Public Class frmChnlPowerMonitor
 
                     Dim boolFailed As Boolean = False
 
-                    ' -9999999 means no limit is set; +9999999 means the mask list is tested
+                    ' NoMask means no limit is set; Segmented means the mask list is tested
                     ' instead of a single power limit.
-                    If ChannelDef.UpperLimit <> -9999999.0F Then
-                        If ChannelDef.UpperLimit = 9999999.0F Then
+                    If ChannelDef.UpperLimit <> CMPSam.NoMask Then
+                        If ChannelDef.UpperLimit = CMPSam.Segmented Then
                             ParseMaskList(ChannelDef.UpperMask)
                             Dim idx1 As Integer = 0
                             Dim idx2 As Integer = 0
@@ -122,8 +122,8 @@ Partial Public Class frmChnlPowerMonitor
                     ' The lower limit is tested only when the upper one passed; the first failure
                     ' ends testing.
                     If Not boolFailed Then
-                        If ChannelDef.LowerLimit <> -9999999.0F Then
-                            If ChannelDef.LowerLimit = 9999999.0F Then
+                        If ChannelDef.LowerLimit <> CMPSam.NoMask Then
+                            If ChannelDef.LowerLimit = CMPSam.Segmented Then
                                 ParseMaskList(ChannelDef.LowerMask)
                                 Dim idx1 As Integer = 0
                                 Dim idx2 As Integer = 0

@@ -52,7 +52,7 @@ Partial Public Class frmChnlPowerMonitor
 			NumCols = 1
 			NumRows = 1
 		End If
-		If iRSSIValue = 0 Then
+		If iRSSIValue = RSSIValue.Average Then
 			Annotation &= " (Channel Power)"
 			RefLevel += 20.0F
 		Else
@@ -496,7 +496,7 @@ Partial Public Class frmChnlPowerMonitor
 			End If
 		Next
 		blvChannelList.HideSelection = True					'Fix a bug in BetterListView where the selected index
-		blvChannelList.HideSelectionMode = CType(2, ComponentOwl.BetterListView.BetterListViewHideSelectionMode)			'gets changed to the last index in the list.
+		blvChannelList.HideSelectionMode = ComponentOwl.BetterListView.BetterListViewHideSelectionMode.DoNotHide			'gets changed to the last index in the list.
 		frmAdd.ShowDialog()
 		SetButtonEnabled()
 		' Selection hiding is only needed while the dialog is open.
