@@ -322,7 +322,7 @@ Public Class frmCPMMaskEdit
 
 #End Region
 
-    Private Sub Panel2_Paint_1(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
+    Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
 
         OutlinePanel(e.Graphics, pnlButtons, 2, 2, 2, 2)
 

@@ -103,7 +103,7 @@ Public Class frmCPMSettings
         Me.Close()
     End Sub
 
-    Private Sub Panel2_Paint_1(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
+    Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
         OutlinePanel(e.Graphics, Panel1, 2, 2, 2, 2)
     End Sub
 

@@ -199,7 +199,7 @@ Public Class frmCPMViewLog
 
     End Sub
 
-    Private Sub Panel2_Paint_1(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
+    Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
         modMonitor.OutlinePanel(e.Graphics, Panel1, 2, 2, 2, 2)
 
     End Sub

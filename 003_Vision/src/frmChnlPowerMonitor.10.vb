@@ -156,7 +156,7 @@ Partial Public Class frmChnlPowerMonitor
 	Private Sub timerFreeSpace_Tick(sender As Object, e As EventArgs) Handles timerFreeSpace.Tick
 		Dim thisDrive As DriveInfo = My.Computer.FileSystem.GetDriveInfo(System.IO.Path.GetPathRoot(Me.OutputPath))
 		Dim thisFreeSpace As String = ""
-		Dim dblFreeSpace As Long = thisDrive.TotalFreeSpace
+		Dim lngFreeSpace As Long = thisDrive.TotalFreeSpace
 
 		Dim fileNames = SortedFileList()
 
@@ -165,7 +165,7 @@ Partial Public Class frmChnlPowerMonitor
 		' Oldest files are deleted first, and the last, newest file is never deleted even if space
 		' stays below the minimum. Free space is read again after each attempt, so deleting stops
 		' as soon as the minimum is met.
-		While index < (fileNames.Count - 1) AndAlso dblFreeSpace < DiskSpaceMinimumMB
+		While index < (fileNames.Count - 1) AndAlso lngFreeSpace < DiskSpaceMinimumMB
 			Console.WriteLine("Deleting " & fileNames.GetByIndex(index))
 			Try
 				File.Delete(CStr(fileNames.GetByIndex(index)))
@@ -174,12 +174,12 @@ Partial Public Class frmChnlPowerMonitor
 				Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)
 			End Try
 			index += 1
-			dblFreeSpace = thisDrive.TotalFreeSpace
+			lngFreeSpace = thisDrive.TotalFreeSpace
 		End While
 
 		' Above 1,000,000,000 bytes the value shows in GB, otherwise in MB. For example,
 		' 12,000,000,000 shows as "12 GB".
-		If (dblFreeSpace > 1000000000) Then thisFreeSpace = (dblFreeSpace / 1000000000).ToString("N0") & " GB" Else thisFreeSpace = (dblFreeSpace / 1000000).ToString("N0") & " MB"
+		If (lngFreeSpace > 1000000000) Then thisFreeSpace = (lngFreeSpace / 1000000000).ToString("N0") & " GB" Else thisFreeSpace = (lngFreeSpace / 1000000).ToString("N0") & " MB"
 
 		Me.lblFreeSpace.Text = thisFreeSpace
 

@@ -27,12 +27,12 @@ Partial Public Class frmChnlPowerMonitor
                     Dim dblStartFreq As Double
                     Dim dblStopFreq As Double
                     Dim sngRefLevel As Single
-                    Dim iPbrtxt As Integer
+                    Dim intdBPerDiv As Integer
 
                     Double.TryParse(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolStartFreq.DisplayIndex).Text, NumberStyles.Any, ci, dblStartFreq)
                     Double.TryParse(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolStopFreq.DisplayIndex).Text, NumberStyles.Any, ci, dblStopFreq)
                     Single.TryParse(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolRefLevel.DisplayIndex).Text, NumberStyles.Any, ci, sngRefLevel)
-                    Single.TryParse(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcoldBperDiv.DisplayIndex).Text, NumberStyles.Any, ci, iPbrtxt)
+                    Single.TryParse(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcoldBperDiv.DisplayIndex).Text, NumberStyles.Any, ci, intdBPerDiv)
 
                     ' RBW converted to MHz to match the start and stop frequencies.
                     Dim sngResBW As Single = CSng(GetFrequency(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolRBW.DisplayIndex).Text) / 1000000.0)
@@ -40,7 +40,7 @@ Partial Public Class frmChnlPowerMonitor
                     Dim sngData(strTraces.Length - 1) As Single
                     Dim sngTemp As Single
                     Dim dblAllPower As Double = 0
-                    Dim dbFsegMax As Double = Double.MinValue
+                    Dim dblPeakPower As Double = Double.MinValue
 
                     ' The last field is left out and its slot stays 0; a field that fails to parse
                     ' counts as -200 dBm, adding almost no linear power.
@@ -48,7 +48,7 @@ Partial Public Class frmChnlPowerMonitor
                         If Not Single.TryParse(strTraces(i1), NumberStyles.Any, cinv, sngTemp) Then sngTemp = -200
                         sngData(i1) = sngTemp
                         dblAllPower += 10 ^ (sngTemp / 10)
-                        If sngTemp > dbFsegMax Then dbFsegMax = sngTemp
+                        If sngTemp > dblPeakPower Then dblPeakPower = sngTemp
                     Next
                     ' Sums linear power over all points, then scales by the number of RBW widths
                     ' in the span per trace point, e.g. 1 MHz span, 0.01 MHz RBW, 1001 points
@@ -216,12 +216,12 @@ Partial Public Class frmChnlPowerMonitor
                         If dblAllPower < pt.MinPower Then pt.MinPower = CSng(dblAllPower)
                     Else
                         If Not IsNothing(pt.Value) Then
-                            pt.Value(Math.Min(MaxRSSiCount - 1, pt.Head)).Power = CSng(dbFsegMax)
+                            pt.Value(Math.Min(MaxRSSiCount - 1, pt.Head)).Power = CSng(dblPeakPower)
                             pt.Value(Math.Min(MaxRSSiCount - 1, pt.Head)).TimeStamp = Now.Ticks
                         End If
                         If pt.Head < MaxRSSiCount Then pt.Head += 1
-                        If dbFsegMax > pt.MaxPower Then pt.MaxPower = CSng(dbFsegMax)
-                        If dbFsegMax < pt.MinPower Then pt.MinPower = CSng(dbFsegMax)
+                        If dblPeakPower > pt.MaxPower Then pt.MaxPower = CSng(dblPeakPower)
+                        If dblPeakPower < pt.MinPower Then pt.MinPower = CSng(dblPeakPower)
                     End If
                     If AutoSaveRSSI Then
                         pt.AutoSaveCount += 1 ' increments every sweep
@@ -304,7 +304,7 @@ Partial Public Class frmChnlPowerMonitor
                     ChannelDef.MinHoldTraceData = MinHoldTraceData
                     ChannelDef.MaxHoldTraceData = MaxHoldTraceData
                     ChannelDef.RefLevel = sngRefLevel
-                    ChannelDef.dBPerDiv = iPbrtxt
+                    ChannelDef.dBPerDiv = intdBPerDiv
                     ChannelDef.ChnlPower = CSng(dblAllPower)
                     ChannelDef.OBW = CSng(OBW)
                     blvChannelList.Items(ChannelDef.ListIndex).Tag = ChannelDef
@@ -313,9 +313,9 @@ Partial Public Class frmChnlPowerMonitor
                         blvChannelList.Visible = False
                         Dim strDescription As String = blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolDescription.DisplayIndex).Text
                         If boolDrawPvT Then
-                            DrawPvT(CreateGraphics, ChannelDef.ListIndex, sngRefLevel, iPbrtxt, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Normal)
+                            DrawPvT(CreateGraphics, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Normal)
                         Else
-                            DrawTrace(CreateGraphics, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed, iPbrtxt,
+                            DrawTrace(CreateGraphics, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed, intdBPerDiv,
                                       -1, -1, False, False, MinHoldTraceData, MaxHoldTraceData)
                         End If
                         If boolShowExploded AndAlso pt.Selected Then
@@ -326,10 +326,10 @@ Partial Public Class frmChnlPowerMonitor
                             If ChannelDef.ListIndex <> CInt(pctrExplode.Tag) Then pctrExplode = pctrExplodeImage3
                             If ChannelDef.ListIndex = CInt(pctrExplode.Tag) Then
                                 If boolDrawPvT Then
-                                    DrawPvT(pctrExplode.CreateGraphics, ChannelDef.ListIndex, sngRefLevel, iPbrtxt, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Expanded)
+                                    DrawPvT(pctrExplode.CreateGraphics, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Expanded)
                                 Else
                                     DrawTrace(pctrExplode.CreateGraphics, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed,
-                                              iPbrtxt, -1, -1, True, False, MinHoldTraceData, MaxHoldTraceData)
+                                              intdBPerDiv, -1, -1, True, False, MinHoldTraceData, MaxHoldTraceData)
                                 End If
                                 ExplodedHeight = GraphHeight
                                 ExplodedWidth = GraphWidth
