@@ -49,7 +49,7 @@ Module Occupancy_Module
         Do
             Console.Write("Waiting for a client connection...")
             Try
-                If CBool(server.IsConnected) = False Then
+                If server.IsConnected = False Then
                     server.WaitForConnection()
                     Console.WriteLine("Client connected.")
                 End If

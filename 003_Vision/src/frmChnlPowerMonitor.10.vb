@@ -329,11 +329,11 @@ Partial Public Class frmChnlPowerMonitor
 				If (Me.boolShowExploded) AndAlso tag.Selected Then
 					Dim picVWExp As PictureBox = Me.pctrExplodeImage1
 					' Fall through to the next picture box when this one's Tag is another row.
-					If (CInt(itm.Index) <> CInt(picVWExp.Tag)) Then picVWExp = Me.pctrExplodeImage2
-					If (CInt(itm.Index) <> CInt(picVWExp.Tag)) Then picVWExp = Me.pctrExplodeImage3
+					If (itm.Index <> CInt(picVWExp.Tag)) Then picVWExp = Me.pctrExplodeImage2
+					If (itm.Index <> CInt(picVWExp.Tag)) Then picVWExp = Me.pctrExplodeImage3
 
 					' If no picture box matched, nothing is drawn expanded for this row.
-					If (CInt(itm.Index) = CInt(picVWExp.Tag)) Then
+					If (itm.Index = CInt(picVWExp.Tag)) Then
 						If Me.boolDrawPvT Then
 							DrawPvT(picVWExp.CreateGraphics, itm.Index, ch.RefLevel, ch.dBPerDiv, strName, "", "", ImageDestination.Expanded)
 						Else

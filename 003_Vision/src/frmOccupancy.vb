@@ -270,7 +270,7 @@ Public Class frmOccupancy
                         Next
                     End If
                     intProgress += 1
-                    RaiseEvent ShowProgress(CInt(100 * intProgress) \ ListView1.CheckedItems.Count)
+                    RaiseEvent ShowProgress((100 * intProgress) \ ListView1.CheckedItems.Count)
 
                     Application.DoEvents()
                 Next
