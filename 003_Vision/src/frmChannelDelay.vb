@@ -337,10 +337,9 @@ Public Class frmChannelDelay
     End Sub
 
     Private Sub txt1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1.LostFocus, txt2.LostFocus, txt3.LostFocus, txt4.LostFocus, txt5.LostFocus, txt6.LostFocus, txt7.LostFocus, txt8.LostFocus, txt9.LostFocus, txt10.LostFocus, txt11.LostFocus, txt12.LostFocus, txt13.LostFocus, txt14.LostFocus, txt15.LostFocus, txt16.LostFocus, txt17.LostFocus, txt18.LostFocus, txt19.LostFocus, txt20.LostFocus, txt21.LostFocus, txt22.LostFocus, txt23.LostFocus, txt24.LostFocus
-        Dim txt As TextBox = CType(sender, TextBox)
         ' Clicking Set All takes focus from the box just edited, so LostFocus runs before the
         ' Click handler. LastEdit is then that box's text, even if it is empty or unchanged.
-        LastEdit = txt.Text
+        LastEdit = CType(sender, TextBox).Text
     End Sub
 
     Private Sub pnlTitleBar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTitleBar.MouseDown, lblTitleBar.MouseDown

@@ -157,8 +157,7 @@ Partial Public Class frmChnlPowerMonitor
             Integer.TryParse(reader.ReadElementContentAsString, Me.updnInterval.Value)
           End If
           If reader.ReadToFollowing("Trigger") Then
-            Dim strTemp As String = reader.ReadElementContentAsString
-            Select Case strTemp
+            Select Case reader.ReadElementContentAsString
               ' Option Compare Text makes this match ignore case. An unknown value leaves
               ' Trigger unchanged.
               Case CMPSam.SaveTrigger.FailsOnly.ToString
@@ -170,8 +169,7 @@ Partial Public Class frmChnlPowerMonitor
             End Select
           End If
           If reader.ReadToFollowing("Delimiter") Then
-            Dim strTemp As String = reader.ReadElementContentAsString
-            Select Case strTemp
+            Select Case reader.ReadElementContentAsString
               Case CMPSam.Delimiters.Comma.ToString
                 Delimiter = ","c
               Case CMPSam.Delimiters.Semicolon.ToString

@@ -24,8 +24,7 @@ Partial Public Class frmChnlPowerMonitor
 		Dim NumRows As Integer = Math.Ceiling(blvChannelList.Items.Count / NumCols)
 		Dim ImgWidth As Integer = ClientSize.Width \ NumCols
 		Dim BannerHeight As Integer = Panel1.Height					'Leave room for tuningtable buttons.
-		Dim AvailableHeight As Integer = ClientSize.Height
-		Dim ImgHeight As Integer = (AvailableHeight - BannerHeight - StatusStrip1.Height - hscrollPvT.Height) \ NumRows
+		Dim ImgHeight As Integer = (ClientSize.Height - BannerHeight - StatusStrip1.Height - hscrollPvT.Height) \ NumRows
 
 		'----------------------------------------------------------------------------------------------------------------------------------
 		'----------------------------------------- Special cases for saving to file and drawing to the printer ----------------------------

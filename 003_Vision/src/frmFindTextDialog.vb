@@ -34,9 +34,7 @@ Public Class frmFindTextDialog
                                       ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTitleBar.MouseMove,
                                                                                               lblTitleBar.MouseMove
 
-        Dim xScreen As System.Int32 = Cursor.Position.X
-        Dim yScreen As System.Int32 = Cursor.Position.Y
-        Dim xPoint As New Point(xScreen, yScreen)
+        Dim xPoint As New Point(Cursor.Position.X, Cursor.Position.Y)
 
         If MouseMovement = MouseMovements.Moving Then
             If Me.WindowState = FormWindowState.Maximized Then
