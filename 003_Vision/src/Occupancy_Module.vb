@@ -62,12 +62,12 @@ Module Occupancy_Module
                     sw.AutoFlush = True
 
                     RunningFromAPI = True
-                    Dim localframe As Boolean = False
-                    Dim Capture As Single = 0
-                    Dim tempstring As String = ss.ReadLine
+                    Dim boolSetting As Boolean = False
+                    Dim sngChannelWidth As Single = 0
+                    Dim strSetting As String = ss.ReadLine
                     Dim value As String = ss.ReadLine
 
-                    Select Case tempstring
+                    Select Case strSetting
 
                         Case "StartFrequency" 'startfreq=2400
                             Dim d As Double
@@ -92,8 +92,8 @@ Module Occupancy_Module
                             If Long.TryParse(value, n) Then
                                 frmMain.txtChannelWidth.Text = CSng(n / 1000).ToString("F3")
                             End If
-                            If Single.TryParse(frmMain.txtChannelWidth.Text, NumberStyles.Any, ci, Capture) Then
-                                reply = (Capture * 1000).ToString("F0")
+                            If Single.TryParse(frmMain.txtChannelWidth.Text, NumberStyles.Any, ci, sngChannelWidth) Then
+                                reply = (sngChannelWidth * 1000).ToString("F0")
                             End If
 
                         Case "Threshold" ' Threshold=-92.0
@@ -148,18 +148,18 @@ Module Occupancy_Module
                             End If
                             reply = value
                         Case "DetailsInReport"
-                            If Boolean.TryParse(value, localframe) Then
-                                frmMain.IncludeDetailGraphsInWebReportToolStripMenuItem.Checked = localframe
+                            If Boolean.TryParse(value, boolSetting) Then
+                                frmMain.IncludeDetailGraphsInWebReportToolStripMenuItem.Checked = boolSetting
                             End If
                             reply = frmMain.IncludeDetailGraphsInWebReportToolStripMenuItem.Checked
                         Case "ShowGroups"
-                            If Boolean.TryParse(value, localframe) Then
-                                frmMain.ShowGroupsToolStripMenuItem.Checked = localframe
+                            If Boolean.TryParse(value, boolSetting) Then
+                                frmMain.ShowGroupsToolStripMenuItem.Checked = boolSetting
                             End If
                             reply = frmMain.ShowGroupsToolStripMenuItem.Checked.ToString
 
                         Case Else
-                            Console.WriteLine(tempstring)
+                            Console.WriteLine(strSetting)
                     End Select
                     RunningFromAPI = False
                     sw.WriteLine(reply)

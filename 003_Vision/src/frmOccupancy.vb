@@ -118,7 +118,7 @@ Public Class frmOccupancy
         Dim AllTraces As ChannelData
         Dim Channel As Integer = ComboChannel.SelectedIndex + 1
         blvReport.Items.Clear()
-        Dim TimeString As String
+        Dim TraceString As String
         Dim DBFile As String
         Dim intIntervals As Integer
         Dim Power(,) As Single
@@ -210,8 +210,8 @@ Public Class frmOccupancy
                                 PassPoints(TimeBin) += 1
                                 ' TraceData is a comma-separated list of power readings, which may
                                 ' be quoted.
-                                TimeString = AllTraces.Traces(Trace).Replace("""", "")
-                                Dim TraceArray() As String = TimeString.Split(","c)
+                                TraceString = AllTraces.Traces(Trace).Replace("""", "")
+                                Dim TraceArray() As String = TraceString.Split(","c)
                                 Dim LastFreqModulo As Integer = -1
 
                                 ReDim PointPower(0 To TraceArray.Length - 1)
