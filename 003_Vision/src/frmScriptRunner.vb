@@ -145,15 +145,15 @@ Public Class frmScriptRunner
         Dim SubCalled(255) As String
         Dim SubCLine(255) As Integer
         Dim SubPointer, SubCount As Integer
-        Dim SUBCalls As Integer
+        Dim DoCount As Integer
         Dim CallDepth As Integer
-        ' Holds the line index of each open DO; SUBCalls is the number of open DOs. There are
-        ' eight entries. Once the stack is full SUBCalls stays at 7, and a further DO overwrites
+        ' Holds the line index of each open DO; DoCount is the number of open DOs. There are
+        ' eight entries. Once the stack is full DoCount stays at 7, and a further DO overwrites
         ' the top entry.
-        Dim CallStack(7) As Integer
-        ' Used as the count of script variables, not as a loop depth. NewVars appends to VNames
-        ' and VValues and increments it, and InsertVars and ExpandMacros read that many entries.
-        Dim LoopDepth As Integer
+        Dim DoStack(7) As Integer
+        ' The count of script variables. NewVars appends to VNames and VValues and increments it,
+        ' and InsertVars and ExpandMacros read that many entries.
+        Dim VarCount As Integer
         Dim CCmd As String
         Dim Cmd As String
         Dim t As Single
@@ -198,9 +198,9 @@ Public Class frmScriptRunner
 
         Dim binop As String = ""
 
-        SUBCalls = 0  ' init - will prevent loop recursion
+        DoCount = 0  ' init - will prevent loop recursion
         If StartLine = 0 Then
-            LoopDepth = 0  ' init - will prevent loop recursion
+            VarCount = 0  ' init - will prevent loop recursion
         End If
         ln = StartLine
         ' Pause and DoEvents on every line keep the form responsive, which is what lets Stop
@@ -219,7 +219,7 @@ Public Class frmScriptRunner
             If CCmd.Trim.Length > 0 Then
                 ' Example: with X = 4, "SET X = X + 1" becomes "SET X = 4 + 1" here. DoBinOps
                 ' turns it into "SET X = 5", and the SET branch stores 5.
-                InsertVars(CCmd, VNames, VValues, LoopDepth)
+                InsertVars(CCmd, VNames, VValues, VarCount)
                 QuerySCPI(CCmd)
                 If Not DoBinOps(CCmd, ln) Then
                     Exit Do
@@ -274,15 +274,15 @@ Public Class frmScriptRunner
                         Next
                     ElseIf Cmd.StartsWith("LOOP WHILE ") Then   '   evaluate the condition for loop exiting
                         Cmd = Trim(Mid(Cmd, 12))
-                        If TestCondition(Cmd) And SUBCalls > 0 Then   '   we want to loop some more
-                            ln = CallStack(SUBCalls - 1)
-                        ElseIf SUBCalls > 0 Then    '    we want to exit loop
-                            SUBCalls -= 1
+                        If TestCondition(Cmd) And DoCount > 0 Then   '   we want to loop some more
+                            ln = DoStack(DoCount - 1)
+                        ElseIf DoCount > 0 Then    '    we want to exit loop
+                            DoCount -= 1
                         End If
                     ElseIf Cmd.StartsWith("DO ") Then   ' loop until LOOP WHILE ...
                         ' Pushes this DO line for the matching LOOP WHILE.
-                        CallStack(SUBCalls) = ln
-                        If SUBCalls < UBound(CallStack) Then SUBCalls += 1
+                        DoStack(DoCount) = ln
+                        If DoCount < UBound(DoStack) Then DoCount += 1
                     ElseIf Cmd.StartsWith("FOREACH RSM") And aRSMS.Count > 0 Then    ' RSMS:
                         ' FOREACH RSM loop
                         URL = aRSMS(0).Trim
@@ -341,11 +341,11 @@ Public Class frmScriptRunner
                         If EqPos > 0 Then
                             Value = Parm.Substring(EqPos + 1).Trim
                             Parm = Parm.Substring(0, EqPos - 1).Trim
-                            NewVars(Parm, Value, LoopDepth, VValues, VNames)
+                            NewVars(Parm, Value, VarCount, VValues, VNames)
                         End If
                     ElseIf Cmd.StartsWith("MSGBOX ") Then
                         s = w.Substring("MSGBOX ".Length).Trim
-                        ExpandMacros(s, VNames, VValues, LoopDepth)
+                        ExpandMacros(s, VNames, VValues, VarCount)
                         ' The split comes before restoring literals, so commas inside quotes stay
                         ' with their text. The parts are message, title and optional picture file.
                         ' A missing picture file falls back to a plain box with the title.
@@ -364,7 +364,7 @@ Public Class frmScriptRunner
                         End If
                     ElseIf Cmd.StartsWith("INPUT ") Then  ' Get User Inputs
                         s = w.Substring("INPUT ".Length).Trim
-                        ExpandMacros(s, VNames, VValues, LoopDepth)
+                        ExpandMacros(s, VNames, VValues, VarCount)
                         Dim b() As String = s.Split(CChar(","))
                         RestoreLiterals(b, Literals)
                         ' Needs exactly a prompt and a variable name. An empty answer or Cancel
@@ -372,7 +372,7 @@ Public Class frmScriptRunner
                         If b.Count = 2 Then
                             Value = InputBox(b(0), "Vision Scripting")
                             If Value.Length > 0 Then
-                                NewVars(b(1), Value, LoopDepth, VValues, VNames)
+                                NewVars(b(1), Value, VarCount, VValues, VNames)
                             End If
                         End If
                     ElseIf Cmd.StartsWith("STATUS") Then   ' STATUS statement
@@ -384,7 +384,7 @@ Public Class frmScriptRunner
                     ElseIf Cmd.StartsWith("OUTPUT ") Then  'OUTPUT statment
                         s = w.Substring("OUTPUT ".Length).Trim
 
-                        ExpandMacros(s, VNames, VValues, LoopDepth)
+                        ExpandMacros(s, VNames, VValues, VarCount)
                         RestoreLiterals(s, Literals)
                         lstOutput.Items.Add(s)
                     ElseIf Cmd.StartsWith("DRAWTRACE") Then  ' 
@@ -448,26 +448,26 @@ Public Class frmScriptRunner
 
                     ElseIf Cmd.StartsWith("REPORT.TITLE") Then     ' Enter a report Title 
                         s = w.Substring(fs).Trim
-                        ExpandMacros(s, VNames, VValues, LoopDepth)
+                        ExpandMacros(s, VNames, VValues, VarCount)
                         RestoreLiterals(s, Literals)
                         ' The text goes into the HTML as it stands.
                         sReport &= $"<h1>{s.Trim}</h1>" & vbCrLf
 
                     ElseIf Cmd.StartsWith("REPORT.HEADING") Then    ' Enter a report Heading 
                         s = w.Substring(fs).Trim
-                        ExpandMacros(s, VNames, VValues, LoopDepth)
+                        ExpandMacros(s, VNames, VValues, VarCount)
                         RestoreLiterals(s, Literals)
                         sReport &= $"<h3>{s.Trim}</h3>" & vbCrLf
 
                     ElseIf Cmd.StartsWith("REPORT.SUBHEADING") Then    ' Enter a report Sub- Heading 
                         s = w.Substring(fs).Trim
-                        ExpandMacros(s, VNames, VValues, LoopDepth)
+                        ExpandMacros(s, VNames, VValues, VarCount)
                         RestoreLiterals(s, Literals)
                         sReport &= $"<h5>{s.Trim}</h5>" & vbCrLf
 
                     ElseIf Cmd.StartsWith("REPORT.TEXT") Then      ' Enter a report line of text 
                         s = w.Substring(fs).Trim
-                        ExpandMacros(s, VNames, VValues, LoopDepth)
+                        ExpandMacros(s, VNames, VValues, VarCount)
                         RestoreLiterals(s, Literals)
                         sReport &= $"<p>{s.Trim}</p>" & vbCrLf
 
