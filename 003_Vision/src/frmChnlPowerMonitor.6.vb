@@ -154,18 +154,18 @@ Partial Public Class frmChnlPowerMonitor
         Dim RefLevelBelow As Single = RefLevel - dBmPerDiv * 10
 
         'set pen color to yellow
-        Dim pOrange As New Pen(Color.Yellow)
+        Dim pTrace As New Pen(Color.Yellow)
         Dim pMinHold As New Pen(Color.Blue)
         Dim pMaxHold As New Pen(Color.Turquoise)
-        Dim pWhite As New Pen(Color.Gray)
+        Dim pLine As New Pen(Color.Gray)
         Dim GraphY As Single = 0.0F
         Dim LastY As Single = 999
         Dim GraphX As Integer = 0
         Dim GraphX2 As Integer
 
         If SendToPrint Then
-            pOrange.Color = Color.Black
-            pWhite.Color = Color.LightGray
+            pTrace.Color = Color.Black
+            pLine.Color = Color.LightGray
         End If
 
         ' 60 pixels under the graph are kept for the frequency, power and OBW lines.
@@ -234,13 +234,13 @@ Partial Public Class frmChnlPowerMonitor
         'do horizontal gridlines
         For m As Integer = 0 To 10
             GraphY = GraphTop + ((m * GraphHeight) \ 10)
-            g1.DrawLine(pWhite, GraphLeft, GraphY, GraphLeft + GraphWidth, GraphY)
+            g1.DrawLine(pLine, GraphLeft, GraphY, GraphLeft + GraphWidth, GraphY)
         Next
 
         'do vertical gridlines
         For m As Integer = 0 To 10
             GraphX = GraphLeft + ((m * GraphWidth) \ 10)
-            g1.DrawLine(pWhite, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
+            g1.DrawLine(pLine, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
         Next
 
         'do scale for x
@@ -399,7 +399,7 @@ Partial Public Class frmChnlPowerMonitor
                 GraphY = GraphTop + (GraphHeight * (RefLevel - newPwr) / (RefLevel - RefLevelBelow))
                 If GraphY <= GraphTop Then GraphY = GraphTop + 1
                 If GraphY >= GraphTop + GraphHeight Then GraphY = GraphTop + GraphHeight - 1
-                If LastY < 999 Then g1.DrawLine(pOrange, GraphX, LastY, GraphX2, GraphY)
+                If LastY < 999 Then g1.DrawLine(pTrace, GraphX, LastY, GraphX2, GraphY)
                 LastY = GraphY
                 GraphX = GraphX2
             End If
@@ -410,10 +410,10 @@ Partial Public Class frmChnlPowerMonitor
         ' integer-divided by 1e6, gives -9999999 again.
         If Mark1 <> -9999999.0 AndAlso CLng(Mark1) \ 1000000L <> -9999999L Then
 
-            pWhite.Color = Color.Lime
+            pLine.Color = Color.Lime
 
             GraphX = CInt(GraphLeft + ((Mark1 - StartFreq) / (StopFreq - StartFreq) * GraphWidth))
-            If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pWhite, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
+            If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pLine, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
 
             ' The sample index is the marker's fraction of the span times the field count. A
             ' centred marker with 401 fields reads index 200.
@@ -427,12 +427,12 @@ Partial Public Class frmChnlPowerMonitor
 
             If Delt1 <> -9999999.0 AndAlso CLng(Delt1) \ 1000000L <> -9999999L Then
 
-                pWhite.Color = Color.Cyan
+                pLine.Color = Color.Cyan
 
                 ' A zero offset would sit on the marker line, so no separate line is drawn.
                 If Delt1 <> 0.0 Then
                     GraphX = CInt(GraphLeft + ((Mark1 + Delt1 - StartFreq) / (StopFreq - StartFreq) * GraphWidth))
-                    If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pWhite, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
+                    If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pLine, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
                 End If
 
                 GraphX = CInt(((Mark1 + Delt1 - StartFreq) / (StopFreq - StartFreq) * ary.Length))
@@ -452,10 +452,10 @@ Partial Public Class frmChnlPowerMonitor
 
         If Mark2 <> -9999999.0 AndAlso CLng(Mark2) \ 1000000L <> -9999999L Then
 
-            pWhite.Color = Color.Orange
+            pLine.Color = Color.Orange
 
             GraphX = CInt(GraphLeft + ((Mark2 - StartFreq) / (StopFreq - StartFreq) * GraphWidth))
-            If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pWhite, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
+            If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pLine, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
 
             GraphX = CInt(((Mark2 - StartFreq) / (StopFreq - StartFreq) * ary.Length))
             If GraphX >= 0 And GraphX < ary.Length Then
@@ -467,11 +467,11 @@ Partial Public Class frmChnlPowerMonitor
 
             If Delt2 <> -9999999.0 AndAlso CLng(Delt2) \ 1000000L <> -9999999L Then
 
-                pWhite.Color = Color.Chocolate
+                pLine.Color = Color.Chocolate
 
                 If Delt2 <> 0.0 Then
                     GraphX = CInt(GraphLeft + ((Mark2 + Delt2 - StartFreq) / (StopFreq - StartFreq) * GraphWidth))
-                    If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pWhite, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
+                    If GraphX > GraphLeft And GraphX < GraphLeft + GraphWidth Then g1.DrawLine(pLine, GraphX, GraphTop, GraphX, GraphTop + GraphHeight)
                 End If
 
                 GraphX = CInt(((Mark2 + Delt2 - StartFreq) / (StopFreq - StartFreq) * ary.Length))
@@ -487,19 +487,19 @@ Partial Public Class frmChnlPowerMonitor
 
         End If
 
-        pWhite.Color = Color.Red
+        pLine.Color = Color.Red
 
         ' The crosshair is shifted by the graph margins and, for Y, by the panel height. A value
         ' of 0 or less means no crosshair.
-        If CrossX > 0 Then g1.DrawLine(pWhite, CrossX - GraphLeft, GraphTop, CrossX - GraphLeft, GraphTop + GraphHeight)
-        If CrossY > 0 Then g1.DrawLine(pWhite, GraphLeft, CrossY - GraphTop - PnlHeight, GraphLeft + GraphLeft + GraphWidth, CrossY - PnlHeight - GraphTop)
+        If CrossX > 0 Then g1.DrawLine(pLine, CrossX - GraphLeft, GraphTop, CrossX - GraphLeft, GraphTop + GraphHeight)
+        If CrossY > 0 Then g1.DrawLine(pLine, GraphLeft, CrossY - GraphTop - PnlHeight, GraphLeft + GraphLeft + GraphWidth, CrossY - PnlHeight - GraphTop)
 
         sf.Dispose()
         sfMiddle.Dispose()
         sfont.Dispose()
         g1.Dispose()
-        pOrange.Dispose()
-        pWhite.Dispose()
+        pTrace.Dispose()
+        pLine.Dispose()
 
         ' Plots are laid out row by row. With 3 columns, index 4 goes to column 1 of row 1.
         Dim x As Integer = Width * (ChnlIndex Mod colCount)

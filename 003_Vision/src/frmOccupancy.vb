@@ -282,7 +282,7 @@ Public Class frmOccupancy
 
                 Dim ChartHeight As Integer = 16
                 Dim BMP As New Bitmap(300, ChartHeight)
-                Dim GrayPen As New Pen(Color.Black, 2)
+                Dim BlackPen As New Pen(Color.Black, 2)
                 Dim GDI As Graphics = Graphics.FromImage(BMP)
                 Dim BarBrush As New SolidBrush(Color.LightBlue)
                 Dim Item As BetterListViewItem
@@ -352,13 +352,13 @@ Public Class frmOccupancy
                         ' and mean.
                         GDI.FillRectangle(BarBrush, 0, 0, Power_Index, ChartHeight)
                         BarBrush.Color = Color.Black
-                        GDI.DrawLine(GrayPen, Power_Index, 0, Power_Index, ChartHeight)
+                        GDI.DrawLine(BlackPen, Power_Index, 0, Power_Index, ChartHeight)
 
                         Power_Index = 2 * CInt(140 + Power(Bin, 1)) 'Min
-                        GDI.DrawLine(GrayPen, Power_Index, 0, Power_Index, ChartHeight)
+                        GDI.DrawLine(BlackPen, Power_Index, 0, Power_Index, ChartHeight)
 
                         Power_Index = 2 * CInt(140 + Power(Bin, 3)) 'Mean
-                        GDI.DrawLine(GrayPen, Power_Index, 0, Power_Index, ChartHeight)
+                        GDI.DrawLine(BlackPen, Power_Index, 0, Power_Index, ChartHeight)
 
                         ' A clone is stored because BMP is redrawn for every row. Storing BMP
                         ' itself would leave every row showing the last bar drawn.
@@ -727,7 +727,7 @@ Public Class frmOccupancy
         Dim BMP As New Bitmap(305, 200)
         Dim GDI As Graphics = Graphics.FromImage(BMP)
         Dim HistoBrush As New SolidBrush(Color.FromArgb(34, 34, 34))
-        Dim GrayPen As New Pen(Color.White, 1)
+        Dim WhitePen As New Pen(Color.White, 1)
         Dim MaxPwr As Single 'MaxPwr is the maximum value for any pixel, times the number of channels for the given time.
         Dim PassPwr, FailPwr As Integer
 
@@ -764,17 +764,17 @@ Public Class frmOccupancy
         End If
 
         'Add vertical gridlines
-        GrayPen.DashStyle = Drawing2D.DashStyle.DashDotDot
+        WhitePen.DashStyle = Drawing2D.DashStyle.DashDotDot
         PassPwr = CInt(BMP.Width / 6) 'width between gridlines
-        GDI.DrawLine(GrayPen, 1 * PassPwr, 0, 1 * PassPwr, BMP.Height - 20)
-        GDI.DrawLine(GrayPen, 2 * PassPwr, 0, 2 * PassPwr, BMP.Height - 20)
-        GDI.DrawLine(GrayPen, 3 * PassPwr, 0, 3 * PassPwr, BMP.Height - 20)
-        GDI.DrawLine(GrayPen, 4 * PassPwr, 0, 4 * PassPwr, BMP.Height - 20)
-        GDI.DrawLine(GrayPen, 5 * PassPwr, 0, 5 * PassPwr, BMP.Height - 20)
-        GrayPen.DashStyle = Drawing2D.DashStyle.Solid
+        GDI.DrawLine(WhitePen, 1 * PassPwr, 0, 1 * PassPwr, BMP.Height - 20)
+        GDI.DrawLine(WhitePen, 2 * PassPwr, 0, 2 * PassPwr, BMP.Height - 20)
+        GDI.DrawLine(WhitePen, 3 * PassPwr, 0, 3 * PassPwr, BMP.Height - 20)
+        GDI.DrawLine(WhitePen, 4 * PassPwr, 0, 4 * PassPwr, BMP.Height - 20)
+        GDI.DrawLine(WhitePen, 5 * PassPwr, 0, 5 * PassPwr, BMP.Height - 20)
+        WhitePen.DashStyle = Drawing2D.DashStyle.Solid
 
         'Add x-axis
-        GDI.DrawLine(GrayPen, 0, BMP.Height - 20, BMP.Width, BMP.Height - 20)
+        GDI.DrawLine(WhitePen, 0, BMP.Height - 20, BMP.Width, BMP.Height - 20)
 
         'Label the axis
         GDI.DrawString("4:00", Font, Brushes.Black, 38, BMP.Height - 16)
@@ -1418,15 +1418,15 @@ Public Class frmOccupancy
         If Peak = 0 Then Return bmpPolar
         If Eyes.Length = 0 Then Return bmpPolar
 
-        Dim BluePen As New Pen(Color.Gray, 1)
+        Dim GrayPen As New Pen(Color.Gray, 1)
         Dim YellowPen As New Pen(Color.Yellow)
-        Dim BluePen2 As New Pen(Color.Green)
+        Dim GreenPen As New Pen(Color.Green)
 
         'Draw the cross-hair and circle
 
-        gdiPolar.DrawLine(BluePen, IQoffset + ctrlX \ 2, ctrlY, IQoffset + ctrlX \ 2, ctrlY + ctrlX)
-        gdiPolar.DrawLine(BluePen, IQoffset, ctrlY + ctrlX \ 2, IQoffset + ctrlX, ctrlY + ctrlX \ 2)
-        BluePen.Dispose()
+        gdiPolar.DrawLine(GrayPen, IQoffset + ctrlX \ 2, ctrlY, IQoffset + ctrlX \ 2, ctrlY + ctrlX)
+        gdiPolar.DrawLine(GrayPen, IQoffset, ctrlY + ctrlX \ 2, IQoffset + ctrlX, ctrlY + ctrlX \ 2)
+        GrayPen.Dispose()
 
         'Draw the Constellation
 
@@ -1447,11 +1447,11 @@ Public Class frmOccupancy
         'Draw the center circle
         intX = CInt(IQoffset + ctrlX / 2 - MinRadius)
         intY = CInt(ctrlY + (ctrlX / 2) - MinRadius)
-        gdiPolar.DrawEllipse(BluePen2, intX, intY, 2 * MinRadius, 2 * MinRadius)
+        gdiPolar.DrawEllipse(GreenPen, intX, intY, 2 * MinRadius, 2 * MinRadius)
 
-        BluePen.Dispose()
+        GrayPen.Dispose()
         YellowPen.Dispose()
-        BluePen2.Dispose()
+        GreenPen.Dispose()
         gdiPolar.Dispose()
 
         Return bmpPolar
