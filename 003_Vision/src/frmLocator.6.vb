@@ -564,7 +564,7 @@ Partial Public Class frmLocator
     ''' Traces of 10 characters or fewer are not drawn, but the heat map is still cleared. The
     ''' timestamp shown is the current time, not the trace time.
     ''' </summary>
-    Private Sub RedrawLivePanel(ByRef Pnl As Panel, Trace As String, Freq1 As Double, Freq2 As Double, RFOffset As Single, Power As Single, ReCalc As Boolean)
+    Private Sub RedrawLivePanel(ByRef Pnl As Panel, Trace As String, Freq1 As Double, Freq2 As Double, RefLevel As Single, Power As Single, ReCalc As Boolean)
 
         If Pnl.IsDisposed Then Return
         If Not IsNothing(Trace) AndAlso Trace.Length > 10 Then
@@ -589,7 +589,7 @@ Partial Public Class frmLocator
             End If
             txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
 
-            Pnl.CreateGraphics.DrawImage(DrawTrace(Traces, Freq1, Freq2, RFOffset, Pnl.ClientSize.Width, Pnl.ClientSize.Height + -adj * HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
+            Pnl.CreateGraphics.DrawImage(DrawTrace(Traces, Freq1, Freq2, RefLevel, Pnl.ClientSize.Width, Pnl.ClientSize.Height + -adj * HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
             FreqXmitter, Times, SelectedGraph, Power.ToString("F1", ci) & " dBm", "", False, 0,
             -1, -1, boolZoomTraces, FreqXmitter, Nothing, Nothing, Nothing, ""),
             0, comboMonitor1.Height

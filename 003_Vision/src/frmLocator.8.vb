@@ -399,7 +399,7 @@ Partial Public Class frmLocator
 
         If Eyes.Length = 0 Then Exit Sub
         Dim pngray As Pen = New Pen(Color.Gray, 1)
-        Dim pentyan As Pen = New Pen(LineColor)
+        Dim penPoint As Pen = New Pen(LineColor)
         Dim penCenter As Pen = New Pen(Color.Green)
 
         g.DrawLine(pngray, tmpbmp.Width \ 2 - 1, Top, tmpbmp.Width \ 2 - 1, Top + W)
@@ -423,7 +423,7 @@ Partial Public Class frmLocator
             ' Q is subtracted because screen Y grows downward, so positive Q plots upward.
             tmpY = CInt(Top + W / 2 - Qs(rndv) / MaxY * W / 2)
 
-            g.DrawEllipse(pentyan, tmpX, tmpY, 1, 1)
+            g.DrawEllipse(penPoint, tmpX, tmpY, 1, 1)
             If i / Total > K Then
                 K += 0.1F
             End If
@@ -443,7 +443,7 @@ Partial Public Class frmLocator
         pctr.BackgroundImage = CType(tmpbmp.Clone, Bitmap)
 
         pngray.Dispose()
-        pentyan.Dispose()
+        penPoint.Dispose()
         penCenter.Dispose()
         g.Dispose()
         tmpbmp.Dispose()

@@ -16,7 +16,7 @@ Partial Public Class frmLocator
 
     Private Function Export2KML() As String
         Dim TheText As String
-        Dim Coords As String, KMLCoords As Double
+        Dim Coords As String, RingAngle As Double
 
         ' Numbers are formatted with cinv so the decimal mark stays a period. Commas in KML
         ' separate the values inside a coordinate.
@@ -34,8 +34,8 @@ Partial Public Class frmLocator
                 For k As Integer = 1 To 18
                     ' PI / 9 is a 20 degree step. k = 18 reaches 2 * PI and repeats the starting
                     ' point, so the 19 points close the ring.
-                    KMLCoords = k * PI / 9.0
-                    Coords &= "," & (GPSSrc.Longitude + 0.001 * Sin(KMLCoords)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.001 * Cos(KMLCoords)).ToString("F6", cinv) & ",0"
+                    RingAngle = k * PI / 9.0
+                    Coords &= "," & (GPSSrc.Longitude + 0.001 * Sin(RingAngle)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.001 * Cos(RingAngle)).ToString("F6", cinv) & ",0"
                 Next
 
                 TheText &= "  <Placemark>" & vbNewLine
@@ -54,18 +54,18 @@ Partial Public Class frmLocator
         End If
 
         If DetectionMode = LocaterMode.ThreeMonitorAoA Then
-            ' eta3 is the half-width of the wedge in degrees. With OffsetAngle0 = 20 it is (60 -
+            ' HalfWidth is the half-width of the wedge in degrees. With OffsetAngle0 = 20 it is (60 -
             ' 20) / 2 + 3 = 23, so the wedge spans OffsetAngle - 23 to OffsetAngle + 23, converted
             ' to radians below.
-            Dim eta3 As Single = (60 - OffsetAngle0) / 2 + 3
-            Dim nu3 As Double = PI * (OffsetAngle + eta3) / 180
-            Dim xi3 As Double = PI * (OffsetAngle - eta3) / 180
+            Dim HalfWidth As Single = (60 - OffsetAngle0) / 2 + 3
+            Dim UpperEdge As Double = PI * (OffsetAngle + HalfWidth) / 180
+            Dim LowerEdge As Double = PI * (OffsetAngle - HalfWidth) / 180
             If GPSSrc.Latitude <> 0 AndAlso GPSSrc.Longitude <> 0 Then
                 ' The apex comes first and again last, because a KML LinearRing must end on its
                 ' first point. The two edge points lie 0.1 degree from the apex.
                 Coords = GPSSrc.Longitude.ToString("F6", cinv) & "," & GPSSrc.Latitude.ToString("F6", cinv) & ",0"
-                Coords &= "," & (GPSSrc.Longitude + 0.1 * Sin(nu3)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(nu3)).ToString("F6", cinv) & ",0"
-                Coords &= "," & (GPSSrc.Longitude + 0.1 * Sin(xi3)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(xi3)).ToString("F6", cinv) & ",0"
+                Coords &= "," & (GPSSrc.Longitude + 0.1 * Sin(UpperEdge)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(UpperEdge)).ToString("F6", cinv) & ",0"
+                Coords &= "," & (GPSSrc.Longitude + 0.1 * Sin(LowerEdge)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(LowerEdge)).ToString("F6", cinv) & ",0"
                 Coords &= "," & GPSSrc.Longitude.ToString("F6", cinv) & "," & GPSSrc.Latitude.ToString("F6", cinv) & ",0"
 
                 TheText &= "  <Placemark>" & vbNewLine
@@ -110,8 +110,8 @@ Partial Public Class frmLocator
         Dim myPeak As Single
         Dim TheTime As String
         Dim TheTimeDt As Date
-        Dim myJohn(2) As John
-        Dim ThisJohn As John
+        Dim StrongestPeaks(2) As John
+        Dim ThisPeak As John
 
         If MaxChannelsPerBS = 1 OrElse FreqXmitter <= 0 Then Exit Sub
         If DetectionMode = LocaterMode.ThreeMonitorPoA OrElse DetectionMode = LocaterMode.AmplitudeModulation Then
@@ -145,16 +145,16 @@ Partial Public Class frmLocator
 
             ' -999 is the starting floor. A slot that no monitor beats keeps an empty Name and
             ' activates no panel below.
-            myJohn(0).MaxPower = -999
-            myJohn(0).Name = ""
-            myJohn(1).MaxPower = -999
-            myJohn(1).Name = ""
-            myJohn(2).MaxPower = -999
-            myJohn(2).Name = ""
+            StrongestPeaks(0).MaxPower = -999
+            StrongestPeaks(0).Name = ""
+            StrongestPeaks(1).MaxPower = -999
+            StrongestPeaks(1).Name = ""
+            StrongestPeaks(2).MaxPower = -999
+            StrongestPeaks(2).Name = ""
 
             For Each ChannelInfo As ChannelInfo In Channels
-                ThisJohn.MaxPower = -999
-                ThisJohn.Name = ""
+                ThisPeak.MaxPower = -999
+                ThisPeak.Name = ""
                 For xx As Integer = 1 To MaxChannelsPerBS
                     Dim ChannelDetails As ChannelDetails = GetChannelDetails(ChannelInfo.MonitorName, xx)
                     ' Both bounds are strict, so a channel whose start or stop equals FreqXmitter
@@ -164,41 +164,41 @@ Partial Public Class frmLocator
 
                         ' Only the strongest qualifying channel of each monitor is kept. On a tie
                         ' the lower channel number wins.
-                        If myPeak > ThisJohn.MaxPower Then
-                            ThisJohn.MaxPower = myPeak
-                            ThisJohn.Name = ChannelInfo.MonitorName
-                            ThisJohn.Channel = xx
+                        If myPeak > ThisPeak.MaxPower Then
+                            ThisPeak.MaxPower = myPeak
+                            ThisPeak.Name = ChannelInfo.MonitorName
+                            ThisPeak.Channel = xx
                         End If
                     End If
                 Next
 
-                ' Keeps myJohn(0 to 2) sorted by MaxPower, strongest first, by shifting lower
+                ' Keeps StrongestPeaks(0 to 2) sorted by MaxPower, strongest first, by shifting lower
                 ' entries down. For monitor peaks 5, 9, 7 the result is 9, 7, 5. The test is
                 ' strict, so on a tie the monitor met first keeps its slot.
-                If ThisJohn.MaxPower > myJohn(0).MaxPower Then
-                    myJohn(2).MaxPower = myJohn(1).MaxPower
-                    myJohn(2).Name = myJohn(1).Name
-                    myJohn(2).Channel = myJohn(1).Channel
+                If ThisPeak.MaxPower > StrongestPeaks(0).MaxPower Then
+                    StrongestPeaks(2).MaxPower = StrongestPeaks(1).MaxPower
+                    StrongestPeaks(2).Name = StrongestPeaks(1).Name
+                    StrongestPeaks(2).Channel = StrongestPeaks(1).Channel
 
-                    myJohn(1).MaxPower = myJohn(0).MaxPower
-                    myJohn(1).Name = myJohn(0).Name
-                    myJohn(1).Channel = myJohn(0).Channel
+                    StrongestPeaks(1).MaxPower = StrongestPeaks(0).MaxPower
+                    StrongestPeaks(1).Name = StrongestPeaks(0).Name
+                    StrongestPeaks(1).Channel = StrongestPeaks(0).Channel
 
-                    myJohn(0).MaxPower = ThisJohn.MaxPower
-                    myJohn(0).Name = ThisJohn.Name
-                    myJohn(0).Channel = ThisJohn.Channel
-                ElseIf ThisJohn.MaxPower > myJohn(1).MaxPower Then
-                    myJohn(2).MaxPower = myJohn(1).MaxPower
-                    myJohn(2).Name = myJohn(1).Name
-                    myJohn(2).Channel = myJohn(1).Channel
+                    StrongestPeaks(0).MaxPower = ThisPeak.MaxPower
+                    StrongestPeaks(0).Name = ThisPeak.Name
+                    StrongestPeaks(0).Channel = ThisPeak.Channel
+                ElseIf ThisPeak.MaxPower > StrongestPeaks(1).MaxPower Then
+                    StrongestPeaks(2).MaxPower = StrongestPeaks(1).MaxPower
+                    StrongestPeaks(2).Name = StrongestPeaks(1).Name
+                    StrongestPeaks(2).Channel = StrongestPeaks(1).Channel
 
-                    myJohn(1).MaxPower = ThisJohn.MaxPower
-                    myJohn(1).Name = ThisJohn.Name
-                    myJohn(1).Channel = ThisJohn.Channel
-                ElseIf ThisJohn.MaxPower > myJohn(2).MaxPower Then
-                    myJohn(2).MaxPower = ThisJohn.MaxPower
-                    myJohn(2).Name = ThisJohn.Name
-                    myJohn(2).Channel = ThisJohn.Channel
+                    StrongestPeaks(1).MaxPower = ThisPeak.MaxPower
+                    StrongestPeaks(1).Name = ThisPeak.Name
+                    StrongestPeaks(1).Channel = ThisPeak.Channel
+                ElseIf ThisPeak.MaxPower > StrongestPeaks(2).MaxPower Then
+                    StrongestPeaks(2).MaxPower = ThisPeak.MaxPower
+                    StrongestPeaks(2).Name = ThisPeak.Name
+                    StrongestPeaks(2).Channel = ThisPeak.Channel
                 End If
 
                 Count = Count + 1
@@ -218,16 +218,16 @@ Partial Public Class frmLocator
                 Dim Pnl As Panel = {pnlUnit1, pnlUnit2, pnlUnit3}(k)
 
                 For j As Integer = 0 To Channels.Count - 1
-                    If Channels(j).MonitorName = myJohn(k).Name Then
+                    If Channels(j).MonitorName = StrongestPeaks(k).Name Then
                         Channels(j).Active = True
                         Channels(j).LocatorIndex = k
-                        Channels(j).ChannelNumber = myJohn(k).Channel
+                        Channels(j).ChannelNumber = StrongestPeaks(k).Channel
 
                         ' The panel's old data is dropped before AddTraceToPanel loads the new
                         ' traces.
                         If IsNothing(Pnl) = False Then Pnl.Tag = Nothing
 
-                        Dim Traces As ChannelData = GetTracesFromDB(myJohn(k).Name, myJohn(k).Channel, booFailedOnly, "", Nothing)
+                        Dim Traces As ChannelData = GetTracesFromDB(StrongestPeaks(k).Name, StrongestPeaks(k).Channel, booFailedOnly, "", Nothing)
                         Channels(j).Direction = Traces.Sector
                         AddTraceToPanel(Traces, k, False)
 
@@ -607,13 +607,13 @@ Partial Public Class frmLocator
     End Sub
 
     Private Function CalcRMS(ByRef Eyes() As Integer, ByRef Qs() As Integer) As Integer
-        Dim in1 As Long = 0
-        Dim qq1 As Long = 0
+        Dim iSquares As Long = 0
+        Dim qSquares As Long = 0
         For n As Integer = 0 To Eyes.Length - 1
-            in1 += CLng(Eyes(n)) * CLng(Eyes(n))
-            qq1 += CLng(Qs(n)) * CLng(Qs(n))
+            iSquares += CLng(Eyes(n)) * CLng(Eyes(n))
+            qSquares += CLng(Qs(n)) * CLng(Qs(n))
         Next
-        Return CInt(Sqrt((in1 + qq1) / (Eyes.Length + Qs.Length)))
+        Return CInt(Sqrt((iSquares + qSquares) / (Eyes.Length + Qs.Length)))
     End Function
 
 #End Region
