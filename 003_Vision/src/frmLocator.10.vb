@@ -292,9 +292,9 @@ Partial Public Class frmLocator
         locMinX = 0
         locMinY = 0
 
-        DataSet(0).Power = CType(Pwrs(0), Single)
-        DataSet(1).Power = CType(Pwrs(1), Single)
-        DataSet(2).Power = CType(Pwrs(2), Single)
+        DataSet(0).Power = Pwrs(0)
+        DataSet(1).Power = Pwrs(1)
+        DataSet(2).Power = Pwrs(2)
 
         DataSet(0).PositionX = CInt(10000 * Coords1(0).X)
         DataSet(0).PositionY = CInt(10000 * Coords1(0).Y)
@@ -409,7 +409,7 @@ Partial Public Class frmLocator
                     End If
                 End If
             End If
-            'NP-630 If the Monitor Map has not been selected (first startup), we will assume Unit 1 is the one requesting the monitor location for detection
+            'If the Monitor Map has not been selected (first startup), we will assume Unit 1 is the one requesting the monitor location for detection
         ElseIf Not IsNothing(pnlUnit1) AndAlso Not IsNothing(pnlUnit1.Tag) Then
             lData = CType(pnlUnit1.Tag, ChannelData)
             If Not IsNothing(lData.Times) Then
@@ -459,7 +459,6 @@ Partial Public Class frmLocator
                             Channels(I).Active = False
                         End If
                     Next
-                    'NP-646
                     If DetectionMode = LocaterMode.ThreeMonitorPoA OrElse DetectionMode = LocaterMode.AmplitudeModulation Then
                         For I As Integer = 0 To Channels.Count - 1
                             If Channels(I).MonitorName = MonitorTxt Then

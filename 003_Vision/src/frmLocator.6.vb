@@ -289,9 +289,7 @@ Partial Public Class frmLocator
                 End If
             Next
             ' Point 0 maps to StartFreq and the last point to StopFreq.
-            Dim newFreq As Double = (ClosestMax / (d.Length - 1)) * (StopFreq - StartFreq) + StartFreq
-
-            FreqXmitter = newFreq
+            FreqXmitter = (ClosestMax / (d.Length - 1)) * (StopFreq - StartFreq) + StartFreq
             txtSourceFrequency.Text = (FreqXmitter / 1000000.0).ToString("F6", ci)
 
             chkHeatMap.Checked = False

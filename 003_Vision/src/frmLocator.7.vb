@@ -374,7 +374,7 @@ Partial Public Class frmLocator
                 channel = DirectCast(pnlUnit1.Tag, Sam.ChannelData)
                 Dim MonitorIP = channel.URL
                 ' The input is routed to the monitor's channel before the connection is tested.
-                SendSCPI("rout:inp:clos " & DirectCast(channel, Sam.ChannelData).Channel.ToString & ControlChars.CrLf, channel.URL)
+                SendSCPI("rout:inp:clos " & channel.Channel.ToString & ControlChars.CrLf, channel.URL)
                 ' The URL may be in host:port form. The port is removed so that the host alone can
                 ' be pinged.
                 If MonitorIP.Contains(":") Then
@@ -392,7 +392,7 @@ Partial Public Class frmLocator
             If Not IsNothing(pnlUnit2.Tag) Then
                 channel = DirectCast(pnlUnit2.Tag, Sam.ChannelData)
                 Dim MonitorIP = channel.URL
-                SendSCPI("rout:inp:clos " & DirectCast(channel, Sam.ChannelData).Channel.ToString & ControlChars.CrLf, channel.URL)
+                SendSCPI("rout:inp:clos " & channel.Channel.ToString & ControlChars.CrLf, channel.URL)
                 If MonitorIP.Contains(":") Then
                     MonitorIP = MonitorIP.Substring(0, MonitorIP.IndexOf(":"))
                 End If
@@ -407,7 +407,7 @@ Partial Public Class frmLocator
             If Not IsNothing(pnlUnit3.Tag) Then
                 channel = DirectCast(pnlUnit3.Tag, Sam.ChannelData)
                 Dim MonitorIP = channel.URL
-                SendSCPI("rout:inp:clos " & DirectCast(channel, Sam.ChannelData).Channel.ToString & ControlChars.CrLf, channel.URL)
+                SendSCPI("rout:inp:clos " & channel.Channel.ToString & ControlChars.CrLf, channel.URL)
                 If MonitorIP.Contains(":") Then
                     MonitorIP = MonitorIP.Substring(0, MonitorIP.IndexOf(":"))
                 End If
@@ -472,7 +472,7 @@ Partial Public Class frmLocator
                 AndAlso Double.TryParse(SendSCPI("sens:freq:stop?" & ControlChars.CrLf, Channel.URL), Globalization.NumberStyles.Any, cinv, StopFrequency) _
                 AndAlso Single.TryParse(FixDotCharacter(SendSCPI("disp:wind:trac:y:scal:rlev?" & ControlChars.CrLf, Channel.URL)), Globalization.NumberStyles.Any, ci, RefLevel) Then
                     REM Route the input to the receiver
-                    SendSCPI("rout:inp:clos " & DirectCast(Channel, Sam.ChannelData).Channel.ToString & ControlChars.CrLf, Channel.URL)
+                    SendSCPI("rout:inp:clos " & Channel.Channel.ToString & ControlChars.CrLf, Channel.URL)
                     REM Read trace data
                     strValue = SendSCPI("trace:data? 1", Channel.URL)
                     ' DoEvents can let the user switch live mode off during the reads. Nothing

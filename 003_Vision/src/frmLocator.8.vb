@@ -599,8 +599,7 @@ Partial Public Class frmLocator
             Msg &= " Power on Arrival</H2>" & vbCrLf
             Msg &= "<table cellpadding=5><tr><td>Report Date:</td><td>" & Now.ToString("G") & "</td></tr>" & vbCrLf
             If My.Settings.DegMinSec Then                                                       'Show coordinates in DMS
-                Dim tmp As String = Sam.DegreesMinutesSecondsFromDecimal(Sam.GPSSrc.Latitude, 0, False) & "; " & Sam.DegreesMinutesSecondsFromDecimal(Sam.GPSSrc.Longitude, 1, False)
-                Msg &= "<tr><td>Interferer Coordinates: </td><td>" & tmp & "</td></tr></table>" & vbCrLf
+                Msg &= "<tr><td>Interferer Coordinates: </td><td>" & Sam.DegreesMinutesSecondsFromDecimal(Sam.GPSSrc.Latitude, 0, False) & "; " & Sam.DegreesMinutesSecondsFromDecimal(Sam.GPSSrc.Longitude, 1, False) & "</td></tr></table>" & vbCrLf
             Else
                 Msg &= "<tr><td>Interferer Coordinates: </td><td>" & Sam.GPSSrc.Latitude.ToString("F6", Sam.ci) & "; " & Sam.GPSSrc.Longitude.ToString("F6", Sam.ci) & "</td></tr></table>" & vbCrLf
             End If
