@@ -25,7 +25,7 @@ Public Class frmCrossPole
     Friend ConnectionManager As New HfComm.HfConnectionManager 'By using "Friend" here and setting this object only once, instances of this form can share the connection pool (so an external connection can be applied to close all open instances).
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Key As RegistryKey
-        Dim Nostnames() As String
+        Dim Hostnames() As String
         Dim hostname As String
 
         ' Creating the key first means the read-only open cannot return Nothing on the first run.
@@ -36,8 +36,8 @@ Public Class frmCrossPole
         ' skipped.
         hostname = Key.GetValue("Nostnames1", "")
         If hostname.Length > 0 Then
-            Nostnames = hostname.Split("|")
-            For Each hostname In Nostnames
+            Hostnames = hostname.Split("|")
+            For Each hostname In Hostnames
                 If hostname.Length > 0 Then comboHostname1.Items.Add(hostname)
             Next
             comboHostname1.SelectedIndex = 0
@@ -45,8 +45,8 @@ Public Class frmCrossPole
 
         hostname = Key.GetValue("Nostnames2", "")
         If hostname.Length > 0 Then
-            Nostnames = hostname.Split("|")
-            For Each hostname In Nostnames
+            Hostnames = hostname.Split("|")
+            For Each hostname In Hostnames
                 If hostname.Length > 0 Then comboHostname2.Items.Add(hostname)
             Next
             comboHostname2.SelectedIndex = 0
@@ -132,7 +132,7 @@ Public Class frmCrossPole
         Dim MaxBot As Single
         Dim TSum As Double
         Dim BSum As Double
-        Dim TraceInverseWatt As Double
+        Dim RBWHz As Double
         Dim TopTrace() As String
         Dim BotTrace() As String
         Dim TopPower() As Single
@@ -188,12 +188,12 @@ Public Class frmCrossPole
             BotPower(i) = Value
         Next
 
-        TraceInverseWatt = FrequencyValue(comboRBW.Text, Nothing)
+        RBWHz = FrequencyValue(comboRBW.Text, Nothing)
         ' Scales the summed linear power by span in Hz over the RBW-derived value and the point
         ' count. For 800-900 MHz and 501 points the factor before dividing by the RBW value is
         ' 100e6 * 1.128 / 501, about 225,150.
-        TSum *= (updnStopFreq.Value - updnStartFreq.Value) * MHz / TraceInverseWatt * (1.128 / TopTrace.Length)
-        BSum *= (updnStopFreq.Value - updnStartFreq.Value) * MHz / TraceInverseWatt * (1.128 / BotTrace.Length)
+        TSum *= (updnStopFreq.Value - updnStartFreq.Value) * MHz / RBWHz * (1.128 / TopTrace.Length)
+        BSum *= (updnStopFreq.Value - updnStartFreq.Value) * MHz / RBWHz * (1.128 / BotTrace.Length)
 
         lblChannelPower1.Text = (10 * Log10(TSum)).ToString("F2", ci) & " dB"
         lblChannelPower2.Text = (10 * Log10(BSum)).ToString("F2", ci) & " dB"
