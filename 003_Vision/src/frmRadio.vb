@@ -56,15 +56,15 @@ Public Class frmRadio
 
         ' Attempt to reduce flicker
         Dim panel As System.Windows.Forms.Panel
-        Dim rsla As System.Reflection.BindingFlags
+        Dim bindFlags As System.Reflection.BindingFlags
 
-        rsla = System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.SetProperty
+        bindFlags = System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.SetProperty
         panel = pnlHistogram
         ' Panel.DoubleBuffered is protected, so it is set through reflection with the NonPublic
         ' and SetProperty flags.
-        GetType(System.Windows.Forms.Panel).InvokeMember("DoubleBuffered", rsla, Nothing, panel, New Object() {True})
+        GetType(System.Windows.Forms.Panel).InvokeMember("DoubleBuffered", bindFlags, Nothing, panel, New Object() {True})
         panel = pnlFFTs
-        GetType(System.Windows.Forms.Panel).InvokeMember("DoubleBuffered", rsla, Nothing, panel, New Object() {True})
+        GetType(System.Windows.Forms.Panel).InvokeMember("DoubleBuffered", bindFlags, Nothing, panel, New Object() {True})
     End Sub
 #End Region
 #Region "Audio Streaming"
