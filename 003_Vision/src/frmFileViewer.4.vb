@@ -512,23 +512,23 @@ Partial Public Class frmFileViewer
          Dim Min As Integer = CInt(MinPwr - 0.1 * (MaxPwr - MinPwr))
          Dim TH As Integer = H - 4, TW As Integer = W - 4
          Dim xTop As Integer = 2, yTop As Integer = 2
-         Dim curX As Integer = 0, lastX As Integer
+         Dim lastX As Integer = 0, curX As Integer
          For i As Integer = 0 To PCount
             ' Example: TW 396 and PCount 99 space the points 4 pixels apart.
-            lastX = yTop + (i * TW \ PCount)
-            curY = CSng(xTop + (TH * (Max - Pwrs(iTraceMarker, i)) / (Max - Min)))
+            curX = xTop + (i * TW \ PCount)
+            curY = CSng(yTop + (TH * (Max - Pwrs(iTraceMarker, i)) / (Max - Min)))
             ' The point is clamped inside the plot area.
-            If curY <= xTop Then curY = xTop + 1
-            If curY >= (xTop + TH) Then curY = (xTop + TH - 1)
+            If curY <= yTop Then curY = yTop + 1
+            If curY >= (yTop + TH) Then curY = (yTop + TH - 1)
             If lastY < 999 Then
                ' Each segment is coloured by the average of its two end powers.
                pen.Color = ColorMap((Pwrs(iTraceMarker, i) + Pwrs(iTraceMarker, i - 1)) / 2)
-               g.DrawLine(pen, CSng(curX), CSng(lastY), CSng(lastX), CSng(curY))
+               g.DrawLine(pen, CSng(lastX), CSng(lastY), CSng(curX), CSng(curY))
             End If
-            lastY = curY : curX = lastX
+            lastY = curY : lastX = curX
          Next
-         lastX = yTop + (iFreqMarker * TW \ PCount)
-         g.DrawLine(pen, lastX, xTop, lastX, xTop + TH)
+         curX = xTop + (iFreqMarker * TW \ PCount)
+         g.DrawLine(pen, curX, yTop, curX, yTop + TH)
 
          lblTraceMarker.Text = iTraceMarker.ToString("F0")
          ' The time is counted back from the current clock, one minute per trace index, not read

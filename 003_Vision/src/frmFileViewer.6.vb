@@ -115,13 +115,13 @@ Partial Public Class frmFileViewer
         ' Tag holds the host last listed, and it is set only after *IDN? answers. A host that
         ' failed is therefore retried on the next Enter or focus loss.
         treeRemoteFolders.Tag = txtRemoteHostName.Text
-        Dim SaEpls As String()
-        SaEpls = Identity.Split(CType(",", Char))
+        Dim IdnFields As String()
+        IdnFields = Identity.Split(CType(",", Char))
         ' Only a four-field *IDN? reply supplies a password, taken from its third field (the
         ' serial number in the standard layout). Any other reply leaves the password empty for
         ' user "ftp".
-        If SaEpls.Length = 4 Then
-            PW = SaEpls(2)
+        If IdnFields.Length = 4 Then
+            PW = IdnFields(2)
         End If
 
         Dim tn As TreeNode = treeRemoteFolders.Nodes.Add("Internal")
@@ -214,11 +214,11 @@ Partial Public Class frmFileViewer
             DisableEnableUI(True)
             Exit Sub
         End If
-        Dim SaEpls As String()
-        SaEpls = Identity.Split(CType(",", Char))
+        Dim IdnFields As String()
+        IdnFields = Identity.Split(CType(",", Char))
         PW = ""
-        If SaEpls.Length = 4 Then
-            PW = SaEpls(2)
+        If IdnFields.Length = 4 Then
+            PW = IdnFields(2)
         End If
 
         ' Obtain a 'FtpWebRequest' object with the target URI. 
@@ -478,24 +478,24 @@ Partial Public Class frmFileViewer
 
             Dim Instrument As String
             Dim RemoteFolder As String = ""
-            Dim PW As String
-            Dim Identity As String
+            Dim Storage As String
+            Dim NodePath As String
 
             Instrument = txtRemoteHostName.Text
 
             ' Handle the workaround for access to internal directory structure
-            PW = """Internal"""
-            ' Splits the node path into a storage name and a folder. "Internal/2024/05" gives PW =
-            ' "Internal" (quoted) and RemoteFolder = "/2024/05". The root node alone gives an
-            ' empty folder, so files are requested as "/name".
-            Identity = treeRemoteFolders.SelectedNode.FullPath.Replace("\", "/")
-            If Identity.IndexOf("/", 1) > -1 Then
-                PW = """" & Identity.Substring(0, Identity.IndexOf("/", 1)) & """"
-                PW = PW.Replace("/", "")
-                RemoteFolder = Identity.Substring(Identity.IndexOf("/", 1))
+            Storage = """Internal"""
+            ' Splits the node path into a storage name and a folder. "Internal/2024/05" gives
+            ' Storage = "Internal" (quoted) and RemoteFolder = "/2024/05". The root node alone gives
+            ' an empty folder, so files are requested as "/name".
+            NodePath = treeRemoteFolders.SelectedNode.FullPath.Replace("\", "/")
+            If NodePath.IndexOf("/", 1) > -1 Then
+                Storage = """" & NodePath.Substring(0, NodePath.IndexOf("/", 1)) & """"
+                Storage = Storage.Replace("/", "")
+                RemoteFolder = NodePath.Substring(NodePath.IndexOf("/", 1))
             Else
-                PW = """" & Identity & """"
-                PW = PW.Replace("/", "")
+                Storage = """" & NodePath & """"
+                Storage = Storage.Replace("/", "")
                 RemoteFolder = ""
             End If
 
@@ -503,7 +503,7 @@ Partial Public Class frmFileViewer
             Dim intCnt As Int32 = 0
 
             For Each itm As ListViewItem In lvRSMFileList.CheckedItems
-                Dim strTrace As String = Sam.SendSCPI(":MMEMory:DATA? """ & RemoteFolder & "/" & itm.Text & """, " & PW, Instrument, 5000)
+                Dim strTrace As String = Sam.SendSCPI(":MMEMory:DATA? """ & RemoteFolder & "/" & itm.Text & """, " & Storage, Instrument, 5000)
                 ' Replies of 3 characters or fewer are treated as no data. The joined path must
                 ' also resolve inside the chosen folder, so a name with ".." or a rooted path is
                 ' not written.

@@ -262,7 +262,7 @@ Partial Public Class frmFileViewer
         Dim ColorValue As Integer
         Dim longitude As Double
         Dim latitude As Double
-        Dim KMLFileName As String
+        Dim KMLText As String
         Dim MaxRefLevel As Single
         Dim MinRefLevel As Single
         Dim Colors As String()
@@ -289,60 +289,60 @@ Partial Public Class frmFileViewer
 
 
         ' Now go is Google Earth KML heaven
-        KMLFileName = "<?xml version= " & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "UTF-8" & Chr(34) & "?>" & vbCrLf
-        KMLFileName += "<kml xmlns=" & Chr(34) & "http://www.opengis.net/kml/2.2" & Chr(34) & ">" & vbCrLf
-        KMLFileName += "<Document>" & vbCrLf
-        KMLFileName += " <Name> Rendalor Exported Map</Name>" & vbCrLf
+        KMLText = "<?xml version= " & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "UTF-8" & Chr(34) & "?>" & vbCrLf
+        KMLText += "<kml xmlns=" & Chr(34) & "http://www.opengis.net/kml/2.2" & Chr(34) & ">" & vbCrLf
+        KMLText += "<Document>" & vbCrLf
+        KMLText += " <Name> Rendalor Exported Map</Name>" & vbCrLf
         'Define Styles first so I have them
         'Bright Green
-        KMLFileName += " <Style id=" & Chr(34) & "GreenColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff00ff00</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "GreenColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff00ff00</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
         'Red
-        KMLFileName += " <Style id=" & Chr(34) & "RedColor" & Chr(34) & ">" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "RedColor" & Chr(34) & ">" & vbCrLf
         ' KML colours are aabbggrr, so ff0000ff is opaque red, not blue.
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff0000ff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff0000ff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
         'Yellow
-        KMLFileName += " <Style id=" & Chr(34) & "YellowColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff00ffff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "YellowColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff00ffff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
         'Orange
-        KMLFileName += " <Style id=" & Chr(34) & "OrangeColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff007fff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "OrangeColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff007fff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
 
         'Light Green
-        KMLFileName += " <Style id=" & Chr(34) & "LightGreenColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff2fffab</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "LightGreenColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff2fffab</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
         'Light Red
-        KMLFileName += " <Style id=" & Chr(34) & "LightRedColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff6a6aff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "LightRedColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff6a6aff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
         'Light Yellow
-        KMLFileName += " <Style id=" & Chr(34) & "LightYellowColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff8ff6ff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "LightYellowColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff8ff6ff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
         'Light Orange
-        KMLFileName += " <Style id=" & Chr(34) & "LightOrangeColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff00d2ff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "LightOrangeColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff00d2ff</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
         'Below Value
-        KMLFileName += " <Style id=" & Chr(34) & "GrayColor" & Chr(34) & ">" & vbCrLf
-        KMLFileName += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff747474</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
-        KMLFileName += " </Style>" & vbCrLf
+        KMLText += " <Style id=" & Chr(34) & "GrayColor" & Chr(34) & ">" & vbCrLf
+        KMLText += vbTab & "<IconStyle><Icon><href>http://maps.google.com/mapfiles/kml/shapes/shaded_dot.png</href></Icon><color>ff747474</color><colorMode>normal</colorMode><scale>1</scale></IconStyle>" & vbCrLf
+        KMLText += " </Style>" & vbCrLf
 
         ' Version info
-        KMLFileName += " <Version>" & vbCrLf
-        KMLFileName += vbTab & "#Ver 2.0" & vbCrLf
-        KMLFileName += vbTab & "#Type Coverage" & vbCrLf
-        KMLFileName += " </Version>" & vbCrLf
+        KMLText += " <Version>" & vbCrLf
+        KMLText += vbTab & "#Ver 2.0" & vbCrLf
+        KMLText += vbTab & "#Type Coverage" & vbCrLf
+        KMLText += " </Version>" & vbCrLf
 
         ' This creates or overwrites the file with the header only. Each placemark is appended as
         ' it is built and the closing tags come last, so a failure partway leaves a file without
         ' the closing tags.
-        File.WriteAllText(SaveFilename, KMLFileName)
+        File.WriteAllText(SaveFilename, KMLText)
 
 
         'Now Write the map
@@ -354,48 +354,48 @@ Partial Public Class frmFileViewer
 
             If Math.Abs(latitude) <= 90 AndAlso
                 Math.Abs(longitude) <= 180 Then
-                KMLFileName = " <Placemark>" & vbCrLf
+                KMLText = " <Placemark>" & vbCrLf
                 ' Power is scaled onto the nine styles, 0 to 8; CInt rounds to the nearest index.
                 ' With min -90, max -50 and a point at -70, 8*20/40 = 4 gives "#LightOrangeColor".
                 ' The weakest point gets gray and the strongest gets green.
                 ColorValue = CInt(8 * (RSM.ChnlPwr(I) - MinRefLevel) / (MaxRefLevel - MinRefLevel))
-                KMLFileName += "    <styleUrl>" & Colors(ColorValue) & "</styleUrl>" & vbCrLf
+                KMLText += "    <styleUrl>" & Colors(ColorValue) & "</styleUrl>" & vbCrLf
 
                 ' Create a description
-                KMLFileName += vbTab & "<description>" & vbCrLf
-                KMLFileName += "    <![CDATA[" & vbCrLf
-                KMLFileName += "      Point #: " & (I + 1).ToString & "<br>" & vbCrLf
+                KMLText += vbTab & "<description>" & vbCrLf
+                KMLText += "    <![CDATA[" & vbCrLf
+                KMLText += "      Point #: " & (I + 1).ToString & "<br>" & vbCrLf
                 ' The invariant culture keeps '.' as the decimal point whatever the locale. The
                 ' time below uses the current culture.
-                KMLFileName += "      Channel Power: " & RSM.ChnlPwr(I).ToString("F2", cinv) & "dBm <br>" & vbCrLf
-                KMLFileName += "      Time: " & RSM.TimeStamp(I).ToString("G") & "<br>" & vbCrLf
+                KMLText += "      Channel Power: " & RSM.ChnlPwr(I).ToString("F2", cinv) & "dBm <br>" & vbCrLf
+                KMLText += "      Time: " & RSM.TimeStamp(I).ToString("G") & "<br>" & vbCrLf
 
                 ' The trace image is added only where a trace string exists for this point. Traces
                 ' must hold at least SweepCount entries.
                 If Not IsNothing(RSM.Traces) AndAlso Not IsNothing(RSM.Traces(I)) Then
                     Dim imageStream As New MemoryStream()
                     DrawRawTrace(RSM.Traces(I), 200, 160).Save(imageStream, System.Drawing.Imaging.ImageFormat.Png)
-                    KMLFileName += "      <img src=" & Chr(34) & "data:image/png;base64," _
+                    KMLText += "      <img src=" & Chr(34) & "data:image/png;base64," _
                              & Convert.ToBase64String(imageStream.ToArray()) & Chr(34) & "/>" & vbCrLf
                 End If
                 ' Add the sweep
-                KMLFileName += "    ]]>" & vbCrLf
-                KMLFileName += "    </description>" & vbCrLf
-                KMLFileName += "    <Point>" & vbCrLf
+                KMLText += "    ]]>" & vbCrLf
+                KMLText += "    </description>" & vbCrLf
+                KMLText += "    <Point>" & vbCrLf
                 ' KML wants longitude first, then latitude. The invariant culture keeps '.' as the
                 ' decimal point so the comma between the values stays unambiguous.
-                KMLFileName += " <coordinates >" & longitude.ToString("F8", cinv) & "," & latitude.ToString("F8", cinv) & "</coordinates>" & vbCrLf
-                KMLFileName += " </Point>" & vbCrLf
-                KMLFileName += " </Placemark>" & vbCrLf
+                KMLText += " <coordinates >" & longitude.ToString("F8", cinv) & "," & latitude.ToString("F8", cinv) & "</coordinates>" & vbCrLf
+                KMLText += " </Point>" & vbCrLf
+                KMLText += " </Placemark>" & vbCrLf
 
-                File.AppendAllText(SaveFilename, KMLFileName)
+                File.AppendAllText(SaveFilename, KMLText)
             End If
         Next
 
         ' This is the end
-        KMLFileName = "</Document>" & vbCrLf
-        KMLFileName += "</kml>" & vbCrLf
-        File.AppendAllText(SaveFilename, KMLFileName)
+        KMLText = "</Document>" & vbCrLf
+        KMLText += "</kml>" & vbCrLf
+        File.AppendAllText(SaveFilename, KMLText)
     End Sub
 
     Private Sub newform_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles newform.Resize
