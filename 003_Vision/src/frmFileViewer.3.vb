@@ -27,7 +27,7 @@ Partial Public Class frmFileViewer
         ElseIf e.KeyCode = Keys.F3 And Sam.FileMode = Sam.FileModes.CPMFile Then
             ' F3 slows playback by doubling the dwell, capped at 1, e.g. 0.25 to 0.5, and 0.75 to
             ' 1.
-            PlayTraces_Dwell = CSng(Math.Min(2 * PlayTraces_Dwell, 1))
+            PlayTraces_Dwell = Math.Min(2 * PlayTraces_Dwell, 1)
             Exit Sub
         ElseIf e.KeyCode = Keys.F4 And Sam.FileMode = Sam.FileModes.CPMFile Then
             ' F4 speeds playback by halving the dwell, with a floor of 0.01, e.g. 0.015 to 0.01.

@@ -523,7 +523,7 @@ Partial Public Class frmFileViewer
             If lastY < 999 Then
                ' Each segment is coloured by the average of its two end powers.
                pen.Color = ColorMap((Pwrs(iTraceMarker, i) + Pwrs(iTraceMarker, i - 1)) / 2)
-               g.DrawLine(pen, CSng(lastX), CSng(lastY), CSng(curX), CSng(curY))
+               g.DrawLine(pen, CSng(lastX), lastY, CSng(curX), curY)
             End If
             lastY = curY : lastX = curX
          Next

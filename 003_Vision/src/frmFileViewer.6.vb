@@ -517,8 +517,7 @@ Partial Public Class frmFileViewer
                     File.WriteAllText(strFile, strTrace)
                     ' The write time is set from the trace's own time rather than the download
                     ' time.
-                    Dim LastWrite As DateTime = Sam.GetRSMFileTime(strFile)
-                    File.SetLastWriteTime(strFile, LastWrite)
+                    File.SetLastWriteTime(strFile, Sam.GetRSMFileTime(strFile))
                 End If
                 intCnt += 1
                 ' For example, 3 of 8 items is 37.5, which CInt rounds to 38. CheckedItems is
