@@ -96,7 +96,7 @@ Partial Public Class frmDemodDisplay
         LtePCI.ConvertNulls()
         SyncPower.ConvertNulls()
         MimoAntennas.ConvertNulls()
-        RrmrMeasurement.ConvertNulls()
+        RrmMeasurement.ConvertNulls()
         DataChannel.ConvertNulls()
         SyncEVM.ConvertNulls()
         DemodTAE.ConvertNulls()

@@ -302,13 +302,13 @@ Partial Public Class frmDemodDisplay
                                                 End If
 
                                             Case "RrmMeasurement"
-                                                RrmrMeasurement = JsonSerializer.Deserialize(Of clsRrmMeasurement)(oValueOriginal, options)
-                                                RrmrMeasurement.ConvertNulls()
-                                                intIndex2 = RrmrMeasurement.carrierId - 1
+                                                RrmMeasurement = JsonSerializer.Deserialize(Of clsRrmMeasurement)(oValueOriginal, options)
+                                                RrmMeasurement.ConvertNulls()
+                                                intIndex2 = RrmMeasurement.carrierId - 1
                                                 If intIndex2 < CAGG.Length AndAlso intIndex2 >= 0 Then
-                                                    CAGG(intIndex2).RSRPMax = RrmrMeasurement.crsRsrp
-                                                    CAGG(intIndex2).RSRQ = RrmrMeasurement.crsRsrq
-                                                    CAGG(intIndex2).SINR = RrmrMeasurement.crsSinr
+                                                    CAGG(intIndex2).RSRPMax = RrmMeasurement.crsRsrp
+                                                    CAGG(intIndex2).RSRQ = RrmMeasurement.crsRsrq
+                                                    CAGG(intIndex2).SINR = RrmMeasurement.crsSinr
                                                 End If
 
                                             Case "DataChannelMeasurement"

@@ -50,7 +50,7 @@ Partial Public Class frmDemodDisplay
         LtePCI.ConvertNulls()
         SyncPower.ConvertNulls()
         MimoAntennas.ConvertNulls()
-        RrmrMeasurement.ConvertNulls()
+        RrmMeasurement.ConvertNulls()
         DataChannel.ConvertNulls()
         SyncEVM.ConvertNulls()
         DemodTAE.ConvertNulls()
@@ -417,7 +417,7 @@ Partial Public Class frmDemodDisplay
         DrawGraphBar(g, "SS", CSng(SyncPower.sssPower.Value), xUnit(0), xUnit(1), y, dy, rightMargin - xUnit(1))
 
         y += 1.5 * dy
-        DrawGraphBar(g, "RS", CSng(RrmrMeasurement.crsRsrp.Value), xUnit(0), xUnit(1), y, dy, rightMargin - xUnit(1))
+        DrawGraphBar(g, "RS", CSng(RrmMeasurement.crsRsrp.Value), xUnit(0), xUnit(1), y, dy, rightMargin - xUnit(1))
 
         y += 1.5 * dy
         DrawGraphBar(g, "RS (0)", CSng(MimoAntennas.antennaZeroPower.Value), xUnit(0), xUnit(1), y, dy, rightMargin - xUnit(1))

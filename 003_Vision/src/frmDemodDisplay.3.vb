@@ -46,7 +46,7 @@ Partial Public Class frmDemodDisplay
 
         y += 1.25 * dy
         g.DrawString("RS", BoldFont, Brushes.Black, x(0), y, CenterJustify)
-        g.DrawString(FormatdBm(RrmrMeasurement.crsRsrp, "dBm/m²"), PlainFont, Brushes.Black, x(1), y, CenterJustify)
+        g.DrawString(FormatdBm(RrmMeasurement.crsRsrp, "dBm/m²"), PlainFont, Brushes.Black, x(1), y, CenterJustify)
         y += 1.25 * dy
         g.DrawString("SS", BoldFont, Brushes.Black, x(0), y, CenterJustify)
         g.DrawString(FormatdBm(SyncPower.sssPower, "dBm/m²"), PlainFont, Brushes.Black, x(1), y, CenterJustify)
@@ -301,7 +301,7 @@ Partial Public Class frmDemodDisplay
             End If
             y += 1.2 * dy
             g.DrawString("RS Power", BoldFont, Brushes.Black, x(0), y, CenterJustify)
-            g.DrawString(FormatdBm(RrmrMeasurement.crsRsrp, "dBm"), PlainFont, Brushes.Black, x(1), y, CenterJustify)
+            g.DrawString(FormatdBm(RrmMeasurement.crsRsrp, "dBm"), PlainFont, Brushes.Black, x(1), y, CenterJustify)
             y += 1.2 * dy
             g.DrawString("Frequency Error", BoldFont, Brushes.Black, x(0), y, CenterJustify)
             g.DrawString(Sam.FormatFrequency(CLng(LtePCI.frequencyError)), PlainFont, Brushes.Black, x(1), y, CenterJustify)

@@ -120,7 +120,7 @@ Partial Public Class frmDemodDisplay
 
             ' y is an Integer, so the product is rounded. For example, dy 15 advances y by 18.
             y += 1.2 * dy
-            g.DrawString(FormatdBm(RrmrMeasurement.crsRsrp, "dBm"), PlainFont, Brushes.Black, X1, y, CenterJustify)
+            g.DrawString(FormatdBm(RrmMeasurement.crsRsrp, "dBm"), PlainFont, Brushes.Black, X1, y, CenterJustify)
             g.DrawString(FormatdBm(SyncPower.pssPower, "dBm"), PlainFont, Brushes.Black, X2, y, CenterJustify)
             g.DrawString(FormatdBm(SyncPower.sssPower, "dBm"), PlainFont, Brushes.Black, X3, y, CenterJustify)
             g.DrawString(FormatEVM(DataChannel.pdschRmsEvm), PlainFont, Brushes.Black, X4, y, CenterJustify)

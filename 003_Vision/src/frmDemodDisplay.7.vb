@@ -19,7 +19,7 @@ Partial Public Class frmDemodDisplay
         Dim xBox As Integer = rightMargin - x0
         Dim y1, x1, y2, x2 As Integer
 
-        Dim fainGreen As New Pen(Color.FromArgb(60, 60, 60))
+        Dim gridPen As New Pen(Color.FromArgb(60, 60, 60))
         gfx.FillRectangle(Brushes.Black, x0, y0, xBox, yBox)
         gfx.DrawRectangle(Pens.White, x0, y0, xBox, yBox)
 
@@ -27,12 +27,12 @@ Partial Public Class frmDemodDisplay
         ' -20.00 at the top to -120.00 at the bottom, matching the scale used for the trace.
         For i As Integer = 0 To 10
             y1 = y0 + i * yBox \ 10
-            gfx.DrawLine(fainGreen, x0, y1, x0 + xBox, y1)
+            gfx.DrawLine(gridPen, x0, y1, x0 + xBox, y1)
             gfx.DrawString((-20 - i * 10).ToString("F2"), PlainFont, Brushes.Black, x0 - 4, y0 + i * yBox / 10 - PlainFont.Height \ 2, RightJustify)
         Next i
         For i As Integer = 0 To 10
             x1 = x0 + i * xBox \ 10
-            gfx.DrawLine(fainGreen, x1, y0, x1, y0 + yBox)
+            gfx.DrawLine(gridPen, x1, y0, x1, y0 + yBox)
         Next i
 
         Dim minP As Single = -20
@@ -144,7 +144,7 @@ Partial Public Class frmDemodDisplay
 
         g.DrawImage(bmp, 0, 0)
         bmp.Dispose()
-        fainGreen.Dispose()
+        gridPen.Dispose()
     End Sub
 #End Region
 

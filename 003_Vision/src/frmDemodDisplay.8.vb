@@ -222,9 +222,9 @@ Partial Public Class frmDemodDisplay
                     ' This uses the same dB-to-pixel mapping as the multi-beam chart: RefLevel at
                     ' top and 100 dB over height - 2.
                     Dim y2 As Integer = CInt(top + ((CSng(TraceDisplay.RefLevel) - v.ssRsrp) / 100.0F * (height - 2)))
-                    ' Here bw is the bar's height, so the bar ends at top + height.
-                    Dim bw As Integer = top + height - y2
-                    g2.FillRectangle(Brushes.DeepSkyBlue, xPos(i) - width2 \ 2 - 1, y2, width2, bw)
+                    ' The bar ends at top + height.
+                    Dim barHeight As Integer = top + height - y2
+                    g2.FillRectangle(Brushes.DeepSkyBlue, xPos(i) - width2 \ 2 - 1, y2, width2, barHeight)
                     g2.DrawString(FormatdBm(v.ssRsrp, "dBm"), Me.BoldFont, Brushes.White, xPos(i), y2, Me.CenterJustify)
                 Else
                     g2.DrawString("--", Me.PlainFont, Brushes.Black, xPos(i), y, Me.CenterJustify)

@@ -21,7 +21,7 @@ Partial Public Class frmDemodDisplay
     ''' </summary>
     Private Sub Draw5GCarrierAggregation(g As Graphics, y As Integer)
 
-        Dim freq As Single
+        Dim rsrpValue As Single
         Dim fmt As String
         Dim x As Integer
         Dim left As Integer
@@ -121,10 +121,10 @@ Partial Public Class frmDemodDisplay
                 If CAGG(i).RSRPMax <> Sam.sngMissingValue AndAlso CAGG(i).RSRPMax <> 0 Then
                     ' The level is clamped to [RefLevel-100, RefLevel] so the bar stays inside the
                     ' plot.
-                    freq = Math.Min(Math.Max(CSng(CAGG(i).RSRPMax), TraceDisplay.RefLevel - 100), TraceDisplay.RefLevel)
+                    rsrpValue = Math.Min(Math.Max(CSng(CAGG(i).RSRPMax), TraceDisplay.RefLevel - 100), TraceDisplay.RefLevel)
                     ' Distance from the top in pixels. With RefLevel -20, RSRPMax -65 and dy 20,
                     ' offset = 0.45 * 300 = 135.
-                    offset = ((TraceDisplay.RefLevel - freq) / 100) * (15 * dy)
+                    offset = ((TraceDisplay.RefLevel - rsrpValue) / 100) * (15 * dy)
                     g.FillRectangle(Brushes.DeepSkyBlue, centers(col) - barwidth \ 2 + 1, top + offset, barwidth, 15 * dy - offset - 1)
                     ' The label is held at least one text line above the bottom so short bars keep
                     ' a readable value.
@@ -156,8 +156,8 @@ Partial Public Class frmDemodDisplay
         Dim y2 As Integer
         Dim x As Integer
         Dim x2 As Integer
-        Dim pn As Integer
-        Dim pi As Integer
+        Dim bandStop As Integer
+        Dim bandStart As Integer
         Dim col() As Integer
         Dim gridCol As Integer
         Dim i As Integer
@@ -175,7 +175,7 @@ Partial Public Class frmDemodDisplay
         Dim values As Single()
         Dim count As Integer
         Dim value0 As Single
-        Dim value1 As Integer
+        Dim xLast As Integer
         Dim scaleY As Single
         Dim dx As Single
         Dim Y3 As Integer
@@ -208,7 +208,7 @@ Partial Public Class frmDemodDisplay
         Next
 
         '--- Plot the traces ---
-        value1 = left + 1
+        xLast = left + 1
         ' TraceData is a comma-separated list of levels. An empty string leaves the plot blank. It
         ' must hold at least Points values, or t(i) goes out of range.
         If TraceDisplay.TraceData.Length > 0 Then
@@ -228,10 +228,10 @@ Partial Public Class frmDemodDisplay
                 y = top + 2 + CInt((TraceDisplay.RefLevel - value0) * scaleY)
                 If y > top + height Then y = top + height
                 If y < top Then y = top
-                ' value1 and y2 hold the previous point, so each segment joins on from the last
+                ' xLast and y2 hold the previous point, so each segment joins on from the last
                 ' one.
-                g.DrawLine(Pens.Yellow, value1, y2, x, y)
-                value1 = x
+                g.DrawLine(Pens.Yellow, xLast, y2, x, y)
+                xLast = x
                 y2 = y
             Next
             ' Points takes the received count after drawing. The label below and the next call
@@ -243,13 +243,13 @@ Partial Public Class frmDemodDisplay
         brush = New SolidBrush(Color.FromArgb(50, 250, 250, 250))
         pen = New Pen(Color.Green, 2)
         pen.DashStyle = DashStyle.Dash
-        ' The band is centred on the span. With a 100 MHz span and a 20 MHz IntegrationBW, pi sits
-        ' at 0.4 of the width and pn at 0.6. A zero span throws here.
-        pi = left + width * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq - TraceDisplay.IntegrationBW) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq)))
-        pn = left + width * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq + TraceDisplay.IntegrationBW) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq)))
-        g.FillRectangle(brush, pi, top, pn - pi, height)
-        g.DrawLine(pen, pi, top, pi, top + height)
-        g.DrawLine(pen, pn, top, pn, top + height)
+        ' The band is centred on the span. With a 100 MHz span and a 20 MHz IntegrationBW,
+        ' bandStart sits at 0.4 of the width and bandStop at 0.6. A zero span throws here.
+        bandStart = left + width * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq - TraceDisplay.IntegrationBW) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq)))
+        bandStop = left + width * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq + TraceDisplay.IntegrationBW) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq)))
+        g.FillRectangle(brush, bandStart, top, bandStop - bandStart, height)
+        g.DrawLine(pen, bandStart, top, bandStart, top + height)
+        g.DrawLine(pen, bandStop, top, bandStop, top + height)
         brush.Dispose()
         pen.Dispose()
 

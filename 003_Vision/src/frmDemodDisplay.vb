@@ -100,7 +100,7 @@ Partial Class frmDemodDisplay
     Dim LtePCI As New clsLtePciMeasurement
     Dim SyncPower As New clsSyncPowerMeasurement
     Dim MimoAntennas As New clsMimoAntennasMeasurement
-    Dim RrmrMeasurement As New clsRrmMeasurement
+    Dim RrmMeasurement As New clsRrmMeasurement
     Dim DataChannel As New clsDataChannelMeasurement
     Dim SyncEVM As New clsSyncEvmMeasurement
     Dim DemodTAE As New clsTimeAlignmentErrorMeasurement
