@@ -126,7 +126,7 @@ Partial Public Class frmDemodDisplay
         yVal += 2 * dy
         g.DrawString(String.Format("RBW: {0} VBW: {1}", Sam.FormatFrequency(CLng(TraceDisplay.RBW)), Sam.FormatFrequency(CLng(TraceDisplay.VBW))), PlainFont, Brushes.Black, x0, yVal, LeftJustify)
         g.DrawString(Sam.FormatFrequency(TraceDisplay.StopFreq - TraceDisplay.StartFreq), PlainFont, Brushes.Black, x0 + Xwid \ 2, yVal, CenterJustify)
-        g.DrawString(String.Format("Sweep: {0} Points: {1}", CSng(TraceDisplay.SweepTime).ToString("F2") & " ms", TraceDisplay.Points), PlainFont, Brushes.Black, x0 + Xwid, yVal, RightJustify)
+        g.DrawString(String.Format("Sweep: {0} Points: {1}", TraceDisplay.SweepTime.ToString("F2") & " ms", TraceDisplay.Points), PlainFont, Brushes.Black, x0 + Xwid, yVal, RightJustify)
 
         ' The incoming y is replaced here, so the table always starts 1.5 lines under the plot
         ' labels, wherever the caller asked to draw.
@@ -286,7 +286,7 @@ Partial Public Class frmDemodDisplay
         yVal += 2 * dy
         g.DrawString(String.Format("RBW: {0} VBW: {1}", Sam.FormatFrequency(CLng(TraceDisplay.RBW)), Sam.FormatFrequency(CLng(TraceDisplay.VBW))), PlainFont, Brushes.Black, x0, yVal, LeftJustify)
         g.DrawString(Sam.FormatFrequency(TraceDisplay.StopFreq - TraceDisplay.StartFreq), PlainFont, Brushes.Black, x0 + Xwid \ 2, yVal, CenterJustify)
-        g.DrawString(String.Format("Sweep: {0} Points: {1}", CSng(TraceDisplay.SweepTime).ToString("F2") & " ms", TraceDisplay.Points), PlainFont, Brushes.Black, x0 + Xwid, yVal, RightJustify)
+        g.DrawString(String.Format("Sweep: {0} Points: {1}", TraceDisplay.SweepTime.ToString("F2") & " ms", TraceDisplay.Points), PlainFont, Brushes.Black, x0 + Xwid, yVal, RightJustify)
 
         ' The incoming y is replaced here, so the tables always start 1.5 lines under the plot
         ' labels.

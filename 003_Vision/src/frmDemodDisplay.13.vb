@@ -180,9 +180,7 @@ Partial Public Class frmDemodDisplay
                             ' The prefix must match exactly, with no space before or after the
                             ' colon.
                             If jsonString.StartsWith("{""SweepTime"":") Then
-                                Dim oTmp As clsSweepTime
-                                oTmp = JsonSerializer.Deserialize(Of clsSweepTime)(jsonString)
-                                TraceDisplay.SweepTime = oTmp.SweepTime
+                                TraceDisplay.SweepTime = JsonSerializer.Deserialize(Of clsSweepTime)(jsonString).SweepTime
                             Else
                                 Dim aJSON As clsHeader
                                 ' Called without options, so clsHeader property names must match

@@ -324,27 +324,23 @@ Partial Public Class frmDemodDisplay
     ''' next read.
     ''' </summary>
     Private Sub freqCenter_ValueChanged(Value As Long) Handles freqCenter.ValueChanged
-        Dim Results As String = Sam.SendSCPI("FREQ:CENT " & freqCenter.Text, txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI("FREQ:CENT " & freqCenter.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
 
     End Sub
     Private Sub freqSpan_ValueChanged(Value As Long) Handles freqSpan.ValueChanged
-        Dim Results As String = Sam.SendSCPI("FREQ:SPAN " & freqSpan.Text, txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI("FREQ:SPAN " & freqSpan.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
     End Sub
     Private Sub freqRBW_ValueChanged(Value As Long) Handles freqRBW.ValueChanged
-        Dim Results As String = Sam.SendSCPI("BANDwidth " & freqRBW.Text, txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI("BANDwidth " & freqRBW.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
     End Sub
     Private Sub freqVBW_ValueChanged(Value As Long) Handles freqVBW.ValueChanged
-        Dim Results As String = Sam.SendSCPI("BANDwidth:VID " & freqVBW.Text, txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI("BANDwidth:VID " & freqVBW.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
     End Sub
@@ -353,8 +349,7 @@ Partial Public Class frmDemodDisplay
         ' Sends only on Enter with numeric text. Pressing Enter and then leaving the box sends the
         ' same level a second time through LostFocus.
         If (CStr(e.KeyChar) = vbCr) And (IsNumeric(txtRefLevel.Text)) Then
-            Dim Results As String = Sam.SendSCPI("DISP:WIND:TRAC:Y:SCAL:RLEV " & txtRefLevel.Text, txtIPAddress.Text, 5000)
-            If Results <> Sam.SCPIError Then
+            If Sam.SendSCPI("DISP:WIND:TRAC:Y:SCAL:RLEV " & txtRefLevel.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
                 GetSweepParams()
             End If
         End If
@@ -362,8 +357,7 @@ Partial Public Class frmDemodDisplay
 
     Private Sub txtRefLevel_LostFocus(sender As Object, e As EventArgs) Handles txtRefLevel.LostFocus
         If (IsNumeric(txtRefLevel.Text)) Then
-            Dim Results As String = Sam.SendSCPI("DISP:WIND:TRAC:Y:SCAL:RLEV " & txtRefLevel.Text, txtIPAddress.Text, 5000)
-            If Results <> Sam.SCPIError Then
+            If Sam.SendSCPI("DISP:WIND:TRAC:Y:SCAL:RLEV " & txtRefLevel.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
                 GetSweepParams()
             End If
         End If
@@ -392,22 +386,19 @@ Partial Public Class frmDemodDisplay
     End Sub
 
     Private Sub freqChannelBW_ValueChanged(Value As Long) Handles freqChannelBW.ValueChanged
-        Dim Results As String = Sam.SendSCPI("SENS:CBW " & freqChannelBW.Text, txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI("SENS:CBW " & freqChannelBW.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
     End Sub
 
     Private Sub freqSSBOffset_ValueChanged(Value As Long) Handles freqSSBOffset.ValueChanged
-        Dim Results As String = Sam.SendSCPI(":SENSe:SSB:OFFSet " & freqSSBOffset.Text, txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI(":SENSe:SSB:OFFSet " & freqSSBOffset.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
     End Sub
 
     Private Sub comboSubCarrierSpacing_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comboSubCarrierSpacing.SelectedIndexChanged
-        Dim Results As String = Sam.SendSCPI(":SENSe:SSB:SCSPacing " & comboSubCarrierSpacing.Text, txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI(":SENSe:SSB:SCSPacing " & comboSubCarrierSpacing.Text, txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
     End Sub
@@ -423,8 +414,7 @@ Partial Public Class frmDemodDisplay
 
     Private Sub updnBeam_ValueChanged(sender As Object, e As EventArgs) Handles updnBeam.ValueChanged
         ' The beam number is sent as the decimal text of the up-down value.
-        Dim Results As String = Sam.SendSCPI(":SENSe:BEAM " & CStr(updnBeam.Value), txtIPAddress.Text, 5000)
-        If Results <> Sam.SCPIError Then
+        If Sam.SendSCPI(":SENSe:BEAM " & CStr(updnBeam.Value), txtIPAddress.Text, 5000) <> Sam.SCPIError Then
             GetSweepParams()
         End If
     End Sub

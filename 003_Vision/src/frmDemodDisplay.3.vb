@@ -210,7 +210,7 @@ Partial Public Class frmDemodDisplay
         y += 2 * dy
         g.DrawString(String.Format("RBW: {0} VBW: {1}", Sam.FormatFrequency(CLng(TraceDisplay.RBW)), Sam.FormatFrequency(CLng(TraceDisplay.VBW))), PlainFont, Brushes.Black, Left, y, LeftJustify)
         g.DrawString(Sam.FormatFrequency(TraceDisplay.StopFreq - TraceDisplay.StartFreq), PlainFont, Brushes.Black, Left + Right \ 2, y, CenterJustify)
-        g.DrawString(String.Format("Sweep: {0} Points: {1}", (CSng(TraceDisplay.SweepTime).ToString("F2") & " ms"), TraceDisplay.Points), PlainFont, Brushes.Black, Left + Right, y, RightJustify)
+        g.DrawString(String.Format("Sweep: {0} Points: {1}", (TraceDisplay.SweepTime.ToString("F2") & " ms"), TraceDisplay.Points), PlainFont, Brushes.Black, Left + Right, y, RightJustify)
         y += 1.5 * dy
 
         If comboDisplayMode.SelectedIndex = 4 Then

@@ -263,7 +263,7 @@ Partial Public Class frmDemodDisplay
         g.DrawString($"RBW: {Sam.FormatFrequency(TraceDisplay.RBW)} VBW: {Sam.FormatFrequency(TraceDisplay.VBW)}", PlainFont, Brushes.Black, left, y, LeftJustify)
         g.DrawString(Sam.FormatFrequency(TraceDisplay.StopFreq - TraceDisplay.StartFreq), PlainFont, Brushes.Black, left + width \ 2, y, CenterJustify)
 
-        g.DrawString(String.Format("Sweep: {0} Points: {1}", (CSng(TraceDisplay.SweepTime).ToString("F2") & " ms"), TraceDisplay.Points), PlainFont, Brushes.Black, left + width, y, RightJustify)
+        g.DrawString(String.Format("Sweep: {0} Points: {1}", (TraceDisplay.SweepTime.ToString("F2") & " ms"), TraceDisplay.Points), PlainFont, Brushes.Black, left + width, y, RightJustify)
         y += 1.5 * dy
 
         '--- Channl Power block ---
