@@ -13,35 +13,35 @@ Partial Public Class frmDemodDisplay
 
         If radioLTE.Checked Then
             Select Case comboDisplayMode.SelectedIndex
-                Case 1 'LTE Summary
+                Case DisplayModesLTE.DemodSummary 'LTE Summary
                     ' Each LTE view turns CINTerference on before the view is selected.
                     SendSCPI(":CINTerference:STATe 1", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:LTE SUMMARY", txtIPAddress.Text, 5000)
-                Case 2 'LTE TAE
+                Case DisplayModesLTE.DemodSummaryTAE 'LTE TAE
                     SendSCPI(":CINTerference:STATe 1", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:LTE TAE", txtIPAddress.Text, 5000)
-                Case 3 'LTE RBPower
+                Case DisplayModesLTE.DemodSummaryRBPower 'LTE RBPower
                     SendSCPI(":CINTerference:STATe 1", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:LTE RBPower", txtIPAddress.Text, 5000)
-                Case 4 'Channel Power
+                Case DisplayModesLTE.ChannelPower 'Channel Power
                     SendSCPI("CHPOwer:STATe 1", txtIPAddress.Text, 5000)
-                Case 5 'Occupied BW
+                Case DisplayModesLTE.ChannelSpectrum 'Occupied BW
                     SendSCPI(":OBWidth:STATe 1", txtIPAddress.Text, 5000)
-                Case 6 'Channel Aggregation
+                Case DisplayModesLTE.CarrierAggregation 'Channel Aggregation
                     SendSCPI("CAGGregation:STATe 1", txtIPAddress.Text, 5000)
-                Case 7 'LTE Scanner
+                Case DisplayModesLTE.MultiPCI 'LTE Scanner
                     SendSCPI(":SCANner:STATe 1", txtIPAddress.Text, 5000)
-                Case 8 'Control Channel
+                Case DisplayModesLTE.ControlChannel 'Control Channel
                     SendSCPI(":CCHAnnel:STATe 1", txtIPAddress.Text, 5000)
-                Case 9 'Constellation
+                Case DisplayModesLTE.Constellation 'Constellation
                     SendSCPI(":CONStellation:STATe 1", txtIPAddress.Text, 5000)
-                Case 10 'Frame Power
+                Case DisplayModesLTE.FramePower 'Frame Power
                     SendSCPI(":FRAMe:POWEr:STATe 1", txtIPAddress.Text, 5000)
             End Select
         Else
             '5G NR modes
             Select Case comboDisplayMode.SelectedIndex
-                Case 1 'Single beam mode
+                Case DisplayModes5G.SummarySingleBeam 'Single beam mode
                     ' The single beam and multi beam views turn off every other 5G NR measurement
                     ' before selecting the view.
                     SendSCPI("SCANner:STATe 0", txtIPAddress.Text, 5000)
@@ -51,7 +51,7 @@ Partial Public Class frmDemodDisplay
                     SendSCPI(":CONStellation:STATe 0", txtIPAddress.Text, 5000)
                     SendSCPI("EIRPower:STATe 0", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:NRADio SBEam", txtIPAddress.Text, 5000)
-                Case 2 'Multi beam mode
+                Case DisplayModes5G.SummaryMultiBeam 'Multi beam mode
                     SendSCPI("SCANner:STATe 0", txtIPAddress.Text, 5000)
                     SendSCPI("CAGGregation:STATe 0", txtIPAddress.Text, 5000)
                     SendSCPI("CHPOwer:STATe 0", txtIPAddress.Text, 5000)
@@ -59,24 +59,24 @@ Partial Public Class frmDemodDisplay
                     SendSCPI(":CONStellation:STATe 0", txtIPAddress.Text, 5000)
                     SendSCPI("EIRPower:STATe 0", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:NRADio MBEam", txtIPAddress.Text, 5000)
-                Case 3 'Cell scanner
+                Case DisplayModes5G.OTAScanner 'Cell scanner
                     SendSCPI("SCANner:STATe 1", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:NRADio SCANner", txtIPAddress.Text, 5000)
-                Case 4 'Cell table
+                Case DisplayModes5G.OTATable 'Cell table
                     SendSCPI("SCANner:STATe 1", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:NRADio TABLe", txtIPAddress.Text, 5000)
-                Case 5 'RRM measurement
+                Case DisplayModes5G.OTATimeOffset 'RRM measurement
                     SendSCPI("SCANner:STATe 1", txtIPAddress.Text, 5000)
                     SendSCPI("DISPlay:VIEW:NRADio RELTime", txtIPAddress.Text, 5000)
-                Case 6 'Channel Aggregation (multi tone)
+                Case DisplayModes5G.CarrierAggregation 'Channel Aggregation (multi tone)
                     SendSCPI("CAGGregation:STATe 1", txtIPAddress.Text, 5000)
-                Case 7 'Channel Power
+                Case DisplayModes5G.ChannelPower 'Channel Power
                     SendSCPI("CHPOwer:STATe 1", txtIPAddress.Text, 5000)
-                Case 8 'Occupied BW
+                Case DisplayModes5G.OBW 'Occupied BW
                     SendSCPI("OBWidth:STATe 1", txtIPAddress.Text, 5000)
-                Case 9 'Constellation
+                Case DisplayModes5G.Constellation 'Constellation
                     SendSCPI(":CONStellation:STATe 1", txtIPAddress.Text, 5000)
-                Case 10 'EIRP
+                Case DisplayModes5G.EIRP 'EIRP
                     SendSCPI("EIRPower:STATe 1", txtIPAddress.Text, 5000)
             End Select
         End If
@@ -329,7 +329,7 @@ Partial Public Class frmDemodDisplay
             LTEChannelPower = comboDisplayMode.Invoke(New LTEChannelPowerDelegate(AddressOf LTEChannelPower))
         Else
             ' In LTE mode, indices 4 and 5 are Channel Power and Occupied BW.
-            LTEChannelPower = (comboDisplayMode.SelectedIndex = 5 OrElse comboDisplayMode.SelectedIndex = 4)
+            LTEChannelPower = (comboDisplayMode.SelectedIndex = DisplayModesLTE.ChannelSpectrum OrElse comboDisplayMode.SelectedIndex = DisplayModesLTE.ChannelPower)
         End If
     End Function
 
@@ -338,7 +338,7 @@ Partial Public Class frmDemodDisplay
             NRADChannelPower = comboDisplayMode.Invoke(New NRADChannelPowerDelegate(AddressOf NRADChannelPower))
         Else
             ' In 5G NR mode, indices 7 and 10 are Channel Power and EIRP.
-            NRADChannelPower = (comboDisplayMode.SelectedIndex = 7 OrElse comboDisplayMode.SelectedIndex = 10)
+            NRADChannelPower = (comboDisplayMode.SelectedIndex = DisplayModes5G.ChannelPower OrElse comboDisplayMode.SelectedIndex = DisplayModes5G.EIRP)
         End If
     End Function
 

@@ -213,7 +213,7 @@ Partial Public Class frmDemodDisplay
         Dim y As Integer = 40
 
         ' The beam selector is shown only on 5G page 1, the single-beam summary.
-        lblBeam.Visible = radio5G.Checked AndAlso comboDisplayMode.SelectedIndex = 1
+        lblBeam.Visible = radio5G.Checked AndAlso comboDisplayMode.SelectedIndex = DisplayModes5G.SummarySingleBeam
         updnBeam.Visible = lblBeam.Visible
 
         '-- if we get a crash, we'll skip this refresh
@@ -223,31 +223,31 @@ Partial Public Class frmDemodDisplay
             If radioLTE.Checked Then
                 ' These LTE pages draw the PCI header first. Because y is passed ByRef there, the
                 ' page body starts below the header.
-                If comboDisplayMode.SelectedIndex = 1 OrElse _
-                   comboDisplayMode.SelectedIndex = 2 OrElse _
-                   comboDisplayMode.SelectedIndex = 3 OrElse _
-                   comboDisplayMode.SelectedIndex = 9 Then
+                If comboDisplayMode.SelectedIndex = DisplayModesLTE.DemodSummary OrElse _
+                   comboDisplayMode.SelectedIndex = DisplayModesLTE.DemodSummaryTAE OrElse _
+                   comboDisplayMode.SelectedIndex = DisplayModesLTE.DemodSummaryRBPower OrElse _
+                   comboDisplayMode.SelectedIndex = DisplayModesLTE.Constellation Then
                     DrawLTEPCISummary(e.Graphics, y)
                 End If
-                If comboDisplayMode.SelectedIndex = 0 Then
+                If comboDisplayMode.SelectedIndex = DisplayModesLTE.InstrumentSummary Then
                     DrawInstrumentSummary(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 1 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.DemodSummary Then
                     DrawLTEDemodSummary(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 2 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.DemodSummaryTAE Then
                     DrawLTEDemodSummaryTAE(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 3 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.DemodSummaryRBPower Then
                     DrawLTEDemodSummaryRBPower(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 4 OrElse comboDisplayMode.SelectedIndex = 5 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.ChannelPower OrElse comboDisplayMode.SelectedIndex = DisplayModesLTE.ChannelSpectrum Then
                     DrawLTEChannelPowerSpectrum(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 6 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.CarrierAggregation Then
                     DrawLTECarrierAggregate(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 7 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.MultiPCI Then
                     DrawLTEMultiPCI(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 8 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.ControlChannel Then
                     DrawLTEControlChannel(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 9 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.Constellation Then
                     DrawLTEConstellation(e.Graphics, y)
-                ElseIf comboDisplayMode.SelectedIndex = 10 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.FramePower Then
                     DrawLTEFramePower(e.Graphics, y)
                 Else
 
@@ -257,37 +257,37 @@ Partial Public Class frmDemodDisplay
                 End If
             ElseIf radio5G.Checked Then
 
-                If comboDisplayMode.SelectedIndex = 0 Then
+                If comboDisplayMode.SelectedIndex = DisplayModes5G.InstrumentSummary Then
                     DrawInstrumentSummary(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 1 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.SummarySingleBeam Then
                     Draw5GSummarySingleBeam(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 2 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.SummaryMultiBeam Then
                     Draw5GSummaryMultiBeam(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 3 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.OTAScanner Then
                     Draw5GOTAScanner(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 4 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.OTATable Then
                     Draw5GOTATable(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 5 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.OTATimeOffset Then
                     Draw5GOTATimeOffset(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 6 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.CarrierAggregation Then
                     Draw5GCarrierAggregation(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 7 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.ChannelPower Then
                     Draw5GChannelPower(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 8 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.OBW Then
                     Draw5GOBW(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 9 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.Constellation Then
                     Draw5GConstellation(e.Graphics, y)
 
-                ElseIf comboDisplayMode.SelectedIndex = 10 Then
+                ElseIf comboDisplayMode.SelectedIndex = DisplayModes5G.EIRP Then
                     Draw5GEIRP(e.Graphics, y)
 
                 Else

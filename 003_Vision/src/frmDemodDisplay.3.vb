@@ -179,7 +179,7 @@ Partial Public Class frmDemodDisplay
 
         ' Mode 4 draws the channel power band and mode 5 the occupied bandwidth; any other index
         ' skips the result table and, on the band, takes the occupied bandwidth path.
-        If comboDisplayMode.SelectedIndex = 4 Then
+        If comboDisplayMode.SelectedIndex = DisplayModesLTE.ChannelPower Then
             'channel power
             x1 = CInt(Left + Right * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq - TraceDisplay.IntegrationBW) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))
             x2 = CInt(Left + Right * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq + TraceDisplay.IntegrationBW) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))
@@ -213,7 +213,7 @@ Partial Public Class frmDemodDisplay
         g.DrawString(String.Format("Sweep: {0} Points: {1}", (TraceDisplay.SweepTime.ToString("F2") & " ms"), TraceDisplay.Points), PlainFont, Brushes.Black, Left + Right, y, RightJustify)
         y += 1.5 * dy
 
-        If comboDisplayMode.SelectedIndex = 4 Then
+        If comboDisplayMode.SelectedIndex = DisplayModesLTE.ChannelPower Then
 
             g.FillRectangle(Brushes.LightGray, leftMargin, y - 2, pageWidth, dy + 4)
             g.DrawString("Channel Power", BoldFont, Brushes.Black, pageCenter, y, CenterJustify)
@@ -256,7 +256,7 @@ Partial Public Class frmDemodDisplay
                 g.DrawString("--", PlainFont, Brushes.Black, x(3), y, CenterJustify)
             End If
 
-        ElseIf comboDisplayMode.SelectedIndex = 5 Then
+        ElseIf comboDisplayMode.SelectedIndex = DisplayModesLTE.ChannelSpectrum Then
 
             g.FillRectangle(Brushes.LightGray, leftMargin, y - 2, pageWidth, dy + 4)
             g.DrawString("Channel Spectrum", BoldFont, Brushes.Black, pageCenter, y, CenterJustify)
