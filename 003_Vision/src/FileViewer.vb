@@ -369,7 +369,7 @@ Partial Public Class frmFileViewer
     End Sub
 
     Private Sub FileToolStripMenuItem_DropDownOpening(sender As Object, e As EventArgs) Handles FileToolStripMenuItem.DropDownOpening
-        RefreshFileListToolStripMenuItem.Enabled = (comboFileLocation.SelectedIndex = 1)
+        RefreshFileListToolStripMenuItem.Enabled = (comboFileLocation.SelectedIndex = Sam.FileModes.LocalFolder)
     End Sub
 
     Private Sub LockRemoteFileDeleteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LockRemoteFileDeleteToolStripMenuItem.Click

@@ -430,10 +430,10 @@ Partial Public Class frmFileViewer
             ' Each SelectedIndex assignment fires comboFileLocation_SelectedIndexChanged and
             ' switches the file mode. The mode is local while converting, then CPM once
             ' txtCPMFilename holds the combined path.
-            comboFileLocation.SelectedIndex = 1 ' set file selecttion to local
+            comboFileLocation.SelectedIndex = Sam.FileModes.LocalFolder ' set file selecttion to local
             RSM2CPM(LocalFolder)
             txtCPMFilename.Text = LocalFolder & "\" & "Combined.cpm"
-            comboFileLocation.SelectedIndex = 2 ' set file source to cpm - from RSM
+            comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile ' set file source to cpm - from RSM
             If lvCPMFilelist.Items.Count > 0 Then
                 lvCPMFilelist.Items(0).Selected = True
             End If

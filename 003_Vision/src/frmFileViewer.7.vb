@@ -23,7 +23,7 @@ Partial Public Class frmFileViewer
         dlg.Title = "Open a Channel Power Scanner file"
 
         If (dlg.ShowDialog = Windows.Forms.DialogResult.OK) Then
-            comboFileLocation.SelectedIndex = 2
+            comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile
             txtCPMFilename.Text = dlg.FileName
             txtCPMFilename.SelectionStart = txtCPMFilename.Text.Length
             txtCPMFilename.ScrollToCaret()
