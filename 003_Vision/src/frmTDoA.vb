@@ -66,7 +66,6 @@ Public Class frmTDoA
         ' Stopping first makes the 2000 ms interval set on load a one-shot delay.
         SetLocale.Stop()
         ' PointF holds longitude as X and latitude as Y, matching how they are saved on closing.
-        Dim LatLng As New PointF(LastLng, LastLat)
-        TdoaControl1.MapCenter = LatLng
+        TdoaControl1.MapCenter = New PointF(LastLng, LastLat)
     End Sub
 End Class
