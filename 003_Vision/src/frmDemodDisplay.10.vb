@@ -201,8 +201,7 @@ Partial Public Class frmDemodDisplay
         If OccupiedBandwidth.channelPower = Sam.strMissingValue OrElse Not IsNumeric(OccupiedBandwidth.channelPower) Then
             g.DrawString("--", PlainFont, Brushes.Black, xs(1), y, CenterJustify)
         Else
-            Dim p As Single = CSng(Val(OccupiedBandwidth.channelPower))
-            g.DrawString(FormatdBm(p, "dBm"), PlainFont, Brushes.Black, xs(1), y, CenterJustify)
+            g.DrawString(FormatdBm(CSng(Val(OccupiedBandwidth.channelPower)), "dBm"), PlainFont, Brushes.Black, xs(1), y, CenterJustify)
         End If
     End Sub
     Private Sub Draw5GConstellation(ByVal g As Graphics, ByVal y As Integer)
