@@ -1318,11 +1318,11 @@ Friend Class clsSimulator
         Dim iarray() As Byte = New Byte(0 To 1) {}
         Dim qarray() As Byte = New Byte(0 To 1) {}
         Dim n As Integer, i As Integer = 0, lost As Integer = 0
-        Dim distFuvel As Integer = DistanceBetween(CenterLatitude, CenterLongitude, Interferer1Lat, Interferer1Lng)
-        distFuvel = Math.Sqrt((distFuvel ^ 2) + (Interferer1Alt ^ 2))
+        Dim Distance As Integer = DistanceBetween(CenterLatitude, CenterLongitude, Interferer1Lat, Interferer1Lng)
+        Distance = Math.Sqrt((Distance ^ 2) + (Interferer1Alt ^ 2))
         If TrackIndex = 1 Then
-            distFuvel = DistanceBetween(CenterLatitude, CenterLongitude, Interferer2Lat, Interferer2Lng)
-            distFuvel = Math.Sqrt((distFuvel ^ 2) + (Interferer2Alt ^ 2))
+            Distance = DistanceBetween(CenterLatitude, CenterLongitude, Interferer2Lat, Interferer2Lng)
+            Distance = Math.Sqrt((Distance ^ 2) + (Interferer2Alt ^ 2))
         End If
         'Simulate a signal delay see the bottom of page A-4 in the manual.
         Dim da As New Stopwatch
@@ -1336,7 +1336,7 @@ Friend Class clsSimulator
             da.Stop()
         End If
 
-        Dim Offset As Integer = distFuvel * 0.3815139
+        Dim Offset As Integer = Distance * 0.3815139
 
         'GPS time
         Dim bitGPSTime(63) As Byte
@@ -1356,7 +1356,7 @@ Friend Class clsSimulator
 
         ' Noise grows with the square of distance: Signal1Noise * (d/500 + 1)^2 / 10. Example:
         ' noise 1 at distance 500 gives 0.4.
-        Dim sg As Double = Signal1Noise * ((distFuvel / 500) + 1) ^ 2 / 10
+        Dim sg As Double = Signal1Noise * ((Distance / 500) + 1) ^ 2 / 10
         ' The capture is cut into three equal periods of Count \ 3 samples. In each period,
         ' positions from 200 up to Pct carry the interferer and the rest carry noise. Example:
         ' Count 300000 with duty 50 gives a period of 100000, so positions 200 to 49999 of each
@@ -1364,7 +1364,7 @@ Friend Class clsSimulator
         Dim Pct As Integer = DutyCycle1 / 100 * Count / 3
         Dim pwer As Integer = Interferer1Pwr
         If TrackIndex = 1 Then
-            sg = Signal2Noise * ((distFuvel / 500) + 1) ^ 2 / 10
+            sg = Signal2Noise * ((Distance / 500) + 1) ^ 2 / 10
             Pct = (DutyCycle2 / 100) * Count / 3
             pwer = Interferer2Pwr
         End If
@@ -1389,9 +1389,9 @@ Friend Class clsSimulator
                 For j As Integer = 0 To 1
                     Radius = (k + j + lost + 10000 * Math.Cos((k + j) / (100 + (k / 60)))) / 100
                     iq = pwr * Math.Sin(Radius) - sg * (Rnd() - 0.5)
-                    Dim dty As Short = pwr * Math.Cos(Radius) - sg * (Rnd() - 0.5)
+                    Dim qSample As Short = pwr * Math.Cos(Radius) - sg * (Rnd() - 0.5)
                     iarray = BitConverter.GetBytes(iq)
-                    qarray = BitConverter.GetBytes(dty)
+                    qarray = BitConverter.GetBytes(qSample)
                     Array.Copy(New Byte() {iarray(0), iarray(1)}, 0, data, 4 * k + 2 - (2 * j), 2)
                     Array.Copy(New Byte() {qarray(0), qarray(1)}, 0, data, 4 * k + 6 - (2 * j), 2)
                 Next
@@ -1401,9 +1401,9 @@ Friend Class clsSimulator
                     ' Noise-only samples stay within about ±7.5 counts. The conversion to Short
                     ' rounds them.
                     iq = 15 * (Rnd() - 0.5)
-                    Dim dty As Short = 15 * (Rnd() - 0.5)
+                    Dim qSample As Short = 15 * (Rnd() - 0.5)
                     iarray = BitConverter.GetBytes(iq)
-                    qarray = BitConverter.GetBytes(dty)
+                    qarray = BitConverter.GetBytes(qSample)
                     Array.Copy(New Byte() {iarray(0), iarray(1)}, 0, data, 4 * k + 2 - (2 * j), 2)
                     Array.Copy(New Byte() {qarray(0), qarray(1)}, 0, data, 4 * k + 6 - (2 * j), 2)
                 Next

@@ -452,14 +452,14 @@ Partial Public Class frmSimulator
     End Sub
 
     Private Sub AddXmitters(ByVal lb As ListBox, iClr As Integer)
-        Dim Tail() As String
+        Dim SubStrs() As String
         Dim Values(4) As Object
 
         For i As Integer = 0 To lb.Items.Count - 1
-            Tail = CStr(lb.Items(i)).Split(CChar(";"))
-            If Tail.Count = 2 Then
-                Values(0) = Tail(0).Trim
-                Values(1) = Tail(1).Trim
+            SubStrs = CStr(lb.Items(i)).Split(CChar(";"))
+            If SubStrs.Count = 2 Then
+                Values(0) = SubStrs(0).Trim
+                Values(1) = SubStrs(1).Trim
                 If lb.SelectedIndex = i Then
                     Values(2) = "1"
                 Else
@@ -471,8 +471,8 @@ Partial Public Class frmSimulator
                 Dim Coords As PointD
 
                 ' Latitude goes to Y and longitude to X.
-                Double.TryParse(Tail(0), NumberStyles.Any, Sam.ci, Coords.Y)
-                Double.TryParse(Tail(1), NumberStyles.Any, Sam.ci, Coords.X)
+                Double.TryParse(SubStrs(0), NumberStyles.Any, Sam.ci, Coords.Y)
+                Double.TryParse(SubStrs(1), NumberStyles.Any, Sam.ci, Coords.X)
 
                 ' The selected point is drawn highlighted. Source 1 is yellow and source 2 green.
                 MapFileViewer.AddXmitter(Coords, lb.SelectedIndex = i, "", {Color.Yellow, Color.Green}(iClr))
