@@ -8,8 +8,8 @@ Partial Public Class frmCreateDB
         blvMaskData.Clear()
         If blvmasks.SelectedItems.Count = 1 Then
             Dim lvi As ComponentOwl.BetterListView.BetterListViewItem = blvmasks.SelectedItems(0)
-            ' CInt of an empty Tag gives 0, so an untagged mask never takes the type 2 branch.
-            Dim masktype As Integer = CInt(lvi.SubItems(1).Tag)
+            ' CInt of an empty Tag gives 0, so an untagged mask never takes the version 2 branch.
+            Dim maskVersion As Integer = CInt(lvi.SubItems(1).Tag)
             ' "Segmented" or "0" selects the start/stop/amplitude table. Anything else is a single
             ' frequency list.
             If lvi.SubItems(1).Text.Equals("Segmented") Or lvi.SubItems(1).Text.Equals("0") Then
@@ -28,10 +28,10 @@ Partial Public Class frmCreateDB
                 Dim UpperFreq As Double
                 Dim Amplitude As Single
                 Dim lvItm As ComponentOwl.BetterListView.BetterListViewItem
-                ' Type 2 stores four fields per point from index 0: lower Hz, upper Hz, amplitude
+                ' Version 2 stores four fields per point from index 0: lower Hz, upper Hz, amplitude
                 ' in hundredths of a dBm, and a pass/fail flag. Point k = 1 uses fields 4 to 7,
                 ' and an amplitude of -4500 shows as -45.
-                If masktype = 2 Then
+                If maskVersion = 2 Then
                     For k As Integer = 0 To NumPoints - 1
                         ' A missing field keeps the value parsed for the previous point, because
                         ' these variables are declared outside the loop.

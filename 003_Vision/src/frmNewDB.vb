@@ -422,21 +422,21 @@ Public Class frmNewDB
 
     Private Sub updnFreq1_ValueChanged(sender As Object, e As EventArgs) Handles updnFreq1.ValueChanged, updnFreq2.ValueChanged, updnFreq3.ValueChanged, updnFreq4.ValueChanged,
                                                                                  updnBW1.ValueChanged, updnBW2.ValueChanged, updnBW3.ValueChanged, updnBW4.ValueChanged
-        Dim solu As NumericUpDown = CType(sender, NumericUpDown)
+        Dim UpDn As NumericUpDown = CType(sender, NumericUpDown)
         ' The number of decimals shrinks as the value grows, so the narrow box keeps about six
         ' significant digits. For example, 54000 shows one decimal and 0.5 shows six.
-        If solu.Value >= 10000 Then
-            solu.DecimalPlaces = 1
-        ElseIf solu.Value >= 1000 Then
-            solu.DecimalPlaces = 2
-        ElseIf solu.Value >= 100 Then
-            solu.DecimalPlaces = 3
-        ElseIf solu.Value >= 10 Then
-            solu.DecimalPlaces = 4
-        ElseIf solu.Value >= 1 Then
-            solu.DecimalPlaces = 5
+        If UpDn.Value >= 10000 Then
+            UpDn.DecimalPlaces = 1
+        ElseIf UpDn.Value >= 1000 Then
+            UpDn.DecimalPlaces = 2
+        ElseIf UpDn.Value >= 100 Then
+            UpDn.DecimalPlaces = 3
+        ElseIf UpDn.Value >= 10 Then
+            UpDn.DecimalPlaces = 4
+        ElseIf UpDn.Value >= 1 Then
+            UpDn.DecimalPlaces = 5
         Else
-            solu.DecimalPlaces = 6
+            UpDn.DecimalPlaces = 6
         End If
     End Sub
 

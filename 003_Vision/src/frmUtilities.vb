@@ -1137,14 +1137,14 @@ Public Class frmUtilities
                             ' 4:  Tracepoints, integer
                             ' 5:  TraceMode, Integer
                             ' 6:  Averaging, integer
-                            Dim StartFrequency As Long = CLng(rdrTrace.GetDouble(1) - rdrTrace.GetDouble(0))
+                            Dim Span As Long = CLng(rdrTrace.GetDouble(1) - rdrTrace.GetDouble(0))
                             Dim RBW As Long = CLng(rdrTrace.GetDouble(2))
                             Dim VBW As Long = CLng(rdrTrace.GetDouble(3))
                             Dim Tracepoints As Integer = CInt(rdrTrace.GetInt64(4))
                             Dim TraceMode As Integer = CInt(rdrTrace.GetInt64(5))
                             Dim Averaging As Integer = CInt(rdrTrace.GetInt64(6))
                             ' The estimate comes back in milliseconds and is shown in seconds.
-                            dbl = GetEstimatedSweepTimeMS(StartFrequency, RBW, VBW, TraceMode, Averaging, Type) / 1000
+                            dbl = GetEstimatedSweepTimeMS(Span, RBW, VBW, TraceMode, Averaging, Type) / 1000
 
                             AllChannelSweepTime += dbl
                             ' The decimals drop as the value grows so the value stays within 7
