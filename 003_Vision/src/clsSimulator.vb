@@ -393,7 +393,7 @@ Friend Class clsSimulator
                                 ' to keep the span: start 742 MHz, span 20 MHz and stop 740 MHz
                                 ' give start 720 MHz.
                                 If StopFreq > StartFreq Then
-                                    SpanFreq = CLng(StopFreq - StartFreq)
+                                    SpanFreq = StopFreq - StartFreq
                                 Else
                                     StartFreq = StopFreq - SpanFreq
                                 End If

@@ -164,7 +164,7 @@ Partial Public Class frmCreateDB
                             SegmentCount = CInt(LLReader.GetValue(2))
                             item.SubItems.Add("Segmented")
                             item.SubItems.Add(SegmentCount.ToString)
-                            CType(item.SubItems(1), BetterListViewSubItem).Tag = 2  'sub item's are reset after the masks are drawn
+                            item.SubItems(1).Tag = 2  'sub item's are reset after the masks are drawn
                             If LLReader.IsDBNull(4) = False Then
                                 MaskData &= LLReader.GetString(4) & ","  'Get the trace mask
                             Else

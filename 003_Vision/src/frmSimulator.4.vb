@@ -68,7 +68,7 @@ Partial Public Class frmSimulator
         SweepGraph1.strTraceData = BaseTrace
         SweepGraph1.AllowChange = True
 
-        Me.Text = "Anritsu RSM Simulator - " & Application.ProductVersion.ToString
+        Me.Text = "Anritsu RSM Simulator - " & Application.ProductVersion
         ' Loading stays True through all the setup above and is cleared before the trace data is
         ' loaded.
         Loading = False

@@ -600,9 +600,9 @@ Partial Public Class frmSimulator
             TipString &= "  Frequency Span: " & FormatFrequency(Sims(LblIndex).StopFreq - Sims(LblIndex).StartFreq) & vbCrLf
             ' TraceMode is used as an index into TModes.
             TipString &= "  Trace Mode: " & Sims(LblIndex).TModes(Sims(LblIndex).TraceMode) & vbCrLf
-            TipString &= "  IQ Capture Bandwidth: " & Sims(LblIndex).IQBW.ToString & vbCrLf
-            TipString &= "  IQ Capture Bit-depth: " & Sims(LblIndex).IQBits.ToString & vbCrLf
-            TipString &= "  IQ Capture Length: " & Sims(LblIndex).IQLength.ToString
+            TipString &= "  IQ Capture Bandwidth: " & Sims(LblIndex).IQBW & vbCrLf
+            TipString &= "  IQ Capture Bit-depth: " & Sims(LblIndex).IQBits & vbCrLf
+            TipString &= "  IQ Capture Length: " & Sims(LblIndex).IQLength
         Catch ex As Exception
             Console.WriteLine("Error in function 'GetPortTip';  " + ex.Message)
         End Try
