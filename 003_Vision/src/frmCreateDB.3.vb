@@ -277,7 +277,7 @@ Partial Public Class frmCreateDB
 				MonitorList(monitor).Channels(C).ChannelDelay = 0
 				MonitorList(monitor).Channels(C).TracePoints = 500
 				MonitorList(monitor).Channels(C).ViewTop = NoUserDefinedRL
-				MonitorList(monitor).Channels(C).ViewStep = -1
+				MonitorList(monitor).Channels(C).ViewStep = NoUserDefineddBmStep
 				MonitorList(monitor).Channels(C).FailCount = 0
 
 				' The row is added last, so its index matches the channel just appended. Editing

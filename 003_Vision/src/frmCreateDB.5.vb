@@ -357,10 +357,10 @@ Partial Public Class frmCreateDB
             Dim lvl As ListViewItem = lstOutput.Items.Add(line)
             ' Values 1 and 2 give two different dark backgrounds. Any other value keeps the
             ' default.
-            If isError = 1 Then
+            If isError = MessageType.Warning Then
                 lvl.BackColor = Color.FromArgb(255, 60, 60, 0)
             End If
-            If isError = 2 Then
+            If isError = MessageType.Error Then
                 lvl.BackColor = Color.FromArgb(255, 60, 0, 0)
             End If
         Next

@@ -159,7 +159,7 @@ Partial Public Class frmCreateDB
                         Dim MaskData As String = ""
                         Dim item As BetterListViewItem = blvmasks.Items.Add(MaskName)
 
-                        If MaskType = 0 Then
+                        If MaskType = MaskTypes.Segmented Then
                             'segmented
                             SegmentCount = CInt(LLReader.GetValue(2))
                             item.SubItems.Add("Segmented")
@@ -202,7 +202,7 @@ Partial Public Class frmCreateDB
                                 Next
                                 MaskData = MaskData.Substring(1) ' remove the first comma
                             End If
-                        ElseIf MaskType = 1 Then
+                        ElseIf MaskType = MaskTypes.TraceMask Then
                             ' A trace mask with no TraceMask text gets no subitems and empty data.
                             ' Any MaskType other than 0 or 1 is listed the same way.
                             If LLReader.IsDBNull(4) = False Then
@@ -402,7 +402,7 @@ Partial Public Class frmCreateDB
                     ' fixed values here. The values read for them in OpenMDB4Definition are not
                     ' copied.
                     Vals &= ", " & Port.Averaging.ToString("F0") & ", " & Port.TracePoints.ToString("F0") & ", 0, 0, " & NoUserDefinedRL.ToString()
-                    Vals &= ", " & (-1).ToString() & ", " & Port.AntennaPort.ToString("F0") & ", 0" 'add fail count
+                    Vals &= ", " & NoUserDefineddBmStep.ToString() & ", " & Port.AntennaPort.ToString("F0") & ", 0" 'add fail count
 
                     SQry = "INSERT INTO Ports (" & FieldStr & ") VALUES (" & Vals & ")"
 

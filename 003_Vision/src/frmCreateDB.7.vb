@@ -53,7 +53,7 @@ Partial Public Class frmCreateDB
                 ' onward the data.
                 Dim params = mask.Replace(",", vbTab).Split(vbTab)
                 If params.Length > 3 Then
-                    If CInt(params(1)) = 0 Then
+                    If CInt(params(1)) = MaskTypes.Segmented Then
                         Dim segCount As Integer = 0
                         If Integer.TryParse(params(2).Trim, segCount) Then
                             LogIt("    Adding mask: " & params(0), 0)

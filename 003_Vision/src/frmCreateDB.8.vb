@@ -213,7 +213,7 @@ Partial Public Class frmCreateDB
                         ' Type 0 is a segmented mask and carries a limit. Any other number is a
                         ' trace mask, shown with limit 0. The full source line is kept in the item
                         ' Tag.
-                        If Limit = 0 Then
+                        If Limit = MaskTypes.Segmented Then
                             NewMask.SubItems.Add("Segmented").Tag = VisVersion
                             Limit = GetFirstParam(line, vbTab)
                             NewMask.SubItems.Add(Limit.ToString)
