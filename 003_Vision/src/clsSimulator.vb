@@ -816,8 +816,7 @@ Friend Class clsSimulator
                         ElseIf IQLength.ToLower.EndsWith("s") Then
                             Dim s As Integer = 0
                             If Integer.TryParse(IQLength.Split(" ")(0).Trim, s) = True Then
-                                Dim ms As Integer = 1000 * s
-                                strResp = ms.ToString("f0")
+                                strResp = (1000 * s).ToString("f0")
                             End If
                         Else
                             Dim l As Integer = 0

@@ -86,20 +86,16 @@ Partial Public Class frmSimulator
     End Sub
 
     Private Sub ListBox1_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles ListBox1.DragDrop
-        Dim tmpText As Object
         If e.Data.GetDataPresent(GetType(String)) Then
-            tmpText = e.Data.GetData(GetType(String))
             ' Dropped text is added as is. Items without exactly one ";" are later skipped when
             ' parsing and drawing.
-            ListBox1.Items.Add(CType(tmpText, String))
+            ListBox1.Items.Add(CType(e.Data.GetData(GetType(String)), String))
         End If
     End Sub
 
     Private Sub ListBox2_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles ListBox2.DragDrop
-        Dim tmpText As Object
         If e.Data.GetDataPresent(GetType(String)) Then
-            tmpText = e.Data.GetData(GetType(String))
-            ListBox2.Items.Add(CType(tmpText, String))
+            ListBox2.Items.Add(CType(e.Data.GetData(GetType(String)), String))
         End If
     End Sub
 

@@ -99,8 +99,7 @@ Partial Public Class frmSimulator
         For i As Integer = 1 To f.Length - 1
             strTrace &= "," & f(i).ToString("F2", cinv)
         Next
-        Dim NewName As String = NewSignalName()
-        TraceList.Add(New BaseTraces(NewName, strTrace))
+        TraceList.Add(New BaseTraces(NewSignalName(), strTrace))
         FillComboList(TraceList.Count - 1)
     End Sub
 
@@ -423,9 +422,7 @@ Partial Public Class frmSimulator
         fdOpenDialog.FilterIndex = 1
         fdOpenDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         fdOpenDialog.FileName = Filename
-        Dim fdret As System.Windows.Forms.DialogResult
-        fdret = fdOpenDialog.ShowDialog()
-        If fdret = Windows.Forms.DialogResult.OK Then
+        If fdOpenDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The loader follows the filter chosen in the dialog, not the file extension. A .trx
             ' file opened under "All files" goes through LoadFile.
             Select Case fdOpenDialog.FilterIndex
