@@ -327,8 +327,6 @@ Partial Public Class frmCreateDB
     ''' </summary>
     ''' <param name="Cmd">SCPI Command to send and dequeue the response from</param>
     Private Function SendSCPI(Cmd As String, URL As String) As String
-        Dim url1 As String = URL
-        Dim SendResult As String
         Dim output As String
         ' Every command is sent terminated by a line feed. One that already ends in a line feed is
         ' left unchanged.
@@ -339,8 +337,7 @@ Partial Public Class frmCreateDB
         ' DoEvents lets the form keep processing messages between queries.
         Application.DoEvents()
         Try
-            SendResult = ConnectionManager.GetConnection(url1).DequeueResponse(Cmd, 5000)
-            output = SendResult
+            output = ConnectionManager.GetConnection(URL).DequeueResponse(Cmd, 5000)
         Catch ex As Exception
             Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)
             output = ""

@@ -75,8 +75,7 @@ Partial Public Class frmCreateDB
                 Next
                 'set up channels
                 Dim k As Integer = 0
-                Dim s As String = "Select * FROM Ports Where BaseStationName=@BaseStationName"
-                ChannelCmd = New SQLiteCommand(s, con)
+                ChannelCmd = New SQLiteCommand("Select * FROM Ports Where BaseStationName=@BaseStationName", con)
                 ' A station with no name matches ports whose BaseStationName is an empty string.
                 ChannelCmd.Parameters.AddWithValue("@BaseStationName", If(MonitorList(i).Name, ""))
                 ChannelReader = ChannelCmd.ExecuteReader
@@ -212,10 +211,7 @@ Partial Public Class frmCreateDB
                                 ' For a trace mask, columns 5 and 7 (the StartFreq_1 and
                                 ' StopFreq_1 slots) are read. A NULL there becomes an empty string
                                 ' through DBNull.ToString.
-                                Dim TMlcf As String = LLReader.GetValue(5).ToString()
-                                Dim TMppf As String = LLReader.GetValue(7).ToString()
-
-                                MaskData &= TMlcf & "," & TMppf & "," & LLReader.GetString(4)
+                                MaskData &= LLReader.GetValue(5).ToString() & "," & LLReader.GetValue(7).ToString() & "," & LLReader.GetString(4)
 
                             End If
                         End If

@@ -225,8 +225,7 @@ Partial Public Class frmCreateDB
                     settingNames.Add(paramName)
                     clsCmd.Parameters.AddWithValue(paramName, ToSqlNumber(settingValues(i)))
                 Next
-                Dim sql As String = "INSERT INTO Settings (TimeFrame, MaxChannels, Ping, Version, DoAutoCorrect) VALUES (" & String.Join(", ", settingNames) & ")"
-                clsCmd.CommandText = sql
+                clsCmd.CommandText = "INSERT INTO Settings (TimeFrame, MaxChannels, Ping, Version, DoAutoCorrect) VALUES (" & String.Join(", ", settingNames) & ")"
                 clsCmd.ExecuteNonQuery()
             Catch ex As Exception
                 LogIt(ex.Message, 0)

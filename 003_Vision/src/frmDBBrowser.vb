@@ -110,9 +110,7 @@ Public Class frmDBBrowser
             Return BaseStations
         End If
 
-        Dim sSelectSql = "SELECT Latitude, Longitude FROM BaseStations"
-
-        SqlCommand = New SQLiteCommand(sSelectSql, SqlDBConnection)
+        SqlCommand = New SQLiteCommand("SELECT Latitude, Longitude FROM BaseStations", SqlDBConnection)
 
         Try
             SqlDataReader = SqlCommand.ExecuteReader()

@@ -322,8 +322,7 @@ Public Class frmImportBS
 
     Private Sub bttnReload_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bttnReload.Click
         ' Unlike setting Filename, this keeps the current delimiter and column choices.
-        Dim AllData() As String = IO.File.ReadAllLines(_filename)
-        SetData(AllData)
+        SetData(IO.File.ReadAllLines(_filename))
     End Sub
 
     Private Sub bttnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bttnCancel.Click

@@ -140,8 +140,7 @@ Public Class frmUtilities
     Private Sub txtSCPIEntry_KeyDown(sender As Object, e As KeyEventArgs) Handles txtSCPIEntry.KeyDown
         If e.KeyCode = Keys.Enter AndAlso txtSCPIEntry.Text.Trim.Length > 0 Then
             e.Handled = True
-            Dim ProcessText As String = txtSCPIEntry.Text.Trim
-            AddtoSCPIConsole("> " & ProcessText)
+            AddtoSCPIConsole("> " & txtSCPIEntry.Text.Trim)
             Dim SCPIResponse As String = SendSCPI(txtSCPIEntry.Text.Trim & vbCrLf, comboRSMIP.Text, 5000)
             ' The = comparison is case-insensitive here because of Option Compare Text.
             If SCPIResponse = SCPIError Then
