@@ -64,7 +64,7 @@ Public Class OccupancyTests
         Return form
     End Function
 
-    ' O1/O2: the archive's folder is found, its traces binned by channel and each bin grouped as
+    ' The archive's folder is found, its traces binned by channel and each bin grouped as
     ' pass, marginal or fail against the threshold by its mean and maximum.
     <Fact>
     Public Sub ReportBinsTheTracesAndGroupsEachChannel()
@@ -82,7 +82,7 @@ Public Class OccupancyTests
         form.Dispose()
     End Sub
 
-    ' O3/O4: the CSV export lists every channel with the owner imported for its frequency.
+    ' The CSV export lists every channel with the owner imported for its frequency.
     <Fact>
     Public Sub CsvExportCarriesTheImportedOwners()
         Dim form = OpenReport()
@@ -100,7 +100,7 @@ Public Class OccupancyTests
         form.Dispose()
     End Sub
 
-    ' O3/O4: the owner list saved from the report (Save Owner/Assignee List) loads back with its
+    ' The owner list saved from the report (Save Owner/Assignee List) loads back with its
     ' owners.
     <Fact>
     Public Sub SavedOwnerListLoadsBackWithItsOwners()
@@ -128,7 +128,7 @@ Public Class OccupancyTests
         again.Dispose()
     End Sub
 
-    ' O5: a selected channel shows its power histogram (2 dB bins from -130 dBm, the cursor reading
+    ' A selected channel shows its power histogram (2 dB bins from -130 dBm, the cursor reading
     ' the level under it) or its time-of-day histogram (15 min slots, red above the threshold).
     <Fact>
     Public Sub SelectedChannelShowsItsPowerAndTimeOfDayHistograms()
@@ -147,7 +147,7 @@ Public Class OccupancyTests
         form.Dispose()
     End Sub
 
-    ' O6 inside Vision (Measurements > Occupancy): in I/Q mode Capture, Play AM, Play FM and Save
+    ' Inside Vision (Measurements > Occupancy): in I/Q mode Capture, Play AM, Play FM and Save
     ' lie on the plot (under Mono they stayed where they were before the window was scaled and
     ' sized inside the shell, behind the folder list).
     <Fact>
@@ -169,7 +169,7 @@ Public Class OccupancyTests
         End Try
     End Sub
 
-    ' O7: a client on this machine sets the threshold through the VisionOccupancyPipe.
+    ' A client on this machine sets the threshold through the VisionOccupancyPipe.
     <Fact>
     Public Sub OccupancyPipeAnswersACommand()
         Dim form = OpenReport()

@@ -1,7 +1,7 @@
 Imports Vision
 Imports Xunit
 
-' Radio R1 and R2. The monitor's audio stream needs a sound device, which the RSM client here lacks:
+' FM Radio: its Stream and its AM and FM tests. The monitor's audio stream needs a sound device, which the RSM client here lacks:
 ' it reports the stream stopped at once.
 Public Class RadioStreamTests
 
@@ -78,7 +78,7 @@ Public Class RadioStreamTests
             End Sub)
     End Sub
 
-    ' Radio R2 in kHz: 950 typed, then K, and the AM test measures 950 kHz on the monitor.
+    ' Radio in kHz: 950 typed, then K, and the AM test measures 950 kHz on the monitor.
     <Fact>
     Public Sub AmTestMeasuresTheFrequencyInItsUnit()
         Using monitor As New RsmSimulator, radio As New frmRadio
@@ -101,7 +101,7 @@ Public Class RadioStreamTests
         End Using
     End Sub
 
-    ' Radio R2 with no monitor: the FM test says it could not start, and the Radio goes on.
+    ' Radio with no monitor: the FM test says it could not start, and the Radio goes on.
     <Fact>
     Public Sub FmTestWithNoMonitorSaysItCouldNotStart()
         Using radio As New frmRadio

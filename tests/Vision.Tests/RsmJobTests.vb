@@ -107,7 +107,7 @@ Public Class RsmJobTests
         t.Dispose()
     End Sub
 
-    ' Radio R3: Play sweeps the monitor over the span typed in, and the graph shows its sweep.
+    ' Radio: Play sweeps the monitor over the span typed in, and the graph shows its sweep.
     <Fact>
     Public Sub RadioSweep_GraphShowsTheMonitorsSweep()
         Using radio As New frmRadio
@@ -122,7 +122,7 @@ Public Class RsmJobTests
         End Using
     End Sub
 
-    ' Radio R2: Run measures the AM depth, then the FM deviation with its histogram, from the
+    ' Radio: Run measures the AM depth, then the FM deviation with its histogram, from the
     ' monitor's IQ data at the frequency typed in (the simulator's carrier has a steady envelope).
     <Fact>
     Public Sub RadioMeasure_AmDepthAndFmDeviationFromTheMonitorsIQ()
@@ -157,7 +157,7 @@ Public Class RsmJobTests
         End Using
     End Sub
 
-    ' Channel Occupancy O6: Capture reads the monitor's IQ data at the selected channel and draws
+    ' Channel Occupancy: Capture reads the monitor's IQ data at the selected channel and draws
     ' its I/Q plot at once, and Save writes it as FM audio.
     <Fact>
     Public Sub OccupancyCapture_ReadsTheMonitorsIQ()
@@ -212,7 +212,7 @@ End Class
 Public Class RsmSignalIdTests
     Private ReadOnly Ui As MonitorUi = MonitorUi.Current
 
-    ' J12: AM on the Signal ID page measures the AM depth at the marked frequency from the
+    ' AM on the Signal ID page measures the AM depth at the marked frequency from the
     ' station's IQ data.
     <Fact>
     Public Sub SignalIdAm_MeasuresTheMarkedSignalOnTheMonitor()

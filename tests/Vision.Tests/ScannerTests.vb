@@ -86,7 +86,7 @@ Public Class ScannerTests
         Return CType(form.blvChannelList.Items(row).Tag, CMPSam.ChannelDefinition)
     End Function
 
-    ' C3/C4: Run sweeps the monitor through the MS2710 strategy and fills the row with the result.
+    ' Run sweeps the monitor through the MS2710 strategy and fills the row with the result.
     <Fact>
     Public Sub StartScanning_FillsTheTableWithTheChannelPower()
         Using monitor As New ScannerMonitor("/400/401/407", ScannerMonitor.Flat(101, -50))
@@ -157,7 +157,7 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C2: a channel list saved to a .cpc and loaded back has the same cells and mask segments.
+    ' A channel list saved to a .cpc and loaded back has the same cells and mask segments.
     <Fact>
     Public Sub ConfigurationSavedAndLoadedBackIsTheSame()
         Dim form = Scanner(Cpc("in.cpc",
@@ -183,7 +183,7 @@ Public Class ScannerTests
         again.Dispose()
     End Sub
 
-    ' C5: every result is logged to the day's .cpm with the chosen delimiter.
+    ' Every result is logged to the day's .cpm with the chosen delimiter.
     <Fact>
     Public Sub ResultsAreLoggedWithTheChosenDelimiter()
         Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
@@ -201,7 +201,7 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C6: with auto-save on, every channel's power-vs-time chart is saved as an image once its
+    ' With auto-save on, every channel's power-vs-time chart is saved as an image once its
     ' buffer of MaxRSSiCount sweeps is full (3600; 3 here), named by time and description.
     <Fact>
     Public Sub PowerChartsAreSavedAsImagesAfterAFullBuffer()
@@ -224,7 +224,7 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C8/C5: the delimiter and save trigger chosen in the Settings dialog take effect with OK,
+    ' The delimiter and save trigger chosen in the Settings dialog take effect with OK,
     ' and the log file it starts begins with its header.
     <Fact>
     Public Sub SettingsChosenInTheDialogShapeTheLog()
@@ -253,7 +253,7 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C7: Print with no printer installed, as here, ends in the program's own message.
+    ' Print with no printer installed, as here, ends in the program's own message.
     <Fact>
     Public Sub PrintWithoutAPrinterEndsInTheProgramsMessage()
         Dim form = Scanner(Cpc("print.cpc", Probe(1, "Uplink", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None")))
@@ -305,7 +305,7 @@ Public Class ScannerTests
         Return server
     End Function
 
-    ' C10: the pipe's OutputFolder puts the logs inside the given folder.
+    ' The pipe's OutputFolder puts the logs inside the given folder.
     <Fact>
     Public Sub ScannerPipeOutputFolderTakesTheLogs()
         Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
@@ -322,7 +322,7 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C10: the pipe's RunSummary gives each channel's last power.
+    ' The pipe's RunSummary gives each channel's last power.
     <Fact>
     Public Sub ScannerPipeRunSummaryGivesTheLastPower()
         Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
@@ -336,7 +336,7 @@ Public Class ScannerTests
         End Using
     End Sub
 
-    ' C10: a client on this machine asks the VisionScannerPipe and gets the form's answer.
+    ' A client on this machine asks the VisionScannerPipe and gets the form's answer.
     <Fact>
     Public Sub ScannerPipeAnswersACommand()
         Dim form = Scanner(Cpc("pipe.cpc", Probe(1, "A", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None"),

@@ -16,7 +16,7 @@ Public Class TraceMonitorJobTests
         Return Double.Parse(text, Sam.ci)
     End Function
 
-    ' J1: the database's stations fill the list, in their groups, with one pass/fail bar per port.
+    ' The database's stations fill the list, in their groups, with one pass/fail bar per port.
     <Fact>
     Public Sub OpenDatabase_ListsStationsWithPortBarsAndRowColours()
         Ui.Run(Sub() CallOn(Ui.Monitor, "LoadBaseStationDetails"))
@@ -36,7 +36,7 @@ Public Class TraceMonitorJobTests
         Assert.False(IsDBNull(Ui.Scalar("BaseStationMonitor.db", "SELECT Options FROM BaseStations WHERE BaseStationName='Alpha'")))
     End Sub
 
-    ' J2: a click on a channel loads its sweep parameters and draws trace, spectrogram and time chart.
+    ' A click on a channel loads its sweep parameters and draws trace, spectrogram and time chart.
     <Fact>
     Public Sub ChannelClick_LoadsParametersAndDrawsTheThreeViews()
         Ui.ClickChannel(0, 1)
@@ -56,7 +56,7 @@ Public Class TraceMonitorJobTests
                End Sub)
     End Sub
 
-    ' J3: unlocking, editing and locking again writes the sweep parameters to Ports.
+    ' Unlocking, editing and locking again writes the sweep parameters to Ports.
     <Fact>
     Public Sub EditedParameters_AreSavedWhenLockedAgain()
         Ui.ClickChannel(1, 2)
@@ -93,7 +93,7 @@ Public Class TraceMonitorJobTests
         Assert.Equal(801, CInt(row(1)))
     End Sub
 
-    ' J15: typing in the find box selects the first station whose name holds the text.
+    ' Typing in the find box selects the first station whose name holds the text.
     <Fact>
     Public Sub FindBox_SelectsTheMatchingStation()
         Ui.Run(Sub()
@@ -103,7 +103,7 @@ Public Class TraceMonitorJobTests
                End Sub)
     End Sub
 
-    ' J16: the VisionMonitorPipe server answers for the trace under the preview scroll bar.
+    ' The VisionMonitorPipe server answers for the trace under the preview scroll bar.
     <Fact>
     Public Sub Pipe_AnswersTraceQueriesAndTheDatabasePath()
         Ui.ClickChannel(0, 1)
@@ -128,7 +128,7 @@ Public Class TraceMonitorJobTests
         End Using
     End Function
 
-    ' J17: the Trace Viewer window takes a channel's traces and describes itself for the window list.
+    ' The Trace Viewer window takes a channel's traces and describes itself for the window list.
     <Fact>
     Public Sub TraceViewer_ShowsTheChannelsTracesAndItsConfiguration()
         Ui.Run(Sub()
@@ -148,7 +148,7 @@ Public Class TraceMonitorJobTests
                    viewer.Close()
                End Sub)
     End Sub
-    ' J4: a channel's details copied from the Edit menu are pasted into another channel.
+    ' A channel's details copied from the Edit menu are pasted into another channel.
     <Fact>
     Public Sub CopiedChannelDetails_ArePastedIntoAnotherChannel()
         MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET PowerOffset=2.5 WHERE BaseStationName='Alpha' AND PortNumber=1", "UPDATE Ports SET RBW=10000 WHERE BaseStationName='Beta' AND PortNumber=2")
@@ -178,7 +178,7 @@ Public Class TraceMonitorJobTests
         Assert.Equal(2.5, Ui.Run(Function() Mhz(Ui.Monitor.txtCableLoss.Text)))
     End Sub
 
-    ' J5: Apply tests the stored traces of the channel against the chosen mask and recounts.
+    ' Apply tests the stored traces of the channel against the chosen mask and recounts.
     <Fact>
     Public Sub ApplyingAMask_RecomputesTraceAndPortStatus()
         Ui.ClickChannel(1, 1)
@@ -211,7 +211,7 @@ Public Class TraceMonitorJobTests
                End Sub)
     End Sub
 
-    ' J6: the mask editor makes a mask from the reference traces, writes all masks to a .msk file
+    ' The mask editor makes a mask from the reference traces, writes all masks to a .msk file
     ' and reads such a file back.
     <Fact>
     Public Sub MaskEditor_MakesAMaskAndExportsAndImportsMskFiles()
@@ -261,7 +261,7 @@ Public Class TraceMonitorJobTests
         Assert.True(fromText.Segments(1).Lower)
     End Sub
 
-    ' J7: base stations are added (with a trace file), renamed (file too) and deleted; groups and
+    ' Base stations are added (with a trace file), renamed (file too) and deleted; groups and
     ' channel delays are kept in the database.
     <Fact>
     Public Sub Stations_AreAddedRenamedAndDeletedWithTheirTraceFiles()
@@ -310,7 +310,7 @@ Public Class TraceMonitorJobTests
         Ui.Settle()
     End Sub
 
-    ' J8: options, GPS position and busy flag of a monitor, from the simulator.
+    ' Options, GPS position and busy flag of a monitor, from the simulator.
     <Fact>
     Public Sub MonitorOptionsAndGps_AreReadFromTheMonitor()
         Ui.Answers.AddMessage("OK")
@@ -331,7 +331,7 @@ Public Class TraceMonitorJobTests
         Assert.True(Ui.Run(Function() Sam.ClearRSMBusyStatus(Ui.Urls(0))))
     End Sub
 
-    ' J9: the failure report export lists the failing ports in the report folder.
+    ' The failure report export lists the failing ports in the report folder.
     <Fact>
     Public Sub FailureReportExport_ListsFailingPortsInTheReportFolder()
         Dim reports = Path.Combine(Ui.Root, "reports")
@@ -349,7 +349,7 @@ Public Class TraceMonitorJobTests
         Assert.Contains("Alpha;" & Ui.Urls(0) & ";Alpha roof;1;" & Sam.FormatFrequency(105000000) & ";", hour.Substring(0, hour.IndexOf("Past Day Failures")))
     End Sub
 
-    ' J10: Live opens the live trace window on the channel; a single sweep reads one trace.
+    ' Live opens the live trace window on the channel; a single sweep reads one trace.
     <Fact>
     Public Sub LiveTrace_SweepsTheChannelOnTheMonitor()
         Ui.ClickChannel(0, 1)
@@ -367,7 +367,7 @@ Public Class TraceMonitorJobTests
         Assert.True(CDbl(sweeps(1)) > 106000000.0, CStr(sweeps(1)))
     End Sub
 
-    ' J11 and J12: known transmitters from a list file; a marker on the trace measures the signal
+    ' Known transmitters from a list file; a marker on the trace measures the signal
     ' and names the known transmitters near it.
     <Fact>
     Public Sub KnownTransmittersAndSignalId_ForTheMarkedSignal()
@@ -416,7 +416,7 @@ Public Class TraceMonitorJobTests
         Ui.Run(Sub() Ui.Monitor.ClearListToolStripMenuItem.PerformClick())
     End Sub
 
-    ' J11 from Side Bar > Signal ID: with the pointer resting on Known Frequency, one click opens
+    ' Known Frequency from Side Bar > Signal ID: with the pointer resting on Known Frequency, one click opens
     ' its list file. The press reaches the window that was under the pointer a moment before (under
     ' Mono the label's window was re-created again and again while the pointer rested on it).
     <Fact>
@@ -449,7 +449,7 @@ Public Class TraceMonitorJobTests
         Assert.Equal("Radio 105", Ui.Run(Function() Sam.XmitterList(0).Name))
     End Sub
 
-    ' J13: the map shows one marker per station; the fail-time filter keeps the stations that failed.
+    ' The map shows one marker per station; the fail-time filter keeps the stations that failed.
     <Fact>
     Public Sub MapMarkersAndFailTimeFilter()
         ' The markers take the colour of an on-line station's row; the shown map is read for it.
@@ -488,7 +488,7 @@ Public Class TraceMonitorJobTests
         Assert.Equal(2, Ui.Run(Function() Ui.Monitor.blvBaseStations.Items.Count))
     End Sub
 
-    ' J14: the shown trace is copied as frequency/level lines and exported as a .spa file whose
+    ' The shown trace is copied as frequency/level lines and exported as a .spa file whose
     ' checksum covers its text.
     <Fact>
     Public Sub TraceCopyAndSpaExport()

@@ -2,7 +2,7 @@ Imports System.Globalization
 Imports Vision
 Imports Xunit
 
-' Cross Pole (frmCrossPole) C1 against the program's simulated monitor on 127.0.0.1: the window
+' Cross Pole (frmCrossPole) against the program's simulated monitor on 127.0.0.1: the window
 ' reaches a monitor by its host name alone, on the SCPI port 9001.
 Public Class ViewerCrossPoleTests
 

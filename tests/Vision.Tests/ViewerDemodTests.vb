@@ -7,7 +7,7 @@ Imports Vision
 Imports Xunit
 
 ''' <summary>
-''' Demod Viewer (frmDemodDisplay) D2: the analyzer's JSON event stream on port 24001, read by the
+''' Demod Viewer (frmDemodDisplay): the analyzer's JSON event stream on port 24001, read by the
 ''' form's own Subscribe2Raptor, fills the measurement classes the pages draw from.
 ''' </summary>
 Public Class ViewerDemodTests
@@ -87,7 +87,7 @@ Public Class ViewerDemodTests
 End Class
 
 ''' <summary>
-''' Demod Viewer D1: the viewer, with the shell's progress bar as the shell's Load hands it on,
+''' Demod Viewer: the viewer, with the shell's progress bar as the shell's Load hands it on,
 ''' connected to the analyzer stand-in (bin/DemodAnalyzer.exe) on a loopback address of its own.
 ''' </summary>
 Public Class DemodConnection
@@ -147,7 +147,7 @@ Public Class ViewerDemodConnectTests
         Me.Connection = connection
     End Sub
 
-    ' D1: once connected, the viewer holds the analyzer's identity and standard, and shows the
+    ' Once connected, the viewer holds the analyzer's identity and standard, and shows the
     ' sweep it read back.
     <Fact>
     Public Sub SummaryShowsTheAnalyzerAndItsSweep()
@@ -204,7 +204,7 @@ Public Class ViewerDemodSettingsTests
         Me.Connection = connection
     End Sub
 
-    ' D3: a centre frequency typed in ("3600" then M) goes to the analyzer, and the sweep the viewer
+    ' A centre frequency typed in ("3600" then M) goes to the analyzer, and the sweep the viewer
     ' reads back from it has moved with it.
     <Fact>
     Public Sub TypedCentreFrequencyMovesTheAnalyzerSweep()

@@ -8,9 +8,9 @@ Imports Vision
 Imports Xunit
 
 ''' <summary>
-''' File Viewer (frmFileViewer) jobs on files it reads and writes: a Port Scanner .cpm log (F1) and
-''' its coverage exported to KML (F2), an instrument .rsm trace (F3), a folder of them combined into
-''' Combined.cpm (F4); and the lock on remote file delete (F8). The program joins paths with "\":
+''' File Viewer (frmFileViewer) jobs on files it reads and writes: a Port Scanner .cpm log and
+''' its coverage exported to KML, an instrument .rsm trace, a folder of them combined into
+''' Combined.cpm; and the lock on remote file delete. The program joins paths with "\":
 ''' run under MONO_IOMAP=all, as the program is.
 ''' </summary>
 Public Class ViewerFileTests
@@ -229,7 +229,7 @@ Public Class ViewerFileTests
         End Using
     End Sub
 
-    ' F8: locking asks for an optional password, and only that password unlocks remote delete.
+    ' Locking asks for an optional password, and only that password unlocks remote delete.
     <Fact>
     Public Sub RemoteDeleteLockTakesOnlyItsPassword()
         ForgetDeleteLock()

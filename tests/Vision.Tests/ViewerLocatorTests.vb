@@ -8,9 +8,9 @@ Imports Vision
 Imports Xunit
 
 ''' <summary>
-''' Locator (frmLocator) jobs: the power-on-arrival grid search (L1), live traces (L2), sweep settings
-''' sent to the monitors (L3), the strongest sectors (L4) and saving the result as a .loc or .trx file
-''' (L6); the TDoA window's monitors (T1). The program joins paths with "\": run under MONO_IOMAP=all.
+''' Locator (frmLocator) jobs: the power-on-arrival grid search, live traces, sweep settings
+''' sent to the monitors, the strongest sectors and saving the result as a .loc or .trx file;
+''' the TDoA window's monitors. The program joins paths with "\": run under MONO_IOMAP=all.
 ''' </summary>
 Public Class ViewerLocatorTests
     Implements IDisposable
@@ -222,7 +222,7 @@ Public Class ViewerLocatorTests
         Assert.Equal({51.471, -0.0905}, lines(1).Split(CChar(vbTab)).Select(Function(v) Double.Parse(v, CultureInfo.CurrentCulture)).ToArray())
     End Sub
 
-    ' L2: live mode first checks that the internet answers (it opens a web page). A proxy on a
+    ' Live mode first checks that the internet answers (it opens a web page). A proxy on a
     ' closed port of this machine keeps that request here, where it fails as on a machine with no
     ' internet: live mode is refused with the program's message and its timer stays off.
     <Fact>
@@ -248,7 +248,7 @@ Public Class ViewerLocatorTests
         Assert.Equal({"Network connectivity problem. Live traces are not available."}, answers.Messages)
     End Sub
 
-    ' L3: Apply All sends the sweep settings shown (reset from the database, then Max Hold chosen)
+    ' Apply All sends the sweep settings shown (reset from the database, then Max Hold chosen)
     ' to the monitor of each of the three panels.
     <Fact>
     Public Sub ApplyAllSetsTheSweepOnEachMonitor()
@@ -269,7 +269,7 @@ Public Class ViewerLocatorTests
         Next
     End Sub
 
-    ' L4: of four monitors with two sectors each, the three whose strongest sector is strongest at
+    ' Of four monitors with two sectors each, the three whose strongest sector is strongest at
     ' the source frequency take the three panels, strongest first, each on that sector.
     <Fact>
     Public Sub StrongestSectorsTakeThePanels()
@@ -280,7 +280,7 @@ Public Class ViewerLocatorTests
         End Using
     End Sub
 
-    ' TDoA T1: the shell's TDoA button hands the TDOA window the monitors (their URLs) of the
+    ' TDoA: the shell's TDoA button hands the TDOA window the monitors (their URLs) of the
     ' database open in the shell's Trace Monitor.
     <Fact>
     Public Sub TdoaGetsTheMonitorsOfTheOpenDatabase()

@@ -5,8 +5,8 @@ Imports Vision
 Imports Xunit
 
 ''' <summary>
-''' File Viewer (frmFileViewer) jobs on a remote monitor: its files listed, previewed and deleted
-''' (F5), all downloaded and combined into a .cpm (F6), and its live trace (F7). The monitor is
+''' File Viewer (frmFileViewer) jobs on a remote monitor: its files listed, previewed and deleted,
+''' all downloaded and combined into a .cpm, and its live trace. The monitor is
 ''' Vision's own simulator on 127.0.0.1:9001, the port that a host name without one reaches; its
 ''' storage is the simulator's USER folder, which an FTP server on 127.0.0.1:21 (Debian's
 ''' python3-pyftpdlib, standing in for the monitor's own) serves as "Internal" to user "ftp" with the
@@ -95,7 +95,7 @@ Public Class ViewerRemoteTests
         Return fv.lvRSMFileList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(n) n).ToArray()
     End Function
 
-    ' F5: the folder's traces are listed (not its setups), one is previewed from the monitor, and a
+    ' The folder's traces are listed (not its setups), one is previewed from the monitor, and a
     ' checked one is deleted on it.
     <Fact>
     Public Sub MonitorFilesAreListedPreviewedAndDeleted()
@@ -119,7 +119,7 @@ Public Class ViewerRemoteTests
             End Sub)
     End Sub
 
-    ' F6: every file of the folder is downloaded into a new time-stamped folder, kept on the monitor
+    ' Every file of the folder is downloaded into a new time-stamped folder, kept on the monitor
     ' when asked, combined into Combined.cpm, and that opens.
     <Fact>
     Public Sub MonitorFilesAreDownloadedAndCombinedIntoACpm()
@@ -155,7 +155,7 @@ Public Class ViewerRemoteTests
             End Sub)
     End Sub
 
-    ' F7: live mode on a channel of a .cpm file sets the monitor to the channel's span, with the
+    ' Live mode on a channel of a .cpm file sets the monitor to the channel's span, with the
     ' bandwidths that span gets, then draws what the monitor sweeps once a second.
     <Fact>
     Public Sub LiveTraceSetsUpTheMonitorAndDrawsItsSweeps()
