@@ -281,8 +281,7 @@ Public Class clsMonitorThreads
     ''' </summary>
     Friend Function ClearRSMStatus(URL As String) As Boolean
         SendSCPI(URL, ":INSTrument:REMOte:STATe 0,''" & vbCrLf)
-        Dim sResponse As String = SendSCPI(URL, ":INSTrument:ACTive:STATe?" & vbCrLf)
-        Return sResponse.Trim = "0"
+        Return SendSCPI(URL, ":INSTrument:ACTive:STATe?" & vbCrLf).Trim = "0"
     End Function
 
     ''' <summary>
@@ -327,12 +326,10 @@ Public Class clsMonitorThreads
     Friend Function SetRSMStatus(URL As String) As Boolean
 
         ' return True if succesfull
-        Dim MachineName As String = Environment.MachineName
-        SendSCPI(URL, ":INSTrument:REMOte:STATe 1, '" & MachineName & "'" & vbCrLf)
+        SendSCPI(URL, ":INSTrument:REMOte:STATe 1, '" & Environment.MachineName & "'" & vbCrLf)
 
         ' test if RSM was set
-        Dim sResponse As String = SendSCPI(URL, ":INSTrument:ACTive:STATe?" & vbCrLf)
-        Return sResponse.Trim = "1"
+        Return SendSCPI(URL, ":INSTrument:ACTive:STATe?" & vbCrLf).Trim = "1"
 
     End Function
 
@@ -357,8 +354,7 @@ Public Class clsMonitorThreads
         Try
             ' get Connection object
             Dim hfc = ConnectionManager.GetConnection(InstrID)
-            Dim response As String = hfc.DequeueResponse(Cmd, TimeoutInMs)
-            Return response
+            Return hfc.DequeueResponse(Cmd, TimeoutInMs)
         Catch ex As Exception
             LogMessage("(" & Cmd & ") " & ex.Message, URL, True)
             Console.WriteLine($"{System.Reflection.MethodInfo.GetCurrentMethod()}{vbCrLf}{ex}")
