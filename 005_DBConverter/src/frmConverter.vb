@@ -905,8 +905,7 @@ Public Class frmConverter
         End If
 
         If txtDatabasePath.MaxLength > 0 Then
-            Dim FolderCount As Integer = UpdatesubdirectoryCount()
-            If FolderCount > 0 Then lblNoDatabase.Visible = False
+            If UpdatesubdirectoryCount() > 0 Then lblNoDatabase.Visible = False
         End If
 
     End Sub
