@@ -112,9 +112,7 @@ Public Class UserControl1
 
             ' Focus moves on before the value is committed and reported.
             If CStr(e.KeyChar) = ControlChars.Cr Then
-                Dim c As TextBox
-                c = DirectCast(sender, TextBox)
-                SelectNextControl(c, True, True, False, True)
+                SelectNextControl(DirectCast(sender, TextBox), True, True, False, True)
                 e.Handled = True
                 Freq = CLng(FrequencyValue(Text))
                 RaiseEvent ValueChanged(Freq)
