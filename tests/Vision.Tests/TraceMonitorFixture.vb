@@ -408,8 +408,7 @@ Friend Module TraceMonitorPriv
 
     Public Function CallOn(target As Object, name As String, ParamArray args() As Object) As Object
         Dim m = target.GetType().GetMethods(Any).First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
-        Dim result = m.Invoke(target, args)
-        Return result
+        Return m.Invoke(target, args)
     End Function
 
     ''' <summary>A field, or the property VB makes of a WithEvents field.</summary>
