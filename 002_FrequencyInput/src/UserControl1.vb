@@ -64,16 +64,16 @@ Public Class UserControl1
     Private Sub DisplayValue()
 
         If Math.Abs(Freq) >= THz Then
-            txtCenterFreq.Text = RemoveZeros((Freq / 1000000000000).ToString("F9"), 3)
+            txtCenterFreq.Text = RemoveZeros((Freq / THz).ToString("F9"), 3)
             lblFreqUnits.Text = "THz"
         ElseIf Math.Abs(Freq) >= GHz Then
-            txtCenterFreq.Text = RemoveZeros((Freq / 1000000000).ToString("F9"), 3)
+            txtCenterFreq.Text = RemoveZeros((Freq / GHz).ToString("F9"), 3)
             lblFreqUnits.Text = "GHz"
         ElseIf Math.Abs(Freq) >= MHz Then
-            txtCenterFreq.Text = RemoveZeros((Freq / 1000000).ToString("F6"), 3)
+            txtCenterFreq.Text = RemoveZeros((Freq / MHz).ToString("F6"), 3)
             lblFreqUnits.Text = "MHz"
         ElseIf Math.Abs(Freq) >= kHz Then
-            txtCenterFreq.Text = RemoveZeros((Freq / 1000).ToString("F3"), 2)
+            txtCenterFreq.Text = RemoveZeros((Freq / kHz).ToString("F3"), 2)
             lblFreqUnits.Text = "kHz"
         Else
             txtCenterFreq.Text = Freq.ToString("F1")
@@ -174,13 +174,13 @@ Public Class UserControl1
 
                 Select Case parts(parts.Length - 1).Trim().ToLower
                     Case "thz"
-                        tmp *= 1000000000000L
+                        tmp *= THz
                     Case "ghz"
-                        tmp *= 1000000000L
+                        tmp *= GHz
                     Case "mhz"
-                        tmp *= 1000000L
+                        tmp *= MHz
                     Case "khz"
-                        tmp *= 1000L
+                        tmp *= kHz
                 End Select
             End If
         Else
