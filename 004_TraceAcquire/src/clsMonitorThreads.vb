@@ -548,10 +548,10 @@ Public Class clsMonitorThreads
                             pr = ar(ff).Split(";"c)
                             MaskDefinition.Segments(ff) = New MaskSegment
                             If Single.TryParse(pr(0), Globalization.NumberStyles.Any, ci, iFreq) Then
-                                MaskDefinition.Segments(ff).Freq1 = CSng(iFreq / 1000000)
+                                MaskDefinition.Segments(ff).Freq1 = CSng(iFreq / MHz)
                             End If
                             If Single.TryParse(pr(1), Globalization.NumberStyles.Any, ci, iFreq) Then
-                                MaskDefinition.Segments(ff).Freq2 = CSng(iFreq / 1000000)
+                                MaskDefinition.Segments(ff).Freq2 = CSng(iFreq / MHz)
                             End If
                             If Single.TryParse(pr(2), Globalization.NumberStyles.Any, ci, iFreq) Then
                                 MaskDefinition.Segments(ff).Amplitude = CSng(iFreq / 100)
@@ -570,10 +570,10 @@ Public Class clsMonitorThreads
                         For i = 0 To iTemp - 1
                             MaskDefinition.Segments(i) = New MaskSegment
                             If Not IsDBNull(reader.Item(4 * i + 5)) Then
-                                MaskDefinition.Segments(i).Freq1 = CSng(reader.GetValue(4 * i + 5)) / 1000000
+                                MaskDefinition.Segments(i).Freq1 = CSng(reader.GetValue(4 * i + 5)) / MHz
                             End If
                             If Not IsDBNull(reader.Item(4 * i + 7)) Then
-                                MaskDefinition.Segments(i).Freq2 = CSng(reader.GetValue(4 * i + 7)) / 1000000
+                                MaskDefinition.Segments(i).Freq2 = CSng(reader.GetValue(4 * i + 7)) / MHz
                             End If
                             If Not IsDBNull(reader.Item(4 * i + 6)) Then
                                 MaskDefinition.Segments(i).Amplitude = CSng(reader.GetValue(4 * i + 6)) / 100
@@ -585,17 +585,17 @@ Public Class clsMonitorThreads
                         ' StartFreq and StopFreq come from segment 0's two frequency columns, not
                         ' from the last segment.
                         If Not IsDBNull(reader.Item(5)) Then
-                            MaskDefinition.StartFreq = CSng(reader.GetValue(5)) / 1000000
+                            MaskDefinition.StartFreq = CSng(reader.GetValue(5)) / MHz
                         End If
                         If Not IsDBNull(reader.Item(7)) Then
-                            MaskDefinition.StopFreq = CSng(reader.GetValue(7)) / 1000000
+                            MaskDefinition.StopFreq = CSng(reader.GetValue(7)) / MHz
                         End If
                     Else
                         If Not IsDBNull(reader.Item(5)) Then
-                            MaskDefinition.StartFreq = CSng(reader.GetValue(5)) / 1000000
+                            MaskDefinition.StartFreq = CSng(reader.GetValue(5)) / MHz
                         End If
                         If Not IsDBNull(reader.Item(7)) Then
-                            MaskDefinition.StopFreq = CSng(reader.GetValue(7)) / 1000000
+                            MaskDefinition.StopFreq = CSng(reader.GetValue(7)) / MHz
                         End If
                     End If
                 Else
@@ -661,8 +661,8 @@ Public Class clsMonitorThreads
             Dim i1, i2 As Long
             Dim Amp As Single
             Dim ff1 As Double = 0
-            Dim ff2 As Double = cInfo.StartFreq / 1000000
-            Dim ff3 As Double = cInfo.StopFreq / 1000000
+            Dim ff2 As Double = cInfo.StartFreq / MHz
+            Dim ff3 As Double = cInfo.StopFreq / MHz
             Dim ff4 As Double = FailInsert
             Dim ff5 As Double = FailInsert
             Dim InFail As Boolean = False
@@ -683,7 +683,7 @@ Public Class clsMonitorThreads
                             If ((i1 >= 0 And i1 < vTemp.Length) Or (i2 >= 0 And i2 < vTemp.Length)) And (i1 < i2) Then
                                 For ii = CInt(Math.Max(i1, 1)) To CInt(Math.Min(i2, (vTemp.Length - 2)))
                                     ' get amplitude and frequency
-                                    ff1 = CLng(1000000 * (ff2 + ii / (vTemp.Length - 1) * (ff3 - ff2)))
+                                    ff1 = CLng(MHz * (ff2 + ii / (vTemp.Length - 1) * (ff3 - ff2)))
                                     If Single.TryParse(vTemp(ii).Replace(".", SystemDot), Globalization.NumberStyles.Any, ci, Amp) Then
                                         ' An upper segment fails when the trace is above the
                                         ' limit, a lower segment (Lower = True) when it is below.
@@ -769,7 +769,7 @@ Public Class clsMonitorThreads
                                         InFail = True
                                         cInfo.Status = False
                                         If Math.Abs(AmpTrace - AmpPoint) > FailMax Then
-                                            FailMaxFreq = CLng(1000000 * FreqPoint)
+                                            FailMaxFreq = CLng(MHz * FreqPoint)
                                             FailMax = Math.Abs(AmpTrace - AmpPoint)
                                             FailMaskValue = AmpPoint
                                             FailTraceValue = AmpTrace
@@ -777,9 +777,9 @@ Public Class clsMonitorThreads
                                             FailChannel = Channel
                                         End If
                                         If ff4 = FailInsert Then
-                                            ff4 = 1000000 * FreqPoint
+                                            ff4 = MHz * FreqPoint
                                         End If
-                                        ff5 = 1000000 * FreqPoint
+                                        ff5 = MHz * FreqPoint
                                     ElseIf InFail Then
                                         If ff5 - ff4 > FailFreq2 - FailFreq1 Then
                                             FailFreq1 = CLng(ff4)

@@ -365,7 +365,7 @@ Module modMonitor
         Dim freqLong As Double = CDbl(Freq)
         Dim freqStr As String = Freq.ToString & " Hz"
 
-        If Math.Abs(freqLong) > 1000000000 Then
+        If Math.Abs(freqLong) > GHz Then
             freqStr = (freqLong / GHz).ToString("F9")
             freqStr = RemoveZeros(freqStr, 6)
             freqStr = freqStr + " GHz"
@@ -373,8 +373,8 @@ Module modMonitor
             freqStr = (freqLong / MHz).ToString("F6")
             freqStr = RemoveZeros(freqStr, 3)
             freqStr = freqStr + " MHz"
-        ElseIf Math.Abs(freqLong) > 1000.0 Then
-            freqStr = (freqLong / 1000.0).ToString("F3")
+        ElseIf Math.Abs(freqLong) > kHz Then
+            freqStr = (freqLong / kHz).ToString("F3")
             freqStr = RemoveZeros(freqStr, 2)
             freqStr = freqStr + " kHz"
         Else

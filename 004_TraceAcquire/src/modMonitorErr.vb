@@ -456,8 +456,8 @@ Partial Public Class frmVisionMonitor
                                 "0, " &
                                 "1, " &
                                 "@trace, " &
-                                (1000000 * Mask.StartFreq).ToString("F3", System.Globalization.CultureInfo.InvariantCulture) & ", " &
-                                (1000000 * Mask.StopFreq).ToString("F3", System.Globalization.CultureInfo.InvariantCulture) & ", " &
+                                (MHz * Mask.StartFreq).ToString("F3", System.Globalization.CultureInfo.InvariantCulture) & ", " &
+                                (MHz * Mask.StopFreq).ToString("F3", System.Globalization.CultureInfo.InvariantCulture) & ", " &
                                 "0" &
                                 ")"
 
