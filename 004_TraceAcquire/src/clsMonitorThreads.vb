@@ -548,13 +548,13 @@ Public Class clsMonitorThreads
                             pr = ar(ff).Split(";"c)
                             MaskDefinition.Segments(ff) = New MaskSegment
                             If Single.TryParse(pr(0), Globalization.NumberStyles.Any, ci, iFreq) Then
-                                MaskDefinition.Segments(ff).Freq1 = CSng(iFreq / MHz)
+                                MaskDefinition.Segments(ff).Freq1 = iFreq / MHz
                             End If
                             If Single.TryParse(pr(1), Globalization.NumberStyles.Any, ci, iFreq) Then
-                                MaskDefinition.Segments(ff).Freq2 = CSng(iFreq / MHz)
+                                MaskDefinition.Segments(ff).Freq2 = iFreq / MHz
                             End If
                             If Single.TryParse(pr(2), Globalization.NumberStyles.Any, ci, iFreq) Then
-                                MaskDefinition.Segments(ff).Amplitude = CSng(iFreq / 100)
+                                MaskDefinition.Segments(ff).Amplitude = iFreq / 100
                             End If
                             ' Boolean.TryParse leaves Lower False when the field is neither "True"
                             ' nor "False".

@@ -393,11 +393,11 @@ Partial Public Class frmVisionMonitor
                 ' This gives the next 3-hour boundary after the current hour starts. At 14:20, 14
                 ' \ 3 = 4, plus 1 is 5, times 3 gives 15:00. At 22:xx the result is 24 hours past
                 ' midnight, which is the next day's midnight.
-                GetNextArchivePoint = DateAdd(DateInterval.Hour, 3 * CInt((From.Hour \ 3) + 1), From.Date)
+                GetNextArchivePoint = DateAdd(DateInterval.Hour, 3 * ((From.Hour \ 3) + 1), From.Date)
             Case 1   ' Every 6 hours
-                GetNextArchivePoint = DateAdd(DateInterval.Hour, 6 * CInt((From.Hour \ 6) + 1), From.Date)
+                GetNextArchivePoint = DateAdd(DateInterval.Hour, 6 * ((From.Hour \ 6) + 1), From.Date)
             Case 2   ' Every 12 hours
-                GetNextArchivePoint = DateAdd(DateInterval.Hour, 12 * CInt((From.Hour \ 12) + 1), From.Date)
+                GetNextArchivePoint = DateAdd(DateInterval.Hour, 12 * ((From.Hour \ 12) + 1), From.Date)
             Case 3   ' Every 24 hours
                 GetNextArchivePoint = DateAdd(DateInterval.Day, 1, From.Date)
             Case 4   ' Every other day
