@@ -389,42 +389,42 @@ Partial Public Class frmVisionMonitor
         GetNextArchivePoint = From
 
         Select Case Index
-            Case 0   ' Every 3 hours
+            Case ArchivePeriod.ArchivePeriodEnum.Hours3 ' Every 3 hours
                 ' This gives the next 3-hour boundary after the current hour starts. At 14:20, 14
                 ' \ 3 = 4, plus 1 is 5, times 3 gives 15:00. At 22:xx the result is 24 hours past
                 ' midnight, which is the next day's midnight.
                 GetNextArchivePoint = DateAdd(DateInterval.Hour, 3 * ((From.Hour \ 3) + 1), From.Date)
-            Case 1   ' Every 6 hours
+            Case ArchivePeriod.ArchivePeriodEnum.Hours6 ' Every 6 hours
                 GetNextArchivePoint = DateAdd(DateInterval.Hour, 6 * ((From.Hour \ 6) + 1), From.Date)
-            Case 2   ' Every 12 hours
+            Case ArchivePeriod.ArchivePeriodEnum.Hours12 ' Every 12 hours
                 GetNextArchivePoint = DateAdd(DateInterval.Hour, 12 * ((From.Hour \ 12) + 1), From.Date)
-            Case 3   ' Every 24 hours
+            Case ArchivePeriod.ArchivePeriodEnum.Hours24 ' Every 24 hours
                 GetNextArchivePoint = DateAdd(DateInterval.Day, 1, From.Date)
-            Case 4   ' Every other day
+            Case ArchivePeriod.ArchivePeriodEnum.Days2 ' Every other day
                 ' Day and month periods count from the fixed Ref, so boundaries stay the same
                 ' whenever the program starts. If From is 3 days after Ref, 3 \ 2 = 1, plus 1 is
                 ' 2, times 2 gives Ref + 4 days.
                 GetNextArchivePoint = DateAdd(DateInterval.Day, 2 * ((DateDiff(DateInterval.Day, Ref, From) \ 2) +
                                                                      1), Ref.Date)
-            Case 5   ' Every 4 days
+            Case ArchivePeriod.ArchivePeriodEnum.Days4 ' Every 4 days
                 GetNextArchivePoint = DateAdd(DateInterval.Day, 4 * ((DateDiff(DateInterval.Day, Ref, From) \ 4) +
                                                                      1), Ref.Date)
-            Case 6   ' Every week
+            Case ArchivePeriod.ArchivePeriodEnum.Days7 ' Every week
                 GetNextArchivePoint = DateAdd(DateInterval.Day, 7 * ((DateDiff(DateInterval.Day, Ref, From) \ 7) +
                                                                      1), Ref.Date)
-            Case 7   ' Every 28 days
+            Case ArchivePeriod.ArchivePeriodEnum.Weeks4 ' Every 28 days
                 GetNextArchivePoint = DateAdd(DateInterval.Day, 28 * ((DateDiff(DateInterval.Day, Ref, From) \ 28) +
                                                                       1), Ref.Date)
-            Case 8   ' Every 56 days
+            Case ArchivePeriod.ArchivePeriodEnum.Weeks8 ' Every 56 days
                 GetNextArchivePoint = DateAdd(DateInterval.Day, 56 * ((DateDiff(DateInterval.Day, Ref, From) \ 56) +
                                                                       1), Ref.Date)
-            Case 9   ' Every 3 months
+            Case ArchivePeriod.ArchivePeriodEnum.Months3 ' Every 3 months
                 GetNextArchivePoint = DateAdd(DateInterval.Month, 3 * ((DateDiff(DateInterval.Month, Ref, From) \ 3) +
                                                                        1), Ref.Date)
-            Case 10  ' Every 6 months
+            Case ArchivePeriod.ArchivePeriodEnum.Months6 ' Every 6 months
                 GetNextArchivePoint = DateAdd(DateInterval.Month, 6 * ((DateDiff(DateInterval.Month, Ref, From) \ 6) +
                                                                        1), Ref.Date)
-            Case 11  ' Every year
+            Case ArchivePeriod.ArchivePeriodEnum.Years1 ' Every year
                 GetNextArchivePoint = DateSerial(From.Year + 1, 1, 1)
             Case Else
                 ' This is the next Sunday counted from Today, not From. On a Sunday, DayOfWeek is
