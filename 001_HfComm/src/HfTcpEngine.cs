@@ -320,8 +320,7 @@ namespace HfComm
             {
                 //Wait until the queue has a command and driver is finished processing
             }
-            var command = this._commandQueue.Dequeue();
-            this.SendCommand(command);
+            this.SendCommand(this._commandQueue.Dequeue());
         }
 
         #endregion
