@@ -31,7 +31,7 @@ Public Class frmConverter
     ''' </summary>
     Public AccessConnectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0}\{1}"
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnConvert.Click
+    Private Sub bttnConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnConvert.Click
 
         bttnConvert.Enabled = False ' Prevent multiple clicks.
 
