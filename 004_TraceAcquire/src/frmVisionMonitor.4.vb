@@ -231,7 +231,7 @@ Partial Public Class frmVisionMonitor
         End If
     End Sub
 
-    Private Sub blvNotify_Click(sender As Object, e As EventArgs) Handles emailAddressList.Click
+    Private Sub emailAddressList_Click(sender As Object, e As EventArgs) Handles emailAddressList.Click
         Dim hti = emailAddressList.HitTest
         ' Subitem 0 holds the address; only the notification columns after it toggle.
         If (hti.Locations And ComponentOwl.BetterListView.BetterListViewHitTestLocations.Item) = ComponentOwl.BetterListView.BetterListViewHitTestLocations.Item AndAlso hti.SubItem.Index > 0 Then
@@ -259,7 +259,7 @@ Partial Public Class frmVisionMonitor
         End If
     End Function
 
-    Private Sub blvNotify_KeyDown(sender As Object, e As KeyEventArgs) Handles emailAddressList.KeyDown
+    Private Sub emailAddressList_KeyDown(sender As Object, e As KeyEventArgs) Handles emailAddressList.KeyDown
         If e.KeyCode = Keys.Delete AndAlso emailAddressList.SelectedItems.Count = 1 AndAlso
                 MsgBox("Delete: " & emailAddressList.SelectedItems.Item(0).Text & vbCrLf & vbCrLf & "Are you sure?",
                     vbYesNo Or vbQuestion) = MsgBoxResult.Yes Then
@@ -267,7 +267,7 @@ Partial Public Class frmVisionMonitor
         End If
     End Sub
 
-    Private Sub blvNotify_SelectedIndexChanged(sender As Object, e As EventArgs) Handles emailAddressList.SelectedIndexChanged
+    Private Sub emailAddressList_SelectedIndexChanged(sender As Object, e As EventArgs) Handles emailAddressList.SelectedIndexChanged
         bttnDeleteContact.Enabled = emailAddressList.SelectedItems.Count > 0
 
     End Sub

@@ -382,7 +382,7 @@ Partial Public Class frmVisionMonitor
         TimerGetAllTraces_Tick(sender, e)
     End Sub
 
-    Private Sub bttnHelp_Click(sender As Object, e As EventArgs) Handles bttnProgramHelp.Click
+    Private Sub bttnProgramHelp_Click(sender As Object, e As EventArgs) Handles bttnProgramHelp.Click
         ShowHelp()
     End Sub
 
@@ -476,11 +476,11 @@ Partial Public Class frmVisionMonitor
         End If
     End Sub
 
-    Private Sub cmboSweepPeriod_LostFocus(sender As Object, e As EventArgs) Handles comboSweepPeriod.LostFocus
+    Private Sub comboSweepPeriod_LostFocus(sender As Object, e As EventArgs) Handles comboSweepPeriod.LostFocus
         SetTimeFrameInDB()
     End Sub
 
-    Private Sub cmboSweepPeriod_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comboSweepPeriod.SelectedIndexChanged
+    Private Sub comboSweepPeriod_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comboSweepPeriod.SelectedIndexChanged
         CalcSweepPeriod()
 
         If chkMonitoring.Checked And Not ProcessRunning AndAlso TimerGetAllTraces.Enabled Then

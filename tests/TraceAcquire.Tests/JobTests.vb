@@ -169,7 +169,7 @@ Public Class JobTests
         Using folder As New VisionFolder(), form As New frmVisionMonitor()
             form.comboSweepPeriod.SelectedIndex = 9
 
-            CallOn(form, "cmboSweepPeriod_LostFocus", form, EventArgs.Empty)
+            CallOn(form, "comboSweepPeriod_LostFocus", form, EventArgs.Empty)
 
             Assert.Equal(900, GetOn(form, "SweepPeriod"))
             Assert.Equal(9L, folder.Scalar("BaseStationMonitor.db", "SELECT TimeFrame FROM Settings"))
