@@ -1,8 +1,8 @@
 Imports Vision
 Imports Xunit
 
-' FM Radio: its Stream and its AM and FM tests. The monitor's audio stream needs a sound device, which the RSM client here lacks:
-' it reports the stream stopped at once.
+' The FM Radio's Stream and its AM and FM tests. The monitor's audio stream needs a sound device,
+' which the RSM client here lacks: it reports the stream stopped at once.
 Public Class RadioStreamTests
 
     ''' <summary>

@@ -416,7 +416,7 @@ Public Class TraceMonitorJobTests
         Ui.Run(Sub() Ui.Monitor.ClearListToolStripMenuItem.PerformClick())
     End Sub
 
-    ' Known Frequency from Side Bar > Signal ID: with the pointer resting on Known Frequency, one click opens
+    ' From Side Bar > Signal ID: with the pointer resting on Known Frequency, one click opens
     ' its list file. The press reaches the window that was under the pointer a moment before (under
     ' Mono the label's window was re-created again and again while the pointer rested on it).
     <Fact>
