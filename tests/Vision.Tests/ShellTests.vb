@@ -45,7 +45,7 @@ Public Class ShellTests
         shell.Dispose()
     End Sub
 
-    ' A database folder as the DB Creator makes it (frmCreateDB.6.vb), empty but for Settings.
+    ' A database folder as the DB Creator makes it (frmCreateDB.DatabaseCreation.vb), empty but for Settings.
     Private Shared Function MakeDatabase() As String
         Dim folder = Path.Combine(Path.GetTempPath(), "vshell-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)

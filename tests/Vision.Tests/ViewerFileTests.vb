@@ -27,7 +27,7 @@ Public Class ViewerFileTests
         Directory.Delete(Folder, True)
     End Sub
 
-    ''' <summary>A record line as the Port Scanner writes it (frmChnlPowerMonitor.5.vb).</summary>
+    ''' <summary>A record line as the Port Scanner writes it (frmChnlPowerMonitor.DisplayResults.vb).</summary>
     Friend Shared Function Record(d As String, desc As String, host As String, antenna As Integer, sweep As Integer, power As Single, startMHz As Double, stopMHz As Double, points As Single()) As String
         Dim cells As New List(Of String) From {desc, host, antenna.ToString(inv), New Date(2024, 5, 1, 10, 0, sweep).ToString("yyyy'-'MM'-'dd HH':'mm':'ss.ff", inv),
             power.ToString("F2", inv), "Pass", (38.9 + sweep * 0.001).ToString("F5", inv), (-77.03).ToString("F5", inv), "4.50",

@@ -83,7 +83,7 @@ Public Class ViewerLocatorTests
         Return urls.ToArray()
     End Function
 
-    ''' <summary>The tables of a BaseStationMonitor.db as the DB Creator makes them (frmCreateDB.6.vb), with one Settings row.</summary>
+    ''' <summary>The tables of a BaseStationMonitor.db as the DB Creator makes them (frmCreateDB.DatabaseCreation.vb), with one Settings row.</summary>
     Friend Shared Sub CreateTables(file As String, settings As String)
         Dim masks As String = String.Concat(Enumerable.Range(1, 21).Select(Function(i) String.Format(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i))) &
                               String.Concat(Enumerable.Range(1, 21).Select(Function(i) ", Lower_" & i & " REAL"))
@@ -97,7 +97,7 @@ Public Class ViewerLocatorTests
     End Sub
 
     ''' <summary>
-    ''' A monitor database with the DB Creator's tables (frmCreateDB.6.vb) holding these stations,
+    ''' A monitor database with the DB Creator's tables (frmCreateDB.DatabaseCreation.vb) holding these stations,
     ''' each with ports 1 and 2 over 100-110 MHz (sectors 0 and 180, carrier 105 MHz) and one stored
     ''' trace per port whose level at 105 MHz is the given one.
     ''' </summary>
@@ -120,7 +120,7 @@ Public Class ViewerLocatorTests
     End Sub
 
     ''' <summary>
-    ''' The locator as the shell opens it over the Trace Monitor (frmWrapper.5.vb): initialized, then
+    ''' The locator as the shell opens it over the Trace Monitor (frmWrapper.LocateSource.vb): initialized, then
     ''' given channel 1 of these monitors at 105 MHz, the first three loaded into its panels.
     ''' </summary>
     Private Function OpenLocator(monitor As frmVisionMonitor, ParamArray names As String()) As frmLocator
