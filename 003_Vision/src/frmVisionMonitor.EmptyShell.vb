@@ -1,4 +1,0 @@
-Partial Public Class frmVisionMonitor
-    Inherits System.Windows.Forms.Form
-
-End Class

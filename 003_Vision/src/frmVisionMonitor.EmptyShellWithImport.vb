@@ -1,6 +1,0 @@
-Imports ComponentOwl.BetterListView
-
-Partial Public Class frmVisionMonitor
-    Inherits System.Windows.Forms.Form
-
-End Class
