@@ -237,6 +237,9 @@ Public Class UserControl1
 
         my_menu.Items.Add("GHz", Nothing, AddressOf SetUnitsGHz)
 
+        ' Release the menu once it has closed and its click has been handled.
+        AddHandler my_menu.Closed, Sub(s As Object, a As ToolStripDropDownClosedEventArgs) BeginInvoke(New Action(AddressOf my_menu.Dispose))
+
         ' Display the menu.
         my_menu.Show(bttnFreqUnits.PointToScreen(New Point(0, 0)))
     End Sub
