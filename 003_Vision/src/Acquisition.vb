@@ -51,10 +51,10 @@ Module modMonitor
                 LogData = Date.Now.ToString("G") & " " & URL & "...." & LogCache & " (" & strFunc & ")"
             End If
 
-            ' The cache is cleared before the write. If AppendAllText fails, this batch is lost
-            ' instead of kept.
-            LogCache = ""
+            ' The cache is cleared only after the write succeeds. If AppendAllText fails, this
+            ' batch is kept.
             File.AppendAllText(VisionLogFile, LogData & vbCrLf)
+            LogCache = ""
         Catch ex As Exception
 
         End Try
@@ -312,7 +312,7 @@ Module modSimulator
         Dim TrackData As String = Tracks(0).X.ToString("F6", cinv) & "," & Tracks(0).Y.ToString("F6", cinv) & ",0"
         For I As Integer = 1 To Tracks.Count - 1
             Dim Heading As Double = I * Math.PI / 9
-            TrackData &= "," & Tracks(I).X.ToString("F6", cinv) & "," & Tracks(I).Y.ToString("F6", cinv) & ",0"
+            TrackData &= " " & Tracks(I).X.ToString("F6", cinv) & "," & Tracks(I).Y.ToString("F6", cinv) & ",0"
         Next
         strKML &= "  <Placemark>" & vbCrLf
         strKML &= "    <name>Vision Simulator source path</name>" & vbCrLf
