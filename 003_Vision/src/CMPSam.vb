@@ -49,8 +49,8 @@ Public Module CMPSam
 
     ''' <summary>
     ''' Registers the executable under the machine-wide Run key, named after the product. The data
-    ''' is the path plus " /Run" and, for a positive Delay, the delay as a whole number: Delay 30
-    ''' gives "&lt;path&gt; /Run 30", while 0 or less gives "&lt;path&gt; /Run". Writing under HKLM
+    ''' is the quoted path plus " /Run" and, for a positive Delay, the delay as a whole number: Delay 30
+    ''' gives the text "&lt;path&gt;" /Run 30, while 0 or less gives "&lt;path&gt;" /Run. Writing under HKLM
     ''' needs administrator rights; any exception, including a missing key, is reported as a
     ''' permission problem.
     ''' </summary>
@@ -60,7 +60,9 @@ Public Module CMPSam
             If Delay > 0 Then
                 strDelay &= " " & Delay.ToString("F0")
             End If
-            My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).SetValue(Application.ProductName, Application.ExecutablePath & strDelay)
+            Using key As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                key.SetValue(Application.ProductName, """" & Application.ExecutablePath & """" & strDelay)
+            End Using
         Catch ex As Exception
             MsgBox("You do not have permission to make this change." & ControlChars.NewLine & "You need to run as Administrator.", MsgBoxStyle.Critical)
         End Try
@@ -75,9 +77,11 @@ Public Module CMPSam
     Friend Function IsInStartup() As Boolean
         Dim ExecutablePath As String = ""
         Try
-            ExecutablePath = CStr(My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).GetValue(Application.ProductName, ""))
+            Using key As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                ExecutablePath = CStr(key.GetValue(Application.ProductName, ""))
+            End Using
             If ExecutablePath.IndexOf("/Run") > 0 Then
-                ExecutablePath = ExecutablePath.Substring(0, ExecutablePath.IndexOf("/Run")).Trim
+                ExecutablePath = ExecutablePath.Substring(0, ExecutablePath.IndexOf("/Run")).Trim.Trim(""""c)
             End If
             boolCanSetRun = True
         Catch ex As Exception
@@ -93,7 +97,9 @@ Public Module CMPSam
     Friend Sub RemoveAsStartup()
         If IsInStartup() Then
             Try
-                My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).DeleteValue(Application.ProductName)
+                Using key As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                    key.DeleteValue(Application.ProductName)
+                End Using
             Catch ex As Exception
                 MsgBox("You do not have permission to make this change." & ControlChars.NewLine & "You need to run as Administrator.", MsgBoxStyle.Critical)
             End Try
