@@ -37,8 +37,9 @@ Module CPM_Module
 
         Call frmMain.Form1_Load(New Object, New EventArgs)
 
-        If System.IO.File.Exists(Command()) Then
-            frmMain.LoadConfigFile(Command)
+        Dim cmdFile As String = Command().Trim().Trim(""""c)
+        If System.IO.File.Exists(cmdFile) Then
+            frmMain.LoadConfigFile(cmdFile)
 
             frmMain.ShowDialog()
         ElseIf Command() = "/API" Then
@@ -285,7 +286,7 @@ Module CPM_Module
                         Case "MaxFileSize"
                             Dim intValue As Integer = -1
                             If Integer.TryParse(strValue, intValue) Then
-                                frmMain.MaxFileSizeMB = intValue * 1000000
+                                frmMain.MaxFileSizeMB = CLng(intValue) * 1000000
                             End If
                             strReply = (frmMain.MaxFileSizeMB / 1000000).ToString
                         Case "DiskSpaceMin"
