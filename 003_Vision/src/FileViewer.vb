@@ -206,7 +206,7 @@ Partial Public Class frmFileViewer
                         ' UTC+5:30, and the offset is taken at processing time, not at measurement
                         ' time.
                         strNotes &= vbTab & DateAdd(DateInterval.Hour, TimeZone.CurrentTimeZone.GetUtcOffset(DateTime.Now).Hours, DateNow) _
-                            .ToString("yyyy-MM-dd hh:mm:ss") ' timestamp
+                            .ToString("yyyy-MM-dd HH:mm:ss") ' timestamp
 
                         ' The %...% placeholders are filled in per channel once the band is known.
                         ' Pass/Fail is always written as 1.
@@ -286,6 +286,7 @@ Partial Public Class frmFileViewer
                         Sam.FormatFrequency(Me.Freqs(idx).StartFreq) & " - " & Sam.FormatFrequency(Me.Freqs(idx).StopFreq) &
                         "): " & bandFiles(idx) & vbCr & vbLf
                 Next
+                MsgBox(strNotes, MsgBoxStyle.Information)
             Else
                 Console.WriteLine("Could not find any .RSM files in the specified folder.")
             End If
@@ -390,9 +391,9 @@ Partial Public Class frmFileViewer
                 Dim strPwd As String = InputBox("This feature is password protected." & vbCrLf & vbCrLf &
                                                 "Please enter the password to unlock Remote File Delete.",
                                                 "Enter Password")
-                ' Blank input or Cancel never unlocks. Under Option Compare Text this = comparison
-                ' ignores case.
-                If strPwd.Length > 0 AndAlso (strPwd = strDeleteRemotePassword OrElse strPwd = "MASTER_PASSWORD") Then boolLockRemoteDelete = False ' Password valid, able to unlock
+                ' Blank input or Cancel never unlocks. The comparison is ordinal and
+                ' case-sensitive.
+                If strPwd.Length > 0 AndAlso String.Equals(strPwd, strDeleteRemotePassword, StringComparison.Ordinal) Then boolLockRemoteDelete = False ' Password valid, able to unlock
             Else
                 ' With no password set, unlocking needs no prompt.
                 boolLockRemoteDelete = False
