@@ -53,7 +53,7 @@ Class IQ2RFDensity
         ' An early return here raises no PlotReady event.
         If IQSetCount < 100 Then Return             ' there is not enough data for a meaningful plot
         ' the FFT cannot use more pairs than there are in the capture
-        If PairCount > IQSetCount Then PairCount = IQSetCount
+        Dim PairCount As Integer = Min(Me.PairCount, IQSetCount)
 
         ' we can calculate a FFT for every PairCount IQ sample pairs
         Dim Scans As Integer = 0
@@ -103,7 +103,7 @@ Class IQ2RFDensity
             ' must convert complex voltage numbers into power dB
             ' but since the data is quite noisy, the instantaneous dB plot is too busy
             ' so we first smooth it and THEN take the log10
-            Dim TraceArray(ShavedPoints) As Single
+            Dim TraceArray(2 * (ShavedPoints \ 2) - 1) As Single
             ' we want to take the center section  of the data
             Dim StartPoint As Integer = PairCount - ShavedPoints \ 2 - 1
 
@@ -253,7 +253,7 @@ Class IQ2RFDensity
         CenterJust.Alignment = StringAlignment.Center
 
         ' draw in black graph area
-        TraceImgObj.FillRectangle(New SolidBrush(Color.Black), GraphLeft, GraphTop, GraphWidth, GraphHeight)
+        TraceImgObj.FillRectangle(Brushes.Black, GraphLeft, GraphTop, GraphWidth, GraphHeight)
 
         ' draw graph
         For Y As Integer = 0 To 10
