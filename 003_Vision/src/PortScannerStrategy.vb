@@ -64,7 +64,8 @@ Public Class PortScannerStrategy
         Dim ChannelDef = ChannelList(i)
         'set device display points and averaging count
         SendSCPI(":DISPlay:POINtcount " & ChannelDef.DisplayPoints.ToString("F0") & ";:SENSe:AVERage:COUNt " & ChannelDef.TraceCount.ToString("F0"), HostAddress)
-        UpdateChannel(GetTraceData(ChannelDef.ParamString), i, ChannelDef, GetGpsInfo())
+        Dim TraceData As String = GetTraceData(ChannelDef.ParamString)
+        If Not String.IsNullOrEmpty(TraceData) Then UpdateChannel(TraceData, i, ChannelDef, GetGpsInfo())
 
       Next
 
@@ -167,8 +168,7 @@ Public Class PortScannerStrategy
   End Sub
 
   Public Function SendSCPI(Cmd As String, URL As String, Optional TimeoutInMs As Integer = 5000) As String
-    ' Every failure, including timeout, returns an empty string. An empty trace still splits into
-    ' one point.
+    ' Every failure, including timeout, returns an empty string.
     If Not Cmd.EndsWith(vbCrLf) Then Cmd &= vbCrLf
 
     Dim result As String
