@@ -84,11 +84,11 @@ Partial Module Sam
 
     Friend Function FormatRBW_VBW(ByVal bw As Long) As String
         Dim strBW As String = bw.ToString & " Hz"
-        If bw > GHz Then
+        If bw >= GHz Then
             strBW = (bw / GHz).ToString("N0", ci) & " GHz"
-        ElseIf bw > MHz Then
+        ElseIf bw >= MHz Then
             strBW = (bw / MHz).ToString("N0", ci) & " MHz"
-        ElseIf bw > kHz Then
+        ElseIf bw >= kHz Then
             strBW = (bw / kHz).ToString("N0", ci) & " kHz"
         Else
             strBW = bw.ToString("N0", ci) & " Hz"
@@ -540,7 +540,7 @@ End Structure
             Return New Bitmap(1, 1)
         End If
         ' Lets first get the image size based on largest trace point count
-        cx = TraceData.Traces(0).Split(",").Length
+        cx = TraceData.Traces(0).Split(TraceDelimiter).Length
         For intRow = 1 To TraceData.TraceCount - 1
             X = TraceData.Traces(intRow).Split(TraceDelimiter).Length
             If X > cx Then cx = X
@@ -577,7 +577,7 @@ End Structure
         ' Process all rows and columns
         For intRow = 0 To TraceData.TraceCount - 1
             Dim Trace() As String = TraceData.Traces(intRow).Split(TraceDelimiter)
-            StepSize = (Trace.Length - 2) / (cx - 1)
+            StepSize = If(cx > 1, (Trace.Length - 2) / (cx - 1), 0.0)
             ' Process all columns for the trace
             For intCol = 0 To cx - 1
                 Dim xx As Integer = CInt(intCol * StepSize) ' xx = x index into array rounded to nearest integer
@@ -875,22 +875,23 @@ End Module
 
         Private Function SendToServer(ByVal Command As String, ByVal Parameter As Object) As String
             ' Note: Set bi-directional communication
-            Dim PipeClient As New System.IO.Pipes.NamedPipeClientStream(
+            Using PipeClient As New System.IO.Pipes.NamedPipeClientStream(
                     ".", strPipeName,
                     PipeDirection.InOut, PipeOptions.None)
 
-            ' Connect to server and send the two strings
-            PipeClient.Connect()
-            Dim PipeReader = New StreamReader(PipeClient)
-            Dim PipeWriter = New StreamWriter(PipeClient)
-            With PipeWriter
-                .AutoFlush = True
-                .WriteLine(Command)
-                .WriteLine(Parameter)
-            End With
+                ' Connect to server and send the two strings
+                PipeClient.Connect()
+                Dim PipeReader = New StreamReader(PipeClient)
+                Dim PipeWriter = New StreamWriter(PipeClient)
+                With PipeWriter
+                    .AutoFlush = True
+                    .WriteLine(Command)
+                    .WriteLine(Parameter)
+                End With
 
-            'Receive response
-            Return PipeReader.ReadLine
+                'Receive response
+                Return PipeReader.ReadLine
+            End Using
         End Function
 
         Private Function NamedPipeDoesExist(sPipeName As String) As Boolean
