@@ -15,7 +15,7 @@ Partial Module Sam
                                     ByVal MonitorName As String
                                   ) As PointF
     Dim Coords As PointF = New PointF(0, 0)
-    Dim srdr As SQLite.SQLiteDataReader
+    Dim srdr As SQLite.SQLiteDataReader = Nothing
     Dim sConn As SQLite.SQLiteConnection
     Dim sCmd As SQLite.SQLiteCommand
     sConn = New SQLite.SQLiteConnection
@@ -39,6 +39,11 @@ Partial Module Sam
       End If
     Catch ex As Exception
       Coords = New PointF(0, 0)
+    Finally
+      If srdr IsNot Nothing Then srdr.Close()
+      sCmd.Dispose()
+      sConn.Close()
+      sConn.Dispose()
     End Try
     Return Coords
   End Function
@@ -120,9 +125,10 @@ Partial Module Sam
         ' and Freq1 = 102, DataLow = 0.2 * 1000 = 200.
         DataLow = CLng((((Seg.Freq1) - SegLow) / (SegHigh - SegLow)) * (Trace.Length - 1))
         DataHigh = CLng((((Seg.Freq2) - SegLow) / (SegHigh - SegLow)) * (Trace.Length - 1))
-        ' A segment is tested if either end falls inside the trace.
+        ' A segment is tested if either end falls inside the trace or it spans the whole trace.
         If (DataLow >= 0 And DataLow < Trace.Length) Or
-           (DataHigh >= 0 And DataHigh < Trace.Length) Then
+           (DataHigh >= 0 And DataHigh < Trace.Length) Or
+           (DataLow < 0 And DataHigh >= Trace.Length) Then
           If DataLow < DataHigh Then
             ' The first and last trace points are never tested.
             For A As Long = Math.Max(DataLow, 1) To Math.Min(DataHigh, Trace.Length - 2)
