@@ -95,11 +95,12 @@ Partial Module Sam
         ' A narrow left margin gets a smaller font and whole-dB labels. The font is set back to 9
         ' pt after the grid.
         If GraphLeft < 40 Then
+            gf.Dispose()
             gf = New Font("Arial", 8)
             strdBmFormat = "F0"
         End If
         Dim brTextColor As New SolidBrush(Color.White)
-        g.FillRectangle(New SolidBrush(Color.Black),
+        g.FillRectangle(Brushes.Black,
                         GraphLeft, GraphTop, GraphWidth, GraphHeight)
         Dim pGridLine = New SolidBrush(Color.FromArgb(42, 42, 42))
         ' The same -1 conversion moves the grid down by one font height when a title is present.
@@ -128,6 +129,7 @@ Partial Module Sam
             g.DrawLine(pg, X0, Top, X0, Top + GraphHeight)
         Next
 
+        gf.Dispose()
         gf = New Font("Arial", 9)
         ' The span check avoids dividing by zero. The delta marker is placed at an offset from the
         ' main marker, not at an absolute frequency.
@@ -136,10 +138,12 @@ Partial Module Sam
             X0 = CInt(GraphLeft + GraphWidth * ((TraceMarker.X - StartFreq) / (StopFreq - StartFreq)))
             g.DrawLine(pm1, X0, Top, X0, Top + GraphHeight)
             If TraceDeltaMarker.X <> 0 AndAlso TraceDeltaMarker.Y <> 0 Then
+                pm1.Dispose()
                 pm1 = New Pen(Color.Tomato)
                 X0 = CInt(GraphLeft + GraphWidth * ((TraceMarker.X + TraceDeltaMarker.X - StartFreq) / (StopFreq - StartFreq)))
                 g.DrawLine(pm1, X0, Top, X0, Top + GraphHeight)
             End If
+            pm1.Dispose()
         End If
         If Title.Length > 0 Then g.DrawString(Title, gf, brTextColor, GraphLeft, GraphTop \ 2)
         ' The centre label is drawn only if more than 30 px remain after the start, stop and
@@ -413,6 +417,7 @@ Partial Module Sam
         pb.Dispose()
         p1.Dispose()
         pg.Dispose()
+        pGridLine.Dispose()
         draw_format.Dispose()
         draw_centerformat.Dispose()
 
