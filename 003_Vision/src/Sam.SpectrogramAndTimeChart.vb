@@ -136,9 +136,9 @@ Partial Module Sam
                 GrayPen.Dispose()
             End If
 
-            g.Dispose()
             MyPen.Dispose()
         End If
+        g.Dispose()
     End Sub
 
     Public Function CreateChannelSpectrogram(ByVal TraceData As ChannelData) As Bitmap
@@ -424,7 +424,7 @@ Partial Module Sam
         Dim MyBitmap As New Bitmap((BlocksPerRow * BlockSize) + 80, (Rows * BlockSize) + 46)
         Dim e As Graphics = Graphics.FromImage(MyBitmap)
         e.Clear(Color.White)
-        e.FillRectangle(New SolidBrush(Color.Black), 1, 1, (BlocksPerRow * BlockSize) + 1, (Rows * BlockSize) + 10)
+        e.FillRectangle(BlankBrush, 1, 1, (BlocksPerRow * BlockSize) + 1, (Rows * BlockSize) + 10)
         Dim x As Integer = 0
 
         Dim r As Integer = 240
@@ -448,11 +448,11 @@ Partial Module Sam
             Loop
         End If
 
-        If Not IsNothing(FirstChartDate) Then
+        If FirstChartDate > Date.MinValue Then
             e.DrawString(FirstChartDate.ToString, smallFont, BlankBrush, 12, (Rows * BlockSize) + 30)
         End If
 
-        If Not IsNothing(LastChartDate) Then
+        If LastChartDate > Date.MinValue Then
             ' x still holds the left edge of DateTime2, so the last date lines up under it.
             e.DrawString(LastChartDate.ToString, smallFont, BlankBrush, x, (Rows * BlockSize) + 30)
         End If
