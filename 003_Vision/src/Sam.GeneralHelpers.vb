@@ -86,7 +86,7 @@ Partial Module Sam
 
                 If GetTraceAtTime = -1 Then
                     ' Search the remaining array
-                    For i = TraceTimes.Count - 1 To Math.Max(MaxTraceIndex, 0) Step -1
+                    For i = Math.Max(MaxTraceIndex, 0) To TraceTimes.Count - 1
                         Secs2 = DateDiff(DateInterval.Second, TimeOfSweep, DateTime.Parse(TraceTimes(i)))
                         If Secs2 >= 0 And Secs2 < IntervalSeconds Then
                             GetTraceAtTime = i
@@ -252,6 +252,7 @@ Partial Module Sam
 
         hmFont.Dispose()
         hmSF.Dispose()
+        g.Dispose()
         Return hmLegend
 
     End Function
@@ -276,9 +277,10 @@ Partial Module Sam
         Parts = DGM.Split(CChar("|"))
 
         ' 2. Parse the various parts
-        Results = rVal(Parts(0))
+        Results = Math.Abs(rVal(Parts(0)))
         If Parts.Length > 1 Then Results += rVal(Parts(1)) / 60
         If Parts.Length > 2 Then Results += rVal(Parts(2)) / 3600
+        If Parts(0).StartsWith("-") Then Results *= -1
         ' The direction letter is read only from the fourth part, so it counts only when seconds
         ' are present.
         If Parts.Length > 3 AndAlso Parts(3).ToUpper = "W" Then Results *= -1
@@ -414,7 +416,7 @@ Partial Module Sam
             s = t.Substring(i, 1)
             If IsNumeric(s) OrElse s = "-" Then
                 strTemp += s
-            ElseIf s = SystemDot Then
+            ElseIf s = SystemDot OrElse s = "." Then
                 Exit For
             End If
         Next
