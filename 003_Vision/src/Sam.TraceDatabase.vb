@@ -174,7 +174,7 @@ Partial Module Sam
                     ' Rows come oldest first, so skipping rows here drops the oldest traces and
                     ' leaves the newest for the buffer.
                     If RowCount > MaxRows Then
-                        While dbReader.Read() And (RowCount > MaxRows)
+                        While (RowCount > MaxRows) AndAlso dbReader.Read()
                             RowCount -= 1
                         End While
                     End If
@@ -212,7 +212,7 @@ FetchRows:
                             TracesData.RefLevel(TracesData.TraceCount) = dbReader.GetValue(4)
                             TracesData.RBW(TracesData.TraceCount) = dbReader.GetValue(5)
 
-                            If Not dbReader.IsDBNull(5) Then TracesData.Status(TracesData.TraceCount) = dbReader.GetValue(6)
+                            If Not dbReader.IsDBNull(6) Then TracesData.Status(TracesData.TraceCount) = dbReader.GetValue(6)
 
                             ' The count only advances after a row is fully read, so a row that
                             ' throws leaves its slot to be overwritten by the next row.
@@ -252,6 +252,9 @@ FetchRows:
                 Else
                     MsgBox("Error opening database file. The file cannot be found." & vbNewLine & "   " & TracesData.TraceTable, vbCritical + vbOKOnly, "Missing File - Vision Monitor")
                 End If
+            Else
+                dbReader.Close()
+                cnTraces.Close()
             End If
 
             ' The span check uses the list selection, not the data just loaded.
@@ -477,8 +480,9 @@ FetchRows:
                         ' the exception is caught and -999 is returned.
                         Dim SampleIndex As Integer = CInt(Pos * (StringArray.Length - 1))
 
-                        Single.TryParse(StringArray(SampleIndex).Replace(".", SystemDot), NumberStyles.Any, ci, Level)
-                        MaxChannelLevel = Level
+                        If Single.TryParse(StringArray(SampleIndex).Replace(".", SystemDot), NumberStyles.Any, ci, Level) Then
+                            MaxChannelLevel = Level
+                        End If
                     End If
 
                 Catch ex As Exception
