@@ -23,7 +23,8 @@ Partial Module Sam
       ' {0} receives the folder and {1} the file name. The per-file loops fill the pattern the
       ' same way.
       DBcn.ConnectionString = String.Format(Sam.ConnectionString, My.Settings.ActiveDBPath, DBName)
-      If OpenDB(DBcn) = True Then
+      ' OpenDB's probe reads Version, which version 1 lacks, so only the open is checked here.
+      If OpenTraceDB(DBcn) = True Then
         DBCommand.Connection = DBcn
         'check version
         DBCommand.CommandText = "SELECT Version FROM Settings"
@@ -37,9 +38,9 @@ Partial Module Sam
             DBreader.Close()
           End If
           MsgBox("A problem occurred reading the database (" & My.Settings.ActiveDBPath & ")" & vbNewLine & vbNewLine & "Expected information is missing. Unexpected results may occur.", vbCritical)
-          ' If the version cannot be read, every migration is skipped rather than run from a
-          ' guessed version.
-          Polled = True
+          ' If the version cannot be read, the database is taken as version 1 and every step
+          ' runs, since version 1 has no Version column.
+          Version = 1
         End Try
       Else
         Polled = True
@@ -114,11 +115,11 @@ Partial Module Sam
           Catch ex As Exception
           End Try
           Try
-            Dim Str As String = "Lower_1 BYTE, Lower_2 BYTE, Lower_3 BYTE, Lower_4 BYTE, Lower_5 BYTE, Lower_6 BYTE, Lower_7 BYTE"
-            Str &= ", Lower_8 BYTE, Lower_9 BYTE, Lower_10 BYTE, Lower_11 BYTE, Lower_12 BYTE, Lower_13 BYTE, Lower_14 BYTE"
-            Str &= ", Lower_15 BYTE, Lower_16 BYTE, Lower_17 BYTE, Lower_18 BYTE, Lower_19 BYTE, Lower_20 BYTE, Lower_21 BYTE"
-            DBCommand.CommandText = "ALTER TABLE LimitLInes ADD " & Str
-            DBCommand.ExecuteNonQuery()
+            Dim Str As String
+            For i As Integer = 1 To 21
+              DBCommand.CommandText = "ALTER TABLE LimitLInes ADD COLUMN Lower_" & i.ToString & " BYTE"
+              DBCommand.ExecuteNonQuery()
+            Next
             Str = "Lower_1=0, Lower_2=0, Lower_3=0, Lower_4=0, Lower_5=0, Lower_6=0, Lower_7=0, Lower_8=0, Lower_9=0, Lower_10=0, Lower_11=0"
             Str &= ", Lower_12=0, Lower_13=0, Lower_14=0, Lower_15=0, Lower_16=0, Lower_17=0, Lower_18=0, Lower_19=0, Lower_20=0, Lower_21=0"
             DBCommand.CommandText = "UPDATE LimitLines SET " & Str & " WHERE MaskType=0"
@@ -203,19 +204,28 @@ Partial Module Sam
           Dim DBCommand2 As SQLite.SQLiteCommand = New SQLite.SQLiteCommand
           Try
             ' Every *.db in the folder except the monitor database gets the new Traces columns.
-            ' One Try covers the whole loop, so the first file that throws ends it for all files
-            ' after it.
+            ' Each file and each column has its own Try, so a file that throws does not stop the
+            ' files after it.
             Dim Str() As String = IO.Directory.GetFiles(My.Settings.ActiveDBPath, "*.db")
             Dim n As Integer = 0
             Do While n <= Str.Length - 1
               If Str(n).EndsWith(DBName) = False Then
-                DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(Str(n)), IO.Path.GetFileName(Str(n)))
-                DBcn2.Open()
-                DBCommand2.Connection = DBcn2
-                DBCommand2.CommandText = "ALTER TABLE Traces ADD COLUMN FailFrequency DOUBLE"
-                DBCommand2.ExecuteNonQuery()
-                DBCommand2.CommandText = "ALTER TABLE Traces ADD COLUMN FailOverPower SINGLE"
-                DBCommand2.ExecuteNonQuery()
+                Try
+                  DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(Str(n)), IO.Path.GetFileName(Str(n)))
+                  DBcn2.Open()
+                  DBCommand2.Connection = DBcn2
+                  Try
+                    DBCommand2.CommandText = "ALTER TABLE Traces ADD COLUMN FailFrequency DOUBLE"
+                    DBCommand2.ExecuteNonQuery()
+                  Catch ex As Exception
+                  End Try
+                  Try
+                    DBCommand2.CommandText = "ALTER TABLE Traces ADD COLUMN FailOverPower SINGLE"
+                    DBCommand2.ExecuteNonQuery()
+                  Catch ex As Exception
+                  End Try
+                Catch ex As Exception
+                End Try
                 DBcn2.Close()
               End If
               n += 1
@@ -264,11 +274,14 @@ Partial Module Sam
             Dim n As Integer = 0
             Do While n <= Str.Length - 1
               If Str(n).EndsWith(DBName) = False Then
-                DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(Str(n)), IO.Path.GetFileName(Str(n)))
-                DBcn2.Open()
-                DBCommand2.Connection = DBcn2
-                DBCommand2.CommandText = "ALTER TABLE Traces ADD COLUMN AttenuationLevel REAL"
-                DBCommand2.ExecuteNonQuery()
+                Try
+                  DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(Str(n)), IO.Path.GetFileName(Str(n)))
+                  DBcn2.Open()
+                  DBCommand2.Connection = DBcn2
+                  DBCommand2.CommandText = "ALTER TABLE Traces ADD COLUMN AttenuationLevel REAL"
+                  DBCommand2.ExecuteNonQuery()
+                Catch ex As Exception
+                End Try
                 DBcn2.Close()
               End If
               n += 1
@@ -387,6 +400,7 @@ Partial Module Sam
 			netStream.Close()
 			clientSocket.Close()
 		End If
+		clientSocket.Close()
 		clientSocket = Nothing
 		If IsNothing(netStream) = False Then netStream.Dispose()
 	End Sub
@@ -598,26 +612,29 @@ Partial Module Sam
             Value = V(PeakLeft)
           Next
           If IsCenterFreq Then
-            'checks to see of PeakLeft or PeakRight is closer
+            ' Moves to the peak: a walk down a flank stops at once, so the farther end is the one
+            ' that climbed.
             If Math.Abs(FreqIndex - PeakRight) > Math.Abs(FreqIndex - PeakLeft) Then
               FreqIndex = PeakRight
             Else
               FreqIndex = PeakLeft
             End If
+            MaxLeft = FreqIndex
+            MaxRight = FreqIndex
             IsCenterFreq = False
           Else
             If PeakRight > MaxRight Then MaxRight = PeakRight
-            If PeakLeft > MaxLeft Then MaxLeft = PeakLeft
+            If PeakLeft < MaxLeft Then MaxLeft = PeakLeft
           End If
         End If
       Next
     End If
-    ' Only the last scanned trace's peaks reach the result. With 501 points, a 2 MHz span from 100
-    ' MHz, PeakLeft 240 and PeakRight 260: CenterFreq = 500 × 2E6 / 1002 + 100E6 ≈ 100,998,004 Hz,
+    ' The widest extents over the scanned traces reach the result. With 501 points, a 2 MHz span from 100
+    ' MHz, MaxLeft 240 and MaxRight 260: CenterFreq = 500 × 2E6 / 1002 + 100E6 ≈ 100,998,004 Hz,
     ' and deviation = 20 × 2E6 / 1002 ≈ 39,920 Hz.
-    CenterFreq = ((PeakRight + PeakLeft) * (StopFreq - StartFreq)) / (2 * FreqCount) + StartFreq
+    CenterFreq = ((MaxRight + MaxLeft) * (StopFreq - StartFreq)) / (2 * FreqCount) + StartFreq
 
-    Deviation = (PeakRight - PeakLeft) * (StopFreq - StartFreq) / (2 * FreqCount)
+    Deviation = (MaxRight - MaxLeft) * (StopFreq - StartFreq) / (2 * FreqCount)
     Return Deviation
   End Function
 #End Region
