@@ -414,6 +414,9 @@ Partial Friend Module Sam
                     GetBSWebPort = reader.GetValue(0)
                 Catch ex As Exception
                     GetBSWebPort = 80
+                Finally
+                    If reader IsNot Nothing Then reader.Close()
+                    SQLiteConnection.Close()
                 End Try
             End If
 
@@ -468,6 +471,9 @@ Partial Friend Module Sam
                 Catch ex As Exception
                     boolDontPing = False
                     GetPingValue = True
+                Finally
+                    If reader IsNot Nothing Then reader.Close()
+                    SQLiteConnection.Close()
                 End Try
             End If
 
@@ -621,6 +627,9 @@ Partial Friend Module Sam
                     GetStartFreq = CDbl(reader.GetValue(0))
                 Catch ex As Exception
                     GetStartFreq = 0
+                Finally
+                    If reader IsNot Nothing Then reader.Close()
+                    SQLiteConnection.Close()
                 End Try
             End If
 
@@ -650,6 +659,9 @@ Partial Friend Module Sam
                     GetStopFreq = CDbl(reader.GetValue(0))
                 Catch ex As Exception
                     GetStopFreq = 0
+                Finally
+                    If reader IsNot Nothing Then reader.Close()
+                    SQLiteConnection.Close()
                 End Try
             End If
 
