@@ -30,7 +30,7 @@ Class ValueItemComparerDBBrowser
         ' such rows stay first in either order.
         If col < CType(x, ListViewItem).SubItems.Count Then
             If col >= CType(y, ListViewItem).SubItems.Count Then
-                Return -1
+                Return 1
             End If
 
             ' Upper-casing here makes the "HZ" and "B" suffix checks and the text fallback
