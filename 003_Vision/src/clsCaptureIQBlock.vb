@@ -121,7 +121,7 @@ Public Class clsCaptureIQBlock
 
         ' use the total count for the size of the byte array
         ' GPS, 0x0a, ChannelData, timestamp, timeStamp
-        Dim ReceiveLength As Integer = 2 * CInt(3 * (Bits / 4) * CSR * CapTime / 1000)
+        Dim ReceiveLength As Integer = CInt(Min(2 * Round(3 * (Bits / 4) * CSR * CapTime / 1000), 67108864))
         ' 67108864 is 64 * 1024 * 1024.
         If ReceiveLength > 67108864 Then
             ReceiveLength = 67108864        ' don't let the capture size exceed 64 MBytes
@@ -350,10 +350,10 @@ Public Class clsCaptureIQBlock
 
                     ' turn this I data block (8 bits) into a signed twos-compliment integer
                     I(IQSets) = CaptureBytes(SubIndex)
-                    If I(IQSets) > 128 Then I(IQSets) -= 256
+                    If I(IQSets) >= 128 Then I(IQSets) -= 256
 
                     Q(IQSets) = CaptureBytes(SubIndex + 4)
-                    If Q(IQSets) > 128 Then Q(IQSets) -= 256
+                    If Q(IQSets) >= 128 Then Q(IQSets) -= 256
 
                     If I(IQSets) > MaxI Then MaxI = I(IQSets)
                     If Q(IQSets) > MaxQ Then MaxQ = Q(IQSets)
@@ -386,32 +386,32 @@ Public Class clsCaptureIQBlock
                 ' Shift the bits to the right so the lsb is in position, then mask the bits
                 I(IQSets) = (X >> 22) And &H3FF
                 ' data is signed. if the value is above the positive range then flip the sign
-                If I(IQSets) > 512 Then I(IQSets) -= 1024
+                If I(IQSets) >= 512 Then I(IQSets) -= 1024
 
                 ' if this sample is greater than the previous max then replace it
                 If I(IQSets) > MaxI Then MaxI = I(IQSets)
 
                 ' now treat the next 10 bit word, still for I phase
                 I(IQSets + 1) = (X >> 12) And &H3FF
-                If I(IQSets + 1) > 512 Then I(IQSets + 1) -= 1024
+                If I(IQSets + 1) >= 512 Then I(IQSets + 1) -= 1024
                 If I(IQSets + 1) > MaxI Then MaxI = I(IQSets + 1)
 
                 ' and the third 10 bit word for I phase
                 I(IQSets + 2) = (X >> 2) And &H3FF
-                If I(IQSets + 2) > 512 Then I(IQSets + 2) -= 1024
+                If I(IQSets + 2) >= 512 Then I(IQSets + 2) -= 1024
                 If I(IQSets + 2) > MaxI Then MaxI = I(IQSets + 2)
 
                 ' now do the same thing for Q
                 Q(IQSets) = (Y >> 22) And &H3FF
-                If Q(IQSets) > 512 Then Q(IQSets) -= 1024
+                If Q(IQSets) >= 512 Then Q(IQSets) -= 1024
                 If Q(IQSets) > MaxQ Then MaxQ = Q(IQSets)
 
                 Q(IQSets + 1) = (Y >> 12) And &H3FF
-                If Q(IQSets + 1) > 512 Then Q(IQSets + 1) -= 1024
+                If Q(IQSets + 1) >= 512 Then Q(IQSets + 1) -= 1024
                 If Q(IQSets + 1) > MaxQ Then MaxQ = Q(IQSets + 1)
 
                 Q(IQSets + 2) = (Y >> 2) And &H3FF
-                If Q(IQSets + 2) > 512 Then Q(IQSets + 2) -= 1024
+                If Q(IQSets + 2) >= 512 Then Q(IQSets + 2) -= 1024
                 If Q(IQSets + 2) > MaxQ Then MaxQ = Q(IQSets + 2)
 
                 ' since we wrote three IQ samples, increment the IQSets by 3
