@@ -16,7 +16,7 @@ Public Class clsCellValues
     Public Sub ConvertNulls()
         If beamIndex Is Nothing Then beamIndex = Sam.intMissingValue
         If beamPresent Is Nothing Then beamPresent = Sam.intMissingValue
-        If beamTimeOffset Is Nothing Then beamTimeOffset = Sam.intMissingValue
+        If beamTimeOffset Is Nothing Then beamTimeOffset = Sam.decMissingValue
         ' beamIndex and beamPresent take the integer marker, while rssi and the ss readings take
         ' the decimal marker.
         If rssi Is Nothing Then rssi = Sam.decMissingValue
