@@ -362,7 +362,7 @@ Friend Class clsSimulator
             ' [:SENSe] is an optional root in SCPI, so ":FREQuency:STARt?" is ":SENSe:FREQuency:STARt?".
             If {"freq", "band", "pow", "aver", "det"}.Any(Function(k) t(0).StartsWith(k)) Then t = {"sense"}.Concat(t).ToArray()
 
-            If t(0).StartsWith("!id") And strArg.Length > 1 Then
+            If t(0).StartsWith("!id") And strArg.Length > 0 Then
                 strResp = PortNumber.ToString  'This command now includes the TCP address "!ID 1".
             ElseIf t(0) = "reset_scpi_connection" Then
                 strResp = "Ok"
@@ -991,7 +991,7 @@ Friend Class clsSimulator
         If (SampleIndex >= 0) AndAlso (SampleIndex < Tr.Length) Then
             P = -200
             If (SampleIndex >= 0) AndAlso (SampleIndex < Tr.Length) Then
-                If Single.TryParse(Tr(SampleIndex), NumberStyles.Any, ci, P) Then
+                If Single.TryParse(Tr(SampleIndex), NumberStyles.Any, cinv, P) Then
                     Return P
                 Else
                     Return -200
@@ -1029,16 +1029,14 @@ Friend Class clsSimulator
                 For j As Integer = 1 To UBound(LibraryTraces, 2)
                     strTrace &= "," & LibraryTraces(n, j).ToString("N1", cinv)
                 Next
-                n += 1
-                If n > UBound(LibraryTraces, 1) Then n = 0
+                n = (n + 1) Mod (UBound(LibraryTraces, 1) + 1)
             ElseIf TraceMode = 1 OrElse TraceMode = 3 Then 'Max hold trace
                 Dim T(UBound(LibraryTraces, 2)) As Single
                 For i As Integer = 0 To AveargeCount - 1
                     For j As Integer = 0 To UBound(LibraryTraces, 2)
                         If (i = 0) OrElse (LibraryTraces(n, j) > T(j)) Then T(j) = LibraryTraces(n, j)
                     Next
-                    n += 1
-                    If n > UBound(LibraryTraces, 1) Then n = 0
+                    n = (n + 1) Mod (UBound(LibraryTraces, 1) + 1)
                 Next
                 strTrace = T(0).ToString("N1", cinv)
                 ' Hold and average modes always emit exactly the first 501 points (0 to 500).
@@ -1052,8 +1050,7 @@ Friend Class clsSimulator
                     For j As Integer = 0 To UBound(LibraryTraces, 2)
                         If (i = 0) OrElse (LibraryTraces(n, j) < T(j)) Then T(j) = LibraryTraces(n, j)
                     Next
-                    n += 1
-                    If n > UBound(LibraryTraces, 1) Then n = 0
+                    n = (n + 1) Mod (UBound(LibraryTraces, 1) + 1)
                 Next
                 strTrace = T(0).ToString("N1", cinv)
                 For j As Integer = 1 To 500
@@ -1065,8 +1062,7 @@ Friend Class clsSimulator
                     For j As Integer = 0 To UBound(LibraryTraces, 2)
                         T(j) += LibraryTraces(n, j)
                     Next
-                    n += 1
-                    If n > UBound(LibraryTraces, 1) Then n = 0
+                    n = (n + 1) Mod (UBound(LibraryTraces, 1) + 1)
                 Next
                 strTrace = (T(0) / AveargeCount).ToString("N1", cinv)
                 For j As Integer = 1 To 500
@@ -1296,7 +1292,7 @@ Friend Class clsSimulator
             Dim data(O.Length - 1) As Single
             Dim d0 As Single = 200
             For i As Integer = 0 To O.Length - 1
-                If Single.TryParse(O(i).Replace(".", SystemDot), style, cinv, data(i)) Then
+                If Single.TryParse(O(i), style, cinv, data(i)) Then
                     If data(i) < d0 Then d0 = data(i)
                 End If
             Next
