@@ -56,6 +56,8 @@ Public Class frmCPMMaskEdit
             End If
         Next
 
+        If iCol > lvi.Item.SubItems.Count - 1 Then Exit Sub
+
         iRow = lvi.Item.Index
 
         SetInputFocus(iRow, iCol)
