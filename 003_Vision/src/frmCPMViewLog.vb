@@ -79,6 +79,12 @@ Public Class frmCPMViewLog
 
             Dim File() As String = System.IO.File.ReadAllLines(Filename)
 
+            If File.Length = 0 Then
+                lvLogFile.ResumeLayout()
+                Return True
+
+            End If
+
             Buckets = File(0).Split(CChar(vbTab))
 
             For Each Bucket In Buckets
