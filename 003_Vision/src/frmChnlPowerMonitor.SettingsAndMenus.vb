@@ -91,8 +91,8 @@ Partial Public Class frmChnlPowerMonitor
 			boolSaveGPS = SettingsForm.chkSaveGPS.Checked
 			Me.BoolSaveTraces = SettingsForm.chkSaveTraces.Checked
 
-			SetAutoRunShortcut(SettingsForm.chkAutorun.Checked)
 			AutoRunWaitPeriod = CType(SettingsForm.updnDelay.Value, Integer)
+			SetAutoRunShortcut(SettingsForm.chkAutorun.Checked)
 
 			boolReloadCPC = SettingsForm.chkReloadLastCPC.Checked
 			' A path is taken only if the directory exists, and it gets a trailing backslash.
@@ -334,11 +334,13 @@ Partial Public Class frmChnlPowerMonitor
 
 					' If no picture box matched, nothing is drawn expanded for this row.
 					If (itm.Index = CInt(picVWExp.Tag)) Then
-						If Me.boolDrawPvT Then
-							DrawPvT(picVWExp.CreateGraphics, itm.Index, ch.RefLevel, ch.dBPerDiv, strName, "", "", ImageDestination.Expanded)
-						Else
-							DrawTrace(picVWExp.CreateGraphics, ch.strTrace, ch.StartFreq, ch.StopFreq, ch.RefLevel, ch.ChnlPower, ch.OBW, itm.Index, strName, "", "", tag.Failed, ch.dBPerDiv, -1, -1, True, False, ch.MinHoldTraceData, ch.MaxHoldTraceData)
-						End If
+						Using gExp = picVWExp.CreateGraphics
+							If Me.boolDrawPvT Then
+								DrawPvT(gExp, itm.Index, ch.RefLevel, ch.dBPerDiv, strName, "", "", ImageDestination.Expanded)
+							Else
+								DrawTrace(gExp, ch.strTrace, ch.StartFreq, ch.StopFreq, ch.RefLevel, ch.ChnlPower, ch.OBW, itm.Index, strName, "", "", tag.Failed, ch.dBPerDiv, -1, -1, True, False, ch.MinHoldTraceData, ch.MaxHoldTraceData)
+							End If
+						End Using
 
 						Me.ExplodedHeight = Me.GraphHeight
 						Me.ExplodedWidth = Me.GraphWidth
@@ -435,7 +437,9 @@ Partial Public Class frmChnlPowerMonitor
 
 			Me.lblGraphCoordinates.Text = ""
 
-			RedrawGraphs(Me.CreateGraphics)
+			Using g = Me.CreateGraphics
+				RedrawGraphs(g)
+			End Using
 		End If
 	End Sub
 
@@ -448,7 +452,9 @@ Partial Public Class frmChnlPowerMonitor
 
 			Me.lblGraphCoordinates.Text = ""
 
-			RedrawGraphs(Me.CreateGraphics)
+			Using g = Me.CreateGraphics
+				RedrawGraphs(g)
+			End Using
 		End If
 	End Sub
 
