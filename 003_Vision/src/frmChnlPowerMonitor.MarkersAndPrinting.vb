@@ -198,9 +198,9 @@ Partial Public Class frmChnlPowerMonitor
 					End If
 				End If
 			Next
-			' Maps the peak's point index onto the span, dividing by the point count. Example: 101
-			' points, peak at index 50, 100 to 200 MHz gives 149.50495 MHz.
-			Dim MarkerFreq As Double = channel.StartFreq + PowerIndex / strPowers.Length * (channel.StopFreq - channel.StartFreq)
+			' Maps the peak's point index onto the span, dividing by the point count minus one. Example: 101
+			' points, peak at index 50, 100 to 200 MHz gives 150.00000 MHz.
+			Dim MarkerFreq As Double = channel.StartFreq + PowerIndex / (strPowers.Length - 1) * (channel.StopFreq - channel.StartFreq)
 			MarkerFreq /= 1000000
 			blvChannelList.Items(Index).SubItems(MarkerDisplayIndex).Text = MarkerFreq.ToString("F5")
 			RedrawSingleGraph(Index, -1, -1)
@@ -278,6 +278,7 @@ Partial Public Class frmChnlPowerMonitor
 						TotalWidth += blvChannelList.Columns(I).Bounds.BoundsOuter.Width
 					End If
 				Next
+				HeaderFont.Dispose()
 				If TotalWidth > prnDoc.PrinterSettings.DefaultPageSettings.PrintableArea.Height Then
 					If MsgBox("The table is too wide for a single sheet of paper." & vbCrLf _
 					 & "It will print better if you reduce the number of visible columns." & vbCrLf _
@@ -351,6 +352,7 @@ Partial Public Class frmChnlPowerMonitor
 								End If
 								Dim TextBrush As New SolidBrush(Color.Black)
 								Gr.DrawString(String.Format("{0:F1} dBm", PowerTag.LastValue), blvChannelList.Font, TextBrush, X, Y)
+								TextBrush.Dispose()
 							End If
 							X += LVItem.SubItems.Item(I).Bounds.BoundsOuter.Width
 						Else
@@ -363,6 +365,7 @@ Partial Public Class frmChnlPowerMonitor
 			Next
 			PrintIndex = J
 			e.HasMorePages = (PrintIndex < blvChannelList.Items.Count)
+			NewFont.Dispose()
 		Else
 			' Each plot page holds up to 8 channels. PrintIndex always moves in steps of 8, so J \
 			' 8 + 1 gives the page number; for example J = 16 prints "Page 3".
@@ -378,6 +381,7 @@ Partial Public Class frmChnlPowerMonitor
 					Gr.DrawString(String.Format("Page {0}", J \ 8 + 1), Me.Font, Brushes.Black, 734, 40)
 					Gr.DrawLine(Pens.Black, 60, 54, 786, 54)
 				End If
+				Font.Dispose()
 
 				If Not IsNothing(LVItem.Tag) Then
 					Dim Channel As CMPSam.ChannelDefinition = CType(LVItem.Tag, CMPSam.ChannelDefinition)
@@ -404,7 +408,9 @@ Partial Public Class frmChnlPowerMonitor
 		If boolShowExploded Then
 			ShowExplodedPanel()
 			' Draws the plots at once rather than waiting for the next update.
-			RedrawGraphs(Me.CreateGraphics)
+			Using G As Graphics = Me.CreateGraphics
+				RedrawGraphs(G)
+			End Using
 		Else
 			pnlExplode.Visible = False
 		End If
