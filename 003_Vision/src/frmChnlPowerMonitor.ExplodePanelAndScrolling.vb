@@ -152,13 +152,17 @@ Partial Public Class frmChnlPowerMonitor
 
         MinHoldTraceDisplayToolStripMenuItem.Checked = Not MinHoldTraceDisplayToolStripMenuItem.Checked
         ' Draws at once on a Graphics from CreateGraphics rather than waiting for the next Paint.
-        RedrawGraphs(Me.CreateGraphics)
+        Using g As System.Drawing.Graphics = Me.CreateGraphics
+            RedrawGraphs(g)
+        End Using
 
     End Sub
 
     Private Sub MaxHoldTraceDisplayToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaxHoldTraceDisplayToolStripMenuItem.Click
         MaxHoldTraceDisplayToolStripMenuItem.Checked = Not MaxHoldTraceDisplayToolStripMenuItem.Checked
-        RedrawGraphs(Me.CreateGraphics)
+        Using g As System.Drawing.Graphics = Me.CreateGraphics
+            RedrawGraphs(g)
+        End Using
     End Sub
 
 
