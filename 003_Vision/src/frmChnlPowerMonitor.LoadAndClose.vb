@@ -21,7 +21,7 @@ Partial Public Class frmChnlPowerMonitor
         Dim objreg As RegistryKey
 
         'Allow program to run on Widows 7
-        Registry.CurrentUser.CreateSubKey("Software\Vision\CPM")
+        Registry.CurrentUser.CreateSubKey("Software\Vision\CPM").Close()
 
         ' OpenSubKey returns Nothing for a missing key; creating the key first means this call
         ' finds it.
@@ -130,7 +130,9 @@ Partial Public Class frmChnlPowerMonitor
                             If Not boolRunning Then
                                 ' Only a stopped display is redrawn here; while running, the graph
                                 ' is left to the sweep cycle.
-                                RedrawGraphs(Me.CreateGraphics())
+                                Using g As Graphics = Me.CreateGraphics()
+                                    RedrawGraphs(g)
+                                End Using
                             End If
                         End If
                     End If
@@ -169,7 +171,7 @@ Partial Public Class frmChnlPowerMonitor
             Me.defaultWidths(i) = Me.ColumnWidths(i)
         Next i
 
-        Registry.CurrentUser.CreateSubKey("Software\Vision\CPM")
+        Registry.CurrentUser.CreateSubKey("Software\Vision\CPM").Close()
         objreg = Registry.CurrentUser.OpenSubKey("Software\Vision\CPM", False)
 
         If Not IsNothing(objreg) Then
@@ -230,16 +232,16 @@ Partial Public Class frmChnlPowerMonitor
             Me.Top = objreg.GetValue("WindowTop", Me.Top)
             Me.Left = objreg.GetValue("WindowLeft", Me.Left)
 
-            Dim topToCheck As New Point(Me.Top, Me.Left)
+            Dim topToCheck As New Point(Me.Left, Me.Top)
             ' This pulls the window back onto the screen. For example, screen height 1080, window
             ' height 800 and top 500 give a top of 280.
-            If Me.Top > Screen.GetBounds(topToCheck).Height - Me.Height Then
-                Me.Top = Screen.GetBounds(topToCheck).Height - Me.Height
+            If Me.Top > Screen.GetBounds(topToCheck).Bottom - Me.Height Then
+                Me.Top = Screen.GetBounds(topToCheck).Bottom - Me.Height
             End If
 
-            topToCheck = New Point(Me.Top, Me.Left)
-            If Me.Left > Screen.GetBounds(topToCheck).Width - Me.Width Then
-                Me.Left = Screen.GetBounds(topToCheck).Width - Me.Width
+            topToCheck = New Point(Me.Left, Me.Top)
+            If Me.Left > Screen.GetBounds(topToCheck).Right - Me.Width Then
+                Me.Left = Screen.GetBounds(topToCheck).Right - Me.Width
             End If
 
             Me.blvChannelList.SuspendLayout()
@@ -256,7 +258,7 @@ Partial Public Class frmChnlPowerMonitor
             Me.blvChannelList.Columns(Me.bcolDeltaMarker1Power.DisplayIndex).Width = 0
             Me.blvChannelList.Columns(Me.bcolMarker2Freq.DisplayIndex).Width = 0
             Me.blvChannelList.Columns(Me.bcolMarker2Power.DisplayIndex).Width = 0
-            Me.blvChannelList.Columns(Me.bcolDeltaMarker2Power.DisplayIndex).Width = 0
+            Me.blvChannelList.Columns(Me.bcolDeltaMarker2Freq.DisplayIndex).Width = 0
             Me.blvChannelList.Columns(Me.bcolDeltaMarker2Power.DisplayIndex).Width = 0
             Me.blvChannelList.Columns(Me.bcolPassCount.DisplayIndex).Width = 0
 
@@ -290,10 +292,11 @@ Partial Public Class frmChnlPowerMonitor
                 ' A .cpc path given on the command line takes precedence over the saved file. It
                 ' is only checked when the saved file exists, and the whole argument string must
                 ' be the path.
-                If Command().ToLower().EndsWith("cpc") _
-                    AndAlso File.Exists(Command()) Then
+                Dim cmdFile As String = Command().Trim().Trim(""""c)
+                If cmdFile.ToLower().EndsWith("cpc") _
+                    AndAlso File.Exists(cmdFile) Then
 
-                    Me.LoadConfigFile(Command())
+                    Me.LoadConfigFile(cmdFile)
 
                 Else
                     Me.LoadConfigFile(strFilename)
@@ -308,9 +311,9 @@ Partial Public Class frmChnlPowerMonitor
                         Dim args() As String = Command().Replace("  ", " ").Split(" ")
                         If args.Length = 2 AndAlso IsNumeric(args(1)) Then
                             Integer.TryParse(args(1), AutoRunWaitPeriod)
-                            ' The wait is clamped so that a negative value becomes 1 and anything
+                            ' The wait is clamped so that a value below 1 becomes 1 and anything
                             ' over 3600 becomes 3600.
-                            If AutoRunWaitPeriod < 0 Then AutoRunWaitPeriod = 1
+                            If AutoRunWaitPeriod < 1 Then AutoRunWaitPeriod = 1
                             If AutoRunWaitPeriod > 3600 Then AutoRunWaitPeriod = 3600
                         End If
 
