@@ -39,20 +39,20 @@ Partial Public Class frmChnlPowerMonitor
 
       ' The cell is picked by the column's current display position. A row with fewer cells than
       ' that position gets no element for that column.
-      If Item.SubItems.Count > Me.bcolIndex.DisplayIndex Then strText &= Tab2 & "<Index>" & Item.SubItems(Me.bcolIndex.DisplayIndex).Text & "</Index>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolDescription.DisplayIndex Then strText &= Tab2 & "<Description>" & Item.SubItems(Me.bcolDescription.DisplayIndex).Text & "</Description>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolHostname.DisplayIndex Then strText &= Tab2 & "<Hostname>" & Item.SubItems(Me.bcolHostname.DisplayIndex).Text & "</Hostname>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolAntenna.DisplayIndex Then strText &= Tab2 & "<Antenna>" & Item.SubItems(Me.bcolAntenna.DisplayIndex).Text & "</Antenna>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolStartFreq.DisplayIndex Then strText &= Tab2 & "<StartFreq>" & Item.SubItems(Me.bcolStartFreq.DisplayIndex).Text & "</StartFreq>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolStopFreq.DisplayIndex Then strText &= Tab2 & "<StopFreq>" & Item.SubItems(Me.bcolStopFreq.DisplayIndex).Text & "</StopFreq>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolRBW.DisplayIndex Then strText &= Tab2 & "<RBW>" & Item.SubItems(Me.bcolRBW.DisplayIndex).Text & "</RBW>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolVBW.DisplayIndex Then strText &= Tab2 & "<VBW>" & Item.SubItems(Me.bcolVBW.DisplayIndex).Text & "</VBW>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolRefLevel.DisplayIndex Then strText &= Tab2 & "<RefLevel>" & Item.SubItems(Me.bcolRefLevel.DisplayIndex).Text & "</RefLevel>" & vbCrLf
-      If Item.SubItems.Count > Me.bcoldBperDiv.DisplayIndex Then strText &= Tab2 & "<dBPerDiv>" & Item.SubItems(Me.bcoldBperDiv.DisplayIndex).Text & "</dBPerDiv>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolPreamp.DisplayIndex Then strText &= Tab2 & "<Preamp>" & Item.SubItems(Me.bcolPreamp.DisplayIndex).Text & "</Preamp>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolDisplayPoints.DisplayIndex Then strText &= Tab2 & "<Points>" & Item.SubItems(Me.bcolDisplayPoints.DisplayIndex).Text & "</Points>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolTraceMode.DisplayIndex Then strText &= Tab2 & "<TraceMode>" & Item.SubItems(Me.bcolTraceMode.DisplayIndex).Text & "</TraceMode>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolTraceCount.DisplayIndex Then strText &= Tab2 & "<TraceCount>" & Item.SubItems(Me.bcolTraceCount.DisplayIndex).Text & "</TraceCount>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolIndex.DisplayIndex Then strText &= Tab2 & "<Index>" & EscapeXmlText(Item.SubItems(Me.bcolIndex.DisplayIndex).Text) & "</Index>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolDescription.DisplayIndex Then strText &= Tab2 & "<Description>" & EscapeXmlText(Item.SubItems(Me.bcolDescription.DisplayIndex).Text) & "</Description>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolHostname.DisplayIndex Then strText &= Tab2 & "<Hostname>" & EscapeXmlText(Item.SubItems(Me.bcolHostname.DisplayIndex).Text) & "</Hostname>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolAntenna.DisplayIndex Then strText &= Tab2 & "<Antenna>" & EscapeXmlText(Item.SubItems(Me.bcolAntenna.DisplayIndex).Text) & "</Antenna>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolStartFreq.DisplayIndex Then strText &= Tab2 & "<StartFreq>" & EscapeXmlText(Item.SubItems(Me.bcolStartFreq.DisplayIndex).Text) & "</StartFreq>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolStopFreq.DisplayIndex Then strText &= Tab2 & "<StopFreq>" & EscapeXmlText(Item.SubItems(Me.bcolStopFreq.DisplayIndex).Text) & "</StopFreq>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolRBW.DisplayIndex Then strText &= Tab2 & "<RBW>" & EscapeXmlText(Item.SubItems(Me.bcolRBW.DisplayIndex).Text) & "</RBW>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolVBW.DisplayIndex Then strText &= Tab2 & "<VBW>" & EscapeXmlText(Item.SubItems(Me.bcolVBW.DisplayIndex).Text) & "</VBW>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolRefLevel.DisplayIndex Then strText &= Tab2 & "<RefLevel>" & EscapeXmlText(Item.SubItems(Me.bcolRefLevel.DisplayIndex).Text) & "</RefLevel>" & vbCrLf
+      If Item.SubItems.Count > Me.bcoldBperDiv.DisplayIndex Then strText &= Tab2 & "<dBPerDiv>" & EscapeXmlText(Item.SubItems(Me.bcoldBperDiv.DisplayIndex).Text) & "</dBPerDiv>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolPreamp.DisplayIndex Then strText &= Tab2 & "<Preamp>" & EscapeXmlText(Item.SubItems(Me.bcolPreamp.DisplayIndex).Text) & "</Preamp>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolDisplayPoints.DisplayIndex Then strText &= Tab2 & "<Points>" & EscapeXmlText(Item.SubItems(Me.bcolDisplayPoints.DisplayIndex).Text) & "</Points>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolTraceMode.DisplayIndex Then strText &= Tab2 & "<TraceMode>" & EscapeXmlText(Item.SubItems(Me.bcolTraceMode.DisplayIndex).Text) & "</TraceMode>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolTraceCount.DisplayIndex Then strText &= Tab2 & "<TraceCount>" & EscapeXmlText(Item.SubItems(Me.bcolTraceCount.DisplayIndex).Text) & "</TraceCount>" & vbCrLf
       If Item.SubItems.Count > Me.bcolUpperLimit.DisplayIndex Then
         ' The loader shows "Segmented" for mask limits and keeps the mask XML in Tag. That text
         ' prefix is what sends the row down this path.
@@ -64,7 +64,7 @@ Partial Public Class frmChnlPowerMonitor
           MaskTxt = MaskTxt.Replace(ControlChars.Tab & "</Segment>", "</Segment>")
           strText &= String.Format("{0}{1}{2}{3}{4}{5}{6}{7}{8}", Tab2, "<UpperLimit>", vbCrLf, Tab3, MaskTxt, vbCrLf, Tab2, "</UpperLimit>", vbCrLf)
         Else
-          strText &= Tab2 & "<UpperLimit>" & Item.SubItems(Me.bcolUpperLimit.DisplayIndex).Text & "</UpperLimit>" & vbCrLf
+          strText &= Tab2 & "<UpperLimit>" & EscapeXmlText(Item.SubItems(Me.bcolUpperLimit.DisplayIndex).Text) & "</UpperLimit>" & vbCrLf
         End If
       End If
       If Item.SubItems.Count > Me.bcolLowerLimit.DisplayIndex Then
@@ -73,20 +73,20 @@ Partial Public Class frmChnlPowerMonitor
           ' text is renamed. No Tab2 indent or line break is added.
           strText &= Item.SubItems(Me.bcolLowerLimit.DisplayIndex).Tag.ToString.Replace("Mask", "LowerLimit")
         Else
-          strText &= Tab2 & "<LowerLimit>" & Item.SubItems(Me.bcolLowerLimit.DisplayIndex).Text & "</LowerLimit>" & vbCrLf
+          strText &= Tab2 & "<LowerLimit>" & EscapeXmlText(Item.SubItems(Me.bcolLowerLimit.DisplayIndex).Text) & "</LowerLimit>" & vbCrLf
         End If
       End If
-      If Item.SubItems.Count > Me.bcolMarker1Freq.DisplayIndex Then strText &= Tab2 & "<Marker1>" & Item.SubItems(Me.bcolMarker1Freq.DisplayIndex).Text & "</Marker1>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolDeltaMarker1Freq.DisplayIndex Then strText &= Tab2 & "<DeltaMarker1>" & Item.SubItems(Me.bcolDeltaMarker1Freq.DisplayIndex).Text & "</DeltaMarker1>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolMarker1Power.DisplayIndex Then strText &= Tab2 & "<MarkerPower1>" & Item.SubItems(Me.bcolMarker1Power.DisplayIndex).Text & "</MarkerPower1>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolDeltaMarker1Power.DisplayIndex Then strText &= Tab2 & "<DeltaPower1>" & Item.SubItems(Me.bcolDeltaMarker1Power.DisplayIndex).Text & "</DeltaPower1>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolMarker2Freq.DisplayIndex Then strText &= Tab2 & "<Marker2>" & Item.SubItems(Me.bcolMarker2Freq.DisplayIndex).Text & "</Marker2>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolDeltaMarker2Freq.DisplayIndex Then strText &= Tab2 & "<DeltaMarker2>" & Item.SubItems(Me.bcolDeltaMarker2Freq.DisplayIndex).Text & "</DeltaMarker2>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolMarker2Power.DisplayIndex Then strText &= Tab2 & "<MarkerPower2>" & Item.SubItems(Me.bcolMarker2Power.DisplayIndex).Text & "</MarkerPower2>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolDeltaMarker2Power.DisplayIndex Then strText &= Tab2 & "<DeltaPower2>" & Item.SubItems(Me.bcolDeltaMarker2Power.DisplayIndex).Text & "</DeltaPower2>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolPassCount.DisplayIndex Then strText &= Tab2 & "<Count>" & Item.SubItems(Me.bcolPassCount.DisplayIndex).Text & "</Count>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolPassRate.DisplayIndex Then strText &= Tab2 & "<PassRate>" & Item.SubItems(Me.bcolPassRate.DisplayIndex).Text & "</PassRate>" & vbCrLf
-      If Item.SubItems.Count > Me.bcolChannelPower.DisplayIndex Then strText &= Tab2 & "<ChannelPower>" & Item.SubItems(Me.bcolChannelPower.DisplayIndex).Text & "</ChannelPower>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolMarker1Freq.DisplayIndex Then strText &= Tab2 & "<Marker1>" & EscapeXmlText(Item.SubItems(Me.bcolMarker1Freq.DisplayIndex).Text) & "</Marker1>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolDeltaMarker1Freq.DisplayIndex Then strText &= Tab2 & "<DeltaMarker1>" & EscapeXmlText(Item.SubItems(Me.bcolDeltaMarker1Freq.DisplayIndex).Text) & "</DeltaMarker1>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolMarker1Power.DisplayIndex Then strText &= Tab2 & "<MarkerPower1>" & EscapeXmlText(Item.SubItems(Me.bcolMarker1Power.DisplayIndex).Text) & "</MarkerPower1>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolDeltaMarker1Power.DisplayIndex Then strText &= Tab2 & "<DeltaPower1>" & EscapeXmlText(Item.SubItems(Me.bcolDeltaMarker1Power.DisplayIndex).Text) & "</DeltaPower1>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolMarker2Freq.DisplayIndex Then strText &= Tab2 & "<Marker2>" & EscapeXmlText(Item.SubItems(Me.bcolMarker2Freq.DisplayIndex).Text) & "</Marker2>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolDeltaMarker2Freq.DisplayIndex Then strText &= Tab2 & "<DeltaMarker2>" & EscapeXmlText(Item.SubItems(Me.bcolDeltaMarker2Freq.DisplayIndex).Text) & "</DeltaMarker2>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolMarker2Power.DisplayIndex Then strText &= Tab2 & "<MarkerPower2>" & EscapeXmlText(Item.SubItems(Me.bcolMarker2Power.DisplayIndex).Text) & "</MarkerPower2>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolDeltaMarker2Power.DisplayIndex Then strText &= Tab2 & "<DeltaPower2>" & EscapeXmlText(Item.SubItems(Me.bcolDeltaMarker2Power.DisplayIndex).Text) & "</DeltaPower2>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolPassCount.DisplayIndex Then strText &= Tab2 & "<Count>" & EscapeXmlText(Item.SubItems(Me.bcolPassCount.DisplayIndex).Text) & "</Count>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolPassRate.DisplayIndex Then strText &= Tab2 & "<PassRate>" & EscapeXmlText(Item.SubItems(Me.bcolPassRate.DisplayIndex).Text) & "</PassRate>" & vbCrLf
+      If Item.SubItems.Count > Me.bcolChannelPower.DisplayIndex Then strText &= Tab2 & "<ChannelPower>" & EscapeXmlText(Item.SubItems(Me.bcolChannelPower.DisplayIndex).Text) & "</ChannelPower>" & vbCrLf
 
       strText &= vbTab & "</ProbeConfig>" & vbCrLf
     Next
@@ -116,9 +116,10 @@ Partial Public Class frmChnlPowerMonitor
     If System.IO.File.Exists(Filename) Then
       Dim strCompLine As String = IO.File.ReadAllText(Filename)
       ' Only 24 characters starting at the first StartFreq tag are checked for SystemDot. This
-      ' runs outside the Try below, so a file with no StartFreq, or a shorter tail, makes
-      ' Substring throw here.
-      If Not strCompLine.Substring(strCompLine.IndexOf("<StartFreq>"), 24).IndexOf(SystemDot) > -1 Then
+      ' runs outside the Try below. A file with no StartFreq skips the check, but a shorter
+      ' tail makes Substring throw here.
+      Dim intStartFreqPos As Integer = strCompLine.IndexOf("<StartFreq>")
+      If intStartFreqPos > -1 AndAlso Not strCompLine.Substring(intStartFreqPos, 24).IndexOf(SystemDot) > -1 Then
         Dim strMessage As String = "The configuration file appears to be in a different regional format. "
         strMessage &= "If you continue to load, it will likely produce unexpected results." & ControlChars.NewLine & ControlChars.NewLine
         strMessage &= "Would you like to convert this file to match the current regional settings?"
@@ -273,7 +274,7 @@ Partial Public Class frmChnlPowerMonitor
               If strContent.Contains("<Segment>") Then
                 ' Tabs are stripped so the saver can apply its own indentation. The "Segmented"
                 ' text is what the saver checks for.
-                item.SubItems.Add("Segmented").Tag = "<Mask>" & vbCrLf & strContent.Replace(ControlChars.Tab, "") & vbCrLf & "</Mask>"
+                item.SubItems.Add("Segmented").Tag = If(strContent.Contains("<Mask>"), strContent.Replace(ControlChars.Tab, "").Trim(), "<Mask>" & vbCrLf & strContent.Replace(ControlChars.Tab, "") & vbCrLf & "</Mask>")
               Else
                 item.SubItems.Add(strContent)
               End If
@@ -491,6 +492,10 @@ Partial Public Class frmChnlPowerMonitor
     lblFilename.ForeColor = SystemColors.ControlText
     lblFilename.Text = If(Save2Filename.Length > 0, Save2Filename, CStr(lblFilename.Tag))
   End Sub
+
+  Private Shared Function EscapeXmlText(ByVal s As String) As String
+    Return System.Security.SecurityElement.Escape(s)
+  End Function
 
   ''' <summary>
   ''' Under Option Compare Text this comparison ignores case.
