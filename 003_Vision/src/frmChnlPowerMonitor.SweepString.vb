@@ -14,16 +14,16 @@ Partial Public Class frmChnlPowerMonitor
         ' smaller values pass through as megahertz.
         If freq >= 10000000.0! Then
             freq /= 1000000.0!
-            ' The cell is rewritten in megahertz rounded to a whole number by CLng, while the
+            ' The cell is rewritten in megahertz with six decimals, as the
             ' command keeps six decimals.
-            blvi.SubItems(bcolStartFreq.DisplayIndex).Text = FormatFrequency(CLng(freq))
+            blvi.SubItems(bcolStartFreq.DisplayIndex).Text = freq.ToString("F6", Sam.ci)
         End If
         sweepstring &= freq.ToString("F6", Sam.cinv) & " MHz, "
         ' freq is reused here; a failed parse gives 0, not the start frequency.
         Single.TryParse(blvi.SubItems(bcolStopFreq.DisplayIndex).Text, Globalization.NumberStyles.Any, Sam.ci, freq)
         If freq >= 10000000.0! Then
             freq /= 1000000.0!
-            blvi.SubItems(bcolStopFreq.DisplayIndex).Text = FormatFrequency(CLng(freq))
+            blvi.SubItems(bcolStopFreq.DisplayIndex).Text = freq.ToString("F6", Sam.ci)
         End If
         sweepstring &= freq.ToString("F6", Sam.cinv) & " MHz, "
         sweepstring &= blvi.SubItems(bcolRBW.DisplayIndex).Text & ", "
