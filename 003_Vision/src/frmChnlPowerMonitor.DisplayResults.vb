@@ -106,9 +106,9 @@ Partial Public Class frmChnlPowerMonitor
                                 idx1 = (MaskSegments(i2).StartFreq - dblStartFreq) / (dblStopFreq - dblStartFreq) * sngData.Length
                                 idx2 = (MaskSegments(i2).StopFreq - dblStartFreq) / (dblStopFreq - dblStartFreq) * sngData.Length
                                 ' Both ends are clamped into the trace, so a segment lying wholly
-                                ' outside the sweep is still tested against the nearest edge
-                                ' point.
-                                For y As Integer = Math.Min(Math.Max(0, idx1), sngData.Length - 2) To Math.Max(Math.Min(sngData.Length - 2, idx2), 0)
+                                ' outside the sweep gives an empty range and tests no
+                                ' points.
+                                For y As Integer = Math.Max(0, idx1) To Math.Min(sngData.Length - 2, idx2)
                                     If sngData(y) > MaskSegments(i2).Level Then boolFailed = True
                                     If boolFailed Then Exit For
                                 Next
@@ -279,10 +279,10 @@ Partial Public Class frmChnlPowerMonitor
                         File.AppendAllText(Save2Filename, strDelimitedLine)
                     End If
                     '************************************************
-                    Dim MaxCount As Integer = SweepCounts(0)
-                    Dim MinCount As Integer = SweepCounts(0)
                     ' SweepCounts is indexed by list position, one entry per channel.
                     SweepCounts(ChannelDef.ListIndex) += 1
+                    Dim MaxCount As Integer = SweepCounts(0)
+                    Dim MinCount As Integer = SweepCounts(0)
                     For i = 1 To SweepCounts.Length - 1
                         If SweepCounts(i) > MaxCount Then MaxCount = SweepCounts(i)
                         If SweepCounts(i) < MinCount Then MinCount = SweepCounts(i)
@@ -312,12 +312,14 @@ Partial Public Class frmChnlPowerMonitor
                     If radioShowSweep.Checked OrElse radioShowRSSI.Checked Then
                         blvChannelList.Visible = False
                         Dim strDescription As String = blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolDescription.DisplayIndex).Text
-                        If boolDrawPvT Then
-                            DrawPvT(CreateGraphics, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Normal)
-                        Else
-                            DrawTrace(CreateGraphics, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed, intdBPerDiv,
-                                      -1, -1, False, False, MinHoldTraceData, MaxHoldTraceData)
-                        End If
+                        Using g As Graphics = CreateGraphics()
+                            If boolDrawPvT Then
+                                DrawPvT(g, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Normal)
+                            Else
+                                DrawTrace(g, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed, intdBPerDiv,
+                                          -1, -1, False, False, MinHoldTraceData, MaxHoldTraceData)
+                            End If
+                        End Using
                         If boolShowExploded AndAlso pt.Selected Then
                             Dim pctrExplode As PictureBox = pctrExplodeImage1
                             ' Finds which of the three exploded views shows this channel by its
@@ -325,12 +327,14 @@ Partial Public Class frmChnlPowerMonitor
                             If ChannelDef.ListIndex <> CInt(pctrExplode.Tag) Then pctrExplode = pctrExplodeImage2
                             If ChannelDef.ListIndex <> CInt(pctrExplode.Tag) Then pctrExplode = pctrExplodeImage3
                             If ChannelDef.ListIndex = CInt(pctrExplode.Tag) Then
-                                If boolDrawPvT Then
-                                    DrawPvT(pctrExplode.CreateGraphics, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Expanded)
-                                Else
-                                    DrawTrace(pctrExplode.CreateGraphics, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed,
-                                              intdBPerDiv, -1, -1, True, False, MinHoldTraceData, MaxHoldTraceData)
-                                End If
+                                Using g As Graphics = pctrExplode.CreateGraphics()
+                                    If boolDrawPvT Then
+                                        DrawPvT(g, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Expanded)
+                                    Else
+                                        DrawTrace(g, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed,
+                                                  intdBPerDiv, -1, -1, True, False, MinHoldTraceData, MaxHoldTraceData)
+                                    End If
+                                End Using
                                 ExplodedHeight = GraphHeight
                                 ExplodedWidth = GraphWidth
                             End If
