@@ -106,6 +106,10 @@ Partial Public Class frmChnlPowerMonitor
 				g2.DrawString("No trace data", fontFont, Brushes.White, 10.0F, 10.0F)
 				fontFont.Dispose()
 				g2.Dispose()
+				FontBrush.Dispose()
+				YellowPen.Dispose()
+				GrayPen.Dispose()
+				bmp.Dispose()
 				Exit Sub
 			End If
 
@@ -181,7 +185,7 @@ Partial Public Class frmChnlPowerMonitor
 			' File output squeezes the whole history across the graph width instead of scrolling.
 			If Destination = ImageDestination.File Then
 				For t As Integer = iStart To iStop
-					PosX = GraphLeft + (t * GraphWidth \ (PwrTag.Head - 1))
+					PosX = GraphLeft + (t * GraphWidth \ Math.Max(1, PwrTag.Head - 1))
 					PosY = GraphTop + GraphHeight * (RefLevel - PwrTag.Value(t).Power) / (RefLevel - MinLevel)
 					' Out-of-range power is clamped one pixel inside the frame so it stays visible
 					' on the border.
@@ -276,6 +280,7 @@ Partial Public Class frmChnlPowerMonitor
 			bmp.Dispose()
 
 		End If
+		FontBrush.Dispose()
 	End Sub
 
 	Private Sub saveRSSI2file()
@@ -303,6 +308,8 @@ Partial Public Class frmChnlPowerMonitor
 
 			End If
 		Next
+		g2.Dispose()
+		bmp.Dispose()
 	End Sub
 
 	Private Sub DrawTextWithBackground(str As String, g As Graphics, x As Integer, y As Integer, dFont As Font, forecolor As Color, backColor As Color, strFormat As StringFormat)
@@ -322,7 +329,8 @@ Partial Public Class frmChnlPowerMonitor
 	''' follows the current culture.
 	''' </summary>
 	Private Sub SetSaveFilename(Create As Boolean)
-		OutputPath = OutputPath.Replace("\\", "\")
+		Dim UncPrefix As String = If(OutputPath.StartsWith("\\"), "\\", "")
+		OutputPath = UncPrefix & OutputPath.Substring(UncPrefix.Length).Replace("\\", "\")
 		Dim BaseFilename$ = OutputPath & Now.ToString("MMMM d, yyyy")
 		If FileSaveMode = CMPSam.SaveModes.NewFile Then
 			Save2Filename = BaseFilename & ".cpm"
@@ -462,6 +470,7 @@ Partial Public Class frmChnlPowerMonitor
 			End If
 			Dim FontBrush As New SolidBrush(Color.White)
 			e.Graphics.DrawString(e.SubItem.Text & " dBm", blvChannelList.Font, FontBrush, StartPoint)
+			FontBrush.Dispose()
 		Else
 			e.DrawDefault = True
 		End If
