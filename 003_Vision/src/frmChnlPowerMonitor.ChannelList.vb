@@ -136,7 +136,6 @@ Partial Public Class frmChnlPowerMonitor
             itmAdd.SubItems.Add("0%")
             itmAdd.SubItems.Add("--")
             blvChannelList.Items.Insert(Index, itmAdd)
-            itmAdd.Dispose()
             ' Each new row goes directly after the previous one, so the inserted block keeps
             ' channel order.
             Index += 1
@@ -360,6 +359,7 @@ Partial Public Class frmChnlPowerMonitor
             If eventArgs.Item.SubItems.Count > bcolChannelPower.DisplayIndex Then
                 If Not IsNothing(eventArgs.Item.SubItems(bcolChannelPower.DisplayIndex).Bounds) Then
                     'This gradient draws the background over the SubItem bounds only - for the signal power column.
+                    gradient.Dispose()
                     gradient = New Drawing2D.LinearGradientBrush(eventArgs.ItemBounds.BoundsInner, Color.FromArgb(164, Color.Black), Color.FromArgb(16, Color.LightGray), LinearGradientMode.Vertical)
                     Dim SubItemBounds As Rectangle = eventArgs.Item.SubItems(bcolChannelPower.DisplayIndex).Bounds.BoundsInner
                     eventArgs.Graphics.FillRectangle(gradient, SubItemBounds)
