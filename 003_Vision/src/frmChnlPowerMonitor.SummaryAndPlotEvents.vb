@@ -88,9 +88,10 @@ Partial Public Class frmChnlPowerMonitor
     '   Mask Editing
     '=====================
     Private Sub ParseMaskList(ByVal xml As String)
-        ' Blank input, or input with no Segment, leaves SegmentCount and MaskSegments as they
-        ' were. CreateMaskList writes such text when there are no segments, so an empty mask read
-        ' back keeps the previous segments.
+        ' Blank input, or input with no Segment, sets SegmentCount to 0 and leaves MaskSegments
+        ' as they were. CreateMaskList writes such text when there are no segments, so an empty
+        ' mask read back has no segments.
+        SegmentCount = 0
         If IsNothing(xml) OrElse xml.Length = 0 OrElse xml.IndexOf("Segment") = -1 Then
             Exit Sub
         End If
@@ -202,6 +203,7 @@ Partial Public Class frmChnlPowerMonitor
     If radioShowSweep.Checked OrElse radioShowRSSI.Checked Then
       Dim ColIndx, RowIndx, width, height As Integer
       Dim chnlIndx As Integer = getChannelIndex(e.Location, RowIndx, ColIndx, height, width)
+      If chnlIndx < 0 OrElse chnlIndx >= blvChannelList.Items.Count Then Exit Sub
       Dim pwrTag As CPM_Module.PowerTag
       ' Double-click replaces any selection: all three slots are cleared, and only the clicked
       ' channel is selected and placed in the first slot. Rows without a power tag are left alone.
@@ -222,7 +224,9 @@ Partial Public Class frmChnlPowerMonitor
   End Sub
   Private Sub ShowExplodedPanel()
 
-    pnlExplode.CreateGraphics.Clear(Color.Black)
+    Using g As Graphics = pnlExplode.CreateGraphics
+      g.Clear(Color.Black)
+    End Using
     ' The panel covers 85% of the form and is centred. Example: a width of 1000 gives a panel 850
     ' wide at left 75.
     pnlExplode.Width = 0.85 * Width
@@ -254,7 +258,9 @@ Partial Public Class frmChnlPowerMonitor
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If radioShowSweep.Checked Then
                 Me.MarkerContextMenu.Tag = getChannelIndex(e.Location, ColIndx, RowIndx, height, width)
-                Me.MarkerContextMenu.Show(e.X + Me.Left, e.Y + Me.Top + Me.Panel1.Height)
+                If CInt(Me.MarkerContextMenu.Tag) >= 0 AndAlso CInt(Me.MarkerContextMenu.Tag) < blvChannelList.Items.Count Then
+                    Me.MarkerContextMenu.Show(e.X + Me.Left, e.Y + Me.Top + Me.Panel1.Height)
+                End If
             End If
 
             Exit Sub
@@ -386,7 +392,9 @@ Partial Public Class frmChnlPowerMonitor
                 Dim ColIndx, RowIndx, width, height As Integer
                 Dim chnlIndx As Integer = getChannelIndex(e.Location, RowIndx, ColIndx, height, width)
 
-                AdjustMarkerPosition(chnlIndx, e.Delta)
+                If chnlIndx >= 0 AndAlso chnlIndx < blvChannelList.Items.Count Then
+                    AdjustMarkerPosition(chnlIndx, e.Delta)
+                End If
 
             Else
                 ShowMouseWheelInstructions()
@@ -448,6 +456,7 @@ Partial Public Class frmChnlPowerMonitor
         ' Columns = ceil(sqrt(count)); the +0.999999999 before Floor acts as a ceiling. Smaller
         ' counts take their column count from Cols instead. Example: 10 channels give 4 columns
         ' and 3 rows, unless Cols covers 10.
+        If blvChannelList.Items.Count = 0 Then Return -1
         Dim PlotCols As Integer = CInt(Math.Floor(Math.Sqrt(blvChannelList.Items.Count) + 0.999999999))
 
         If blvChannelList.Items.Count < Cols.Length Then
@@ -485,11 +494,13 @@ Partial Public Class frmChnlPowerMonitor
         Dim statPwr As CPM_Module.PowerTag = lvItem.SubItems(bcolChannelPower.DisplayIndex).Tag
 
 
-        If boolDrawPvT Then
-            DrawPvT(Me.CreateGraphics, ChnlIndex, chnl.RefLevel, chnl.dBPerDiv, Description, chnl.UpperLimit.ToString, chnl.LowerLimit.ToString, ImageDestination.Normal)
-        Else
-            DrawTrace(Me.CreateGraphics, chnl.strTrace, chnl.StartFreq, chnl.StopFreq, chnl.RefLevel, chnl.ChnlPower, chnl.OBW, ChnlIndex, Description, chnl.UpperMask, chnl.LowerMask, statPwr.Failed, chnl.dBPerDiv, CrossX, CrossY, False, False, chnl.MinHoldTraceData, chnl.MaxHoldTraceData)
-        End If
+        Using g As Graphics = Me.CreateGraphics
+            If boolDrawPvT Then
+                DrawPvT(g, ChnlIndex, chnl.RefLevel, chnl.dBPerDiv, Description, chnl.UpperLimit.ToString, chnl.LowerLimit.ToString, ImageDestination.Normal)
+            Else
+                DrawTrace(g, chnl.strTrace, chnl.StartFreq, chnl.StopFreq, chnl.RefLevel, chnl.ChnlPower, chnl.OBW, ChnlIndex, Description, chnl.UpperMask, chnl.LowerMask, statPwr.Failed, chnl.dBPerDiv, CrossX, CrossY, False, False, chnl.MinHoldTraceData, chnl.MaxHoldTraceData)
+            End If
+        End Using
         If boolShowExploded AndAlso statPwr.Selected Then
             ' determine which marker (if any) is associated with this channel plot
             Dim pImage As PictureBox = pctrExplodeImage1
@@ -498,11 +509,13 @@ Partial Public Class frmChnlPowerMonitor
             If ChnlIndex <> CInt(pImage.Tag) Then pImage = pctrExplodeImage2
             If ChnlIndex <> CInt(pImage.Tag) Then pImage = pctrExplodeImage3
       If ChnlIndex = CInt(pImage.Tag) Then ' only draw if marked
-        If boolDrawPvT Then
-          DrawPvT(pImage.CreateGraphics, ChnlIndex, chnl.RefLevel, chnl.dBPerDiv, Description, chnl.UpperLimit.ToString, chnl.LowerLimit.ToString, ImageDestination.Expanded)
-        Else
-          DrawTrace(pImage.CreateGraphics, chnl.strTrace, chnl.StartFreq, chnl.StopFreq, chnl.RefLevel, chnl.ChnlPower, chnl.OBW, ChnlIndex, Description, chnl.UpperMask, chnl.LowerMask, statPwr.Failed, chnl.dBPerDiv, CrossX, CrossY, True, False, chnl.MinHoldTraceData, chnl.MaxHoldTraceData)
-        End If
+        Using g As Graphics = pImage.CreateGraphics
+          If boolDrawPvT Then
+            DrawPvT(g, ChnlIndex, chnl.RefLevel, chnl.dBPerDiv, Description, chnl.UpperLimit.ToString, chnl.LowerLimit.ToString, ImageDestination.Expanded)
+          Else
+            DrawTrace(g, chnl.strTrace, chnl.StartFreq, chnl.StopFreq, chnl.RefLevel, chnl.ChnlPower, chnl.OBW, ChnlIndex, Description, chnl.UpperMask, chnl.LowerMask, statPwr.Failed, chnl.dBPerDiv, CrossX, CrossY, True, False, chnl.MinHoldTraceData, chnl.MaxHoldTraceData)
+          End If
+        End Using
         ExplodedHeight = GraphHeight
         ExplodedWidth = GraphWidth
       End If
