@@ -20,7 +20,7 @@ Partial Public Class frmCreateDB
     Private Sub frmCreateDB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' The key is created first so OpenSubKey below never returns Nothing on a first run.
-            Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator")
+            Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator").Close()
             With Registry.CurrentUser.OpenSubKey("Software\Vision\DBCreator", False)
                 ' With no stored value, DBPath falls back to whatever the status label already
                 ' shows, and the label is then set to match.
@@ -36,7 +36,7 @@ Partial Public Class frmCreateDB
         End Try
 
         Try
-            Registry.CurrentUser.CreateSubKey("Software\Vision\SQLite")
+            Registry.CurrentUser.CreateSubKey("Software\Vision\SQLite").Close()
             With Registry.CurrentUser.OpenSubKey("Software\Vision\SQLite", False)
                 Dim _64Bit As Boolean = CBool(.GetValue("64-Bit", False))
                 .Close()
@@ -72,14 +72,15 @@ Partial Public Class frmCreateDB
         sArgument.Trim()
         Dim DBDir As String
         If sArgument.StartsWith("/create", StringComparison.CurrentCultureIgnoreCase) Then
-            ' Skips "/create" (7 characters) plus one separator, e.g. "/create C:\DB" gives
-            ' "C:\DB".
-            DBDir = sArgument.Substring(8).Trim
+            ' Skips "/create" (7 characters); Trim drops the separator, e.g. "/create C:\DB" gives
+            ' "C:\DB", and "/create" alone gives an empty folder.
+            DBDir = sArgument.Substring(7).Trim
             DBPath = DBDir
             DatabaseName = DBDir & "\" & DBName
             ' Collapses the doubled separator when the folder already ends in a backslash, e.g.
-            ' "C:\DB\" & "\" & name becomes "C:\DB\name".
-            DatabaseName = DatabaseName.Replace("\\", "\")
+            ' "C:\DB\" & "\" & name becomes "C:\DB\name". The first character is kept as is, so a
+            ' leading network share prefix stays intact.
+            DatabaseName = DatabaseName.Substring(0, 1) & DatabaseName.Substring(1).Replace("\\", "\")
             Try
                 Dim OutputDir As DirectoryInfo = New DirectoryInfo(DBDir)
                 If Not File.Exists(DatabaseName) Then
@@ -108,7 +109,7 @@ Partial Public Class frmCreateDB
 
     Private Sub frmCreateDB_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Runs on every close, including /create runs, so the last DBPath is always persisted.
-        Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator")
+        Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator").Close()
         With Registry.CurrentUser.OpenSubKey("Software\Vision\DBCreator", True)
             .SetValue("DBPath", DBPath)
             .Close()
@@ -137,7 +138,8 @@ Partial Public Class frmCreateDB
                     OpenMDB4Definition(.FileName)
                 Else
                     ' regular users just load the file they've chosen.
-                    If File.ReadAllLines(.FileName)(0).Contains("Settings") Then
+                    Dim defLines As String() = File.ReadAllLines(.FileName)
+                    If defLines.Length > 0 AndAlso defLines(0).Contains("Settings") Then
                         ' A first line containing "Settings" selects this reader; any other file
                         ' goes to the XML loader.
                         OpenDBDefinition(.FileName)
