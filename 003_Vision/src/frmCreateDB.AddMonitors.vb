@@ -71,12 +71,12 @@ Partial Public Class frmCreateDB
                 blvMaskData.Columns.Add("Frequency (MHz)", 120).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                 blvMaskData.Columns.Add("Amplitude (dBm)", 120).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                 ' Tabs become commas here, which is the reverse of the other layout. Fields 0 and
-                ' 1 are the start and stop frequency in Hz, and amplitudes begin at field 6.
+                ' 1 are the start and stop frequency in Hz, and amplitudes begin at field 2.
                 Dim maskDetails() As String = lvi.Tag.ToString.Replace(vbTab, ",").Trim.Split(",")
                 If IsNumeric(maskDetails(0)) AndAlso IsNumeric(maskDetails(1)) Then
                     Dim StartFreq As Single = CSng(maskDetails(0))
                     Dim StopFreq As Single = CSng(maskDetails(1))
-                    For k As Integer = 6 To maskDetails.Length - 1
+                    For k As Integer = 2 To maskDetails.Length - 1
                         ' Row k maps to Start + (Stop - Start) * (k - 2) / (Length - 3). For
                         ' example, with 10 fields, Start 100000000 and Stop 200000000, row k = 6
                         ' gives 100 + 100 * 4 / 7 = 157.142857 MHz.
@@ -185,6 +185,7 @@ Partial Public Class frmCreateDB
         ' list yet, any non-cancel result starts a new one.
         Select Case rtrn
             Case MsgBoxResult.Cancel
+                NewBS.Dispose()
                 Exit Sub
             Case MsgBoxResult.Yes
                 Index = 0
@@ -263,6 +264,7 @@ Partial Public Class frmCreateDB
             End If
         Next
         DisplayMonitors()
+        NewBS.Dispose()
     End Sub
 
     Private Sub LoadFromListToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles LoadFromListToolStripMenuItem1.Click
@@ -304,7 +306,7 @@ Partial Public Class frmCreateDB
                 Dim rdr As SQLiteDataReader = cmd.ExecuteReader
                 If rdr.HasRows Then
                     While rdr.Read
-                        ReDim Preserve MonitorList(index)
+                        If index = 0 Then ReDim MonitorList(0) Else ReDim Preserve MonitorList(index)
                         ' Columns are matched by name. NULL values are skipped and unknown columns
                         ' are ignored. The "Port" column fills WebPort.
                         For FieldIndex As Integer = 0 To rdr.FieldCount - 1
