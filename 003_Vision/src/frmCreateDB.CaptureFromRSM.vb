@@ -113,7 +113,7 @@ Partial Public Class frmCreateDB
                     reply = SendSCPI(LocalCmd, host)
                 End If
                 If reply.Length > 0 Then
-                    Double.TryParse(reply, NumberStyles.Any, Sam.ci, atten)
+                    Double.TryParse(reply, NumberStyles.Any, Sam.cinv, atten)
                     LocalCmd = ":DISPlay:POINtcount?"
                     reply = SendSCPI(LocalCmd, host)
                 End If
@@ -259,17 +259,17 @@ Partial Public Class frmCreateDB
                     End If
                     If reply.Length > 0 Then
                         ' A reply that fails to parse leaves 0 here, not -40.
-                        Single.TryParse(reply, NumberStyles.Any, Sam.ci, reflevel)
+                        Single.TryParse(reply, NumberStyles.Any, Sam.cinv, reflevel)
                         LocalCmd = ":DISPlay:WINDow:TRACe:Y:SCALe:RLEVel:OFFSet?"
                         reply = SendSCPI(LocalCmd, host)
                     End If
                     If reply.Length > 0 Then
-                        Single.TryParse(reply, NumberStyles.Any, Sam.ci, reflevelo)
+                        Single.TryParse(reply, NumberStyles.Any, Sam.cinv, reflevelo)
                         LocalCmd = ":SENSe:POWer:RF:ATTenuation?"
                         reply = SendSCPI(LocalCmd, host)
                     End If
                     If reply.Length > 0 Then
-                        Double.TryParse(reply, NumberStyles.Any, Sam.ci, atten)
+                        Double.TryParse(reply, NumberStyles.Any, Sam.cinv, atten)
                         LocalCmd = ":DISPlay:POINtcount?"
                         reply = SendSCPI(LocalCmd, host)
                     End If
