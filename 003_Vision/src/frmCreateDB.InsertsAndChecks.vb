@@ -46,6 +46,7 @@ Partial Public Class frmCreateDB
 
 
         If OpenDB(clsDb) Then
+            Try
             LogIt(vbCrLf & "Inserting masks ...", 0)
             For Each mask In MaskList
                 ' Commas become tabs so that name, type, count and every data value split into one
@@ -83,8 +84,8 @@ Partial Public Class frmCreateDB
                                 ' When the data fields split evenly into three per segment they
                                 ' are read as start frequency, stop frequency and one power level;
                                 ' otherwise each segment takes four fields. params(2) is the
-                                ' segment count, so a count of zero here raises a division error.
-                                If (params.Length - 3) \ params(2) = 3 Then
+                                ' segment count, and a count of zero skips the three-field test.
+                                If segCount <> 0 AndAlso (params.Length - 3) \ segCount = 3 Then
                                     For i As Integer = 1 To Math.Min(segCount, (params.Length - 3) \ 3)
                                         Dim n As String = i.ToString()
                                         columns &= ", StartFreq_" & n & ",StartPwr_" & n & ",StopFreq_" & n & ", StopPwr_" & n & ", Lower_" & n
@@ -157,7 +158,9 @@ Partial Public Class frmCreateDB
                     End If
                 End If
             Next
+            Finally
             clsDb.Close()
+            End Try
         End If
 
     End Sub
