@@ -130,7 +130,7 @@ Partial Public Class frmCreateDB
     ''' dialog, adds nothing. When the list is empty there is no prompt and the rows are appended.
     ''' </summary>
     Private Function ImportBaseStations(Filename As String, Optional Delim As String = vbTab) As DialogResult
-        Dim frmBS As New frmImportBS
+        Using frmBS As New frmImportBS
         frmBS.Filename = Filename
         frmBS.Delimiter = Delim
         If frmBS.ShowDialog = DialogResult.OK Then
@@ -143,6 +143,7 @@ Partial Public Class frmCreateDB
             End If
             If Answer = MsgBoxResult.Yes Then
                 blvBaseStations.Items.Clear()
+                MonitorList = Nothing
             End If
             blvBaseStations.BeginUpdate()
             Dim BLVItem As BetterListView.BetterListViewItem = New BetterListView.BetterListViewItem
@@ -165,11 +166,12 @@ Partial Public Class frmCreateDB
             blvBaseStations.EndUpdate()
             ' Keeps MonitorList in step with the rows just added.
             StoreMonitorFromListView()
-            BLVItem.Dispose()
+            If Not blvBaseStations.Items.Contains(BLVItem) Then BLVItem.Dispose()
             Return DialogResult.OK
         Else
             Return DialogResult.Cancel
         End If
+        End Using
     End Function
 
     ''' <summary>
@@ -311,9 +313,9 @@ Partial Public Class frmCreateDB
                 NewItem.SubItems.Add(MonitorList(Idx).GroupName)
                 NewItem.SubItems.Add(MonitorList(Idx).Contact)
                 NewItem.SubItems.Add(MonitorList(Idx).Height.ToString("F0"))
-                ' When the web-port text box is not numeric, the cell is left blank.
+                ' When the web port is not positive, the cell is left blank.
                 ' Integer.TryParse then stores it back as 0.
-                If IsNumeric(frmNewDB.txtWebPort.Text) Then
+                If MonitorList(Idx).WebPort > 0 Then
                     NewItem.SubItems.Add(MonitorList(Idx).WebPort)
                 Else
                     NewItem.SubItems.Add("")
