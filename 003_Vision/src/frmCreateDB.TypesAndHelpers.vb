@@ -173,10 +173,11 @@ Partial Public Class frmCreateDB
         Try
             If File.Exists(myXmlFilePath) Then File.Delete(myXmlFilePath)
             Dim myXmlSerializer As New XmlSerializer(MonitorList.GetType)
-            Dim myFileStream As IO.FileStream = File.OpenWrite(myXmlFilePath)
-            'Store Monitor Definitions
-            myXmlSerializer.Serialize(myFileStream, MonitorList)
-            myFileStream.Close()
+            Using myFileStream As IO.FileStream = File.OpenWrite(myXmlFilePath)
+                'Store Monitor Definitions
+                myXmlSerializer.Serialize(myFileStream, MonitorList)
+                myFileStream.Close()
+            End Using
         Catch ex As Exception
             MsgBox("Failed to write the file." & vbNewLine & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
         End Try
@@ -190,6 +191,7 @@ Partial Public Class frmCreateDB
                 MonitorList = CType(myMySerObject.Deserialize(myFileStream), ProbeInfo())
             Catch ex As Exception
                 MsgBox("Failed to read the specified file." & vbNewLine & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+                Exit Sub
             Finally
                 myFileStream.Close()
             End Try
