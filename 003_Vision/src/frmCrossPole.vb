@@ -29,7 +29,7 @@ Public Class frmCrossPole
         Dim hostname As String
 
         ' Creating the key first means the read-only open cannot return Nothing on the first run.
-        Registry.CurrentUser.CreateSubKey("Software\Vision\CrossPole")
+        Registry.CurrentUser.CreateSubKey("Software\Vision\CrossPole").Close()
         Key = Registry.CurrentUser.OpenSubKey("Software\Vision\CrossPole", False)
 
         ' Hostnames are stored as one "|"-joined string, most recent first. Empty entries are
@@ -81,7 +81,7 @@ Public Class frmCrossPole
         ' A form closed without ever being shown never ran Form1_Load, so its lists are empty and
         ' saving them would store -1 for RBW and VBW; the saved settings are left as they are.
         If Not Created Then Exit Sub
-        Registry.CurrentUser.CreateSubKey("Software\Vision\CrossPole")
+        Registry.CurrentUser.CreateSubKey("Software\Vision\CrossPole").Close()
         Key = Registry.CurrentUser.OpenSubKey("Software\Vision\CrossPole", True)
         hostnames = ""
         If comboHostname1.Items.Count > 0 Then
@@ -285,6 +285,8 @@ Public Class frmCrossPole
         End If
         fnt.Dispose()
         SBr.Dispose()
+        SF.Dispose()
+        SF2.Dispose()
 
         'Draw Power Curve
         PeakPen = New Pen(Color.Yellow)
@@ -325,10 +327,10 @@ Public Class frmCrossPole
         DottedPen.Color = Color.LightBlue
         If chkMarker1.Checked Then
             ' Gives the marker position as a fraction of the span. Marker 820 in 800-900 gives
-            ' 0.2, and with 501 points CInt(100.2) selects index 100. Markers outside the span
+            ' 0.2, and with 501 points CInt(100) selects index 100. Markers outside the span
             ' fail the index check and are not drawn.
             Xtop = (updnMarker1.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt(TopPower.Length * Xtop)
+            xLine = CInt((TopPower.Length - 1) * Xtop)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower1.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
                 x = GraphLeft + (Xtop * GraphWidth)
@@ -339,7 +341,7 @@ Public Class frmCrossPole
         DottedPen.Color = Color.AliceBlue
         If chkMarker2.Checked Then
             Xtop = (updnMarker2.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt(TopPower.Length * Xtop)
+            xLine = CInt((TopPower.Length - 1) * Xtop)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower2.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
                 x = GraphLeft + (Xtop * GraphWidth)
@@ -350,7 +352,7 @@ Public Class frmCrossPole
         DottedPen.Color = Color.LightGreen
         If chkMarker3.Checked Then
             Xtop = (updnMarker3.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt(TopPower.Length * Xtop)
+            xLine = CInt((TopPower.Length - 1) * Xtop)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower3.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
                 x = GraphLeft + (Xtop * GraphWidth)
@@ -361,7 +363,7 @@ Public Class frmCrossPole
         DottedPen.Color = Color.LightPink
         If chkMarker4.Checked Then
             Xtop = (updnMarker4.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt(TopPower.Length * Xtop)
+            xLine = CInt((TopPower.Length - 1) * Xtop)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower4.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
                 x = GraphLeft + (Xtop * GraphWidth)
@@ -475,6 +477,7 @@ Public Class frmCrossPole
 
         fnt.Dispose()
         SBr.Dispose()
+        SF.Dispose()
 
         'Initialize difference graph/ plot power difference
         PeakPen = New Pen(Color.Yellow)
@@ -526,8 +529,8 @@ Public Class frmCrossPole
         If PwrPointer < 1 Then Exit Sub
 
         'Find the limits of the amplitude
-        PwrMax = PwrRatio.Max()
-        PwrMin = PwrRatio.Min
+        PwrMax = PwrRatio.Skip(1).Take(PwrPointer).Max()
+        PwrMin = PwrRatio.Skip(1).Take(PwrPointer).Min
         ' In ratio mode the range is symmetric about 1 with 20% headroom. Max 1.05 and min 0.9
         ' give a deviation of 0.1 and a range of 0.88 to 1.12, so the middle label is always 1.00.
         MaxAbsDev = CSng(Max(Math.Abs(PwrMax - 1), Math.Abs(1 - PwrMin)))
@@ -537,9 +540,9 @@ Public Class frmCrossPole
         If radioGraphDiff.Checked Then
             ' In difference mode the range is the stored min to max, widened by 20% of their
             ' spread on each side.
-            Dim PwrDev As Double = PwrDiff.Max - PwrDiff.Min
-            MaxTop = CSng(PwrDiff.Max + (0.2 * PwrDev))
-            MinBot = CSng(PwrDiff.Min - (0.2 * PwrDev))
+            Dim PwrDev As Double = PwrDiff.Skip(1).Take(PwrPointer).Max - PwrDiff.Skip(1).Take(PwrPointer).Min
+            MaxTop = CSng(PwrDiff.Skip(1).Take(PwrPointer).Max + (0.2 * PwrDev))
+            MinBot = CSng(PwrDiff.Skip(1).Take(PwrPointer).Min - (0.2 * PwrDev))
         End If
 
         'Change the variable "GraphHeight" to represent the height of the graph area.
@@ -587,6 +590,7 @@ Public Class frmCrossPole
                 e.Graphics.DrawString(MinBot.ToString("F2", ci), fnt, Brushes.White, GraphLeft - 2, GraphTop + GraphHeight - fnt.Height / 2, SF2)
             End If
             SF.Dispose()
+            SF2.Dispose()
             fnt.Dispose()
 
             PeakPen = New Pen(Color.Yellow)
@@ -595,7 +599,7 @@ Public Class frmCrossPole
             ' time. Drawing stops at the left edge, so only about GraphWidth samples show. A
             ' 268-pixel box gives GraphWidth 220.
             x = GraphLeft + GraphWidth
-            For i = PwrPointer - 1 To 0 Step -1
+            For i = PwrPointer To 1 Step -1
                 x -= 1
                 'Change the variable "GraphWidth" to equal the number of divisions * the number of pixels per division
                 'The value should always be greater than or equal to the width of the graph area, in pixels.
