@@ -24,13 +24,6 @@ Public Class frmDBBrowser
 
     Public Sub SetRootFolder()
         If Directory.Exists(My.Settings.BrowserRoot) Then
-            ' The list is filled on the UI thread before the worker starts, because the worker
-            ' reads rows by index. Columns 4 to 6 hold placeholders until the worker fills them.
-            lvDBBrowser.BeginUpdate()
-            lvDBBrowser.Items.Clear()
-            AddFiles2List(My.Settings.BrowserRoot)
-            lvDBBrowser.EndUpdate()
-
             ' RunWorkerAsync throws while the worker is still busy, so a running pass is cancelled
             ' and awaited first. DoEvents keeps the UI thread pumping so the worker's Invoke calls
             ' can finish; a plain wait would block both threads forever.
@@ -40,6 +33,13 @@ Public Class frmDBBrowser
             Do While BackgroundWorker1.IsBusy
                 Application.DoEvents()
             Loop
+
+            ' The list is filled on the UI thread before the worker starts, because the worker
+            ' reads rows by index. Columns 4 to 6 hold placeholders until the worker fills them.
+            lvDBBrowser.BeginUpdate()
+            lvDBBrowser.Items.Clear()
+            AddFiles2List(My.Settings.BrowserRoot)
+            lvDBBrowser.EndUpdate()
 
             BackgroundWorker1.RunWorkerAsync()
         End If
@@ -116,6 +116,7 @@ Public Class frmDBBrowser
             SqlDataReader = SqlCommand.ExecuteReader()
         Catch ex As Exception
             LogMessage(ex.Message & "(" & db & ")", SqlDBConnection.Database, True)
+            SqlDBConnection.Close()
             Return BaseStations
         End Try
 
@@ -164,11 +165,16 @@ Public Class frmDBBrowser
         Dim MaxPorts As Integer = 12
 
         SqlCommand = New SQLiteCommand("SELECT MaxChannels FROM Settings", SqlControlConnection)
-        SqlDataReader = SqlCommand.ExecuteReader
-        If SqlDataReader.Read Then
-            MaxPorts = SqlDataReader.GetValue(0)
-        End If
-        SqlDataReader.Close()
+        Try
+            SqlDataReader = SqlCommand.ExecuteReader
+            If SqlDataReader.Read Then
+                MaxPorts = SqlDataReader.GetValue(0)
+            End If
+            SqlDataReader.Close()
+        Catch
+            SqlControlConnection.Close()
+            Throw
+        End Try
 
         ' get database list
         SqlCommand = New SQLiteCommand("SELECT BaseStationName, TracesDataBase FROM BaseStations", SqlControlConnection)
@@ -203,6 +209,8 @@ Public Class frmDBBrowser
 
         Catch ex As Exception
             Console.WriteLine(vbCrLf & ex.Message)
+            SqlDataReader.Close()
+            SqlDatabaseConnection.Close()
         End Try
 
         SqlControlConnection.Close()
@@ -333,6 +341,10 @@ Public Class frmDBBrowser
         Dim BaseStations() As System.Drawing.PointF
         Dim Location As Drawing.PointF
         For i = 0 To GetListViewItemCount() - 1
+            If BackgroundWorker1.CancellationPending Then
+                e.Cancel = True
+                Exit For
+            End If
             db = GetListViewSubItemText(i, 0)
             Try
 
@@ -354,7 +366,7 @@ Public Class frmDBBrowser
 
                     SetListViewSubItemText(i, 4, BaseStations.Length.ToString("N0"))
                     SetListViewSubItemText(i, 5, CountTraces(Path.GetDirectoryName(db)).ToString("N0"))
-                    SetListViewSubItemText(i, 6, CityList.GetCity(BaseStations(0).X, BaseStations(0).Y))
+                    SetListViewSubItemText(i, 6, CityList.GetCity(Location.X, Location.Y))
                 End If
             Catch ex As Exception
                 Console.WriteLine(ex.Message & "(BackgroundWorker.DoWork)")
