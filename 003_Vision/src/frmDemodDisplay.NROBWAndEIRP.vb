@@ -50,6 +50,7 @@ Partial Public Class frmDemodDisplay
             xVal = x0 + b * Xwid \ 10      'Set the x pixel value of the vertical grid division
             g.DrawLine(pn, xVal, y0, xVal, y0 + Ybot)    'Draw the vertical grid division
         Next
+        pn.Dispose()
 
         x1 = x0 + 1                             'Set the X pixel value for the beginning of the first line segment
         ' An empty trace leaves the grid and labels drawn but plots nothing, and Points keeps its
@@ -65,11 +66,10 @@ Partial Public Class frmDemodDisplay
             ' 3.58 px per dB, so a value 20 dB under RefLevel lands at 46 + 2 + 72 = 120.
             Ydel = (Ybot - 2) / 100                                   'Calculate the pixel height per dB
             y1 = y0 + 2 + CInt(((TraceDisplay.RefLevel - min) / 100 * (Ybot - 2)))          'Calculate the y pixel value for the first trace value
-            For j = 1 To TraceDisplay.Points - 1
-                ' TraceData must hold at least Points comma-separated values, since vals(j) is
-                ' read up to Points - 1. An entry TryParse rejects sets min to 0 and plots as 0
-                ' dBm.
-                Single.TryParse(vals(j), min)                            'Convert the next trace value string
+            y1 = Math.Min(Math.Max(y1, y0), y0 + Ybot)
+            For j = 1 To Math.Min(TraceDisplay.Points, vals.Length) - 1
+                ' An entry TryParse rejects sets min to 0 and plots as 0 dBm.
+                Single.TryParse(vals(j), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, min)                            'Convert the next trace value string
                 xVal = CInt((x0 + j * Xdel))                            'Calculate the X pixel value for the next trace value
                 yVal = y0 + 2 + CInt((TraceDisplay.RefLevel - min) * Ydel)   'Calculate the y pixel value for the next trace value
                 If yVal > y0 + Ybot Then
@@ -107,11 +107,11 @@ Partial Public Class frmDemodDisplay
             Dim br1 As SolidBrush = New SolidBrush(Color.FromArgb(50, 250, 250, 250))  'Pick a color to highlight the occupied bandwidth
             Dim dash As Pen = New Pen(Color.Green, 2)
             dash.DashStyle = DashStyle.Dash
-            ' The highlighted band is occ wide, and its middle sits fe/2 right of the span center.
+            ' The highlighted band is occ wide, and its middle sits fe right of the span center.
             ' For example, with a 100 MHz span, occ 40 MHz and fe 0, the edges fall at 30% and 70%
             ' of Xwid.
-            x1 = CInt(x0 + Xwid * (((TraceDisplay.StopFreq - TraceDisplay.StartFreq) - occ + fe) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))  'Calculate the lower boundary of the occupied bandwidth
-            xVal = CInt(x0 + Xwid * (((TraceDisplay.StopFreq - TraceDisplay.StartFreq) + occ + fe) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))  'Calculate the upper boundary of the occupied bandwidth
+            x1 = CInt(x0 + Xwid * (((TraceDisplay.StopFreq - TraceDisplay.StartFreq) - occ + 2 * fe) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))  'Calculate the lower boundary of the occupied bandwidth
+            xVal = CInt(x0 + Xwid * (((TraceDisplay.StopFreq - TraceDisplay.StartFreq) + occ + 2 * fe) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))  'Calculate the upper boundary of the occupied bandwidth
             g.FillRectangle(br1, x1, y0, xVal - x1, Ybot)                 'Highlight the occupied bandwidth
             g.DrawLine(dash, x1, y0, x1, y0 + Ybot)                       'Draw the lower boundary
             g.DrawLine(dash, xVal, y0, xVal, y0 + Ybot)                       'Draw the upper boundary
@@ -249,6 +249,7 @@ Partial Public Class frmDemodDisplay
             xVal = x0 + b * Xwid \ 10      'Set the x pixel value of the vertical grid division
             g.DrawLine(pn, xVal, y0, xVal, y0 + Ybot)        'Draw the vertical grid division
         Next
+        pn.Dispose()
 
         If TraceDisplay.TraceData.Length > 0 Then
             vals = TraceDisplay.TraceData.Split(CChar(","))          'Parse the string of trace values into an array of strings
@@ -256,9 +257,10 @@ Partial Public Class frmDemodDisplay
             Xdel = (Xwid - 2) / TraceDisplay.Points             'Calculate the pixel width each trace value represents
             Ydel = (Ybot - 2) / 100                             'Calculate the pixel height per dB
             y1 = y0 + 2 + CInt(((TraceDisplay.RefLevel - min) / 100 * (Ybot - 2)))       'Calculate the y pixel value for the first trace value
+            y1 = Math.Min(Math.Max(y1, y0), y0 + Ybot)
             x1 = x0 + 1                           'Set the X pixel value for the beginning of the first line segment
-            For j = 1 To TraceDisplay.Points - 1
-                Single.TryParse(vals(j), min)                       'Convert the next trace value string
+            For j = 1 To Math.Min(TraceDisplay.Points, vals.Length) - 1
+                Single.TryParse(vals(j), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, min)                       'Convert the next trace value string
                 xVal = CInt((x0 + j * Xdel))                       'Calculate the X pixel value for the next trace value
                 yVal = y0 + 2 + CInt((TraceDisplay.RefLevel - min) * Ydel)  'Calculate the y pixel value for the next trace value
                 If yVal > y0 + Ybot Then
