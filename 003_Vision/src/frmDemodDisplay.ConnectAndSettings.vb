@@ -117,7 +117,7 @@ Partial Public Class frmDemodDisplay
     End Function
 
     Private Function FormatdBm(Value As Nullable(Of Decimal), Optional Units As String = "dBm") As String
-        If Value = Sam.decMissingValue Then
+        If Not Value.HasValue OrElse Value = Sam.decMissingValue Then
             Return "--"
         Else
             Return Value.Value.ToString("F2") & " " & Units
