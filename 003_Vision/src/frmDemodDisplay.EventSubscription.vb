@@ -22,9 +22,9 @@ Partial Public Class frmDemodDisplay
 
     ''' <summary>
     ''' Connects to port 24001, binds, subscribes to the event list and then reads newline-separated
-    ''' JSON events until boolEscape is set or an exception occurs. Any exception logs its message
-    ''' and calls StopSubscribe. CAGG and TraceDisplay must already refer to objects before this
-    ''' runs.
+    ''' JSON events until boolEscape is set, the server closes the connection or an exception
+    ''' occurs. A closed connection calls StopSubscribe; any exception logs its message and calls
+    ''' StopSubscribe. CAGG and TraceDisplay must already refer to objects before this runs.
     ''' </summary>
     Private Sub Subscribe2Raptor()
         Dim strData As String = ""
@@ -142,9 +142,11 @@ Partial Public Class frmDemodDisplay
 
                 WriteBuffer = System.Text.Encoding.ASCII.GetBytes(strSubscribe)
                 stream.Write(WriteBuffer, 0, WriteBuffer.Length)
-                ' The reply to the subscribe batch is discarded the same way, so anything that
-                ' arrives in this same read is lost.
+                ' Complete lines of the reply to the subscribe batch are discarded; an unfinished
+                ' line at the end of this read is kept in strData for the loop below.
                 ReadStream = stream.Read(ReadBuffer, 0, client.ReceiveBufferSize)
+                strData = System.Text.Encoding.ASCII.GetString(ReadBuffer, 0, ReadStream).Replace(Chr(0), "")
+                strData = strData.Substring(strData.LastIndexOf(vbLf) + 1)
 
                 Dim options As JsonSerializerOptions = New JsonSerializerOptions()
                 ' These options apply only to the inner value payloads, not to the header or
@@ -153,6 +155,10 @@ Partial Public Class frmDemodDisplay
 
                 Do
                     ReadStream = stream.Read(ReadBuffer, 0, client.ReceiveBufferSize)
+                    If ReadStream = 0 Then
+                        StopSubscribe()
+                        Exit Do
+                    End If
                     ' Only the first ReadStream characters belong to this read; the rest of the
                     ' buffer still holds bytes from earlier, longer reads. ASCII decoding gives
                     ' one character per byte, so the byte count is also the character count. Bytes
@@ -168,11 +174,10 @@ Partial Public Class frmDemodDisplay
                         ' jsonString is everything before the first line feed, without surrounding
                         ' whitespace.
                         jsonString = strData.Substring(0, intIndex).Trim()
-                        ' Substring(intIndex) keeps the newline and Trim drops it. Trim also drops
-                        ' a trailing newline, so with "{a}\n{b}\n" only {a} is parsed now. {b}
-                        ' waits until the next read appends "{c}..." and the "}{" split separates
-                        ' it.
-                        strData = strData.Substring(intIndex).Trim()
+                        ' Substring(intIndex + 1) drops the newline and TrimStart drops any
+                        ' whitespace after it, so with "{a}\n{b}\n" both {a} and {b} are parsed
+                        ' now.
+                        strData = strData.Substring(intIndex + 1).TrimStart()
                         ' Short lines are dropped only while a backlog is pending. A 40-character
                         ' line is skipped if 12000 characters remain in strData, but is parsed if
                         ' 500 remain. Lines over 65 characters are always parsed.
@@ -387,6 +392,8 @@ Partial Public Class frmDemodDisplay
         Catch ex As Exception
             Console.WriteLine("1 - " & ex.Message)
             StopSubscribe()
+        Finally
+            client.Close()
         End Try
     End Sub
     ''' <summary>
