@@ -345,6 +345,7 @@ Partial Public Class frmDemodDisplay
             g.DrawString("may be freely downloaded from www.Anritsu.com.", fnt, Brushes.Black, 8, y + 6 * dy2, LeftJustify)
 
         End If
+        fnt.Dispose()
     End Sub
 
     '=============LTE===============
@@ -472,13 +473,14 @@ Partial Public Class frmDemodDisplay
         g.DrawString(FormatEVM(DataChannel.qam256.peakEvm.percent.Value), PlainFont, Brushes.Black, xUnit(2), y, CenterJustify)
 
         battleShipGray.Dispose()
+        sf.Dispose()
     End Sub
 
     '-- draws a bar graph in given color
     Private Sub DrawGraphBar(g As Graphics, text As String, pwr As Single,
                              x0 As Integer, x1 As Integer, y As Integer, h As Integer, w As Integer)
         Dim fill As New SolidBrush(Color.FromArgb(115, 115, 115))
-        Dim sf As New StringFormat
+        Dim sf As StringFormat
 
         g.DrawString(text, PlainFont, Brushes.Black, x0, y, CenterJustify)
         ' The gray track is drawn across the full width first, so the blue bar and the white label
