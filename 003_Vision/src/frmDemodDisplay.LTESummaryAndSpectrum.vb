@@ -154,11 +154,13 @@ Partial Public Class frmDemodDisplay
             Dim ppdB As Single = (Height - 2) / 100
             Dim yTraceValue, y1 As Integer
             y1 = Top + 2 + CInt((TraceDisplay.RefLevel - iTraceValue) / 100 * (Height - 2))
+            If y1 > Top + Height Then y1 = Top + Height
+            If y1 < Top Then y1 = Top
 
-            For i = 1 To TraceDisplay.Points - 1
+            For i = 1 To Math.Min(TraceDisplay.Points, TraceVal.Length) - 1
                 ' A value that fails to parse becomes 0 and is then clamped into the plot like any
                 ' other value.
-                Single.TryParse(TraceVal(i), iTraceValue)
+                Single.TryParse(TraceVal(i), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, iTraceValue)
                 x2 = Left + i * ppp
                 yTraceValue = Top + 2 + CInt((TraceDisplay.RefLevel - iTraceValue) * ppdB)
                 ' Clamp to the plot box so out-of-range values draw along the top or bottom edge.
@@ -192,14 +194,14 @@ Partial Public Class frmDemodDisplay
                 Dim fError As Single = CSng(Val(OccupiedBandwidth.frequencyError))
                 ' The frequency error shifts both edges by the same amount. For example, a 20 MHz
                 ' span, 9 MHz BW and no error gives x1 = Left + Right*11/40.
-                x1 = CInt(Left + Right * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq - BW + fError) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))
-                x2 = CInt(Left + Right * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq + BW + fError) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))
+                x1 = CInt(Left + Right * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq - BW + 2 * fError) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))
+                x2 = CInt(Left + Right * ((TraceDisplay.StopFreq - TraceDisplay.StartFreq + BW + 2 * fError) / (2 * (TraceDisplay.StopFreq - TraceDisplay.StartFreq))))
             End If
         End If
         g.FillRectangle(FillBrush, x1, Top, x2 - x1, Height)
         g.DrawLine(BandEdgePen, x1, Top, x1, Top + Height)
         g.DrawLine(BandEdgePen, x2, Top, x2, Top + Height)
-        FillBrush.Dispose() : BandEdgePen.Dispose()
+        FillBrush.Dispose() : BandEdgePen.Dispose() : gridPen.Dispose()
 
         y = Top + Height + 4
 
