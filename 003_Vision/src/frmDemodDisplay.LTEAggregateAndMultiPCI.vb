@@ -125,6 +125,7 @@ Partial Public Class frmDemodDisplay
             g2.DrawString((TraceDisplay.RefLevel - idx * 10).ToString("F2"), PlainFont, Brushes.White, left - 4, CSng(top + idx * height / 10 - PlainFont.Height \ 2), RightJustify)
         Next
         ' Thicker pen for the six column separators.
+        pen.Dispose()
         pen = New Pen(Color.FromArgb(60, 60, 60), 4)
 
         For idx As Integer = 0 To 6
@@ -193,6 +194,7 @@ Partial Public Class frmDemodDisplay
         End If
 
         g.DrawImage(bm, 0, 0)
+        g2.Dispose()
         bm.Dispose()
         pen.Dispose()
     End Sub
