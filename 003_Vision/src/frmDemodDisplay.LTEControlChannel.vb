@@ -74,6 +74,7 @@ Partial Public Class frmDemodDisplay
 
         If Me.radio5G.Checked Then
             g.DrawString("Status", Me.BoldFont, Brushes.Black, x(5), y, Me.CenterJustify)
+            g.DrawString(If(CControl.status.statusNumber = 10, "Full Sync", "Unknown"), PlainFont, Brushes.Black, x(5), y + dy, Me.CenterJustify)
         Else
             g.DrawString("Cyclic Prefix", Me.BoldFont, Brushes.Black, x(5), y, Me.CenterJustify)
             ' Cyclic prefix comes from TraceDisplay rather than CControl and is printed as its
