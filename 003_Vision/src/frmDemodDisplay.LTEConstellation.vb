@@ -18,6 +18,7 @@ Partial Public Class frmDemodDisplay
         g.DrawRectangle(Pens.White, left, top, width, height)
         g.DrawLine(gridPen, left, top + height \ 2, left + width, top + height \ 2) ' Horizontal
         g.DrawLine(gridPen, left + width \ 2, top, left + width \ 2, top + height) ' Vertical
+        gridPen.Dispose()
 
         Dim X As Integer
         Dim pointY As Integer
@@ -39,6 +40,7 @@ Partial Public Class frmDemodDisplay
                 ' For example, 400 gives 90 + 165 * 0.5 = 172.5, and CInt rounds that to even,
                 ' giving 172. At 800 or more, alpha stays at 90.
                 alpha = CInt(90 + 165 * (1 - Min(1.0, UBound(Constellation.qpsk) / 800.0)))
+                Pn.Dispose()
                 Pn = New Pen(Color.FromArgb(alpha, 48, 80, 255))
                 For i As Integer = 0 To UBound(Constellation.qpsk)
                     If Constellation.qpsk IsNot Nothing Then
@@ -58,6 +60,7 @@ Partial Public Class frmDemodDisplay
                 ' This uses the same fading as QPSK, but the floor is 60 and it reaches that floor
                 ' at 3200 points.
                 alpha = CInt(60 + 195 * (1 - Min(1.0, UBound(Constellation.qam16) / 3200.0)))
+                Pn.Dispose()
                 Pn = New Pen(Color.FromArgb(alpha, 48, 80, 255))
                 For i As Integer = 0 To UBound(Constellation.qam16)
                     If Constellation.qam16 IsNot Nothing Then
@@ -70,6 +73,7 @@ Partial Public Class frmDemodDisplay
             ElseIf TraceDisplay.ConstModulation = Sam.ModulationTypes.qam64 AndAlso Constellation.qam64 IsNot Nothing Then
                 Console.WriteLine("64-QAM: " & UBound(Constellation.qam64))
                 alpha = CInt(40 + 215 * (1 - Min(1.0, UBound(Constellation.qam64) / 12800.0)))
+                Pn.Dispose()
                 Pn = New Pen(Color.FromArgb(alpha, 48, 80, 255))
                 For i As Integer = 0 To UBound(Constellation.qam64)
                     If Constellation.qam64 IsNot Nothing Then
@@ -84,6 +88,7 @@ Partial Public Class frmDemodDisplay
                 ' 20 + 235 * 0.5 = 137.5, which CInt rounds to 138.
                 alpha = CInt(20 + 235 * (1 - Min(1.0, UBound(Constellation.qam256) / (8 * 8000.0))))
                 Console.WriteLine("256-QAM: " & alpha)
+                Pn.Dispose()
                 Pn = New Pen(Color.FromArgb(alpha, 48, 80, 255))
                 For i As Integer = 0 To UBound(Constellation.qam256)
                     If Constellation.qam256 IsNot Nothing Then
