@@ -41,6 +41,7 @@ Partial Public Class frmDemodDisplay
             g2.DrawString((Me.TraceDisplay.RefLevel - (i * 10)).ToString("F2"), Me.PlainFont, Brushes.White, left - 4, CSng(top + (i * height / 10) - (Me.PlainFont.Height \ 2)), Me.RightJustify)
         Next
 
+        pen.Dispose()
         pen = New Pen(Drawing.Color.FromArgb(60, 60, 60), 4)
         ' Nine vertical lines split the width into eight columns.
         For i As Integer = 0 To 8
@@ -67,6 +68,7 @@ Partial Public Class frmDemodDisplay
 
                     pwr = CSng(FramePower.traceMeasurementPower(i))
                     bot = CInt(top + (bw - pwr) / 100 * (height - 2) + 1)
+                    g2.DrawLine(Pens.Yellow, x1, y, x2, bot)
 
                     x1 = x2
                     y = bot
@@ -138,6 +140,7 @@ Partial Public Class frmDemodDisplay
             Next
         End If
 
+        g2.Dispose()
         g.DrawImage(bmp, 0, 0)
         bmp.Dispose()
         pen.Dispose()
@@ -171,6 +174,7 @@ Partial Public Class frmDemodDisplay
             g2.DrawString((Me.TraceDisplay.RefLevel - (i * 10)).ToString("F2"), Me.PlainFont, Brushes.White, left - 4, CSng(top + (i * height / 10) - (Me.PlainFont.Height \ 2)), Me.RightJustify)
         Next
 
+        pen.Dispose()
         pen = New Pen(Drawing.Color.FromArgb(60, 60, 60), 4)
         ' Each bar is the width of one of the eight columns minus 4 px.
         Dim width2 As Integer = CInt((width \ 8) - 4)
@@ -218,7 +222,7 @@ Partial Public Class frmDemodDisplay
                     g2.DrawString(FormatPower(CSng(v.rssi)), Me.PlainFont, Brushes.Black, xPos(i), y + 5 * yIncrement, Me.CenterJustify)
                     g2.DrawString(FormatPower(CSng(v.ssRmsEvm)), Me.PlainFont, Brushes.Black, xPos(i), y + 6 * yIncrement, Me.CenterJustify)
                     ' The stored offset is divided by 1000 for the µs row, so 1234 shows as 1.23.
-                    g2.DrawString((v.beamTimeOffset.Value / 1000).ToString("F2"), Me.PlainFont, Brushes.Black, xPos(i), y + 7 * yIncrement, Me.CenterJustify)
+                    g2.DrawString(If(v.beamTimeOffset = Sam.decMissingValue, "--", (v.beamTimeOffset.Value / 1000).ToString("F2")), Me.PlainFont, Brushes.Black, xPos(i), y + 7 * yIncrement, Me.CenterJustify)
                     ' This uses the same dB-to-pixel mapping as the multi-beam chart: RefLevel at
                     ' top and 100 dB over height - 2.
                     Dim y2 As Integer = CInt(top + ((CSng(TraceDisplay.RefLevel) - v.ssRsrp) / 100.0F * (height - 2)))
@@ -239,6 +243,7 @@ Partial Public Class frmDemodDisplay
             Next
         End If
 
+        g2.Dispose()
         g.DrawImage(bmp, 0, 0)
         bmp.Dispose()
         pen.Dispose()
