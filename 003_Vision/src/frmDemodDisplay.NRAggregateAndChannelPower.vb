@@ -209,20 +209,22 @@ Partial Public Class frmDemodDisplay
 
         '--- Plot the traces ---
         xLast = left + 1
-        ' TraceData is a comma-separated list of levels. An empty string leaves the plot blank. It
-        ' must hold at least Points values, or t(i) goes out of range.
+        ' TraceData is a comma-separated list of levels. An empty string leaves the plot blank.
         If TraceDisplay.TraceData.Length > 0 Then
             t = TraceDisplay.TraceData.Split(",")
+            count = t.Length
             value0 = Val(t(0))
             ' Pixels per point. For example, width 602 and 600 points gives 1.0.
-            dx = (width - 2) / TraceDisplay.Points
+            dx = (width - 2) / count
             scaleY = (height - 2) / 100
             y2 = top + 2 + CInt((TraceDisplay.RefLevel - value0) / 100 * (height - 2))
+            If y2 > top + height Then y2 = top + height
+            If y2 < top Then y2 = top
 
             '--- Draw data points --
-            For i = 1 To TraceDisplay.Points - 1
+            For i = 1 To count - 1
                 ' A value that fails to parse becomes 0 here and is then clamped to the top edge.
-                Single.TryParse(t(i), value0)
+                Single.TryParse(t(i), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, value0)
 
                 x = left + i * dx
                 y = top + 2 + CInt((TraceDisplay.RefLevel - value0) * scaleY)
@@ -241,6 +243,7 @@ Partial Public Class frmDemodDisplay
 
         '--- Integration rectangle ---
         brush = New SolidBrush(Color.FromArgb(50, 250, 250, 250))
+        pen.Dispose()
         pen = New Pen(Color.Green, 2)
         pen.DashStyle = DashStyle.Dash
         ' The band is centred on the span. With a 100 MHz span and a 20 MHz IntegrationBW,
