@@ -36,7 +36,7 @@ Partial Public Class frmFileViewer
         ElseIf e.KeyCode = Keys.Escape Then
             ' Escape clears one thing per press: a playback first, then the delta marker, then the
             ' view marker.
-            If PlayTraces_StopIt = False Then
+            If PlayTraces_Playing = True AndAlso PlayTraces_StopIt = False Then
                 PlayTraces_StopIt = True
             ElseIf lblTraceDeltaMarker.Checked = True Then
                 lblTraceDeltaMarker.Checked = False
