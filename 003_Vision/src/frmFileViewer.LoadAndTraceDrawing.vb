@@ -93,7 +93,7 @@ Partial Public Class frmFileViewer
       LoadingSettings = True
       Try
          ' The key is created first so OpenSubKey does not return Nothing on a first run.
-         Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer")
+         Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer").Close()
          Dim RegistryKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\FileViewer", False)
          Dim tmp As String = RegistryKey.GetValue("Hostname", "")
          If tmp.Length > 0 Then txtRemoteHostName.Text = tmp
@@ -136,7 +136,7 @@ Partial Public Class frmFileViewer
    ''' </summary>
    Private Sub SaveSettings()
       Try
-         Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer")
+         Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer").Close()
          Dim RegistryKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\FileViewer", True)
          If txtRemoteHostName.Text.Length > 0 Then RegistryKey.SetValue("Hostname", txtRemoteHostName.Text)
          RegistryKey.SetValue("LocalPath", txtLocalFolder.Text)
@@ -452,6 +452,7 @@ Partial Public Class frmFileViewer
 
       End If
       pen.Dispose()
+      g3.Dispose()
 
       pnl3DSpectrogram.Invalidate()
       InDrawTraces = False
@@ -484,6 +485,9 @@ Partial Public Class frmFileViewer
       Dim sb As New SolidBrush(Color.FromArgb(122, 120, 120, 120))
       Dim r As New Region(gp)
       g.FillRegion(sb, r)
+      r.Dispose()
+      sb.Dispose()
+      gp.Dispose()
    End Sub
 
    ''' <summary>
@@ -496,7 +500,7 @@ Partial Public Class frmFileViewer
 
       Dim W As Integer = pctrMarkerTrace.Width
       Dim H As Integer = pctrMarkerTrace.Height
-      If H < 0 OrElse W < 0 Then Exit Sub
+      If H <= 0 OrElse W <= 0 Then Exit Sub
       bitmap = New Bitmap(W, H)
       g = Graphics.FromImage(bitmap)
       g.Clear(Color.Black)
@@ -535,12 +539,12 @@ Partial Public Class frmFileViewer
          ' from the file.
          Dim Y As DateTime = DateAdd(DateInterval.Minute, -iTraceMarker, Now) ' Adjust to get true time being displayed
          lblMarkerTimeStamp.Text = Y.ToString("M/dd/yy h:mm tt")
-         lblFreqMarker.Text = Sam.FormatFrequency(CLng(Freq1 + iFreqMarker * (Freq2 - Freq1) / (TW)))
+         lblFreqMarker.Text = Sam.FormatFrequency(CLng(Freq1 + iFreqMarker * (Freq2 - Freq1) / (PCount)))
          lblMarkerPower.Text = Pwrs(iTraceMarker, iFreqMarker).ToString("F1", Sam.ci) & " dBm"
-         g.Dispose()
          pen.Dispose()
 
       End If
+      g.Dispose()
 
       Me.pctrMarkerTrace.BackgroundImage = bitmap
       ' DoEvents can run queued events, timers included, while DrawTraces is still active.
