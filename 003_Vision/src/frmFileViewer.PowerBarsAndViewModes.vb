@@ -51,6 +51,10 @@ Partial Public Class frmFileViewer
         g.DrawString(txt, fnt, Brushes.White, left - 3, top + (3 / 4 * height) - 7, strF)
         txt = (MaxPwr - (1) * (MaxPwr - MinPwr)).ToString("F1") & " -"
         g.DrawString(txt, fnt, Brushes.White, left - 3, top + (4 / 4 * height) - 7, strF)
+        g.Dispose()
+        myPen.Dispose()
+        fnt.Dispose()
+        strF.Dispose()
         pnlTarget.BackgroundImageLayout = ImageLayout.None
         pnlTarget.BackgroundImage = legend
 
@@ -182,13 +186,17 @@ Partial Public Class frmFileViewer
                 g.FillRectangle(redBrush, x, y, wBar - 1, graphH + graphT - y)
             End If
             ' The frame is drawn last, at 2 px, so it covers bar edges along the border.
+            pGray.Dispose()
             pGray = New Pen(Color.White, 2)
             g.DrawRectangle(pGray, GraphRec)
+            Dim oldImage As Image = pctrTrace.BackgroundImage
             pctrTrace.BackgroundImage = b
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             ' DoEvents processes pending window messages, so other handlers can run before this
             ' method returns.
             Application.DoEvents()
             redBrush.Dispose()
+            brush.Dispose()
             sfR.Dispose()
             sfC.Dispose()
             f.Dispose()
@@ -345,34 +353,34 @@ Partial Public Class frmFileViewer
             ' With an odd count the last trace is dropped, and rows past the merged ones keep
             ' their old values.
             If radioMergeMax.Checked Then
-                For t As Integer = 1 To TraceCount - 1 Step 2
+                For t As Integer = 1 To TraceCount Step 2
                     For f As Integer = 0 To PCount
                         Pwrs(i, f) = Max(Pwrs(t - 1, f), Pwrs(t, f))
                     Next
                     i += 1
                 Next
             ElseIf radioMergeMin.Checked Then
-                For t As Integer = 1 To TraceCount - 1 Step 2
+                For t As Integer = 1 To TraceCount Step 2
                     For f As Integer = 0 To PCount
                         Pwrs(i, f) = Min(Pwrs(t - 1, f), Pwrs(t, f))
                     Next
                     i += 1
                 Next
             ElseIf radioMergeMean.Checked Then
-                For t As Integer = 1 To TraceCount - 1 Step 2
+                For t As Integer = 1 To TraceCount Step 2
                     For f As Integer = 0 To PCount
                         Pwrs(i, f) = (Pwrs(t - 1, f) + Pwrs(t, f)) / 2.0
                     Next
                     i += 1
                 Next
             ElseIf radioMergeMaxMin.Checked Then
-                For t As Integer = 1 To TraceCount - 1 Step 2
+                For t As Integer = 1 To TraceCount Step 2
                     ' Mean is a Long, so the level of the second trace is held as a whole number.
                     Dim Mean As Long = 0
                     For f As Integer = 0 To PCount
                         Mean += Pwrs(t, f)
                     Next
-                    Mean = CType(Mean / PCount, Long)
+                    Mean = CType(Mean / (PCount + 1), Long)
                     For f As Integer = 0 To PCount
                         ' The first trace's value is kept where it lies beyond both the mean and
                         ' the second trace in the same direction (above and higher, or below and
@@ -403,7 +411,7 @@ Partial Public Class frmFileViewer
     Private Sub Panel2_Paint(sender As Object, e As PaintEventArgs) Handles pnl3DSpectrogram.Paint
         ' bitmap3D must be set before this panel first paints. The image is offset by (width -
         ' MinX - MaxX) \ 2, and likewise vertically.
-        pnl3DSpectrogram.CreateGraphics.DrawImage(bitmap3D, (pnl3DSpectrogram.Width - MinX - MaxX) \ 2, (pnl3DSpectrogram.Height - MinY - MaxY) \ 2)
+        e.Graphics.DrawImage(bitmap3D, (pnl3DSpectrogram.Width - MinX - MaxX) \ 2, (pnl3DSpectrogram.Height - MinY - MaxY) \ 2)
     End Sub
 
     Private Sub bttnReload_Click(sender As Object, e As EventArgs) Handles bttnReload.Click
@@ -571,6 +579,7 @@ Partial Public Class frmFileViewer
         Static InProcess As Boolean = False
         If InProcess = True Then Exit Sub
         InProcess = True
+        Try
         ' The map window is hidden on every switch and shown again only for BreadcrumbMap.
         newform.Hide()
         pnlMultiTraceControls.Visible = False
@@ -647,7 +656,9 @@ Partial Public Class frmFileViewer
         ' This overrides the enabling done in SetFileMode, so KML export is available only in the
         ' breadcrumb map.
         ToolStripButtonExportKML.Enabled = (ViewMode = Sam.ViewModes.BreadcrumbMap)
-        InProcess = False
+        Finally
+            InProcess = False
+        End Try
     End Sub
 
 
