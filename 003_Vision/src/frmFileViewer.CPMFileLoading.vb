@@ -90,6 +90,7 @@ Partial Public Class frmFileViewer
             pbCPMFileLoad.Style = ProgressBarStyle.Continuous
             Application.DoEvents()
             MsgBox("Error loading the measurement file. This file may be corrupt." & vbNewLine & ex.Message, MsgBoxStyle.Critical)
+            If Not IsNothing(SR) Then SR.Close()
             Summary = Nothing
             GC.Collect()
             DisableEnableUI(True)
@@ -123,11 +124,12 @@ Partial Public Class frmFileViewer
                 'Initialize a new scan entry
                 If collectionid = -1 Then
                     FileSummaryList.Add(description)
+                    Collection = New CPMSweepDefinition
                     Collection.Description = Summary2(0)
                     Collection.Hostname = Summary2(1)
                     Integer.TryParse(Summary2(2), style, cinv, Collection.Channel)
-                    Single.TryParse(Summary2(9), style, cinv, Collection.StartFreq)
-                    Single.TryParse(Summary2(10), style, cinv, Collection.StopFreq)
+                    If Summary2.Length > 9 Then Single.TryParse(Summary2(9), style, cinv, Collection.StartFreq)
+                    If Summary2.Length > 10 Then Single.TryParse(Summary2(10), style, cinv, Collection.StopFreq)
                     ' Start and stop frequencies come in MHz and are stored in Hz. Example: 2412.5
                     ' becomes 2412500000.
                     Collection.StartFreq *= 1000000.0!
@@ -159,7 +161,7 @@ Partial Public Class frmFileViewer
 
                         ' The trace keeps the raw text from field 12 to the end of the line,
                         ' delimiters included, so it can be split up later.
-                        Dim measurements As String = ReadLine.Substring(ReadLine.IndexOf(Summary2(12)))
+                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Summary2, 0, 12).Length + 1)
                         Collection.Traces = New List(Of String)
                         Collection.Traces.Add(measurements)
                         Collection.TraceCount += 1
@@ -191,7 +193,7 @@ Partial Public Class frmFileViewer
                     End If
 
                     If Summary2.Length > 12 Then
-                        Dim measurements As String = ReadLine.Substring(ReadLine.IndexOf(Summary2(12)))
+                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Summary2, 0, 12).Length + 1)
                         Collection.Traces.Add(measurements)
                         Collection.TraceCount += 1
                     End If
@@ -212,6 +214,7 @@ Partial Public Class frmFileViewer
                 If (ByteCount Mod 100 = 0) Then pbCPMFileLoad.Value = 100 * (ByteCount / (Summary.Length))
             End If
         End While
+        If Not IsNothing(SR) Then SR.Close()
         pbCPMFileLoad.Value = 100
         Application.DoEvents()
 #End Region
@@ -259,6 +262,7 @@ Partial Public Class frmFileViewer
             g.FillRectangle(fill, 0, 0, CInt(pg.Width * Value / 100), pg.Height)
             g.DrawString(pg.Text, pg.Font, Brushes.Black, -1, 1)
             g.Dispose()
+            fill.Dispose()
         End If
     End Sub
 
@@ -382,7 +386,7 @@ Partial Public Class frmFileViewer
                 End If
             Else
                 ' Without trace data only the frequency under the cursor can be shown.
-                If GraphRec.Contains(e.X, e.Y) Then
+                If GraphRec.Contains(e.X, e.Y) AndAlso Not (FileMode = FileModes.CPMFile AndAlso lvCPMFilelist.SelectedItems.Count = 1) Then
                     Dim StartFreq As Single = TraceRec.Left + (TraceRec.Width * (e.X - GraphRec.Left)) / GraphRec.Width
                     If Not lblTraceDeltaMarker.Checked AndAlso Not lblTraceViewMarker.Checked Then
                         MarkerFreq = StartFreq
@@ -513,16 +517,22 @@ Partial Public Class frmFileViewer
             Dim bmpText As New Bitmap(pctrTrace.ClientSize.Width, pctrTrace.ClientSize.Height)
             Dim g As Graphics = Graphics.FromImage(bmpText)
             g.Clear(Color.Black)
-            g.DrawString("The selected file does not contain sweep trace data.", New Font("Arial", 11), Brushes.White, 10, 10)
-            g.DrawString("The file has Channel Power and OccBW measurement values only.", New Font("Arial", 11), Brushes.White, 10, 26)
-            g.DrawString("File content is controlled under Port Scanner User Settings.", New Font("Arial", 11), Brushes.White, 10, 42)
+            Dim fnt As New Font("Arial", 11)
+            g.DrawString("The selected file does not contain sweep trace data.", fnt, Brushes.White, 10, 10)
+            g.DrawString("The file has Channel Power and OccBW measurement values only.", fnt, Brushes.White, 10, 26)
+            g.DrawString("File content is controlled under Port Scanner User Settings.", fnt, Brushes.White, 10, 42)
+            Dim oldImage As Image = pctrTrace.BackgroundImage
             pctrTrace.BackgroundImage = bmpText
+            If Not IsNothing(oldImage) Then oldImage.Dispose()
             g.Dispose()
+            fnt.Dispose()
         Else
             pctrTrace.BackgroundImage = Nothing
         End If
         ' Clears newform's surface directly; this clear is not kept across repaints.
-        newform.CreateGraphics.Clear(Color.White)
+        Using ng As Graphics = newform.CreateGraphics
+            ng.Clear(Color.White)
+        End Using
         pctrSpectrogram.BackgroundImage = Nothing
         lblTraceChnlPwr.Visible = False
         lblTraceChnlPwrCaption.Visible = False
