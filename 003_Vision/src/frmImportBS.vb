@@ -229,7 +229,7 @@ Public Class frmImportBS
 
     Public Sub SetData(ByVal DataSet() As String)
         Me.DataSet = DataSet
-        ' This counts every line passed in, including a first line the preview may skip.
+        ' This counts every line passed in; RedrawColumns recounts it without a skipped first line.
         _count = DataSet.Length
 
         RedrawColumns()
@@ -251,6 +251,7 @@ Public Class frmImportBS
         If chksSkipLineOne.Checked Then
             intFirstItem = 1
         End If
+        _count = Math.Max(0, DataSet.Length - intFirstItem)
 
         Dim rows(6) As String
 
@@ -261,24 +262,38 @@ Public Class frmImportBS
                 ' These text boxes are the import source: SetaList reads the values back out of
                 ' them, so what is shown, after trimming and line skipping, is what gets imported.
                 rows(0) &= columns(0).Trim & vbCrLf
+            Else
+                rows(0) &= vbCrLf
             End If
             If columns.Length > 1 Then
                 rows(1) &= columns(1).Trim & vbCrLf
+            Else
+                rows(1) &= vbCrLf
             End If
             If columns.Length > 2 Then
                 rows(2) &= columns(2).Trim & vbCrLf
+            Else
+                rows(2) &= vbCrLf
             End If
             If columns.Length > 3 Then
                 rows(3) &= columns(3).Trim & vbCrLf
+            Else
+                rows(3) &= vbCrLf
             End If
             If columns.Length > 4 Then
                 rows(4) &= columns(4).Trim & vbCrLf
+            Else
+                rows(4) &= vbCrLf
             End If
             If columns.Length > 5 Then
                 rows(5) &= columns(5).Trim & vbCrLf
+            Else
+                rows(5) &= vbCrLf
             End If
             If columns.Length > 6 Then
                 rows(6) &= columns(6).Trim & vbCrLf
+            Else
+                rows(6) &= vbCrLf
             End If
         Next
 
@@ -342,39 +357,39 @@ Public Class frmImportBS
     End Sub
 
     Private Sub SetaList(ByVal cmbo As ComboBox, ByVal txt As TextBox)
-        ' Splitting CrLf-joined text on Cr alone leaves a leading Lf on every entry after the
-        ' first, and the trailing CrLf adds one empty entry at the end.
-        Dim sep As Char = ControlChars.Cr
+        ' Splitting CrLf-joined text on CrLf gives one entry per line, and the trailing CrLf
+        ' adds one empty entry at the end.
+        Dim sep() As String = {vbCrLf}
 
         ' Indices follow the item order in the designer: Name=0, Description, Latitude, Longitude,
         ' Host Name/IP, Group, Contact, Height=7. A column left unselected (-1) is ignored.
         If cmbo.SelectedIndex = 0 Then
-            txtName = txt.Text.Split(sep)
+            txtName = txt.Text.Split(sep, StringSplitOptions.None)
             ' Description then refers to the same array as Name. A later column mapped to
             ' Description replaces it, because columns are processed left to right; likewise, two
             ' columns mapped to one field leave the rightmost.
             If chkNameAsDescription.Checked Then txtDescription = txtName
 
         ElseIf cmbo.SelectedIndex = 1 Then
-            txtDescription = txt.Text.Split(sep)
+            txtDescription = txt.Text.Split(sep, StringSplitOptions.None)
 
         ElseIf cmbo.SelectedIndex = 2 Then
-            txtLatitude = txt.Text.Split(sep)
+            txtLatitude = txt.Text.Split(sep, StringSplitOptions.None)
 
         ElseIf cmbo.SelectedIndex = 3 Then
-            txtLongitude = txt.Text.Split(sep)
+            txtLongitude = txt.Text.Split(sep, StringSplitOptions.None)
 
         ElseIf cmbo.SelectedIndex = 4 Then
-            txtHostName = txt.Text.Split(sep)
+            txtHostName = txt.Text.Split(sep, StringSplitOptions.None)
 
         ElseIf cmbo.SelectedIndex = 5 Then
-            txtGroup = txt.Text.Split(sep)
+            txtGroup = txt.Text.Split(sep, StringSplitOptions.None)
 
         ElseIf cmbo.SelectedIndex = 6 Then
-            txtContact = txt.Text.Split(sep)
+            txtContact = txt.Text.Split(sep, StringSplitOptions.None)
 
         ElseIf cmbo.SelectedIndex = 7 Then
-            txtTowerHeight = txt.Text.Split(sep)
+            txtTowerHeight = txt.Text.Split(sep, StringSplitOptions.None)
 
         End If
     End Sub
