@@ -53,6 +53,7 @@ Public Class frmLiveTraces
     Private MaxHoldTraceData(-1) As Single
     Private AverageTraceData(-1) As Single
     Private AverageCount As Integer = 0
+    Private ReadOnly TraceMathLock As New Object
     Private WithEvents XMittDetails As New frmXmitterDetails
 
 
@@ -143,7 +144,7 @@ Public Class frmLiveTraces
                 ' Those digits are stripped. Example: "#3123-45.6" with tmp = 3 becomes
                 ' Substring(5) = "-45.6".
                 Integer.TryParse(TraceData(0).Substring(1, 1), tmp)
-                If tmp < (TraceData(0).Length + 2) Then
+                If tmp + 2 <= TraceData(0).Length Then
                     TraceData(0) = TraceData(0).Substring(tmp + 2)
                 Else
                     ' When the header cannot be stripped, the first value is replaced by the
@@ -152,6 +153,7 @@ Public Class frmLiveTraces
                 End If
             End If
 
+            SyncLock TraceMathLock
             If boolShowMinHoldTrace OrElse boolShowMaxHoldTrace OrElse boolShowAverageTrace Then
                 Dim dataPt As Single = 0.0
                 If boolShowMinHoldTrace Then
@@ -203,7 +205,8 @@ Public Class frmLiveTraces
                 ' weight.
                 If boolShowAverageTrace Then AverageCount += 1
             End If
-            pnlTrace.BackgroundImage = DrawTrace(TraceData, TraceInfo.StartFreq, TraceInfo.StopFreq, TraceInfo.RefLevel, pnlTrace.Width, pnlTrace.Height, 80, 4, Mask, , , , , , , , XMitterLineY, , , , MinHoldTraceData, MaxHoldTraceData, AverageTraceData)
+            End SyncLock
+            pnlTrace.Invoke(New MethodInvoker(Sub() pnlTrace.BackgroundImage = DrawTrace(TraceData, TraceInfo.StartFreq, TraceInfo.StopFreq, TraceInfo.RefLevel, pnlTrace.Width, pnlTrace.Height, 80, 4, Mask, , , , , , , , XMitterLineY, , , , MinHoldTraceData, MaxHoldTraceData, AverageTraceData)))
             ' Must run before ProcessTraceData and UpdateOccupancyList, which both divide by
             ' SweepCount. After this increment it is at least 1.
             SweepCount += 1
@@ -213,11 +216,13 @@ Public Class frmLiveTraces
 
         ElseIf TraceData(0) = Sam.SCPIError Then
             'check for and Draw Error message
-            Dim btmp As New Bitmap(pnlTrace.BackgroundImage)
-            Dim g As Graphics = Graphics.FromImage(btmp)
-            g.DrawString(Sam.SCPIError, Font, Brushes.Red, 20, 20)
-            g.Dispose()
-            btmp.Dispose()
+            pnlTrace.Invoke(New MethodInvoker(Sub()
+                                                  Dim btmp As Bitmap = If(IsNothing(pnlTrace.BackgroundImage), New Bitmap(Math.Max(pnlTrace.Width, 1), Math.Max(pnlTrace.Height, 1)), New Bitmap(pnlTrace.BackgroundImage))
+                                                  Dim g As Graphics = Graphics.FromImage(btmp)
+                                                  g.DrawString(Sam.SCPIError, Font, Brushes.Red, 20, 20)
+                                                  g.Dispose()
+                                                  pnlTrace.BackgroundImage = btmp
+                                              End Sub))
         End If
     End Sub
 
@@ -641,7 +646,7 @@ Public Class frmLiveTraces
         ' A press within 3 pixels of the transmitter line starts dragging it. Mouse move updates
         ' it until the button is released.
         If boolShowXmitters AndAlso Math.Abs(e.Y - XMitterLineY) < 3 Then
-            XMitterLineY = Math.Min(Math.Max(Sam.GraphBounds.Top, 0), Sam.GraphBounds.Bottom)
+            XMitterLineY = Math.Min(Math.Max(e.Y, Sam.GraphBounds.Top), Sam.GraphBounds.Bottom)
             boolMovingXmitterLine = True
             Return
         End If
@@ -842,29 +847,37 @@ Public Class frmLiveTraces
 
     'the following handlers toggle trace types to be displayed when menu checkbox is toggled
     Private Sub DisplayMinHoldToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayMinHoldToolStripMenuItem.Click
-        boolShowMinHoldTrace = Not boolShowMinHoldTrace
-        ' A one-element array is shorter than any trace, so the next sweep reallocates it and the
-        ' hold restarts.
-        ReDim MinHoldTraceData(0)
+        SyncLock TraceMathLock
+            boolShowMinHoldTrace = Not boolShowMinHoldTrace
+            ' A one-element array is shorter than any trace, so the next sweep reallocates it and the
+            ' hold restarts.
+            ReDim MinHoldTraceData(0)
+        End SyncLock
     End Sub
 
     Private Sub DisplayMaxHoldTraceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayMaxHoldTraceToolStripMenuItem.Click
-        boolShowMaxHoldTrace = Not boolShowMaxHoldTrace
-        ReDim MaxHoldTraceData(0)
+        SyncLock TraceMathLock
+            boolShowMaxHoldTrace = Not boolShowMaxHoldTrace
+            ReDim MaxHoldTraceData(0)
+        End SyncLock
     End Sub
 
     Private Sub DisplayTraceAverageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayTraceAverageToolStripMenuItem.Click
-        boolShowAverageTrace = Not boolShowAverageTrace
-        ReDim AverageTraceData(0)
-        ' The mean restarts along with its data.
-        AverageCount = 0
+        SyncLock TraceMathLock
+            boolShowAverageTrace = Not boolShowAverageTrace
+            ReDim AverageTraceData(0)
+            ' The mean restarts along with its data.
+            AverageCount = 0
+        End SyncLock
     End Sub
 
     Private Sub ResetTraceMathToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetTraceMathToolStripMenuItem.Click
-        ReDim MinHoldTraceData(0)
-        ReDim MaxHoldTraceData(0)
-        ReDim AverageTraceData(0)
-        AverageCount = 0
+        SyncLock TraceMathLock
+            ReDim MinHoldTraceData(0)
+            ReDim MaxHoldTraceData(0)
+            ReDim AverageTraceData(0)
+            AverageCount = 0
+        End SyncLock
     End Sub
 
     'the following handlers manage the movement of the form and record mouse action 
