@@ -56,8 +56,15 @@ Partial Public Class frmLocator
         p.Y = p.Y + 0
         Dim g As Graphics = Graphics.FromImage(bmp)
         g.CopyFromScreen(p.X, p.Y, 0, 0, s)
+        g.Dispose()
         CaptureMap = bmp
     End Function
+
+    Private Sub ClearPanelBlack(ByVal pnl As Panel)
+        Using g As Graphics = pnl.CreateGraphics
+            g.Clear(Color.Black)
+        End Using
+    End Sub
 
     Private Sub ContextMenuCoords_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuCoords.Opening
         ' The two items are exclusive and mirror the saved setting each time the menu opens.
@@ -188,17 +195,17 @@ Partial Public Class frmLocator
             ' With no trace to show, the panel is blanked. Drawing through CreateGraphics is
             ' not kept, so a later repaint of the panel can overwrite it.
             If HScrollBar1.Maximum = 0 Then
-                pnlUnit1.CreateGraphics.Clear(Color.Black)
+                ClearPanelBlack(pnlUnit1)
             End If
             HScrollBar2.Maximum = Math.Max(LiveData2.TraceCount - 1, 0)
             HScrollBar2.Value = HScrollBar2.Maximum
             If HScrollBar2.Maximum = 0 Then
-                pnlUnit2.CreateGraphics.Clear(Color.Black)
+                ClearPanelBlack(pnlUnit2)
             End If
             HScrollBar3.Maximum = Math.Max(LiveData3.TraceCount - 1, 0)
             HScrollBar3.Value = HScrollBar3.Maximum
             If HScrollBar3.Maximum = 0 Then
-                pnlUnit3.CreateGraphics.Clear(Color.Black)
+                ClearPanelBlack(pnlUnit3)
             End If
         Else
             chkShowDatabase.ImageIndex = 0
@@ -211,7 +218,7 @@ Partial Public Class frmLocator
                 HScrollBar1.Value = HScrollBar1.Maximum
             Else
                 HScrollBar1.Maximum = 0
-                pnlUnit1.CreateGraphics.Clear(Color.Black)
+                ClearPanelBlack(pnlUnit1)
             End If
             If Not IsNothing(pnlUnit2.Tag) Then
                 lData = CType(Me.pnlUnit2.Tag, ChannelData)
@@ -219,7 +226,7 @@ Partial Public Class frmLocator
                 HScrollBar2.Value = HScrollBar2.Maximum
             Else
                 HScrollBar2.Maximum = 0
-                pnlUnit2.CreateGraphics.Clear(Color.Black)
+                ClearPanelBlack(pnlUnit2)
             End If
             If Not IsNothing(pnlUnit3.Tag) Then
                 lData = CType(Me.pnlUnit3.Tag, ChannelData)
@@ -227,7 +234,7 @@ Partial Public Class frmLocator
                 HScrollBar3.Value = HScrollBar3.Maximum
             Else
                 HScrollBar3.Maximum = 0
-                pnlUnit3.CreateGraphics.Clear(Color.Black)
+                ClearPanelBlack(pnlUnit3)
             End If
         End If
         comboMonitor1.Enabled = chkShowDatabase.Checked
