@@ -12,9 +12,9 @@ Partial Public Class frmLocator
     ''' once, so another run needs a new Thread.
     ''' </summary>
     Private threadD1 As New Threading.Thread(AddressOf Density1.CreateDensityPlot)
-    Private WithEvents Density3 As New IQ2RFDensity
-    Private threadD2 As New Threading.Thread(AddressOf Density3.CreateDensityPlot)
     Private WithEvents Density2 As New IQ2RFDensity
+    Private threadD2 As New Threading.Thread(AddressOf Density2.CreateDensityPlot)
+    Private WithEvents Density3 As New IQ2RFDensity
     Private threadD3 As New Threading.Thread(AddressOf Density3.CreateDensityPlot)
 #End Region
 #Region " Dimensions "
@@ -90,7 +90,7 @@ Partial Public Class frmLocator
 
 #Region "Initialization of fonts"
     Dim RegularFont As New Font(Me.Font.FontFamily, 9, FontStyle.Regular)
-    Dim BoldFont As New Font(Me.Font.FontFamily, 9, FontStyle.Underline)
+    Dim BoldFont As New Font(Me.Font.FontFamily, 9, FontStyle.Bold)
 #End Region
 
     Dim YScrollScale As Single = 0.1
