@@ -127,8 +127,8 @@ Partial Public Class frmLocator
                 DataSet(0).Power = ExtractPowerFromTraceData(strTraceData, FreqXmitter, dblStartFreq, dblStopFreq)
             End If
             DataSet(0).Power += chData.CableLoss
-            ' The corrected power is written back to the live record.
-            LiveData1.Power = DataSet(0).Power
+            ' The corrected power is written back to the live record, unless it was read from there.
+            If Not LiveConnection(0) Then LiveData1.Power = DataSet(0).Power
             DataSet(0).PositionX = GetXFromLong(DataSet(0).Longitude, False)
             DataSet(0).PositionY = GetYFromLat(DataSet(0).Latitude, False)
 
@@ -158,7 +158,7 @@ Partial Public Class frmLocator
                 DataSet(1).Power = ExtractPowerFromTraceData(strTraceData, FreqXmitter, dblStartFreq, dblStopFreq)
             End If
             DataSet(1).Power += chData.CableLoss
-            LiveData2.Power = DataSet(1).Power
+            If Not LiveConnection(1) Then LiveData2.Power = DataSet(1).Power
             DataSet(1).PositionX = GetXFromLong(DataSet(1).Longitude, False)
             DataSet(1).PositionY = GetYFromLat(DataSet(1).Latitude, False)
 
@@ -188,7 +188,7 @@ Partial Public Class frmLocator
                 DataSet(2).Power = ExtractPowerFromTraceData(strTraceData, FreqXmitter, dblStartFreq, dblStopFreq)
             End If
             DataSet(2).Power += chData.CableLoss
-            LiveData3.Power = DataSet(2).Power
+            If Not LiveConnection(2) Then LiveData3.Power = DataSet(2).Power
             DataSet(2).PositionX = GetXFromLong(DataSet(2).Longitude, False)
             DataSet(2).PositionY = GetYFromLat(DataSet(2).Latitude, False)
 
@@ -203,6 +203,8 @@ Partial Public Class frmLocator
                     Dim dblParams() As Double
                     ' When both methods are on, the grid result below overwrites this one.
                     dblParams = LocateByPowerCircles()
+                    dblCentralLat = dblParams(0)
+                    dblCentralLng = dblParams(1)
                     Vision.GPSSrc.Latitude = dblParams(0)
                     Vision.GPSSrc.Longitude = dblParams(1)
                 Else
@@ -224,6 +226,8 @@ Partial Public Class frmLocator
                         Vision.GPSSrc.Latitude = dblCentralLat
                         Vision.GPSSrc.Longitude = dblCentralLng
                     Else
+                        dblCentralLat = 0
+                        dblCentralLng = 0
                         Vision.GPSSrc.Latitude = 0
                         Vision.GPSSrc.Longitude = 0
                     End If
@@ -238,8 +242,8 @@ Partial Public Class frmLocator
                 End If
 
             ElseIf DetectionMode = LocaterMode.OneMonitorAoA Then
-                ' Only strict comparisons are used, so with tied powers no branch is taken.
-                If DataSet(0).Power > DataSet(1).Power AndAlso DataSet(0).Power > DataSet(2).Power Then
+                ' A tie for strongest goes to the lower-numbered station.
+                If DataSet(0).Power >= DataSet(1).Power AndAlso DataSet(0).Power >= DataSet(2).Power Then
                     dblMax = DataSet(0).Power
                     dblMaxAngle = sngSector1
                     If DataSet(1).Power > DataSet(2).Power Then
@@ -249,7 +253,7 @@ Partial Public Class frmLocator
                         dblMid = DataSet(2).Power
                         dblMidAngle = sngSector3
                     End If
-                ElseIf DataSet(1).Power > DataSet(0).Power AndAlso DataSet(1).Power > DataSet(2).Power Then
+                ElseIf DataSet(1).Power > DataSet(0).Power AndAlso DataSet(1).Power >= DataSet(2).Power Then
                     dblMax = DataSet(1).Power
                     dblMaxAngle = sngSector2
                     If DataSet(0).Power > DataSet(2).Power Then
@@ -273,8 +277,8 @@ Partial Public Class frmLocator
 
                 ' The offset is the second-strongest station's share of the two linear powers,
                 ' spread over 120°. For example, -60 dBm max and -70 dBm mid give 120 × 0.1 / 1.1
-                ' ≈ 10.9°. Equal powers give 60°. If no station is strictly strongest, both powers
-                ' and angles stay 0, so the bearing comes out as 60°.
+                ' ≈ 10.9°. Equal powers give 60°. A tie for strongest goes to the lower-numbered
+                ' station.
                 OffsetAngle0 = 120 * CSng(10 ^ (dblMid / 10) / (10 ^ (dblMax / 10) + 10 ^ (dblMid / 10)))
                 ' Turn from the strongest sector toward the second one the short way round. For
                 ' example, max 350° and mid 10° differ by 340°, so the offset is added: 350 + 10.9
@@ -303,7 +307,6 @@ Partial Public Class frmLocator
                 ToolStripStatusLabel1.Text = "Interferer must be visible on two sectors before the result is valid."
             End If
         Else
-            ToolStripStatusLabel1.Font.Dispose()
             ToolStripStatusLabel1.Font = New Font(ToolStripStatusLabel1.Font, FontStyle.Bold)
             ToolStripStatusLabel1.ForeColor = Color.Red
             ToolStripStatusLabel1.BackColor = Color.Yellow
@@ -484,9 +487,13 @@ Partial Public Class frmLocator
             sngYMin = DataSet(0).PositionY
         End If
 
-        ' LocateByPowerCircles also reads Alpha, and this is the only place that assigns it.
+        ' LocateByPowerCircles also reads Alpha and assigns the same value itself.
         ' CalcLocation runs the circle method before the grid search.
         Alpha = 32
+
+        ' The aspect uses the mean latitude of the three monitors, the same for every cell.
+        Dim sngLat As Single = CSng((DataSet(0).Latitude + DataSet(1).Latitude + DataSet(2).Latitude) / 3)
+        sngAspect = DegreesPerMeterLat(sngLat) / DegreesPerMeterLng(sngLat)
 
         ' Both loops include Cells, so there are Cells+1 samples per axis, and the outermost ones
         ' sit on the padded edges.
@@ -497,10 +504,6 @@ Partial Public Class frmLocator
                 ' Cells skipped here keep whatever Sigmas held from an earlier search.
                 If Not boolLimitSearchArea OrElse InOverlapRegion(sngTestX, sngTestY) Then
                     Sigmas(intX, intY) = 0
-                    ' The aspect uses the latitude currently held in GPSSrc, not the cell's own
-                    ' latitude. That value may be the previous result, or 0 or -1, and it is the
-                    ' same for every cell.
-                    sngAspect = DegreesPerMeterLat(CSng(Vision.GPSSrc.Latitude)) / DegreesPerMeterLng(CSng(Vision.GPSSrc.Latitude))
                     ' If a cell falls exactly on a station, a distance is zero and the ratios
                     ' become Infinity or NaN. Neither passes the < MinSigma test, so such a cell
                     ' is never chosen, but MaxSigma can become Infinity.
@@ -562,6 +565,9 @@ Partial Public Class frmLocator
         Dim dblDist0 As Double
         Dim dblDist1 As Double
         Dim ptsCross() As MyPoints
+        Dim intCount As Integer = 0
+
+        Alpha = 32
 
         For n As Integer = 0 To 2
             intX1 = DataSet(intPairs(n, 0)).PositionX
@@ -570,17 +576,17 @@ Partial Public Class frmLocator
             intY2 = DataSet(intPairs(n, 1)).PositionY
             dblPwr1 = DataSet(intPairs(n, 0)).Power
             dblPwr2 = DataSet(intPairs(n, 1)).Power
-            ' The offsets are added to the first station of the pair only, and before the swap.
+            ' Each station's offset is added to its own power, before the swap.
             ' The swap then decides which station counts as stronger.
             If n = 0 Then
                 dblPwr1 += Offset1
-                dblPwr1 += Offset2
+                dblPwr2 += Offset2
             ElseIf n = 1 Then
                 dblPwr1 += Offset1
-                dblPwr1 += Offset3
+                dblPwr2 += Offset3
             ElseIf n = 2 Then
                 dblPwr1 += Offset2
-                dblPwr1 += Offset3
+                dblPwr2 += Offset3
             End If
             If dblPwr2 > dblPwr1 Then
                 iSwap(intX1, intX2)
@@ -619,8 +625,9 @@ Partial Public Class frmLocator
         dblSumLng = 0
 
         ' Of each pair of crossings, keep the one nearer the centroid of the three stations, then
-        ' average the three chosen points.
+        ' average the chosen points that exist.
         ptsCross = GetCircleIntersection(Circles(0).PxlX, Circles(0).PxlY, Circles(0).PxlR, Circles(1).PxlX, Circles(1).PxlY, Circles(1).PxlR)
+        If ptsCross(0).Latitude <> 0 OrElse ptsCross(0).Longitude <> 0 Then intCount += 1
         dblDist0 = Sqrt((dblAvgX - ptsCross(0).PositionX) ^ 2 + (dblAvgY - ptsCross(0).PositionY) ^ 2)
         dblDist1 = Sqrt((dblAvgX - ptsCross(1).PositionX) ^ 2 + (dblAvgY - ptsCross(1).PositionY) ^ 2)
         If dblDist0 < dblDist1 Then
@@ -632,6 +639,7 @@ Partial Public Class frmLocator
         End If
 
         ptsCross = GetCircleIntersection(Circles(0).PxlX, Circles(0).PxlY, Circles(0).PxlR, Circles(2).PxlX, Circles(2).PxlY, Circles(2).PxlR)
+        If ptsCross(0).Latitude <> 0 OrElse ptsCross(0).Longitude <> 0 Then intCount += 1
         dblDist0 = Sqrt((dblAvgX - ptsCross(0).PositionX) ^ 2 + (dblAvgY - ptsCross(0).PositionY) ^ 2)
         dblDist1 = Sqrt((dblAvgX - ptsCross(1).PositionX) ^ 2 + (dblAvgY - ptsCross(1).PositionY) ^ 2)
         If dblDist0 < dblDist1 Then
@@ -643,6 +651,7 @@ Partial Public Class frmLocator
         End If
 
         ptsCross = GetCircleIntersection(Circles(1).PxlX, Circles(1).PxlY, Circles(1).PxlR, Circles(2).PxlX, Circles(2).PxlY, Circles(2).PxlR)
+        If ptsCross(0).Latitude <> 0 OrElse ptsCross(0).Longitude <> 0 Then intCount += 1
         dblDist0 = Sqrt((dblAvgX - ptsCross(0).PositionX) ^ 2 + (dblAvgY - ptsCross(0).PositionY) ^ 2)
         dblDist1 = Sqrt((dblAvgX - ptsCross(1).PositionX) ^ 2 + (dblAvgY - ptsCross(1).PositionY) ^ 2)
         If dblDist0 < dblDist1 Then
@@ -653,9 +662,10 @@ Partial Public Class frmLocator
             dblSumLng += ptsCross(1).Longitude
         End If
 
-        ' Average of the three chosen crossings.
-        dblSumLat /= 3
-        dblSumLng /= 3
+        ' Average of the chosen crossings that exist.
+        If intCount = 0 Then Return New Double() {0, 0}
+        dblSumLat /= intCount
+        dblSumLng /= intCount
         Return New Double() {dblSumLat, dblSumLng}
     End Function
 
