@@ -131,7 +131,7 @@ Partial Public Class frmLocator
                     m = DirectCast(BetterList.Items(Channels(i).MonitorIndex).Tag, MonitorInfo)
                     dblLatLng(0) = m.Latitude
                     dblLatLng(1) = m.Longitude
-                    If Channels(i).MonitorName <> cd.MonitorName Then
+                    If IsNothing(cd) OrElse Channels(i).MonitorName <> cd.MonitorName Then
                         dblLatLng(2) = m.Name
                         dblLatLng(3) = "4"
                         MapFileViewer.AddMonitor(New VisionAPI.PointD(m.Longitude, m.Latitude), dblLatLng(2), dblLatLng(3), Color.BurlyWood)
@@ -509,7 +509,9 @@ Partial Public Class frmLocator
         ' With no channel assigned, the panel is blanked and the click is ignored. The clearing
         ' lasts only until the next paint.
         If IsNothing(pnlUnit1.Tag) Then
-            pnlUnit1.CreateGraphics.Clear(Color.Black)
+            Using g As Graphics = pnlUnit1.CreateGraphics
+                g.Clear(Color.Black)
+            End Using
             Exit Sub
         End If
         ' When there is no live trace at the scrollbar position, the view falls back to the
