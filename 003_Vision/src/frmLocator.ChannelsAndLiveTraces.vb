@@ -179,7 +179,7 @@ Partial Public Class frmLocator
                 End If
                 SyncDate = LiveData1.Times(HScrollBar1.Value)
             End If
-            If chkSynchronize.Checked AndAlso Not IsNothing(SyncDate) Then
+            If chkSynchronize.Checked AndAlso SyncDate <> DateTime.MinValue Then
                 SyncIndex(pnlUnit2, SyncDate, HScrollBar2, locRefLevel2)
                 SyncIndex(pnlUnit3, SyncDate, HScrollBar3, locRefLevel3)
             End If
@@ -211,7 +211,7 @@ Partial Public Class frmLocator
                 End If
                 SyncDate = LiveData2.Times(HScrollBar2.Value)
             End If
-            If chkSynchronize.Checked AndAlso Not IsNothing(SyncDate) Then
+            If chkSynchronize.Checked AndAlso SyncDate <> DateTime.MinValue Then
                 SyncIndex(pnlUnit1, SyncDate, HScrollBar1, locRefLevel1)
                 SyncIndex(pnlUnit3, SyncDate, HScrollBar3, locRefLevel3)
             End If
@@ -237,7 +237,7 @@ Partial Public Class frmLocator
                 End If
                 SyncDate = LiveData3.Times(HScrollBar3.Value)
             End If
-            If chkSynchronize.Checked AndAlso Not IsNothing(SyncDate) Then
+            If chkSynchronize.Checked AndAlso SyncDate <> DateTime.MinValue Then
                 SyncIndex(pnlUnit1, SyncDate, HScrollBar1, locRefLevel1)
                 SyncIndex(pnlUnit2, SyncDate, HScrollBar2, locRefLevel2)
             End If
@@ -313,9 +313,8 @@ Partial Public Class frmLocator
             Dim CurrentTime As DateTime
             Dim MillisecDiff2 As Long
             Dim lngMinMillisecDiff As Long = Long.MaxValue
-            ' The scan starts at index 1, so index 0 is chosen only when there are fewer than two
-            ' live traces.
-            For j = 1 To LiveData.TraceCount - 1
+            ' The scan covers every live trace, starting at index 0.
+            For j = 0 To LiveData.TraceCount - 1
                 CurrentTime = LiveData.Times(j)
                 MillisecDiff2 = (CurrentTime.Millisecond + 1000 * (CurrentTime.Second + 60 * (CurrentTime.Minute + 60 * CurrentTime.Hour)))
                 If Math.Abs(MillisecDiff - MillisecDiff2) < lngMinMillisecDiff Then
@@ -334,7 +333,7 @@ Partial Public Class frmLocator
     ''' The location is recalculated even when synchronisation is off.
     ''' </summary>
     Private Sub SyncAllTraces(ByVal Date2Sync As DateTime)
-        If chkSynchronize.Checked AndAlso Not IsNothing(Date2Sync) Then
+        If chkSynchronize.Checked AndAlso Date2Sync <> DateTime.MinValue Then
             SyncIndex(pnlUnit1, Date2Sync, HScrollBar1, locRefLevel1)
             SyncIndex(pnlUnit2, Date2Sync, HScrollBar2, locRefLevel2)
             SyncIndex(pnlUnit3, Date2Sync, HScrollBar3, locRefLevel3)
@@ -383,7 +382,7 @@ Partial Public Class frmLocator
                 ' A negative Ping result means failure. The full URL is tried first, then the bare
                 ' host. With boolDontPing set, the connection is assumed to be up.
                 LiveConnection(0) = Sam.boolDontPing OrElse Not (Sam.Ping(channel.URL, 3000) < 0)
-                If LiveConnection(0) Then
+                If Not LiveConnection(0) Then
                     LiveConnection(0) = Sam.boolDontPing OrElse Not (Sam.Ping(MonitorIP, 3000) < 0)
                 End If
             Else
@@ -398,7 +397,7 @@ Partial Public Class frmLocator
                 End If
 
                 LiveConnection(1) = Sam.boolDontPing OrElse Not (Sam.Ping(channel.URL, 3000) < 0)
-                If LiveConnection(1) Then
+                If Not LiveConnection(1) Then
                     LiveConnection(1) = Sam.boolDontPing OrElse Not (Sam.Ping(MonitorIP, 3000) < 0)
                 End If
             Else
@@ -412,7 +411,7 @@ Partial Public Class frmLocator
                     MonitorIP = MonitorIP.Substring(0, MonitorIP.IndexOf(":"))
                 End If
                 LiveConnection(2) = Sam.boolDontPing OrElse Not (Sam.Ping(channel.URL, 3000) < 0)
-                If LiveConnection(2) Then
+                If Not LiveConnection(2) Then
                     LiveConnection(2) = Sam.boolDontPing OrElse Not (Sam.Ping(MonitorIP, 3000) < 0)
                 End If
             Else
@@ -547,14 +546,18 @@ Partial Public Class frmLocator
                     Dim g2 As Graphics = Graphics.FromImage(Bmp)
                     g2.Clear(Color.Black)
                     g2.DrawString(DirectCast(PanelArray(ActivePanel).Tag, Sam.ChannelData).MonitorName, Me.Font, Brushes.White, GraphLeft, 4)
-                    PanelArray(ActivePanel).CreateGraphics.DrawImage(Bmp, 0, 0)
+                    Using gPanel As Graphics = PanelArray(ActivePanel).CreateGraphics
+                        gPanel.DrawImage(Bmp, 0, 0)
+                    End Using
                     g2.Dispose()
                     Bmp.Dispose()
 
                     REM Draw and save the trace
-                    PanelArray(ActivePanel).CreateGraphics.DrawImage(
-                        Sam.DrawTrace(values, StartFrequency, StopFrequency, RefLevel, PanelArray(ActivePanel).ClientSize.Width, PanelArray(ActivePanel).ClientSize.Height - comboMonitor1.Height,
-                                                    GraphLeft, 4, Nothing, Me.FreqXmitter, Now.ToString("G"), boolSelected, PowerString, , , , , , boolZoomTraces, Me.FreqXmitter), 0, comboMonitor1.Height)
+                    Using TraceImage As Image = Sam.DrawTrace(values, StartFrequency, StopFrequency, RefLevel, PanelArray(ActivePanel).ClientSize.Width, PanelArray(ActivePanel).ClientSize.Height - comboMonitor1.Height,
+                                                    GraphLeft, 4, Nothing, Me.FreqXmitter, Now.ToString("G"), boolSelected, PowerString, , , , , , boolZoomTraces, Me.FreqXmitter),
+                          gTrace As Graphics = PanelArray(ActivePanel).CreateGraphics
+                        gTrace.DrawImage(TraceImage, 0, comboMonitor1.Height)
+                    End Using
                     Application.DoEvents()
                 End If
             End If
