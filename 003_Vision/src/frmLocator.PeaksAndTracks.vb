@@ -35,7 +35,7 @@ Partial Public Class frmLocator
                     ' PI / 9 is a 20 degree step. k = 18 reaches 2 * PI and repeats the starting
                     ' point, so the 19 points close the ring.
                     RingAngle = k * PI / 9.0
-                    Coords &= "," & (GPSSrc.Longitude + 0.001 * Sin(RingAngle)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.001 * Cos(RingAngle)).ToString("F6", cinv) & ",0"
+                    Coords &= " " & (GPSSrc.Longitude + 0.001 * Sin(RingAngle)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.001 * Cos(RingAngle)).ToString("F6", cinv) & ",0"
                 Next
 
                 TheText &= "  <Placemark>" & vbNewLine
@@ -64,9 +64,9 @@ Partial Public Class frmLocator
                 ' The apex comes first and again last, because a KML LinearRing must end on its
                 ' first point. The two edge points lie 0.1 degree from the apex.
                 Coords = GPSSrc.Longitude.ToString("F6", cinv) & "," & GPSSrc.Latitude.ToString("F6", cinv) & ",0"
-                Coords &= "," & (GPSSrc.Longitude + 0.1 * Sin(UpperEdge)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(UpperEdge)).ToString("F6", cinv) & ",0"
-                Coords &= "," & (GPSSrc.Longitude + 0.1 * Sin(LowerEdge)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(LowerEdge)).ToString("F6", cinv) & ",0"
-                Coords &= "," & GPSSrc.Longitude.ToString("F6", cinv) & "," & GPSSrc.Latitude.ToString("F6", cinv) & ",0"
+                Coords &= " " & (GPSSrc.Longitude + 0.1 * Sin(UpperEdge)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(UpperEdge)).ToString("F6", cinv) & ",0"
+                Coords &= " " & (GPSSrc.Longitude + 0.1 * Sin(LowerEdge)).ToString("F6", cinv) & "," & (GPSSrc.Latitude + 0.1 * Cos(LowerEdge)).ToString("F6", cinv) & ",0"
+                Coords &= " " & GPSSrc.Longitude.ToString("F6", cinv) & "," & GPSSrc.Latitude.ToString("F6", cinv) & ",0"
 
                 TheText &= "  <Placemark>" & vbNewLine
                 TheText &= "    <name>Vision AOA Location Estimate</name>" & vbNewLine
@@ -390,7 +390,7 @@ Partial Public Class frmLocator
                 If k <= HScrollBar1.Maximum Then
                     HScrollBar1.Value = k
                     If chkShowDatabase.Checked Then
-                        If IsNothing(pnlUnit1.Tag) Then Exit Sub 'This will happen if we try and do an invalid file/IP.
+                        If IsNothing(pnlUnit1.Tag) Then boolAddingAllTracks = False : Exit Sub 'This will happen if we try and do an invalid file/IP.
                         If HScrollBar1.Value > ChannelData.Traces.Length - 1 Then HScrollBar1.Maximum = ChannelData.Traces.Length - 1
                         Date.TryParse(ChannelData.Times(HScrollBar1.Value), m)
                     ElseIf LiveData1.TraceCount > 0 Then
