@@ -64,7 +64,7 @@ Partial Class frmMonitorFinder
         ListViewGroup36.Name = "grpMS27103A"
         ListViewGroup37.Header = "MS2090A"
         ListViewGroup37.Name = "grpMS2090A"
-        ListViewGroup38.Header = "ListViewGroup"
+        ListViewGroup38.Header = "MS2080A"
         ListViewGroup38.Name = "grpMS2080A"
         ListViewGroup39.Header = "MS27200A"
         ListViewGroup39.Name = "grpMS27200A"
