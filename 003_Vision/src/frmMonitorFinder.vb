@@ -72,6 +72,7 @@ Public Class frmMonitorFinder
 
     Private Sub Search4Monitors()
         Dim RequestData As Byte() = System.Text.Encoding.ASCII.GetBytes("RENDALOR_REQUEST_ID")
+        bttnSearch.Enabled = False
         Me.Cursor = Cursors.WaitCursor : Me.ProgressBar1.Value = 0
         ProgressBar1.Style = ProgressBarStyle.Marquee
         Me.lvMonitorsFound.Items.Clear()
@@ -81,9 +82,9 @@ Public Class frmMonitorFinder
         MonitorListFromUDP = ""
 
         'UDP vars
+        Dim udpSndr As UdpClient = Nothing
         Try
             Dim RemoteIpEndPoint As New IPEndPoint(IPAddress.Parse(comboSearchMask.Text), sndPort)
-            Dim udpSndr As UdpClient
 
             'Initializing the sending UDP client
             udpSndr = New UdpClient(sndPort)
@@ -206,12 +207,15 @@ Public Class frmMonitorFinder
             End If
 
         Catch ex As Exception
+            If udpSndr IsNot Nothing Then udpSndr.Close()
+            If UdpListener IsNot Nothing Then UdpListener.Close() : UdpListener = Nothing
             MsgBox("A network error occurred while searching for RSMs" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
 
         ProgressBar1.Style = ProgressBarStyle.Continuous
         ProgressBar1.Value = ProgressBar1.Maximum
         Me.Cursor = Cursors.Default
+        bttnSearch.Enabled = True
     End Sub
 
     ''' <summary>
