@@ -198,7 +198,8 @@ Public Class frmNewDB
         bttnBrowse.Enabled = radioImportBasestations.Checked
         ' This handler serves both radio buttons, so the controls follow whichever one ends up
         ' checked.
-        chkPreview.Enabled = radioImportBasestations.Checked And File.Exists(txtImportFileName.Text)
+        chkPreview.Enabled = radioImportBasestations.Checked AndAlso File.Exists(txtImportFileName.Text) AndAlso My.Computer.FileSystem.GetFileInfo(txtImportFileName.Text).Length < 200000
+        If txtPreview.Visible And Not chkPreview.Enabled Then chkPreview.Checked = False
 
         updnBSCount.Enabled = radioManualBSEntry.Checked
         txtBSName.Enabled = radioManualBSEntry.Checked
@@ -308,7 +309,7 @@ Public Class frmNewDB
         Try
             Dim regKey As RegistryKey
             ' Creating the key first means OpenSubKey finds it.
-            Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator")
+            Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator").Close()
             regKey = Registry.CurrentUser.OpenSubKey("Software\Vision\DBCreator", False)
             ' The defaults keep the designer text when no pattern has been stored yet.
             txtHostName.Text = regKey.GetValue("HostPattern", txtHostName.Text)
@@ -323,7 +324,7 @@ Public Class frmNewDB
     Private Sub frmCreateDB_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim regKey As RegistryKey
         ' Patterns are saved on every close, including Cancel and the title bar close button.
-        Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator")
+        Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator").Close()
         regKey = Registry.CurrentUser.OpenSubKey("Software\Vision\DBCreator", True)
         regKey.SetValue("HostPattern", txtHostName.Text)
         regKey.SetValue("NamePattern", txtBSName.Text)
@@ -353,6 +354,7 @@ Public Class frmNewDB
         ' qualifying, unchecking hides the open preview through chkPreview_CheckedChanged.
         chkPreview.Enabled = File.Exists(txtImportFileName.Text) AndAlso My.Computer.FileSystem.GetFileInfo(txtImportFileName.Text).Length < 200000
         If txtPreview.Visible And Not chkPreview.Enabled Then chkPreview.Checked = False
+        If txtPreview.Visible And chkPreview.Enabled Then ShowPreview(txtImportFileName.Text)
     End Sub
 
     Private Sub HidePreview()
@@ -369,6 +371,7 @@ Public Class frmNewDB
             Dim Result As String
 
             Lines = File.ReadAllLines(Filename)
+            If Lines.Length = 0 Then Lines = {""}
             Delim = vbTab
             Dim iCounts(0 To 2) As Integer
             ' The delimiter is chosen from field counts on the first line only. A strictly higher
@@ -401,7 +404,7 @@ Public Class frmNewDB
                 For ColCounter As Integer = 0 To Math.Min(Columns.Count - 1, MaxCount - 1)
                     ' Each cell is padded to its column's widest untrimmed length plus one. This
                     ' lines columns up in the Courier New preview box.
-                    Result = Result & Columns(ColCounter).Trim & Space(Math.Max(0, ColSizes(ColCounter) + 1 - Columns(ColCounter).Length)) & vbTab
+                    Result = Result & Columns(ColCounter).Trim & Space(Math.Max(0, ColSizes(ColCounter) + 1 - Columns(ColCounter).Trim.Length)) & vbTab
                 Next
                 Result = Result & vbCrLf
             Next
@@ -477,7 +480,7 @@ Public Class frmNewDB
     End Sub
 
     Private Sub GroupBox2_Paint(sender As Object, e As PaintEventArgs) Handles GroupBox1.Paint, GroupBox2.Paint
-        OutlineGroupBox(e.Graphics, GroupBox2, 0, 0, 0, 0)
+        OutlineGroupBox(e.Graphics, DirectCast(sender, GroupBox), 0, 0, 0, 0)
     End Sub
 
 End Class
