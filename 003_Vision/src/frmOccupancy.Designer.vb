@@ -699,7 +699,7 @@ Partial Class frmOccupancy
         'ExitToolStripMenuItem
         '
         Me.ExitToolStripMenuItem.Name = "ExitToolStripMenuItem"
-        Me.ExitToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.X), System.Windows.Forms.Keys)
+        Me.ExitToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F4), System.Windows.Forms.Keys)
         Me.ExitToolStripMenuItem.Size = New System.Drawing.Size(249, 22)
         Me.ExitToolStripMenuItem.Text = "Exit"
         '
@@ -737,7 +737,8 @@ Partial Class frmOccupancy
         '
         Me.ExportToCSVToolStripMenuItem.Image = CType(resources.GetObject("ExportToCSVToolStripMenuItem.Image"), System.Drawing.Image)
         Me.ExportToCSVToolStripMenuItem.Name = "ExportToCSVToolStripMenuItem"
-        Me.ExportToCSVToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.V), System.Windows.Forms.Keys)
+        Me.ExportToCSVToolStripMenuItem.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) _
+            Or System.Windows.Forms.Keys.V), System.Windows.Forms.Keys)
         Me.ExportToCSVToolStripMenuItem.Size = New System.Drawing.Size(264, 22)
         Me.ExportToCSVToolStripMenuItem.Text = "Export to CSV"
         '
