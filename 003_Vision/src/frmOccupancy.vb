@@ -167,7 +167,7 @@ Public Class frmOccupancy
 
                 For Bin = 0 To intIntervals - 1
                     Power(Bin, 0) = 0   'Sample count
-                    Power(Bin, 1) = 0   'Min
+                    Power(Bin, 1) = Single.MaxValue   'Min
                     ' Max starts at -200 so that the first real reading replaces it.
                     Power(Bin, 2) = -200  'Max
                     Power(Bin, 3) = 0   'Sum of samples for average
@@ -193,7 +193,12 @@ Public Class frmOccupancy
                         'Find most recent BaseStationMonitor database
                         If GPS.Length = 0 Then GPS = GetGPSFromDB(DBFile)
 
-                        AllTraces = GetTracesFromDB(DBFile, Channel)
+                        Try
+                            AllTraces = GetTracesFromDB(DBFile, Channel)
+                        Catch ex As Exception
+                            Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)
+                            AllTraces.TraceCount = 0
+                        End Try
 
                         For Trace As Integer = 0 To AllTraces.TraceCount - 1
                             'Make sure trace overlaps the requested frequency window
@@ -389,6 +394,7 @@ Public Class frmOccupancy
                 Next
                 blvReport.EndUpdate()
             Else
+                blvReport.EndUpdate()
                 MsgBox("The frequency range or channel width is not valid. Cannot process.", MsgBoxStyle.Critical, "Invalid entry")
             End If
             ' Items.Clear above dropped the owner names, so the last loaded or saved owner list is
@@ -510,6 +516,9 @@ Public Class frmOccupancy
             Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)
         End Try
 
+        Command.Dispose()
+        Connection.Dispose()
+
         Return GPS
     End Function
 
@@ -528,6 +537,7 @@ Public Class frmOccupancy
         Dim Query As String
 
         Application.DoEvents()
+        Try
         Connection.ConnectionString = String.Format(ConnectionString, Path.GetDirectoryName(Filename), Path.GetFileName(Filename))
         Connection.Open()
 
@@ -563,6 +573,10 @@ Public Class frmOccupancy
         ReDim Preserve AllTraces.StopFreq(0 To AllTraces.TraceCount - 1)
 
         Connection.Close()
+        Finally
+            Command.Dispose()
+            Connection.Dispose()
+        End Try
 
         Return AllTraces
     End Function
@@ -693,6 +707,7 @@ Public Class frmOccupancy
 
         Dim bg As New SolidBrush(Color.FromArgb(255, 0, 32, 0))
         GDI.FillRectangle(bg, 1, 1, Pwr, BMP.Height - 20)
+        bg.Dispose()
         bg = New SolidBrush(Color.FromArgb(255, 32, 0, 0))
         GDI.FillRectangle(bg, Pwr, 1, BMP.Width - Pwr, BMP.Height - 20)
 
@@ -713,6 +728,11 @@ Public Class frmOccupancy
         GDI.DrawString("-100 dBm", Font, Brushes.Black, 4, BMP.Height - 16)
         GDI.DrawString("-50 dBm", Font, Brushes.Black, 134, BMP.Height - 16)
         GDI.DrawString("0 dBm", Font, Brushes.Black, 266, BMP.Height - 16)
+
+        bg.Dispose()
+        HistoBrush.Dispose()
+        WhitePen.Dispose()
+        GDI.Dispose()
 
         Return BMP
     End Function
@@ -783,6 +803,9 @@ Public Class frmOccupancy
         GDI.DrawString("4:00", Font, Brushes.Black, 192, BMP.Height - 16)
         GDI.DrawString("8:00", Font, Brushes.Black, 244, BMP.Height - 16)
 
+        HistoBrush.Dispose()
+        WhitePen.Dispose()
+        GDI.Dispose()
 
         Return BMP
     End Function
@@ -1182,11 +1205,11 @@ Public Class frmOccupancy
     End Sub
 
     ''' <summary>
-    ''' Each line is "frequency,owner", or "frequency<Tab>owner" as Save writes it where the export
-    ''' delimiter is the number group separator. Lines without exactly two fields, or with an unreadable
-    ''' frequency, are skipped. An owner goes to the first row within half a channel width; with 150
-    ''' kHz, 450.03 matches a row at 450.00000. Returns Filename if any line matched, and an empty
-    ''' string otherwise. The file is remembered either way so that Generate reapplies it.
+    ''' Each line is "frequency,owner", or "frequency<Tab>owner" as Save writes it. Lines without
+    ''' exactly two fields, or with an unreadable frequency, are skipped. An owner goes to the first
+    ''' row within half a channel width; with 150 kHz, 450.03 matches a row at 450.00000. Returns
+    ''' Filename if any line matched, and an empty string otherwise. The file is remembered either
+    ''' way so that Generate reapplies it.
     ''' </summary>
     Friend Function LoadOwnerList(ByVal Filename As String) As String
         Dim OwnerList() As String = File.ReadAllText(Filename).Replace(ControlChars.Cr, "").Split(ControlChars.Lf)
@@ -1228,8 +1251,8 @@ Public Class frmOccupancy
         dlgSaveFile.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         dlgSaveFile.OverwritePrompt = True
         If dlgSaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim Delimiter As String = ExportDelimiter
-            If Delimiter = SystemSeparater Then Delimiter = vbTab
+            ' A tab never stands in a frequency, whatever the culture's decimal and group marks.
+            Dim Delimiter As String = vbTab
             Dim Text As String = ""
             Dim Index As Integer = blvReport.Columns.Count - 1
             For Each itm As BetterListViewItem In blvReport.Items
