@@ -30,7 +30,7 @@ Public Class frmPictureMsgBox
                 Me.Width = Math.Max(200, MyImage.Width + 8)
                 Me.Height = Math.Max(400, MyImage.Height + pnlTitleBar.Height + lblCaption.Height + 8)
                 pctrImage.Height = MyImage.Height + 6
-                pctrImage.BackgroundImage = Drawing.Image.FromFile(Value)
+                pctrImage.BackgroundImage = MyImage
             Else
                 pctrImage.BackgroundImage = Nothing
             End If
