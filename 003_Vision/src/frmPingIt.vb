@@ -12,10 +12,10 @@ Public Class frmPingIt
     Private MouseDwnScreen As New Point(0, 0)
 
     ''' <summary>
-    ''' Runs on every activation, on the UI thread. Each Send waits up to 5000 ms, so three
-    ''' unanswered pings can hold the window for about 15 s.
+    ''' Runs once, when the form is first shown, on the UI thread. Each Send waits up to 5000 ms,
+    ''' so three unanswered pings can hold the window for about 15 s.
     ''' </summary>
-    Private Sub frmPingIt_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
+    Private Sub frmPingIt_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
         Dim PingText As String = UnitName
 
         ' Only the text before the first colon is pinged, so "unit7:2" pings "unit7".
@@ -53,12 +53,6 @@ Public Class frmPingIt
         theSender.Dispose()
         ' The timer starts only after all pings, so the form closes 5 s after the last result.
         Timer1.Enabled = True
-    End Sub
-
-    Private Sub frmPingIt_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        ' Mono raises Activated only when a window manager activates the dialog; without one the
-        ' pings start here.
-        If Form.ActiveForm IsNot Me Then frmPingIt_Activated(sender, e)
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
