@@ -635,7 +635,7 @@ Partial Class frmRadio
         'radio8Bit
         '
         Me.radio8Bit.Appearance = System.Windows.Forms.Appearance.Button
-        Me.radio16Bit.Checked = False
+        Me.radio8Bit.Checked = False
         Me.radio8Bit.Location = New System.Drawing.Point(2, 3)
         Me.radio8Bit.Name = "radio8Bit"
         Me.radio8Bit.Size = New System.Drawing.Size(48, 23)
