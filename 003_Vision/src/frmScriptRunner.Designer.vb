@@ -230,7 +230,7 @@ Partial Class frmScriptRunner
         'SaveScriptFileAsToolStripMenuItem
         '
         Me.SaveScriptFileAsToolStripMenuItem.Name = "SaveScriptFileAsToolStripMenuItem"
-        Me.SaveScriptFileAsToolStripMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F6
+        Me.SaveScriptFileAsToolStripMenuItem.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) Or System.Windows.Forms.Keys.F6), System.Windows.Forms.Keys)
         Me.SaveScriptFileAsToolStripMenuItem.Size = New System.Drawing.Size(200, 22)
         Me.SaveScriptFileAsToolStripMenuItem.Text = "Save Script File As ..."
         '
