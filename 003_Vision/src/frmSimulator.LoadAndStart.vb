@@ -142,12 +142,22 @@ Partial Public Class frmSimulator
         ' Each pass replaces every Sims entry with a new clsSimulator. The instances from the
         ' second pass are the ones kept.
         For X As Integer = 0 To Sims.Count - 1
+            StopASim(X)
             StartASim(X)
         Next
         Pause(0.25)
         For X As Integer = 0 To Sims.Count - 1
+            StopASim(X)
             StartASim(X)
         Next
+    End Sub
+
+    '// Detach and close an existing simulator before it is replaced
+    Private Sub StopASim(ByVal Index As Integer)
+        If Sims(Index) Is Nothing Then Return
+        RemoveHandler Sims(Index).ActiveStatus_Changed, AddressOf SetActiveStatus
+        RemoveHandler Sims(Index).CmdReceived, AddressOf CmdReceived
+        Sims(Index).Close()
     End Sub
 
     ''' <summary>
