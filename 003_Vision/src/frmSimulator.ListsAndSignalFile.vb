@@ -102,8 +102,8 @@ Partial Public Class frmSimulator
     Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
         SendLocation(True)
         ' The new interval applies from the next tick, e.g. StepInterval 5 gives 5000 ms.
-        ' Timer.Interval must be at least 1, so StepInterval must be at least 1.
-        Timer1.Interval = 1000 * StepInterval
+        ' Timer.Interval must be at least 1, so a StepInterval below 1 is treated as 1.
+        Timer1.Interval = 1000 * Max(StepInterval, 1)
     End Sub
 
     ''' <summary>
@@ -487,7 +487,7 @@ Partial Public Class frmSimulator
             Double.TryParse(SubStrs(1), NumberStyles.Any, Sam.ci, Coord.X)
 
             ' The marker letter is Chr(64 + Index), e.g. 1 gives "A" and 24 gives "X".
-            MapFileViewer.AddMonitor(Coord, "Monitor " & (Index + 1).ToString, Chr(64 + Index), clr)
+            MapFileViewer.AddMonitor(Coord, "Monitor " & Index.ToString, Chr(64 + Index), clr)
         End If
     End Sub
 
