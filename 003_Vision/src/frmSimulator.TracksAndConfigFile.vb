@@ -169,6 +169,7 @@ Partial Public Class frmSimulator
 
         ' Original points go to the even slots and midpoints to the odd slots, so n points become
         ' 2n - 1. For example, 3 points fill slots 0, 2 and 4 and leave 1 and 3 for midpoints.
+        If box.Items.Count = 0 Then Exit Sub
         Dim Temp() As PointF = New PointF(2 * box.Items.Count - 2) {}
         Dim sTemp() As String
         For i As Integer = 0 To box.Items.Count - 1
@@ -206,6 +207,7 @@ Partial Public Class frmSimulator
         Else
             Exit Sub
         End If
+        If box.Items.Count = 0 Then Exit Sub
         box.SuspendLayout()
         ' This walks downward so each removal cannot shift an index still to be visited. It starts
         ' at Count - 2, so the last point is always kept. With 5 points it removes 3 and 1 and
@@ -283,6 +285,7 @@ Partial Public Class frmSimulator
         Else
             Exit Sub
         End If
+        If box.Items.Count = 0 Then Exit Sub
         box.SuspendLayout()
         Dim tmp As String = ""
         Dim SelIndex As Integer = box.SelectedIndex
@@ -311,6 +314,7 @@ Partial Public Class frmSimulator
         Else
             Exit Sub
         End If
+        If box.Items.Count = 0 Then Exit Sub
 
         ' The points are parsed before the dialog opens. Export2KML is called only if the user
         ' confirms a file.
@@ -496,7 +500,7 @@ Partial Public Class frmSimulator
             strSave &= "<Source1Active>" & chkSource1.Checked.ToString & "</Source1Active>" & vbCrLf
             strSave &= "<Source2Active>" & chkSource2.Checked.ToString & "</Source2Active>" & vbCrLf
             strSave &= "<Source1Mobile>" & chkSource1Mobile.Checked.ToString & "</Source1Mobile>" & vbCrLf
-            strSave &= "<Source2Mobile>" & chkSource1Mobile.Checked.ToString & "</Source2Mobile>" & vbCrLf
+            strSave &= "<Source2Mobile>" & chkSource2Mobile.Checked.ToString & "</Source2Mobile>" & vbCrLf
             strSave &= "<Timer>" & StepInterval.ToString & "</Timer>" & vbCrLf
             strSave &= "<AmplitudeModulation>" & chkAmplitudeModulation.Checked.ToString & "</AmplitudeModulation>" & vbCrLf
             strSave &= "<NoiseLevel1>" & Signal1Noise.ToString & "</NoiseLevel1>" & vbCrLf
