@@ -47,17 +47,18 @@ Partial Public Class frmSimulator
                     ' fields.
                     sLines(l) = sLines(l).Replace("M: ", "M; ").Replace("; ", ";").Replace(", ", ",")
                 Next
-                If sLines.Length > 2 Then
+                If sLines.Length > 0 Then
                     'Check delimiter
                     Dim cDelimiter As Char = ";"
-                    ' The delimiter is judged only from the third line, and any file of two lines
-                    ' or fewer loads nothing. If no delimiter gives two or three fields there, ";"
+                    Dim iProbe As Integer = Math.Min(2, sLines.Length - 1)
+                    ' The delimiter is judged only from the third line, or from the last line of a
+                    ' shorter file. If no delimiter gives two or three fields there, ";"
                     ' stays.
-                    If sLines(2).Split(",").Count = 2 OrElse sLines(2).Split(",").Count = 3 Then
+                    If sLines(iProbe).Split(",").Count = 2 OrElse sLines(iProbe).Split(",").Count = 3 Then
                         cDelimiter = ","
-                    ElseIf sLines(2).Split(";").Count = 2 OrElse sLines(2).Split(";").Count = 3 Then
+                    ElseIf sLines(iProbe).Split(";").Count = 2 OrElse sLines(iProbe).Split(";").Count = 3 Then
                         cDelimiter = ";"
-                    ElseIf sLines(2).Split(vbTab).Count = 2 OrElse sLines(2).Split(vbTab).Count = 3 Then
+                    ElseIf sLines(iProbe).Split(vbTab).Count = 2 OrElse sLines(iProbe).Split(vbTab).Count = 3 Then
                         cDelimiter = vbTab
                     End If
                     For Each sLine As String In sLines
@@ -94,7 +95,7 @@ Partial Public Class frmSimulator
         boolStepping = Not boolStepping
         ' StepInterval is in seconds, so 5 gives 5000 ms. A new interval only applies the next
         ' time stepping is started.
-        Timer1.Interval = 1000 * StepInterval
+        Timer1.Interval = 1000 * Math.Max(StepInterval, 1)
         Timer1.Enabled = boolStepping
         If boolStepping Then
             StepThroughTracksToolStripMenuItem.Image = ImageList1.Images.Item("StopHS")
