@@ -2300,7 +2300,7 @@ Partial Class frmSimulator
         '
         Me.ExitToolStripMenuItem.Image = CType(resources.GetObject("ExitToolStripMenuItem.Image"), System.Drawing.Image)
         Me.ExitToolStripMenuItem.Name = "ExitToolStripMenuItem"
-        Me.ExitToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.X), System.Windows.Forms.Keys)
+        Me.ExitToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F4), System.Windows.Forms.Keys)
         Me.ExitToolStripMenuItem.Size = New System.Drawing.Size(256, 22)
         Me.ExitToolStripMenuItem.Text = "Exit"
         '
@@ -2383,7 +2383,7 @@ Partial Class frmSimulator
         '
         Me.Sec5ToolStripMenuItem.Name = "Sec5ToolStripMenuItem"
         Me.Sec5ToolStripMenuItem.Size = New System.Drawing.Size(109, 22)
-        Me.Sec5ToolStripMenuItem.Tag = "4"
+        Me.Sec5ToolStripMenuItem.Tag = "5"
         Me.Sec5ToolStripMenuItem.Text = "5 sec."
         '
         'Sec10ToolStripMenuItem
