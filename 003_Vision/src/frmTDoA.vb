@@ -12,17 +12,17 @@ Public Class frmTDoA
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Errors are only written to the console, so closing is never blocked.
         Try
-            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Vision\TDOA")
-            Dim regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\TDOA", True)
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Vision\TDOA").Close()
+            Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\TDOA", True)
 
-            Dim location As PointF = TdoaControl1.MapCenter
-            Dim zoom As Integer = TdoaControl1.MapZoom
+                Dim location As PointF = TdoaControl1.MapCenter
+                Dim zoom As Integer = TdoaControl1.MapZoom
 
-            regKey.SetValue("ConfigFilename", TdoaControl1.ConfigurationFile)
-            regKey.SetValue("LastLatitude", location.Y)
-            regKey.SetValue("LastLongitude", location.X)
-            regKey.SetValue("LastZoom", zoom)
-            regKey.Close()
+                regKey.SetValue("ConfigFilename", TdoaControl1.ConfigurationFile)
+                regKey.SetValue("LastLatitude", location.Y)
+                regKey.SetValue("LastLongitude", location.X)
+                regKey.SetValue("LastZoom", zoom)
+            End Using
         Catch ex As Exception
             Console.WriteLine("{0} - {1}", Reflection.MethodBase.GetCurrentMethod(), ex.Message)
         End Try
@@ -42,7 +42,7 @@ Public Class frmTDoA
         Try
             ' Creating the key first lets OpenSubKey find it on the first run, so the defaults
             ' below apply.
-            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Vision\TDOA")
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Vision\TDOA").Close()
             Dim regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\TDOA", False)
             Dim configfile As String = CStr(regKey.GetValue("ConfigFilename", ""))
 
