@@ -69,7 +69,13 @@ Public Class frmUpgrade
 
     Private Sub DownloadAFile()
         Dim webClient As New System.Net.WebClient
-        webClient.DownloadFile(DownloadFile, InstallFilename)
+        Try
+            webClient.DownloadFile(DownloadFile, InstallFilename)
+        Catch ex As Exception
+            ErrorGettingUpdate = True
+            Console.WriteLine("20. " & ex.Message)
+        End Try
+        webClient.Dispose()
     End Sub
 
     Friend Function CheckTime() As Boolean
