@@ -46,6 +46,7 @@ Partial Public Class frmVisionMonitor
                     If TraceIndex = -1 Then TraceIndex = iTraceIndex
                     ' Ends up holding the time of the last matched trace.
                     TraceTime = SelectedChannelTraceData.Times(iTraceIndex)
+                    If TraceCount > Traces.Length - 1 Then ReDim Preserve Traces(TraceCount)
                     Traces(TraceCount) = SelectedChannelTraceData.Traces(iTraceIndex)
                     ' A Nothing trace does not advance TraceCount, so the next trace overwrites
                     ' that slot.
@@ -55,14 +56,16 @@ Partial Public Class frmVisionMonitor
 
                     ' One row of the marker strip per trace index. A selected trace is drawn as a
                     ' white tick at y = trace index.
-                    objGraphics.DrawLine(New Pen(Color.White), 0, iTraceIndex, 20, iTraceIndex)
+                    objGraphics.DrawLine(Pens.White, 0, iTraceIndex, 20, iTraceIndex)
                 Next
             End If
         Next
         ' Default when nothing was matched. The empty-selection branch below replaces it with the
         ' scroll bar position.
         If TraceIndex = -1 Then TraceIndex = 0
+        Dim oldMarker As Image = pctrSpectrogramMarker.BackgroundImage
         pctrSpectrogramMarker.BackgroundImage = objBitMap
+        If oldMarker IsNot Nothing Then oldMarker.Dispose()
         ' Trims unused slots so Traces.Count equals TraceCount for the overlay loop below. With
         ' TraceCount = 0 this gives an empty array, which VB allows.
         ReDim Preserve Traces(TraceCount - 1)
@@ -198,18 +201,18 @@ Partial Public Class frmVisionMonitor
                                 80, YAxisChars, SelectedChannelTraceData.Mask, SignalFrequency, "", False, "", lblTraceMarker.Text, True, SignalBandwidth, CurrentXmitterY, SelectedChannelTraceData.ViewdBmPerDiv, False, 0, Nothing, Nothing, Nothing, "")
 
             For i As Integer = 1 To Traces.Count - 1
-                ' Added traces use the stored reference level of the first matched trace and an
+                ' Added traces use the same reference level as the first trace and an
                 ' empty mask.
                 AddATrace(objbitmap2, Traces(i).Split(","), _
                                 SelectedChannelTraceData.StartFreq(TraceIndex), SelectedChannelTraceData.StopFreq(TraceIndex), _
-                                pctrPreview.Width, 80, pctrPreview.Height, SelectedChannelTraceData.RefLevel(TraceIndex), New MaskDefinition, -1)
+                                pctrPreview.Width, 80, pctrPreview.Height, reflevel, New MaskDefinition, -1)
             Next
 
             pctrPreview.Image = objbitmap2
         Else
             pctrPreview.Image = Nothing
         End If
-        ' Only the Graphics is disposed. The bitmap stays in use as the marker strip background.
+        ' The new bitmap stays in use as the marker strip background; only the Graphics is disposed.
         objGraphics.Dispose()
     End Sub
 
@@ -298,6 +301,9 @@ Partial Public Class frmVisionMonitor
     ''' </summary>
     Private Sub blvBaseStations_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles blvBaseStations.KeyDown
         If e.KeyCode = Keys.Escape AndAlso SelectedChannels.Count > 0 Then
+            For Each subitem As BetterListViewSubItem In SelectedChannels
+                subitem.BackColor = blvBaseStations.BackColor
+            Next
             SelectedChannels.Clear()
             UpdateGraphs()
         End If
@@ -348,7 +354,7 @@ Partial Public Class frmVisionMonitor
                     ' loaded.
                     Me.chkLockParams.Checked = False
                     EnableParamFields(False)
-                    ' Details are reloaded only when a different sub-item becomes active.
+                    ' The active sub-item changes only when a different one is clicked; details are always reloaded.
                     If IsNothing(ActiveSubitem) OrElse IsNothing(hti.SubItem) OrElse Not hti.SubItem.Equals(ActiveSubitem) Then
                         If Not IsNothing(hti.SubItem) Then
                             ActiveSubitem = hti.SubItem
@@ -359,6 +365,8 @@ Partial Public Class frmVisionMonitor
                         Else
                             ActiveSubitem = Nothing
                         End If
+                    Else
+                        LoadChannelDetails()
                     End If
                     ' A plain click replaces the multi-selection with the clicked cell alone.
                     ClearTimeChartSelection()
