@@ -75,7 +75,7 @@ Partial Public Class frmVisionMonitor
                     monBasestation = blvGroupObj.Tag
                     ' Every station in the group is processed on the same channel number, taken
                     ' from the active subitem.
-                    TraceData = Sam.GetTracesFromDB(monBasestation.Name, Sam.ActiveSubitem.Index, toolbttnFailedOnly.Checked, comboMaskList.Text, Nothing)
+                    TraceData = Sam.GetTracesFromDB(monBasestation.Name, If(Sam.MaxChannelsPerBS = 1, 1, Sam.ActiveSubitem.Index), toolbttnFailedOnly.Checked, comboMaskList.Text, Nothing)
                     SetMonitorToolstripLabelText(lblStatus, "Processing " & monBasestation.Name & " (" & Sam.ActiveSubitem.Index.ToString & ") ...", Me.BackColor, Color.Black)
                     ApplyMaskToChannel(TraceData, myMask)
                 Next
@@ -97,7 +97,7 @@ Partial Public Class frmVisionMonitor
                     monBasestation = blvObj.Tag
                     ' Every station in the list is processed on the one channel number of the
                     ' active subitem.
-                    TraceData = Sam.GetTracesFromDB(monBasestation.Name, Sam.ActiveSubitem.Index, toolbttnFailedOnly.Checked, comboMaskList.Text, Nothing)
+                    TraceData = Sam.GetTracesFromDB(monBasestation.Name, If(Sam.MaxChannelsPerBS = 1, 1, Sam.ActiveSubitem.Index), toolbttnFailedOnly.Checked, comboMaskList.Text, Nothing)
                     SetMonitorToolstripLabelText(lblStatus, "Processing " & monBasestation.Name & " (" & Sam.ActiveSubitem.Index.ToString & ") ...", Me.BackColor, Color.Black)
                     ApplyMaskToChannel(TraceData, myMask)
                 Next
@@ -127,7 +127,7 @@ Partial Public Class frmVisionMonitor
             Acq = Nothing
         End If
 
-        My.Forms.frmApplyTo.Dispose()
+        myApply.Dispose()
         System.GC.Collect()
 
     End Sub
@@ -181,8 +181,8 @@ Partial Public Class frmVisionMonitor
             ' The port passes unless its newest sweep is also its newest failure. Example: a fail
             ' at 10:00 and a pass at 11:00 give 10:00 against 11:00, so it passes; a fail at 11:00
             ' makes both 11:00, so it fails. With no traces, or if the database did not open, both
-            ' strings are empty and the port is written as failed.
-            PortPassFail = (MostRecentSweep <> FirstFailDateTime)
+            ' strings are empty and the port is written as passed.
+            PortPassFail = (MostRecentSweep <> FirstFailDateTime) OrElse MostRecentSweep = ""
 
             'update the channeldata status information
             'update FailRate in the channeldata
