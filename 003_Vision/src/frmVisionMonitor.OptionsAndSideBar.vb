@@ -230,8 +230,8 @@ Partial Public Class frmVisionMonitor
                     Dim ChanDets As ChannelDetails = GetChannelDetails(BS.Name, LVSubItem.Index)
                     RetData &= vbTab & "<ProbeConfig>" & vbCrLf
                     RetData &= vbTab & vbTab & "<Index>" & Channels.ToString & "</Index>" & vbCrLf
-                    RetData &= vbTab & vbTab & "<Description>" & BS.Description & "</Description>" & vbCrLf
-                    RetData &= vbTab & vbTab & "<Hostname>" & BS.URL & "</Hostname>" & vbCrLf
+                    RetData &= vbTab & vbTab & "<Description>" & System.Security.SecurityElement.Escape(BS.Description) & "</Description>" & vbCrLf
+                    RetData &= vbTab & vbTab & "<Hostname>" & System.Security.SecurityElement.Escape(BS.URL) & "</Hostname>" & vbCrLf
                     RetData &= vbTab & vbTab & "<Antenna>" & CD.Antenna.ToString & "</Antenna>" & vbCrLf
                     ' Frequencies are held in Hz and written in MHz using the invariant culture.
                     ' For example, 98100000 becomes "98.100000" on any locale.
@@ -342,6 +342,7 @@ Partial Public Class frmVisionMonitor
         ' HTML file.
         Ret &= "<td><img src=" & Chr(34) & "data:image/png;base64," & Convert.ToBase64String(ms.ToArray()) & Chr(34) & ">" & "</td>"
         ms.Close()
+        bmp.Dispose()
         Dim yLab As Integer = 0
 
         bmp = CreateTimeChart(TraceData, TimeFrame, 5, TimeChartRows, TimeChartBlocksPerRow, TimeChartColorScheme, 0, yLab)
@@ -351,6 +352,7 @@ Partial Public Class frmVisionMonitor
         Ret &= "<td><img src=" & Chr(34) & "data:image/png;base64," & Convert.ToBase64String(ms.ToArray()) & Chr(34) & ">" & "</td>"
         ms.Close()
         ms.Dispose()
+        bmp.Dispose()
         Ret &= "</tr>"
         Return Ret
     End Function
