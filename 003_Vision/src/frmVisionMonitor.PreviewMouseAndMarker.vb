@@ -429,7 +429,7 @@ Partial Public Class frmVisionMonitor
             If RightFreq > LeftFreq Then
                 ' Recomputes the marker's power from the trace the scrollbar now shows, keeping
                 ' its frequency.
-                TraceIndex = CInt(TraceData.Count * (TraceMarker.X - LeftFreq) / (RightFreq - LeftFreq))
+                TraceIndex = CInt((TraceData.Length - 1) * (TraceMarker.X - LeftFreq) / (RightFreq - LeftFreq))
 
                 Pwr = 0.0
                 Delta = 0.0
@@ -438,7 +438,7 @@ Partial Public Class frmVisionMonitor
                     ' The delta is shown only when both its offset and its power are non-zero. Its
                     ' power is re-read as the difference between two samples.
                     If TraceDeltaMarker.X <> 0 AndAlso TraceDeltaMarker.Y <> 0 Then
-                        TraceIndex = CInt(TraceData.Count * (TraceMarker.X + TraceDeltaMarker.X - LeftFreq) / (RightFreq - LeftFreq))
+                        TraceIndex = CInt((TraceData.Length - 1) * (TraceMarker.X + TraceDeltaMarker.X - LeftFreq) / (RightFreq - LeftFreq))
                         If TraceIndex > 0 AndAlso TraceIndex < TraceData.Length AndAlso Single.TryParse(TraceData(TraceIndex), NumberStyles.Any, ci, Delta) Then
                             Delta -= Pwr
                             lblTraceMarker.Text &= ";  Δ: " & FormatFrequency(TraceDeltaMarker.X) & ", " & Delta.ToString("F2", ci) & " dB"
