@@ -31,7 +31,7 @@ Partial Public Class frmVisionMonitor
         Dim vPowerLevels As String() = SelectedChannelTraceData.Traces(TraceIndex).Split(","c)
         Dim Start As Double = SelectedChannelTraceData.StartFreq(TraceIndex)
         Dim [Stop] As Double = SelectedChannelTraceData.StopFreq(TraceIndex)
-        Dim ix As Integer = MarkerIndex + CInt(TraceDeltaMarker.X * ((vPowerLevels.Length) / ([Stop] - Start)))
+        Dim ix As Integer = MarkerIndex + CInt(TraceDeltaMarker.X * ((vPowerLevels.Length - 1) / ([Stop] - Start)))
         Dim tmpPower As Single = TraceDeltaMarker.Y
         If ix >= 0 AndAlso ix < vPowerLevels.Length Then
             tmpPower = rVal(vPowerLevels(ix)) - MarkerPower
@@ -176,7 +176,7 @@ Partial Public Class frmVisionMonitor
     End Sub
 
     Private Sub bttnXmitters_Click(sender As Object, e As EventArgs) Handles bttnXmitters.Click
-        XmitterContextMenuStrip.Show(Me.bttnXmitters.PointToScreen(New Point(Me.bttnXmitters.Left, Me.bttnXmitters.Top)))
+        XmitterContextMenuStrip.Show(Me.bttnXmitters.PointToScreen(New Point(0, 0)))
     End Sub
     Private Sub ShowTranmistterLocationsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowTranmistterLocationsToolStripMenuItem.Click
         boolShowXmitters = Not boolShowXmitters
@@ -403,15 +403,17 @@ Partial Public Class frmVisionMonitor
         End Select
     End Sub
     ''' <summary>
-    ''' The swatch is redrawn on every opening to show the current line colour. Only the Graphics is
-    ''' disposed, because the menu item keeps the bitmap.
+    ''' The swatch is redrawn on every opening to show the current line colour. The Graphics is
+    ''' disposed at once; the previous bitmap is disposed after the menu item takes the new one.
     ''' </summary>
     Private Sub XmitterContextMenuStrip_Opening(ByVal sender As Object, ByVal e As CancelEventArgs) Handles XmitterContextMenuStrip.Opening
         ShowTranmistterLocationsToolStripMenuItem.Checked = boolShowXmitters
         Dim XmitterColorSwatch As New Bitmap(16, 16)
         Dim gBitmap As Graphics = Graphics.FromImage(XmitterColorSwatch)
         gBitmap.Clear(XMitterColor)
+        Dim OldSwatch As Image = TransmitterLineColorToolStripMenuItem.Image
         TransmitterLineColorToolStripMenuItem.Image = XmitterColorSwatch
+        If OldSwatch IsNot Nothing Then OldSwatch.Dispose()
         gBitmap.Dispose()
     End Sub
     Private Sub toollabelCursor_MouseEnter(sender As Object, e As EventArgs) Handles toollabelCursor.MouseEnter
@@ -467,25 +469,29 @@ Partial Public Class frmVisionMonitor
                                     ' Trace queries answer for the trace currently chosen by the
                                     ' preview scroll bar, not for a trace index sent by the
                                     ' client.
-                                    message = Me.SelectedChannelTraceData.Traces(Me.HScrollBarPreview.Value)
+                                    Dim TraceIndex As Integer = Math.Min(Me.HScrollBarPreview.Value, Me.SelectedChannelTraceData.Traces.Count - 1)
+                                    If TraceIndex >= 0 Then message = Me.SelectedChannelTraceData.Traces(TraceIndex)
                                 End If
                             End If
                         Case "TraceStartFreq"
                             If Not IsNothing(SelectedChannelTraceData) Then
                                 If Not IsNothing(SelectedChannelTraceData.StartFreq) Then
-                                    message = FormatFrequency(SelectedChannelTraceData.StartFreq(Me.HScrollBarPreview.Value))
+                                    Dim TraceIndex As Integer = Math.Min(Me.HScrollBarPreview.Value, Me.SelectedChannelTraceData.StartFreq.Count - 1)
+                                    If TraceIndex >= 0 Then message = FormatFrequency(SelectedChannelTraceData.StartFreq(TraceIndex))
                                 End If
                             End If
                         Case "TraceStopFreq"
                             If Not IsNothing(SelectedChannelTraceData) Then
                                 If Not IsNothing(SelectedChannelTraceData.StopFreq) Then
-                                    message = FormatFrequency(SelectedChannelTraceData.StopFreq(Me.HScrollBarPreview.Value))
+                                    Dim TraceIndex As Integer = Math.Min(Me.HScrollBarPreview.Value, Me.SelectedChannelTraceData.StopFreq.Count - 1)
+                                    If TraceIndex >= 0 Then message = FormatFrequency(SelectedChannelTraceData.StopFreq(TraceIndex))
                                 End If
                             End If
                         Case "TraceRBW"
                             If Not IsNothing(SelectedChannelTraceData) Then
                                 If Not IsNothing(SelectedChannelTraceData.RBW) Then
-                                    message = FormatFrequency(SelectedChannelTraceData.RBW(Me.HScrollBarPreview.Value))
+                                    Dim TraceIndex As Integer = Math.Min(Me.HScrollBarPreview.Value, Me.SelectedChannelTraceData.RBW.Count - 1)
+                                    If TraceIndex >= 0 Then message = FormatFrequency(SelectedChannelTraceData.RBW(TraceIndex))
                                 End If
                             End If
                         Case "DatabasePath"
@@ -500,6 +506,7 @@ Partial Public Class frmVisionMonitor
                                 End If
                             ElseIf File.Exists(NewDBPath) And NewDBPath.ToLower.EndsWith(DBName) Then
                                 My.Settings.ActiveDBPath = Path.GetDirectoryName(NewDBPath)
+                                LoadAllTraces(True)
                             End If
                             ' The reply is always the active path, so a client can tell whether
                             ' its request was taken.
