@@ -122,7 +122,7 @@ Partial Public Class frmVisionMonitor
                 ' whole text is built, so the checksum is computed over text that still contains
                 ' the zeros.
                 SPA += "CHECKSUM=0000000000" & vbNewLine & vbNewLine
-                SPA += "# Begin SPA Setup"
+                SPA += "# Begin SPA Setup" & vbNewLine
                 SPA += "<APP_SETUP>" & vbNewLine & vbNewLine & "VERSION=2" & vbNewLine & vbNewLine
 
                 SPA += "# Begin TRACE A Setup" & vbNewLine
