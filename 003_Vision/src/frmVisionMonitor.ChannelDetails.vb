@@ -72,9 +72,15 @@ Partial Public Class frmVisionMonitor
             If Not SplitContainer1.Panel2Collapsed Then
                 'delete the spectrogram and time chart plots in segment display
 
-                pnlPreview.CreateGraphics.Clear(Color.Black)
-                pnlSpectrogram.CreateGraphics.Clear(Color.Black)
-                pnlTimeChart.CreateGraphics.Clear(Color.Black)
+                Using g As Graphics = pnlPreview.CreateGraphics
+                    g.Clear(Color.Black)
+                End Using
+                Using g As Graphics = pnlSpectrogram.CreateGraphics
+                    g.Clear(Color.Black)
+                End Using
+                Using g As Graphics = pnlTimeChart.CreateGraphics
+                    g.Clear(Color.Black)
+                End Using
                 pctrPreview.Visible = False
                 pctrSpectrogram.Visible = False
                 pctrTimeChart.Visible = False
@@ -249,7 +255,7 @@ Partial Public Class frmVisionMonitor
                             lblFrequencyUnits.Text = "MHz"
                             lblFrequencyUnits.Tag = 1000000L
                         Else
-                            txtFrequency.Text = CSng(Freq / 1000000000).ToString("F4", ci)
+                            txtFrequency.Text = CSng(Freq / 1000000000).ToString("F6", ci)
                             lblFrequencyUnits.Text = "GHz"
                             lblFrequencyUnits.Tag = 1000000000L
                         End If
@@ -501,15 +507,19 @@ Partial Public Class frmVisionMonitor
 
         ' Each trace is one pixel row of the spectrogram, so this scrolls the panel to centre the
         ' row. For example, value 300 in a 200-pixel panel scrolls to 200, clamped to 0..Maximum.
-        pnlSpectrogram.VerticalScroll.Value = Math.Min(Math.Max(HScrollBarPreview.Value - (pnlSpectrogram.Height \ 2), 0), pnlSpectrogram.VerticalScroll.Maximum)
+        pnlSpectrogram.VerticalScroll.Value = Math.Min(Math.Max(e.NewValue - (pnlSpectrogram.Height \ 2), 0), pnlSpectrogram.VerticalScroll.Maximum)
         Dim bitmap As Bitmap = New Bitmap(pctrSpectrogramMarker.Width, pctrSpectrogramMarker.Height)
         Dim graph As Graphics = Graphics.FromImage(bitmap)
         ' The white line marks the selected trace row; the gray and white lines draw the left and
         ' right edges.
-        graph.DrawLine(New Pen(Color.White), 0, HScrollBarPreview.Value, pctrSpectrogramMarker.Width, HScrollBarPreview.Value)
-        graph.DrawLine(New Pen(Color.Gray), 0, 0, 0, bitmap.Height)
-        graph.DrawLine(New Pen(Color.White, 1), bitmap.Width - 1, 0, bitmap.Width - 1, bitmap.Height)
+        Using whitePen As New Pen(Color.White), grayPen As New Pen(Color.Gray), edgePen As New Pen(Color.White, 1)
+            graph.DrawLine(whitePen, 0, e.NewValue, pctrSpectrogramMarker.Width, e.NewValue)
+            graph.DrawLine(grayPen, 0, 0, 0, bitmap.Height)
+            graph.DrawLine(edgePen, bitmap.Width - 1, 0, bitmap.Width - 1, bitmap.Height)
+        End Using
+        Dim oldImage As Image = pctrSpectrogramMarker.BackgroundImage
         pctrSpectrogramMarker.BackgroundImage = bitmap
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         graph.Dispose()
 
     End Sub
