@@ -70,8 +70,9 @@ Partial Public Class frmWrapper
       lat = 0.0
       lng = 0.0
 
-      ' Bounded by the slot count, so ChnlCnt can never index past the end of aChnlInfo.
-      For i As Integer = 0 To Math.Min(mdiTraceMonitor.SelectedChannels.Count - 1, aChnlInfo.Length - 1)
+      ' Stops once every slot is filled, so ChnlCnt can never index past the end of aChnlInfo.
+      For i As Integer = 0 To mdiTraceMonitor.SelectedChannels.Count - 1
+        If ChnlCnt >= aChnlInfo.Length Then Exit For
         'Find the first 3 selected channels that work with Vision Locate
         'OR if PoA Locate Max Channels/BS = 1, find the first 3 selected base stations with 1 channel
         'ChnlInfo array will be filled with PoA Locate appropriate channels and ChnlCnt will be 3
@@ -185,7 +186,7 @@ Partial Public Class frmWrapper
 
 
     'Different number of cases depending on the number of eligible monitors
-    If ArrayIndex = 1 Or IsNothing(Sam.ActiveSubitem) Then
+    If ArrayIndex = 1 OrElse (ArrayIndex > 0 AndAlso IsNothing(Sam.ActiveSubitem)) Then
       Return ({aMonitors(0)})
     ElseIf ArrayIndex = 2 Then
       'With two monitors, make sure they are no more than 1/2 the cell radius away otherwise
@@ -278,6 +279,7 @@ Partial Public Class frmWrapper
     Dim dist As Double
     Dim mInfo As Sam.MonitorInfo
     Dim bsID As Integer = -1
+    Dim skippedIDs As New List(Of Integer)
 
     ' Unfilled slots are marked with MonitorIndex -1 so the duplicate check below cannot match
     ' them against row 0.
@@ -306,7 +308,7 @@ Partial Public Class frmWrapper
           If dist < minDistance AndAlso dist > 0.0 Then
 
             'Check for duplicates
-            Dim FoundMonitor As Boolean = False
+            Dim FoundMonitor As Boolean = skippedIDs.Contains(lvItem.Index)
             For i As Integer = 0 To Channels.Length - 1
               If Channels(i).MonitorIndex = lvItem.Index Then
                 FoundMonitor = True
@@ -331,6 +333,8 @@ Partial Public Class frmWrapper
       ElseIf Not IsNothing(mdiTraceMonitor.blvBaseStations.Items(bsID).SubItems(0).Tag) Then
         Channels(count) = mdiTraceMonitor.blvBaseStations.Items(bsID).SubItems(0).Tag
         count += 1
+      Else
+        skippedIDs.Add(bsID)
       End If
 
     End While
@@ -584,7 +588,7 @@ Handles menuFieldMasterProHomepage.Click, menuSleepyHollowHomepage.Click, menuFi
       If ExpandedHeight > minHeight Then
         For i As Integer = 1 To 20
           ' At the last step the height is back to minHeight.
-          pnl.Height = minHeight + (ExpandedHeight - (i * ExpandedHeight / 20))
+          pnl.Height = minHeight + ((ExpandedHeight - minHeight) * (20 - i) / 20)
           Sam.Pause(0.005)
         Next
       End If
