@@ -88,7 +88,7 @@ Partial Public Class frmWrapper
     Private mdiDBUtilities As frmUtilities = New frmUtilities
     Private mdiSimulator As frmSimulator = New frmSimulator
     Private mdiScripting As frmScriptRunner = New frmScriptRunner
-    Friend mainProgressBar As ProgressBar = pbarWrapperProgress
+    Friend mainProgressBar As ProgressBar
     Dim pluggedInQuery As WqlEventQuery 'Define a query variable for event watcher
 
     Dim ActiveView As ViewMode = ViewMode.None
@@ -147,6 +147,7 @@ Partial Public Class frmWrapper
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        mainProgressBar = pbarWrapperProgress
     End Sub
 
     'Form overrides dispose to clean up the component list.
