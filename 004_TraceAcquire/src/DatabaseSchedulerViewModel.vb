@@ -25,10 +25,12 @@ Public Class DatabaseSchedulerViewModel
     End Sub
 
     Private Sub DatabaseScheduler_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing is cancelled and the form only hidden, so one instance is reused and Load runs
+        ' A user close is cancelled and the form only hidden, so one instance is reused and Load runs
         ' only on first show. Apply & Close and Cancel therefore only hide the form.
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
     ' Header
