@@ -84,10 +84,12 @@ Module ReportManager
                 strLines = strLines.Replace("%EXTERNAL_RESPONSE%", Failure.ExternalResponse)
                 ' TraceData is comma-separated. The trace is drawn at 300 by 212 pixels and
                 ' embedded in the row as base64 PNG text.
-                Dim traceBitmap As Bitmap = DrawTrace(Failure.TraceData.Split(","c), Failure.SweepStart, Failure.SweepStop, Failure.SweepRefLevel, 300, 212, Failure.Mask, Failure.SweepTime.ToString("G"))
-                Dim traceImage As New MemoryStream()
-                traceBitmap.Save(traceImage, Imaging.ImageFormat.Png)
-                strLines = strLines.Replace("%SWEEP_IMAGE%", Convert.ToBase64String(traceImage.ToArray))
+                Using traceBitmap As Bitmap = DrawTrace(Failure.TraceData.Split(","c), Failure.SweepStart, Failure.SweepStop, Failure.SweepRefLevel, 300, 212, Failure.Mask, Failure.SweepTime.ToString("G"))
+                    Using traceImage As New MemoryStream()
+                        traceBitmap.Save(traceImage, Imaging.ImageFormat.Png)
+                        strLines = strLines.Replace("%SWEEP_IMAGE%", Convert.ToBase64String(traceImage.ToArray))
+                    End Using
+                End Using
                 strArray += strLines
                 ' Only rows that pass the threshold are counted.
                 SendCount += 1
