@@ -9,17 +9,25 @@ Public Class SchedulerSetupListViewModel
         Me.UpdateSchedulerSetupList()
     End Sub
 
-    Private Sub SchedulerSetupListFlowLayoutPanel_ControlsChanged(sender As Object, e As ControlEventArgs) Handles SchedulerSetupListFlowLayoutPanel.ControlAdded, SchedulerSetupListFlowLayoutPanel.ControlRemoved
+    Private Sub SchedulerSetupListFlowLayoutPanel_ControlsChanged(sender As Object, e As ControlEventArgs) Handles SchedulerSetupListFlowLayoutPanel.ControlAdded
         Dim ScheduleSetup As SchedulerSetupPanelViewModel = e.Control
 
         AddHandler ScheduleSetup.ScheduleSetupChanged, AddressOf UpdateSchedulerSetupList
         AddHandler ScheduleSetup.RemoveButtonClicked, AddressOf RemoveButtonClicked
     End Sub
 
+    Private Sub SchedulerSetupListFlowLayoutPanel_ControlRemoved(sender As Object, e As ControlEventArgs) Handles SchedulerSetupListFlowLayoutPanel.ControlRemoved
+        Dim ScheduleSetup As SchedulerSetupPanelViewModel = e.Control
+
+        RemoveHandler ScheduleSetup.ScheduleSetupChanged, AddressOf UpdateSchedulerSetupList
+        RemoveHandler ScheduleSetup.RemoveButtonClicked, AddressOf RemoveButtonClicked
+    End Sub
+
     Private Sub RemoveButtonClicked(sender As Object)
         Dim SchedulerSetupComp As SchedulerSetupPanelViewModel = sender
 
         Me.SchedulerSetupListFlowLayoutPanel.Controls.Remove(SchedulerSetupComp)
+        SchedulerSetupComp.Dispose()
         Me.UpdateSchedulerSetupList()
     End Sub
 
@@ -37,7 +45,12 @@ Public Class SchedulerSetupListViewModel
     End Sub
 
     Public Sub SetSchedulerSetupList(currentScheduleSetupList As List(Of ScheduleSetupObjectModel))
+        Dim OldPanels(Me.SchedulerSetupListFlowLayoutPanel.Controls.Count - 1) As Control
+        Me.SchedulerSetupListFlowLayoutPanel.Controls.CopyTo(OldPanels, 0)
         Me.SchedulerSetupListFlowLayoutPanel.Controls.Clear()
+        For Each OldPanel As Control In OldPanels
+            OldPanel.Dispose()
+        Next
 
         ' An empty input still gets one blank entry, so the list never shows zero panels.
         If currentScheduleSetupList.Count = 0 Then
