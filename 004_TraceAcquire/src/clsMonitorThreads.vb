@@ -731,9 +731,9 @@ Public Class clsMonitorThreads
                                                 If ff5 - ff4 > FailFreq2 - FailFreq1 Then
                                                     FailFreq1 = CLng(ff4)
                                                     FailFreq2 = CLng(ff5)
-                                                    ff4 = FailInsert
-                                                    ff5 = FailInsert
                                                 End If
+                                                ff4 = FailInsert
+                                                ff5 = FailInsert
                                                 InFail = False
 
                                             End If
@@ -895,6 +895,7 @@ Public Class clsMonitorThreads
                             ' Read the standard output of the spawned process.
                             myString = myStreamReader.ReadToEnd()
                         End Using
+                        MyProcess.Dispose()
                         BSsearch.ExternalResponse = myString
                     Else
                         BSsearch.ExternalResponse = ""
