@@ -180,7 +180,7 @@ Partial Class frmEmailConfig
         '
         'bttnTest
         '
-        Me.bttnTest.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.bttnTest.DialogResult = System.Windows.Forms.DialogResult.None
         Me.bttnTest.Image = CType(resources.GetObject("bttnTest.Image"), System.Drawing.Image)
         Me.bttnTest.Location = New System.Drawing.Point(310, 219)
         Me.bttnTest.Name = "bttnTest"
@@ -286,7 +286,7 @@ Partial Class frmEmailConfig
         '
         'bttnOpenSoundFile
         '
-        Me.bttnOpenSoundFile.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.bttnOpenSoundFile.DialogResult = System.Windows.Forms.DialogResult.None
         Me.bttnOpenSoundFile.Image = CType(resources.GetObject("bttnOpenSoundFile.Image"), System.Drawing.Image)
         Me.bttnOpenSoundFile.Location = New System.Drawing.Point(103, 146)
         Me.bttnOpenSoundFile.Name = "bttnOpenSoundFile"
@@ -412,7 +412,7 @@ Partial Class frmEmailConfig
         '
         'bttnSetExternalApp
         '
-        Me.bttnSetExternalApp.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.bttnSetExternalApp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.bttnSetExternalApp.Image = CType(resources.GetObject("bttnSetExternalApp.Image"), System.Drawing.Image)
         Me.bttnSetExternalApp.Location = New System.Drawing.Point(258, 224)
         Me.bttnSetExternalApp.Name = "bttnSetExternalApp"
