@@ -53,8 +53,9 @@ Public Class frmEmailConfig
     Private Sub frmEmailConfig_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Me.DialogResult = DialogResult.OK Then
             VisionSMTPClient = txtMailClient.Text.Trim
-            ' Non-numeric port text makes TryParse store 0.
-            Int32.TryParse(txtPortNumber.Text.Trim, VisionSMTPPort)
+            ' Non-numeric port text keeps the previous port.
+            Dim port As Integer
+            If Int32.TryParse(txtPortNumber.Text.Trim, port) Then VisionSMTPPort = port
             VisionSMTPUser = txtUserName.Text.Trim
             VisionSMTPPassword = txtPassword.Text.Trim
             VisionSMTPAuthenticate = chkUseAuthentication.Checked
@@ -70,10 +71,12 @@ Public Class frmEmailConfig
             strAlarmFile = lblSoundFile.Tag
         End If
 
-        ' Closing is always cancelled and the form only hides, so one instance is reused and the
+        ' A user close is cancelled and the form only hides, so one instance is reused and the
         ' fields are reloaded each time it becomes visible.
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
     Private Sub bttnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bttnOK.Click
@@ -99,7 +102,16 @@ Public Class frmEmailConfig
         ' address is kept.
         If address.Length > 0 Then
             VisionSMTPTestAddress = address
+            ' The test goes out through the host, sender and authentication as entered; the saved
+            ' ones come back after it, so Cancel still discards the entries.
+            Dim savedClient As String = VisionSMTPClient, savedFrom As String = EmailFromAddress, savedAuthenticate As Boolean = VisionSMTPAuthenticate
+            VisionSMTPClient = txtMailClient.Text.Trim
+            EmailFromAddress = txtEmailAddress.Text.Trim
+            VisionSMTPAuthenticate = chkUseAuthentication.Checked
             SendMail(address, message, "Test", "")
+            VisionSMTPClient = savedClient
+            EmailFromAddress = savedFrom
+            VisionSMTPAuthenticate = savedAuthenticate
         End If
     End Sub
 
@@ -117,6 +129,7 @@ Public Class frmEmailConfig
         If programChooser.ShowDialog = Windows.Forms.DialogResult.OK Then
             LblExternalAppPath.Text = programChooser.FileName
         End If
+        programChooser.Dispose()
 
     End Sub
 
@@ -139,11 +152,9 @@ Public Class frmEmailConfig
     End Sub
 
     Private Sub chkUseAuthentication_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseAuthentication.CheckedChanged
-        ' This writes the global setting as soon as the box is toggled, before OK or Cancel is
-        ' chosen.
-        VisionSMTPAuthenticate = chkUseAuthentication.Checked
-        txtUserName.Enabled = VisionSMTPAuthenticate
-        txtPassword.Enabled = VisionSMTPAuthenticate
+        ' The global setting is written only when OK is chosen.
+        txtUserName.Enabled = chkUseAuthentication.Checked
+        txtPassword.Enabled = chkUseAuthentication.Checked
     End Sub
 
     Private Sub chkLimitNotifications_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkLimitNotifications.CheckedChanged
@@ -195,17 +206,15 @@ Public Class frmEmailConfig
 
     Private Sub txtMailClient_TextChanged(sender As Object, e As System.EventArgs) Handles txtMailClient.TextChanged
 
-        ' This writes the global setting on every keystroke, before OK or Cancel is chosen.
-        VisionSMTPClient = txtMailClient.Text.Trim
-        LabelHostnameRequired.Visible = (VisionSMTPClient.Length = 0)
+        ' The global setting is written only when OK is chosen.
+        LabelHostnameRequired.Visible = (txtMailClient.Text.Trim.Length = 0)
 
     End Sub
 
     Private Sub txtEmailAddress_TextChanged(sender As Object, e As System.EventArgs) Handles txtEmailAddress.TextChanged
 
-        ' This writes the global setting on every keystroke, before OK or Cancel is chosen.
-        EmailFromAddress = txtEmailAddress.Text.Trim
-        LabelInvalidEmail.Visible = Not Regex.IsMatch(EmailFromAddress, "^[^@\s]+@[^@\s]+\.[^@\s]+$")
+        ' The global setting is written only when OK is chosen.
+        LabelInvalidEmail.Visible = Not Regex.IsMatch(txtEmailAddress.Text.Trim, "^[^@\s]+@[^@\s]+\.[^@\s]+$")
 
     End Sub
 
