@@ -35,7 +35,8 @@ Public Class frmLogViewer
             Case WM_NCHITTEST
                 ' LParam packs the cursor position in screen coordinates, with X in the low 16
                 ' bits and Y in the high 16, and Bounds is in screen coordinates too.
-                Dim pnt As New Point(m.LParam.ToInt32) ' Pointer Location at m.LParam
+                Dim lp As Long = m.LParam.ToInt64
+                Dim pnt As New Point(CInt(((lp And &HFFFFL) Xor &H8000L) - &H8000L), CInt((((lp >> 16) And &HFFFFL) Xor &H8000L) - &H8000L)) ' Pointer Location at m.LParam
                 Dim rct As Rectangle = Me.Bounds  ' gives bounds of window
                 Dim corner As New Size(INCREMENT, INCREMENT) ' Size of Corners object
 
@@ -82,6 +83,7 @@ Public Class frmLogViewer
         ElseIf e.KeyCode = Keys.F3 AndAlso strFind.Length > 0 Then
             Dim intLoc As Integer
             Pause = True
+            Me.bttnPause.Image = ImageList1.Images(1 + CInt(Pause))
             ' The search starts after the current selection, so the line already selected is
             ' skipped, and it does not wrap past the end.
             intLoc = txtLog.Text.IndexOf(strFind, txtLog.SelectionStart + txtLog.SelectionLength, StringComparison.CurrentCultureIgnoreCase)
@@ -135,7 +137,8 @@ Public Class frmLogViewer
 
     Private Sub CopyCurrentLineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyCurrentLineToolStripMenuItem.Click
         txtLog.SelectionStart = txtLog.GetFirstCharIndexOfCurrentLine()
-        txtLog.SelectionLength = txtLog.Lines(txtLog.GetLineFromCharIndex(txtLog.SelectionStart)).Length
+        Dim intLine As Integer = txtLog.GetLineFromCharIndex(txtLog.SelectionStart)
+        If intLine < txtLog.Lines.Length Then txtLog.SelectionLength = txtLog.Lines(intLine).Length
         Call txtLog.Copy()
     End Sub
 
@@ -146,7 +149,7 @@ Public Class frmLogViewer
         ' negative.
         intLength = Math.Min(txtLog.GetFirstCharIndexFromLine(GetLastVisibleLineIndex(txtLog) + 1) - txtLog.SelectionStart, txtLog.Text.Length - txtLog.SelectionStart)
         If intLength < 0 Then
-            intLength = txtLog.Text.Length - 1
+            intLength = txtLog.Text.Length - txtLog.SelectionStart
         End If
         txtLog.SelectionLength = intLength
         Call txtLog.Copy()
@@ -212,6 +215,7 @@ Public Class frmLogViewer
         Dim intLoc As Integer
         Dim strTmp As String
         Pause = True
+        Me.bttnPause.Image = ImageList1.Images(1 + CInt(Pause))
         strTmp = InputBox("Enter text to search for:" & vbCrLf & "  (Use F3 to find next)", "Find Text", strFind)
         ' InputBox returns an empty string on Cancel, which keeps the previous search text.
         If strTmp.Length > 0 Then
