@@ -187,10 +187,11 @@ Partial Public Class frmVisionMonitor
     End Sub
 
     ''' <summary>
-    ''' A failing vacuum is logged rather than thrown, and the function still returns True.
+    ''' A failing vacuum is logged rather than thrown, and the function then returns False.
     ''' </summary>
     Private Function CompressAndRepairDB(Filename As String) As Boolean
         Dim SQLCon As SQLiteConnection
+        Dim boolResult As Boolean = True
 
         SQLCon = New SQLiteConnection
         SQLCon.ConnectionString = String.Format("Data Source={0};Version=3;", Filename)
@@ -203,6 +204,7 @@ Partial Public Class frmVisionMonitor
                 SQLCom.ExecuteNonQuery()
             Catch ex As Exception
                 LogMessage(String.Format("Error archiving file ({0}): {1})", Filename, ex.Message), "", False)
+                boolResult = False
             End Try
 
         End Using
@@ -210,7 +212,7 @@ Partial Public Class frmVisionMonitor
         SQLCon.Close()
         SQLCon.Dispose()
 
-        Return True
+        Return boolResult
 
     End Function
 
@@ -286,6 +288,7 @@ Partial Public Class frmVisionMonitor
             ProgressBar1.Refresh()
 
             'Copy the file to the new location
+            Dim boolCopied As Boolean = False
             Try
                 Me.lblProcessStatus.Text = "Copying: " & vbTab & Path.GetFileName(FileName) & vbCrLf
                 Me.Refresh()
@@ -293,6 +296,7 @@ Partial Public Class frmVisionMonitor
                 ' that is about to be removed.
                 File.Copy(FileName, TargetPath & "\" & Path.GetFileName(FileName), True)
                 strData = strData & "Copied: " & vbTab & Path.GetFileName(FileName) & vbCrLf
+                boolCopied = True
             Catch ex As Exception
                 strData = strData & "Copy failed: " & vbTab & Path.GetFileName(FileName) & vbTab & ex.Message & vbCrLf
                 LogMessage(ex.Message, DB.Database, True)
@@ -305,12 +309,13 @@ Partial Public Class frmVisionMonitor
                 Try
                     'Remove traces from the trace table
                     DB.ConnectionString = String.Format("Data Source={0};Version=3;", FileName)
-                    If DatabaseManager.OpenDB(DB) = True Then
+                    If boolCopied AndAlso DatabaseManager.OpenDB(DB) = True Then
                         Me.lblProcessStatus.Text = "Removing records from: " & vbTab & Path.GetFileName(FileName) & vbCrLf
                         Me.Refresh()
                         SQL = "Delete FROM Traces Where ID is Not NULL"
-                        Dim CMD As New SQLiteCommand(SQL, DB)
-                        CMD.ExecuteNonQuery()
+                        Using CMD As New SQLiteCommand(SQL, DB)
+                            CMD.ExecuteNonQuery()
+                        End Using
                     End If
                 Catch ex As Exception
                     strData = strData & "Emptying data table failed: " & vbTab & Path.GetFileName(FileName) & vbTab & ex.Message & vbCrLf
@@ -330,12 +335,13 @@ Partial Public Class frmVisionMonitor
                         ' The primary database keeps its port rows, but their counters and
                         ' dates go back to a fixed baseline.
                         SQL = "UPDATE Ports Set TraceCount=0, Status=0, FailRate=0, LastFail='2000-01-01 00:00:00', LastSweep='2000-01-01 00:00:00' Where ID is Not NULL"
-                        Dim CMD As New SQLiteCommand(SQL, DB)
-                        CMD.ExecuteNonQuery()
+                        Using CMD As New SQLiteCommand(SQL, DB)
+                            CMD.ExecuteNonQuery()
 
-                        SQL = "UPDATE Ports Set FailCount=0 Where ID is Not NULL"
-                        CMD = New SQLiteCommand(SQL, DB)
-                        CMD.ExecuteNonQuery()
+                            SQL = "UPDATE Ports Set FailCount=0 Where ID is Not NULL"
+                            CMD.CommandText = SQL
+                            CMD.ExecuteNonQuery()
+                        End Using
                     End If
                 Catch ex As Exception
                     strData = strData & "Emptying data table failed: " & vbTab & Path.GetFileName(FileName) & vbTab & ex.Message & vbCrLf
@@ -636,6 +642,10 @@ Partial Public Class frmVisionMonitor
                 ProcessRunning = False
             Else
                 MsgBox("Failed to load the Base Station database." & vbCrLf & "Please verify that you set the correct path.", MsgBoxStyle.Critical, Text)
+                ProcessRunning = False
+                ' The next try comes one sweep period later.
+                TimerGetAllTraces.Interval = 1000 * SweepPeriod
+                If chkMonitoring.Checked = True Then TimerGetAllTraces.Start()
             End If
         Else
             ' Bytes divided by 1024 gives KB.
