@@ -87,6 +87,8 @@ Partial Public Class frmVisionMonitor
             Catch ex As Exception
                 LogMessage(ex.Message, Monitorconnection.Database, True)
                 result = False
+                TracesConnection.Close()
+                If DBReader IsNot Nothing AndAlso Not DBReader.IsClosed Then DBReader.Close()
             End Try
 
             Monitorconnection.Close()
@@ -130,6 +132,7 @@ Partial Public Class frmVisionMonitor
                 DBReader = query.ExecuteReader
             Catch ex As Exception
                 LogMessage(ex.Message, Monitorconnection.Database, True)
+                Monitorconnection.Close()
                 Return False
             End Try
 
