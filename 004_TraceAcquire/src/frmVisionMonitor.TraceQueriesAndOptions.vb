@@ -234,6 +234,9 @@ Partial Public Class frmVisionMonitor
                 cnMonitor.Close()
                 DT.Dispose()
             End If
+        Else
+            drMonitor.Close()
+            cnMonitor.Close()
         End If
 
         Return Traces
@@ -328,7 +331,7 @@ Partial Public Class frmVisionMonitor
                     BearingToCheck = Math.Atan2(CurrentLocation.Latitude - TargetLatitude, CurrentLocation.Longitude - TargetLongitude) * 180 / Math.PI
                     BearingToCheck = (360 + BearingToCheck) Mod 360
 
-                    If Math.Abs(BearingToCheck - BRG) > 60 Then
+                    If Math.Min(Math.Abs(BearingToCheck - BRG) Mod 360, 360 - Math.Abs(BearingToCheck - BRG) Mod 360) > 60 Then
                         Continue For
                     End If
 
@@ -611,7 +614,7 @@ Partial Public Class frmVisionMonitor
         Try
             ' Probes for the column: the query throws if Ping does not exist, and the column is
             ' then added.
-            cmdMonitor.ExecuteReader()
+            cmdMonitor.ExecuteReader().Close()
             CheckPing = True
         Catch ex As Exception
             CheckPing = False
