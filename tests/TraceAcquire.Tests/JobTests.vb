@@ -147,6 +147,24 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Archive_KeepsTheTracesOfADatabaseThatWasNotCopied()
+        Using folder As New VisionFolder(), form As New frmVisionMonitor()
+            AddTrace(folder, 2, TimeSpan.Zero, 0)
+            ArchiveFolderPath = Path.Combine(folder.Root, "archive")
+            ' The archive's disk is full: the station database's copy lands on /dev/full.
+            For s = 0 To 5
+                Dim target = Path.Combine(ArchiveFolderPath, "Databases_" & Now.AddSeconds(s).ToString("yyMMdd_HHmmss"))
+                Directory.CreateDirectory(target)
+                Process.Start("ln", "-s /dev/full " & Path.Combine(target, "Station1.db")).WaitForExit()
+            Next
+
+            CallOn(form, "ArchiveDatabases", True)
+
+            Assert.Equal(1L, TraceCount(folder))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChooseDatabaseFolder_ReadsThreadLimitAndSweepPeriod()
         Using folder As New VisionFolder(), form As New frmVisionMonitor()
             Dim other = Path.Combine(folder.Root, "db2")
