@@ -100,6 +100,23 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Monitoring_GoesOnAfterTheStationsFailToLoad()
+        Using folder As New VisionFolder(), form As New frmVisionMonitor()
+            EmailSendRate = MailRates.Never
+            CallOn(form, "GetTimeFrameFromDB")
+            form.chkMonitoring.Checked = True
+            ' A database of an older layout: the station query finds no Options column.
+            VisionFolder.Exec(Path.Combine(folder.Db, "BaseStationMonitor.db"), "ALTER TABLE BaseStations DROP COLUMN Options")
+
+            AnsweringYes(Sub() CallOn(form, "TimerGetAllTraces_Tick", form, EventArgs.Empty))   ' "Failed to load ..." OK
+
+            Assert.True(form.TimerGetAllTraces.Enabled)
+            Assert.False(ProcessRunning)
+            form.chkMonitoring.Checked = False
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Trim_DeletesOldTracesAndRecountsThePorts()
         Using folder As New VisionFolder(), form As New frmVisionMonitor()
             ' The age limit is four sweep periods: 4 x 900 s = 1 h.
