@@ -238,6 +238,25 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub MailSettings_CancelKeepsTheSavedOnes()
+        Using folder As New VisionFolder(), form As New frmVisionMonitor()
+            VisionSMTPClient = "mail.monitor.example"
+            EmailFromAddress = "acquire@monitor.example"
+            VisionSMTPAuthenticate = False
+            Dim config As frmEmailConfig = GetOn(form, "EmailConfigDialog")
+            config.Show()
+            config.txtMailClient.Text = "mail.other.example"
+            config.txtEmailAddress.Text = "other@"
+            config.chkUseAuthentication.Checked = True
+            CallOn(config, "bttnCancel_Click", config, EventArgs.Empty)
+
+            Assert.Equal("mail.monitor.example", VisionSMTPClient)
+            Assert.Equal("acquire@monitor.example", EmailFromAddress)
+            Assert.False(VisionSMTPAuthenticate)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StatusReport_CountsViolationsPerPortAndPeriod()
         Using folder As New VisionFolder(), form As New frmVisionMonitor()
             AddTrace(folder, 2, TimeSpan.FromMinutes(10), 0)
