@@ -327,6 +327,21 @@ Public Class JobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LogViewer_CopiesTheCurrentLineOfAClearedLog()
+        Using folder As New VisionFolder()
+            LogMessage("Sweep of the roof site")
+            ClearLog()
+            ' What the viewer shows after a clear. It is not shown: with a window handle, later
+            ' tests' LogMessage calls on other threads would wait for this one.
+            frmViewLog.txtLog.Text = LogContents()
+
+            CallOn(frmViewLog, "CopyCurrentLineToolStripMenuItem_Click", frmViewLog, EventArgs.Empty)
+
+            Assert.Equal(0, frmViewLog.txtLog.SelectionLength)
+        End Using
+    End Sub
+
     Private Shared Function Ask(command As String, parameter As String, Optional wait As Integer = 5000) As String
         Using pipe As New NamedPipeClientStream(".", "VisionAcquirePipe", PipeDirection.InOut)
             pipe.Connect(wait)
