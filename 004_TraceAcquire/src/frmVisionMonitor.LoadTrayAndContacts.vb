@@ -142,9 +142,9 @@ Partial Public Class frmVisionMonitor
 
     Private Sub frmVisionMonitor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        ' A close without Ctrl held is cancelled and the window goes to the tray. Settings are
-        ' saved on both paths.
-        e.Cancel = My.Computer.Keyboard.CtrlKeyDown = False 'Not Ctrl Key is Pressed and trying to close
+        ' A user's close without Ctrl held is cancelled and the window goes to the tray. Settings
+        ' are saved on both paths.
+        e.Cancel = My.Computer.Keyboard.CtrlKeyDown = False AndAlso e.CloseReason = CloseReason.UserClosing 'Not Ctrl Key is Pressed and trying to close
         'Close then Minimize instead of closing
 
         SaveSettings()
