@@ -294,6 +294,7 @@ Partial Public Class frmVisionMonitor
                 BS_Reader = BS_Command.ExecuteReader()
             Catch ex As Exception
                 LogMessage(ex.Message, BS_Connection.Database, True)
+                BS_Connection.Close()
                 Return "Error: Could not read list."
             End Try
 
@@ -348,6 +349,7 @@ Partial Public Class frmVisionMonitor
                 BS_Reader = BS_Command.ExecuteReader()
             Catch ex As Exception
                 LogMessage(ex.Message, BS_Connection.Database, True)
+                BS_Connection.Close()
                 Return MI
             End Try
 
