@@ -95,12 +95,12 @@ Public Class ViewerFileTests
     End Sub
 
     ''' <summary>An instrument trace file; Extra goes in front of the XML, as some instruments send it.</summary>
-    Friend Shared Function Rsm(Optional extra As String = "", Optional second As Integer = 7, Optional peak As Single = -40) As String
+    Friend Shared Function Rsm(Optional extra As String = "", Optional second As Integer = 7, Optional peak As Single = -40, Optional hour As Integer = 9) As String
         Dim sb As New StringBuilder(extra)
         sb.AppendLine("<?xml version=""1.0"" encoding=""utf-8""?>")
         sb.AppendLine("<Measurement><Instrument><Model value=""RSM-SIM""/><ExternalSerialNumber value=""1418017""/></Instrument>")
         sb.AppendLine("<Description value=""Roof north""/>")
-        sb.AppendFormat("<TimeStamp year=""2024"" month=""5"" day=""2"" hour=""9"" minute=""30"" second=""{0}""/>", second).AppendLine()
+        sb.AppendFormat("<TimeStamp year=""2024"" month=""5"" day=""2"" hour=""{1}"" minute=""30"" second=""{0}""/>", second, hour).AppendLine()
         sb.AppendLine("<GPS><Latitude value=""38.90125""/><Longitude value=""-77.03250""/></GPS><Settings>")
         For Each kv In {"SwitchAntennaMux=2", "StartFrequency=746000000", "StopFrequency=756000000", "CenterFrequency=751000000", "Span=10000000",
                         "RBW=30000", "VBW=10000", "SenseAverageType=NORMal", "SweepMode=FAST", "DisplayPointCount=5", "DisplayReferenceLevel=-20"}
@@ -140,32 +140,39 @@ Public Class ViewerFileTests
     Public Sub FolderOfRsmFilesIsCombinedIntoOneCpm()
         IO.File.WriteAllText(Path.Combine(Folder, "a.rsm"), Rsm("#41234", 1, -40))
         IO.File.WriteAllText(Path.Combine(Folder, "b.rsm"), Rsm("", 2, -50))
-        IO.File.WriteAllText(Path.Combine(Folder, "c.rsm"), Rsm("", 3, -60))
+        IO.File.WriteAllText(Path.Combine(Folder, "c.rsm"), Rsm("", 3, -60, hour:=15))
 
-        Using fv As New frmFileViewer
-            GetType(frmFileViewer).GetMethod("RSM2CPM", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(fv, {Folder})
+        WithViewer(
+            Sub(fv, answers)
+                answers.AddMessage("OK")
+                GetType(frmFileViewer).GetMethod("RSM2CPM", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(fv, {Folder})
+                ' The run ends with its report of the files and bands.
+                Assert.Contains(answers.Messages, Function(m) m.Contains("File processed:  3 of 3") AndAlso m.Contains("(746.000 MHz - 756.000 MHz): 3"))
 
-            ' The bytes in front of the XML are stripped from the source file itself.
-            Assert.StartsWith("<?xml", IO.File.ReadAllText(Path.Combine(Folder, "a.rsm")))
-            Dim combined As String = Path.Combine(Folder, "Combined.cpm")
-            Dim lines As String() = IO.File.ReadAllLines(combined)
-            Assert.Equal(2 + 3, lines.Length)
-            Assert.StartsWith("Description" & vbTab & "Hostname", lines(0))
-            Dim rows = lines.Skip(2).Select(Function(l) l.Split(CChar(vbTab))).ToList()
-            Assert.All(rows, Sub(r)
-                                 Assert.Equal("RSM_File_0", r(0))
-                                 Assert.Equal("RSM-SIM-1418017", r(1))
-                                 Assert.Equal("2", r(2))
-                                 Assert.Equal(5, r.Length - 12)
-                             End Sub)
-            Assert.Equal({-60.0, -50.0, -40.0}, rows.Select(Function(r) Double.Parse(r(14), CultureInfo.CurrentCulture)).OrderBy(Function(v) v).ToArray())
+                ' The bytes in front of the XML are stripped from the source file itself.
+                Assert.StartsWith("<?xml", IO.File.ReadAllText(Path.Combine(Folder, "a.rsm")))
+                Dim combined As String = Path.Combine(Folder, "Combined.cpm")
+                Dim lines As String() = IO.File.ReadAllLines(combined)
+                Assert.Equal(2 + 3, lines.Length)
+                Assert.StartsWith("Description" & vbTab & "Hostname", lines(0))
+                Dim rows = lines.Skip(2).Select(Function(l) l.Split(CChar(vbTab))).ToList()
+                Assert.All(rows, Sub(r)
+                                     Assert.Equal("RSM_File_0", r(0))
+                                     Assert.Equal("RSM-SIM-1418017", r(1))
+                                     Assert.Equal("2", r(2))
+                                     Assert.Equal(5, r.Length - 12)
+                                 End Sub)
+                Assert.Equal({-60.0, -50.0, -40.0}, rows.Select(Function(r) Double.Parse(r(14), CultureInfo.CurrentCulture)).OrderBy(Function(v) v).ToArray())
+                ' An afternoon measurement keeps its hour (shifted by the whole hours of the local offset).
+                Dim afternoon As Date = New Date(2024, 5, 2, 15, 30, 3).AddHours(TimeZone.CurrentTimeZone.GetUtcOffset(Date.Now).Hours)
+                Assert.Contains(rows, Function(r) r(3) = afternoon.ToString("yyyy-MM-dd HH:mm:ss", inv))
 
-            ' The combined file opens as one channel with a sweep per file.
-            fv.OpenCPMFile(combined)
-            Dim one = Assert.Single(Sweeps(fv))
-            Assert.Equal(3, one.SweepCount)
-            Assert.Equal(746000000.0F, one.StartFreq)
-        End Using
+                ' The combined file opens as one channel with a sweep per file.
+                fv.OpenCPMFile(combined)
+                Dim one = Assert.Single(Sweeps(fv))
+                Assert.Equal(3, one.SweepCount)
+                Assert.Equal(746000000.0F, one.StartFreq)
+            End Sub)
     End Sub
 
     ''' <summary>
