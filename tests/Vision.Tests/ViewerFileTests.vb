@@ -94,6 +94,18 @@ Public Class ViewerFileTests
         End Using
     End Sub
 
+    ' A trace whose first point lies at the reference level keeps only its own points.
+    <Fact>
+    Public Sub CpmTraceStartingAtTheReferenceLevelKeepsItsPoints()
+        Dim file As String = Path.Combine(Folder, "Clipped.cpm")
+        IO.File.WriteAllLines(file, {Header(vbTab), "", Record(vbTab, "LTE B13", "rsm1", 1, 0, -30, 746, 756, {-20, -60, -99})})
+
+        Using fv As New frmFileViewer
+            fv.OpenCPMFile(file)
+            Assert.Equal("-20.00" & vbTab & "-60.00" & vbTab & "-99.00", Assert.Single(Sweeps(fv)).Traces(0))
+        End Using
+    End Sub
+
     ''' <summary>An instrument trace file; Extra goes in front of the XML, as some instruments send it.</summary>
     Friend Shared Function Rsm(Optional extra As String = "", Optional second As Integer = 7, Optional peak As Single = -40, Optional hour As Integer = 9) As String
         Dim sb As New StringBuilder(extra)
