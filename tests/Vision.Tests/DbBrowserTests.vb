@@ -62,6 +62,21 @@ Public Class DbBrowserTests
         Assert.Equal({"1", "0"}, {Row(West).SubItems(4).Text, Row(West).SubItems(5).Text})
     End Sub
 
+    ' The city shown is that of the mean position of the database's monitors.
+    <Fact>
+    Public Sub CityIsThatOfTheMonitorsMeanPosition()
+        Dim north As String = Path.Combine(Root, "north")
+        MakeDatabase(north, {"Peak", "Coast"}, 0)
+        MonitorUi.Exec(Path.Combine(north, "BaseStationMonitor.db"), "UPDATE BaseStations SET Latitude = 47.6, Longitude = -122.3 WHERE BaseStationName = 'Coast'")
+        Browser.RefreshDatabaseListToolStripMenuItem.PerformClick()
+        Dim until As Date = Now.AddSeconds(20)
+        Do While Browser.BackgroundWorker1.IsBusy AndAlso Now < until
+            Application.DoEvents()
+        Loop
+        Assert.NotEqual(Sam.CityList.GetCity(38.6, -90.2), Sam.CityList.GetCity(43.1, -106.25))
+        Assert.Equal(Sam.CityList.GetCity(43.1, -106.25), Row(north).SubItems(6).Text)
+    End Sub
+
     <Fact>
     Public Sub DoubleClickOpensTheDatabase()
         Dim opened As String = Nothing
