@@ -218,7 +218,7 @@ Public Class SimulatorTests
                           window.ExportTracksToolStripMenuItem.PerformClick()
                       End Sub)
         End Using
-        Assert.Contains("-75.200000,40.200000,0,-75.100000,40.100000,0,-75.000000,40.000000,0", IO.File.ReadAllText(file))
+        Assert.Contains("-75.200000,40.200000,0 -75.100000,40.100000,0 -75.000000,40.000000,0", IO.File.ReadAllText(file))
         IO.File.Delete(file)
     End Sub
 End Class
