@@ -27,11 +27,15 @@ Partial Public Class frmVisionMonitor
 		Dim BitmapIndicator5 As New Bitmap(pctrSpectrogramMarker.Width, pctrSpectrogramMarker.Height)
 		Dim g5 As Graphics = Graphics.FromImage(BitmapIndicator5)
 
-		g5.DrawLine(New Pen(Color.White), 0, HScrollBarPreview.Value, 20, HScrollBarPreview.Value)
-		g5.DrawLine(New Pen(Color.Gray), 0, 0, 0, BitmapIndicator5.Height)
-		g5.DrawLine(New Pen(Color.White, 1), BitmapIndicator5.Width - 1, 0, BitmapIndicator5.Width - 1, BitmapIndicator5.Height)
+		Using whitePen As New Pen(Color.White), grayPen As New Pen(Color.Gray), edgePen As New Pen(Color.White, 1)
+			g5.DrawLine(whitePen, 0, HScrollBarPreview.Value, 20, HScrollBarPreview.Value)
+			g5.DrawLine(grayPen, 0, 0, 0, BitmapIndicator5.Height)
+			g5.DrawLine(edgePen, BitmapIndicator5.Width - 1, 0, BitmapIndicator5.Width - 1, BitmapIndicator5.Height)
+		End Using
 
+		Dim oldImage As Image = pctrSpectrogramMarker.BackgroundImage
 		pctrSpectrogramMarker.BackgroundImage = BitmapIndicator5
+		If oldImage IsNot Nothing Then oldImage.Dispose()
 
 		g5.Dispose()
 	End Sub
