@@ -221,4 +221,32 @@ Public Class SimulatorTests
         Assert.Contains("-75.200000,40.200000,0 -75.100000,40.100000,0 -75.000000,40.000000,0", IO.File.ReadAllText(file))
         IO.File.Delete(file)
     End Sub
+
+    ' The track menu's tools leave an empty track list empty.
+    <Fact>
+    Public Sub TrackToolsOnAnEmptyTrackLeaveItEmpty()
+        Using window As New frmSimulator
+            CallOn(window, "ListBox1_MouseDown", window.ListBox1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            window.DoubleTrackPointsToolStripMenuItem.PerformClick()
+            window.ReverseTrackPointsToolStripMenuItem.PerformClick()
+            window.HalfTrackPointsToolStripMenuItem.PerformClick()
+            Assert.Empty(window.ListBox1.Items)
+        End Using
+    End Sub
+
+    ' Tracks > Import From File reads a file of only two points into the chosen list.
+    <Fact>
+    Public Sub ImportingAShortTrackFileLoadsItsPoints()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "vtrack-" & Guid.NewGuid().ToString("N") & ".csv")
+        IO.File.WriteAllLines(file, {"40.1,-75.1", "40.2,-75.2"})
+        Using window As New frmSimulator
+            CallOn(window, "ListBox1_MouseDown", window.ListBox1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            Answering(Sub(answers)
+                          answers.AddFile(file)
+                          window.ImportFromFileToolStripMenuItem.PerformClick()
+                      End Sub)
+            Assert.Equal({"40.10000; -75.10000", "40.20000; -75.20000"}, window.ListBox1.Items.Cast(Of String)())
+        End Using
+        IO.File.Delete(file)
+    End Sub
 End Class
