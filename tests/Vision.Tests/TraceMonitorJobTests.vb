@@ -199,6 +199,27 @@ Public Class TraceMonitorJobTests
         Ui.Run(Sub() Ui.Monitor.chkLockParams.Checked = False)
     End Sub
 
+    ' A mask applied to a channel that has no traces yet leaves its port passed.
+    <Fact>
+    Public Sub ApplyingAMask_ToAChannelWithoutTracesLeavesItPassed()
+        Ui.ClickChannel(0, 2)
+        Ui.Answers.AddDialog(Of frmApplyTo)(Sub(d) d.RadioButton1.Checked = True, Function(d) d.bttnOk)
+        Try
+            Ui.Run(Sub()
+                       Dim m = Ui.Monitor
+                       m.chkLockParams.Checked = True
+                       m.comboMaskList.SelectedIndex = m.comboMaskList.FindStringExact("Tight")
+                       m.bttnApply.PerformClick()
+                   End Sub)
+            Dim port = Ui.Rows("BaseStationMonitor.db", "SELECT Status, MaskName FROM Ports WHERE BaseStationName='Alpha' AND PortNumber=2")(0)
+            Assert.Equal("Tight", CStr(port(1)))
+            Assert.Equal(1, CInt(port(0)))
+        Finally
+            Ui.Run(Sub() Ui.Monitor.chkLockParams.Checked = False)
+            MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET Status=1, MaskName='' WHERE BaseStationName='Alpha' AND PortNumber=2", "UPDATE BaseStations SET Status=1 WHERE BaseStationName='Alpha'")
+        End Try
+    End Sub
+
     ''' <summary>Opens the mask editor on Alpha 1's traces (showing Mask, if given), does Act, closes it.</summary>
     Private Sub WithMaskEditor(mask As String, act As Action(Of frmMaskEditor))
         Ui.Run(Sub()
