@@ -184,6 +184,37 @@ Public Class DbCreatorTests
         Assert.Equal(1, Member(frm, "blvmasks").Items.Count)
     End Sub
 
+    ' Import (Load from List) of a list with a header row where one station lacks its last field:
+    ' each station keeps its own fields.
+    <Fact>
+    Public Sub ImportedStationsKeepTheirOwnFieldsWhenARowLacksOne()
+        Dim list As String = Path.Combine(Folder, "sites.lst")
+        File.WriteAllLines(list, {"Name,Description,Latitude,Longitude,Host,Group,Contact",
+                                  "Hill,Tower,38.6,-90.2,10.0.0.1,North",
+                                  "Vale,Mast,38.5,-90.3,10.0.0.2,South,ops"})
+        Dim frm = NewCreator()
+        ' The import dialog is answered as a user would: header row skipped, columns in file order.
+        Using answer As New Windows.Forms.Timer With {.Interval = 150}
+            AddHandler answer.Tick, Sub()
+                                        Dim d = Application.OpenForms.OfType(Of frmImportBS)().FirstOrDefault(Function(f) f.Modal)
+                                        If d Is Nothing Then Return
+                                        answer.Stop()
+                                        GetOn(d, "chksSkipLineOne").Checked = True
+                                        Dim columns = {d.cmboCol1, d.cmboCol2, d.cmboCol3, d.cmboCol4, d.cmboCol5, d.cmboCol6, d.cmboCol7}
+                                        For i = 0 To 6
+                                            columns(i).SelectedIndex = i
+                                        Next
+                                        CType(GetOn(d, "bttnImport"), Button).PerformClick()
+                                    End Sub
+            answer.Start()
+            Assert.Equal(DialogResult.OK, Run(frm, "ImportBaseStations", list, ","))
+        End Using
+        Dim monitors = CType(Field(frm, "MonitorList").GetValue(frm), frmCreateDB.ProbeInfo())
+        Assert.Equal({"Hill", "Vale"}, monitors.Select(Function(m) m.Name).ToArray())
+        Assert.Equal({"North", "South"}, monitors.Select(Function(m) m.GroupName).ToArray())
+        Assert.Equal({"", "ops"}, monitors.Select(Function(m) m.Contact).ToArray())
+    End Sub
+
     Private Shared Sub AssertSameMonitors(want As frmCreateDB.ProbeInfo(), got As frmCreateDB.ProbeInfo(), withModel As Boolean)
         Assert.Equal(want.Length, got.Length)
         For i = 0 To want.Length - 1
