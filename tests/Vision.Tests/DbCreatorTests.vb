@@ -81,7 +81,10 @@ Public Class DbCreatorTests
     End Function
 
     Private Function CreateDatabase(out As String) As String
-        Dim frm = LoadDefinition(WriteDefinition(Definition()))
+        Return CreateDatabase(LoadDefinition(WriteDefinition(Definition())), out)
+    End Function
+
+    Private Function CreateDatabase(frm As frmCreateDB, out As String) As String
         ' Ping and Locate leave each monitor's model in its row; without it Create asks the monitor.
         For Each item In Member(frm, "blvBaseStations").Items
             item.SubItems(0).Tag = "MS2710xA Simulator"
@@ -213,6 +216,20 @@ Public Class DbCreatorTests
         Assert.Equal({"Hill", "Vale"}, monitors.Select(Function(m) m.Name).ToArray())
         Assert.Equal({"North", "South"}, monitors.Select(Function(m) m.GroupName).ToArray())
         Assert.Equal({"", "ops"}, monitors.Select(Function(m) m.Contact).ToArray())
+    End Sub
+
+    ' A segmented mask that has no segments yet is stored with the other masks.
+    <Fact>
+    Public Sub SegmentedMaskWithNoSegmentsIsStoredWithTheOthers()
+        Dim frm = LoadDefinition(WriteDefinition(Definition()))
+        Dim msk As String = Path.Combine(Folder, "blank.msk")
+        File.WriteAllLines(msk, {"Vision Masks Version 2", "Blank" & vbTab & "0" & vbTab & "0" & vbTab & "740,750,-50"})
+        Run(frm, "ImportMasks", msk)
+        Dim out As String = Path.Combine(Folder, "db")
+        CreateDatabase(frm, out)
+        Dim main As String = Path.Combine(out, "BaseStationMonitor.db")
+        Assert.Equal(0L, Scalar(main, "SELECT SegmentCount FROM LimitLines WHERE LimitLineName='Blank'"))
+        Assert.Equal(2L, Scalar(main, "SELECT SegmentCount FROM LimitLines WHERE LimitLineName='LTE700'"))
     End Sub
 
     Private Shared Sub AssertSameMonitors(want As frmCreateDB.ProbeInfo(), got As frmCreateDB.ProbeInfo(), withModel As Boolean)
