@@ -1,6 +1,7 @@
 Imports System.Data.SQLite
 Imports System.Reflection
 Imports System.Xml.Serialization
+Imports ComponentOwl.BetterListView
 Imports Vision
 Imports Xunit
 
@@ -230,6 +231,20 @@ Public Class DbCreatorTests
         Dim main As String = Path.Combine(out, "BaseStationMonitor.db")
         Assert.Equal(0L, Scalar(main, "SELECT SegmentCount FROM LimitLines WHERE LimitLineName='Blank'"))
         Assert.Equal(2L, Scalar(main, "SELECT SegmentCount FROM LimitLines WHERE LimitLineName='LTE700'"))
+    End Sub
+
+    ' A trace mask (start and stop in Hz, then one level per point) lists one point per level,
+    ' from its start frequency to its stop frequency.
+    <Fact>
+    Public Sub TraceMaskListsEveryPointFromStartToStop()
+        Dim frm = NewCreator()
+        Dim msk As String = Path.Combine(Folder, "trace.msk")
+        File.WriteAllLines(msk, {"Wide" & vbTab & "1" & vbTab & "100000000,200000000,-50,-40,-30"})
+        Run(frm, "ImportMasks", msk)
+        CType(Member(frm, "blvmasks"), BetterListView).Items(0).Selected = True
+        Dim points = CType(Member(frm, "blvMaskData"), BetterListView).Items.Cast(Of BetterListViewItem)()
+        Assert.Equal({(100).ToString("F6"), (150).ToString("F6"), (200).ToString("F6")}, points.Select(Function(p) p.Text).ToArray())
+        Assert.Equal({"-50", "-40", "-30"}, points.Select(Function(p) p.SubItems(1).Text).ToArray())
     End Sub
 
     Private Shared Sub AssertSameMonitors(want As frmCreateDB.ProbeInfo(), got As frmCreateDB.ProbeInfo(), withModel As Boolean)
