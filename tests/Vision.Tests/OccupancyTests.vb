@@ -82,6 +82,22 @@ Public Class OccupancyTests
         form.Dispose()
     End Sub
 
+    ' A day folder whose traces database holds no table (a file left empty) is passed over: the
+    ' report lists the other days' channels and the settings can be used again.
+    <Fact>
+    Public Sub ReportPassesOverADayWhoseDatabaseHoldsNoTraces()
+        Dim empty As String = Path.Combine(Root, "2026-11-30")
+        Directory.CreateDirectory(empty)
+        File.WriteAllBytes(Path.Combine(empty, "BaseStationMonitor.db"), {})
+        File.WriteAllBytes(Path.Combine(empty, "NorthSite.db"), {})
+        Dim form = OpenReport()
+        Assert.Equal(2, form.ListView1.CheckedItems.Count)
+        form.GenerateOccupancyReport()
+        Assert.Equal(3, form.blvReport.Items.Count)
+        Assert.True(form.pnlSettings.Enabled)
+        form.Dispose()
+    End Sub
+
     ' The CSV export lists every channel with the owner imported for its frequency.
     <Fact>
     Public Sub CsvExportCarriesTheImportedOwners()
