@@ -182,7 +182,7 @@ Partial Public Class frmLocator
 
 
         If IsNothing(pnlUnit2.Tag) Then
-            pnlUnit2.CreateGraphics.Clear(Color.Black)
+            ClearPanelBlack(pnlUnit2)
             Return
         End If
 
@@ -224,7 +224,7 @@ Partial Public Class frmLocator
     Private Sub pnlUnit3_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles pnlUnit3.MouseDown
 
         If IsNothing(pnlUnit3.Tag) Then
-            pnlUnit3.CreateGraphics.Clear(Color.Black)
+            ClearPanelBlack(pnlUnit3)
             Return
         End If
 
@@ -443,7 +443,7 @@ Partial Public Class frmLocator
         Dim CData As Sam.ChannelData
 
         If chkShowDatabase.Checked Then
-            If IsNothing(pnl.Tag) AndAlso Not pnl.IsDisposed Then pnl.CreateGraphics.Clear(Color.Black)
+            If IsNothing(pnl.Tag) AndAlso Not pnl.IsDisposed Then ClearPanelBlack(pnl)
 
             If IsNothing(pnl.Tag) OrElse pnl.IsDisposed Then Exit Sub
             CData = pnl.Tag
@@ -487,15 +487,18 @@ Partial Public Class frmLocator
             Dim gr As Graphics = Graphics.FromImage(img)
             gr.Clear(Color.Black)
             gr.DrawString(CData.MonitorName, Font, Brushes.White, GraphLeft, 4)
-            pnl.CreateGraphics.DrawImage(img, 0, 0)
+            Using g As Graphics = pnl.CreateGraphics
+                g.DrawImage(img, 0, 0)
+            End Using
             gr.Dispose()
             img.Dispose()
 
-            pnl.CreateGraphics.DrawImage(DrawTrace(strTraces, StartFreq, StopFreq, RefLevel, pnl.ClientSize.Width, pnl.ClientSize.Height - HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
+            Using TraceImage As Image = DrawTrace(strTraces, StartFreq, StopFreq, RefLevel, pnl.ClientSize.Width, pnl.ClientSize.Height - HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
             FreqXmitter, Times, SelectedGraph, PowerS, "", False, 0,
             -1, -1, boolZoomTraces, FreqXmitter, Nothing, Nothing, Nothing, ""),
-            0, comboMonitor1.Height
-            )
+                  g As Graphics = pnl.CreateGraphics
+                g.DrawImage(TraceImage, 0, comboMonitor1.Height)
+            End Using
 
         Else
             Dim LData As Sam.LiveData
@@ -544,11 +547,12 @@ Partial Public Class frmLocator
             End If
             txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
 
-            pnl.CreateGraphics.DrawImage(DrawTrace(strTraces, StartFreq, StopFreq, RefLevel, pnl.ClientSize.Width, pnl.ClientSize.Height - HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
+            Using TraceImage As Image = DrawTrace(strTraces, StartFreq, StopFreq, RefLevel, pnl.ClientSize.Width, pnl.ClientSize.Height - HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
             FreqXmitter, Times, False, PowerS, "", False, 0,
             -1, -1, boolZoomTraces, FreqXmitter, Nothing, Nothing, Nothing, ""),
-            0, comboMonitor1.Height
-            )
+                  g As Graphics = pnl.CreateGraphics
+                g.DrawImage(TraceImage, 0, comboMonitor1.Height)
+            End Using
 
         End If
 
@@ -587,11 +591,12 @@ Partial Public Class frmLocator
             End If
             txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
 
-            Pnl.CreateGraphics.DrawImage(DrawTrace(Traces, Freq1, Freq2, RefLevel, Pnl.ClientSize.Width, Pnl.ClientSize.Height + -adj * HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
+            Using TraceImage As Image = DrawTrace(Traces, Freq1, Freq2, RefLevel, Pnl.ClientSize.Width, Pnl.ClientSize.Height + -adj * HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
             FreqXmitter, Times, SelectedGraph, Power.ToString("F1", ci) & " dBm", "", False, 0,
             -1, -1, boolZoomTraces, FreqXmitter, Nothing, Nothing, Nothing, ""),
-            0, comboMonitor1.Height
-            )
+                  g As Graphics = Pnl.CreateGraphics
+                g.DrawImage(TraceImage, 0, comboMonitor1.Height)
+            End Using
 
         End If
 
