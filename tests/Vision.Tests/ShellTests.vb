@@ -288,4 +288,34 @@ Public Class ShellTests
             CloseShell(shell)
         End Try
     End Sub
+
+    ' Locate with fewer selected channels than slots fills the rest with the monitors nearest the
+    ' selection. A nearer monitor that has no channel to offer is passed over: the next ones fill
+    ' the slots (the search went on picking it, without end).
+    <Fact>
+    Public Sub LocateFillsItsSlotsPastANearerMonitorWithoutChannels()
+        Dim shell = NewShell()
+        Try
+            Dim list = CType(GetOn(shell, "mdiTraceMonitor"), Vision.frmVisionMonitor).blvBaseStations
+            Dim names = {"North", "Bare", "East", "South"}
+            For k As Integer = 0 To names.Length - 1
+                Dim row As New ComponentOwl.BetterListView.BetterListViewItem(names(k)) With {
+                    .Tag = New Vision.Sam.MonitorInfo With {.Name = names(k), .Options = "/400/401", .Latitude = 51.5 + 0.01 * k, .Longitude = -0.1}}
+                Dim channel As New ComponentOwl.BetterListView.BetterListViewSubItem("1")
+                If names(k) <> "Bare" Then channel.Tag = New Vision.Sam.ChannelInfo With {.MonitorName = names(k), .MonitorIndex = k, .ChannelNumber = 1}
+                row.SubItems.Add(channel)
+                list.Items.Add(row)
+            Next
+            Dim slots(2) As Vision.Sam.ChannelInfo
+            slots(0) = CType(list.Items(0).SubItems(1).Tag, Vision.Sam.ChannelInfo)
+            Dim found As Vision.Sam.ChannelInfo() = Nothing
+            Dim search As New Threading.Thread(Sub() found = CType(CallOn(shell, "FindClosestChannels", slots, 51.5, -0.1, 105000000L, 1, 1), Vision.Sam.ChannelInfo())) With {.IsBackground = True}
+            search.Start()
+            Assert.True(search.Join(10000), "the search for the nearest monitors did not end")
+            Assert.Equal({"North", "East", "South"}, found.Select(Function(c) c.MonitorName).ToArray())
+        Finally
+            CloseShell(shell)
+        End Try
+    End Sub
+
 End Class
