@@ -318,4 +318,19 @@ Public Class ShellTests
         End Try
     End Sub
 
+    ' Help > Check for updates: a download that fails (nothing answers at the address) is noted as
+    ' an error of the update service instead of ending Vision from the download's thread.
+    <Fact>
+    Public Sub FailedUpdateDownloadIsNotedAsAnError()
+        Dim closed As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        closed.Start()
+        Dim port = CType(closed.LocalEndpoint, Net.IPEndPoint).Port
+        closed.Stop()
+        Using upgrade As New Vision.frmUpgrade
+            SetOn(upgrade, "DownloadFile", "http://127.0.0.1:" & port & "/MX280001A_Setup.exe")
+            SetOn(upgrade, "InstallFilename", Path.Combine(Path.GetTempPath(), "upgrade-" & Guid.NewGuid().ToString("N") & ".exe"))
+            CallOn(upgrade, "DownloadAFile")
+            Assert.True(CBool(GetOn(upgrade, "ErrorGettingUpdate")))
+        End Using
+    End Sub
 End Class
