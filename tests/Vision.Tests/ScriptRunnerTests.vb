@@ -113,4 +113,30 @@ Public Class ScriptRunnerTests
             Assert.Equal({"SET N = 1", "OUTPUT N", "SET XY = N"}, Runner.txtEditor.Lines)
         End Using
     End Sub
+
+    ' F6, Stop Script's key, stops a running script from the keyboard (File > Save As had the same
+    ' key and opened its dialog instead). Any dialog that opens is noted and closed; after 5 s the
+    ' script is stopped from the menu.
+    <Fact>
+    Public Sub F6StopsARunningScript()
+        Dim opened As String = Nothing
+        Dim started As Stopwatch = Stopwatch.StartNew
+        Dim keyDown = Message.Create(Runner.txtEditor.Handle, &H100, New IntPtr(Keys.F6), IntPtr.Zero)
+        Using press As New Timer With {.Interval = 300, .Enabled = True}, answer As New Timer With {.Interval = 100, .Enabled = True}
+            AddHandler press.Tick, Sub()
+                                       press.Stop()
+                                       CallOn(Runner.txtEditor, "ProcessCmdKey", keyDown, Keys.F6)
+                                   End Sub
+            AddHandler answer.Tick, Sub()
+                                        For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                            opened = dialog.Text
+                                            dialog.Close()
+                                        Next
+                                        If started.ElapsedMilliseconds > 5000 Then Runner.StopScriptToolStripMenuItem.PerformClick()
+                                    End Sub
+            Run("SET N = 0", "DO", "  SET N = N + 1", "LOOP WHILE N > 0")
+        End Using
+        Assert.Null(opened)
+        Assert.InRange(started.ElapsedMilliseconds, 0L, 4000L)
+    End Sub
 End Class
