@@ -38,6 +38,17 @@ Public Class TraceMonitorRuleTests
     End Sub
 
     <Fact>
+    Public Sub MaskTest_ASegmentWiderThanTheTraceIsTestedOverTheWholeTrace()
+        Dim m As New Sam.MaskDefinition With {.MaskName = "T", .MaskType = MaskTypes.Segmented, .SegCount = 1}
+        ReDim m.Segments(0)
+        ' 95-120 MHz covers the whole 100-110 MHz trace: neither end falls inside it.
+        m.Segments(0) = New Sam.Segment With {.Freq1 = 95, .Freq2 = 120, .Amplitude = -30}
+        Assert.True(Sam.TestTrace(MonitorUi.MakeTrace(False), 100000000, 110000000, m))
+        Assert.False(Sam.TestTrace(MonitorUi.MakeTrace(True), 100000000, 110000000, m))
+        Assert.False(m.Segments(0).Status)
+    End Sub
+
+    <Fact>
     Public Sub TimeFrame_SetsTheChartGridAndPicksTheTracesOfACell()
         Ui.Run(Sub()
                    Dim m = Ui.Monitor
