@@ -48,6 +48,20 @@ Public Class TraceMonitorRuleTests
         Assert.False(m.Segments(0).Status)
     End Sub
 
+    ' Signal ID's FM deviation: the first trace moves from the clicked point to the signal's peak,
+    ' the later ones give how far the peak wanders; the widest reach over them is the result.
+    <Fact>
+    Public Sub FMDeviation_SpansThePeakPositionsOfTheScannedTraces()
+        ' 501 points over 100-102 MHz, a peak falling 2 dB per point; the clicked point, 240, is on
+        ' the left flank of the first trace's peak at 250.
+        Dim traces = {250, 245, 255, 250}.Select(Function(p) String.Join(",", Enumerable.Range(0, 501).Select(Function(i) (-20 - 2 * Math.Abs(i - p)).ToString(CultureInfo.InvariantCulture)))).ToArray()
+        Dim centre As Long
+        Dim dev As Single = Sam.FMDeviation(traces, 100000000L + CLng(240 * 2000000.0 / 501), 100000000L, 102000000L, centre, 3)
+        ' The peak wanders from 245 to 255: the walks stop one point past it, at 244 and 256.
+        Assert.Equal(12 * 2000000.0 / 1002, dev, 0)
+        Assert.Equal(CLng(500 * 2000000.0 / 1002 + 100000000L), centre)
+    End Sub
+
     <Fact>
     Public Sub TimeFrame_SetsTheChartGridAndPicksTheTracesOfACell()
         Ui.Run(Sub()
