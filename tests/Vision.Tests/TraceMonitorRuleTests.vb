@@ -62,6 +62,33 @@ Public Class TraceMonitorRuleTests
         Assert.Equal(CLng(500 * 2000000.0 / 1002 + 100000000L), centre)
     End Sub
 
+    ' The Trace Monitor's load brings an old monitor database up to version 9 first.
+    <Fact>
+    Public Sub UpdateDataBase_UpgradesAVersion1Database()
+        Dim folder As String = Path.Combine(Ui.Root, "v1")
+        Directory.CreateDirectory(folder)
+        ' Version 1: no Version column in Settings and no Lower_ columns in LimitLines.
+        MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"),
+             "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER)",
+             "CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY, BaseStationName TEXT, TracesDataBase TEXT)",
+             "CREATE TABLE Ports (ID INTEGER PRIMARY KEY, BaseStationName TEXT, PortNumber INTEGER)",
+             "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT, MaskType INTEGER, SegmentCount INTEGER)",
+             "INSERT INTO Settings VALUES (4, 2)",
+             "INSERT INTO LimitLines (LimitLineName, MaskType, SegmentCount) VALUES ('Old', 0, 1)")
+        MonitorUi.Exec(Path.Combine(folder, "Hill.db"), "CREATE TABLE Traces (ID INTEGER PRIMARY KEY, PortNumber INTEGER, TraceTime TEXT, Status INTEGER, TraceData TEXT)")
+        Try
+            Vision.My.MySettings.Default.ActiveDBPath = folder
+            Ui.Run(Sub() Sam.UpdateDataBase())
+        Finally
+            Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
+        End Try
+        Dim one = Function(file As String, sql As String) Ui.Rows(Path.Combine(folder, file), sql)(0)(0)
+        Assert.Equal(9L, CLng(one("BaseStationMonitor.db", "SELECT Version FROM Settings")))
+        Assert.Equal(0L, CLng(one("BaseStationMonitor.db", "SELECT Lower_21 FROM LimitLines")))
+        Assert.Equal(0L, CLng(one("BaseStationMonitor.db", "SELECT COUNT(AttenuationLevel) FROM Ports")))
+        Assert.Equal(0L, CLng(one("Hill.db", "SELECT COUNT(AttenuationLevel) FROM Traces")))
+    End Sub
+
     <Fact>
     Public Sub TimeFrame_SetsTheChartGridAndPicksTheTracesOfACell()
         Ui.Run(Sub()
