@@ -164,6 +164,7 @@ namespace HfComm
                 // reported, after listeners are told the attempt is over.
                 if (tasks.Count == 0) {
                     this.OnAttemptingConnection(false);
+                    this._tcpClient.Close(); this._unsecureTcpClient.Close(); this._secureTcpClient.Close();
                     throw new SocketException();
                 }
             }
