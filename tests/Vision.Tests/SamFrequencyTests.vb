@@ -24,4 +24,14 @@ Public Class SamFrequencyTests
         ' Without a unit the number is taken as it is.
         Assert.Equal(433.92, Vision.Sam.FrequencyValue("433.92", Nothing))
     End Sub
+
+    ' Transmitter positions are read as degrees and decimal minutes; a west longitude or south
+    ' latitude may be written with a minus sign instead of a letter.
+    <Fact>
+    Public Sub DegreesAndMinutesKeepTheSignOfNegativeDegrees()
+        Dim west As String = "-122° 45.816' W"
+        Assert.Equal(-122.7636, Vision.Sam.DecimalFromDegreesMinutesSeconds(west), 4)
+        Dim north As String = "37° 33.680' N"
+        Assert.Equal(37.56133, Vision.Sam.DecimalFromDegreesMinutesSeconds(north), 4)
+    End Sub
 End Class
