@@ -183,6 +183,17 @@ Public Class ScannerTests
         again.Dispose()
     End Sub
 
+    ' Text holding XML's special characters is written escaped, so the saved .cpc stays XML.
+    <Fact>
+    Public Sub ADescriptionWithAnAmpersandIsSavedAsXml()
+        Dim form = Scanner(Cpc("amp.cpc", Probe(1, "R&amp;D &lt;north&gt;", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None")))
+        Assert.Equal("R&D <north>", form.blvChannelList.Items(0).SubItems(form.bcolDescription.DisplayIndex).Text)
+        Dim saved As String = Path.Combine(Folder, "amp-out.cpc")
+        form.SaveConfigFile(saved)
+        Assert.Equal("R&D <north>", System.Xml.Linq.XDocument.Load(saved).Root.Element("ProbeConfig").Element("Description").Value)
+        form.Dispose()
+    End Sub
+
     ' Every result is logged to the day's .cpm with the chosen delimiter.
     <Fact>
     Public Sub ResultsAreLoggedWithTheChosenDelimiter()
