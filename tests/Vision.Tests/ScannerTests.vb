@@ -194,6 +194,20 @@ Public Class ScannerTests
         form.Dispose()
     End Sub
 
+    ' A list saved with no channels loads back empty, with its settings.
+    <Fact>
+    Public Sub AConfigurationWithNoChannelsLoadsBack()
+        Dim form As New frmChnlPowerMonitor()
+        form.updnInterval.Value = 7
+        Dim saved As String = Path.Combine(Folder, "empty.cpc")
+        form.SaveConfigFile(saved)
+        form.updnInterval.Value = 1
+        form.LoadConfigFile(saved)
+        Assert.Equal(0, form.blvChannelList.Items.Count)
+        Assert.Equal(7D, form.updnInterval.Value)
+        form.Dispose()
+    End Sub
+
     ' Every result is logged to the day's .cpm with the chosen delimiter.
     <Fact>
     Public Sub ResultsAreLoggedWithTheChosenDelimiter()
