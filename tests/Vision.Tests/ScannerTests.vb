@@ -157,6 +157,18 @@ Public Class ScannerTests
         End Using
     End Sub
 
+    ' A mask segment lying wholly outside the swept span tests no trace point.
+    <Fact>
+    Public Sub AMaskSegmentOutsideTheSpanTestsNoPoint()
+        Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
+            Dim form = Scanner(Cpc("outside.cpc",
+                Probe(1, "Mask -40, -60 above the span", monitor.Host, "100.000000", "101.000000", "10 kHz", Segment("100", "101", "-40") & Segment("102", "103", "-60"), "None")))
+            ScanUntil(form, 2)
+            Assert.Equal("100.0%", form.blvChannelList.Items(0).SubItems(form.bcolPassRate.DisplayIndex).Text)
+            form.Dispose()
+        End Using
+    End Sub
+
     ' A channel list saved to a .cpc and loaded back has the same cells and mask segments.
     <Fact>
     Public Sub ConfigurationSavedAndLoadedBackIsTheSame()
