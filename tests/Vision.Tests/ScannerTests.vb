@@ -106,6 +106,20 @@ Public Class ScannerTests
         End Using
     End Sub
 
+    ' Start and stop typed in Hz are rewritten in MHz with their fraction, so every sweep asks
+    ' for the same span.
+    <Fact>
+    Public Sub FrequenciesTypedInHertzKeepTheirSpanOnTheNextSweep()
+        Dim form = Scanner(Cpc("hz.cpc", Probe(1, "Uplink", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None")))
+        Dim row As BetterListViewItem = form.blvChannelList.Items(0)
+        row.SubItems(form.bcolStartFreq.DisplayIndex).Text = "100500000"
+        row.SubItems(form.bcolStopFreq.DisplayIndex).Text = "101250000"
+        Dim first As String = form.GetSweepString(row)
+        Assert.StartsWith("1, 100.500000 MHz, 101.250000 MHz, ", first)
+        Assert.Equal(first, form.GetSweepString(row))
+        form.Dispose()
+    End Sub
+
     ' The instrument option check stays in force: a host without option 407 is not swept.
     <Fact>
     Public Sub StartScanning_LeavesAHostWithoutOption407Unswept()
