@@ -401,6 +401,18 @@ Public Class ScannerTests
         form.Dispose()
     End Sub
 
+    ' The pipe's MaxFileSize takes a size of 2148 MB or more and answers it.
+    <Fact>
+    Public Sub ScannerPipeMaxFileSizeTakesALargeSize()
+        Dim form = Scanner(Cpc("size.cpc", Probe(1, "A", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None")))
+        Dim server As Thread = ServePipe(form)
+        Assert.Equal("3000", PipeExchange("VisionScannerPipe", "MaxFileSize", "3000"))
+        Assert.Equal(3000000000L, form.MaxFileSizeMB)
+        PipeExchange("VisionScannerPipe", "Close", "")
+        Assert.True(server.Join(5000))
+        form.Dispose()
+    End Sub
+
     ''' <summary>Writes a command and its value, reads the one reply line.</summary>
     Friend Shared Function PipeExchange(pipe As String, command As String, value As String) As String
         Using client As New NamedPipeClientStream(".", pipe, PipeDirection.InOut)
