@@ -142,6 +142,7 @@ Partial Public Class frmDemodDisplay
         gfx.DrawString(FormatdBm(FramePower.upPtsPower, "dBm"), PlainFont, Brushes.Black, xPos(2), y, CenterJustify)
         gfx.DrawString(FormatdBm(FramePower.txTransmitOffPower, "dBm"), PlainFont, Brushes.Black, xPos(3), y, CenterJustify)
 
+        gfx.Dispose()
         g.DrawImage(bmp, 0, 0)
         bmp.Dispose()
         gridPen.Dispose()
