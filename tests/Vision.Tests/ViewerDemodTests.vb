@@ -84,6 +84,96 @@ Public Class ViewerDemodTests
             Assert.Equal("true", power.densityLimitFail)
         End Using
     End Sub
+
+    Private Const PciLine As String = "{""event"":""PciMeasurement"",""id"":""1"",""value"":{""carrierId"":1,""cellId"":417,""cellIdGroup"":139,""sectorId"":0," &
+                                      """correctedCarrierFrequency"":3550000012.5,""frequencyError"":12.5,""timeOffset"":1250,""status"":{""statusNumber"":10,""statusMessage"":""Full Sync""}}}" & vbLf
+    Private Const PowerLine As String = "{""event"":""ChannelPower"",""id"":""2"",""value"":{""power"":""-23.45"",""powerLimitFail"":""false"",""density"":""-103.5"",""densityLimitFail"":""true""}}" & vbLf
+
+    ''' <summary>
+    ''' Plays the analyzer's event port for one connection on a loopback address of its own: it
+    ''' answers the bind line, reads the subscribe batch, then lets script write through send. The
+    ''' connection closes when script returns.
+    ''' </summary>
+    Private Shared Function PlayAnalyzer(script As Action(Of Action(Of String))) As IPAddress
+        Dim address As New IPAddress({127, 0, CByte(New Random().Next(1, 250)), 1})
+        Dim listener As New TcpListener(address, 24001)
+        listener.Start()
+        Dim analyzer As New Thread(
+            Sub()
+                Using client As TcpClient = listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream()
+                    listener.Stop()
+                    Dim buffer(65535) As Byte
+                    Dim send = Sub(text As String)
+                                   Dim b As Byte() = Encoding.ASCII.GetBytes(text)
+                                   stream.Write(b, 0, b.Length)
+                               End Sub
+                    stream.Read(buffer, 0, buffer.Length)           ' bind
+                    send("{""response"":""bind""}" & vbLf)
+                    Thread.Sleep(200)
+                    stream.Read(buffer, 0, buffer.Length)           ' subscribe batch
+                    script(send)
+                End Using
+            End Sub) With {.IsBackground = True}
+        analyzer.Start()
+        Return address
+    End Function
+
+    ''' <summary>Loads the viewer and starts its event reader against address.</summary>
+    Private Shared Function StartReader(form As frmDemodDisplay, address As IPAddress) As Thread
+        GetType(frmDemodDisplay).GetMethod("frmDemodDisplay_Load", Flags).Invoke(form, {form, EventArgs.Empty})
+        form.txtIPAddress.Text = address.ToString()
+        Dim reader As New Thread(Sub() GetType(frmDemodDisplay).GetMethod("Subscribe2Raptor", Flags).Invoke(form, Nothing)) With {.IsBackground = True}
+        reader.Start()
+        Return reader
+    End Function
+
+    ' The analyzer shuts its event port: the reader ends by itself, with what came before kept.
+    <Fact>
+    Public Sub ReaderEndsWhenTheAnalyzerClosesTheStream()
+        Dim address As IPAddress = PlayAnalyzer(
+            Sub(send)
+                send("{""response"":""subscribe""}" & vbLf)
+                Thread.Sleep(300)
+                send(PowerLine)
+                Thread.Sleep(300)
+            End Sub)
+        Using form As New frmDemodDisplay
+            Dim reader As Thread = StartReader(form, address)
+            Assert.True(reader.Join(5000))
+            Assert.Equal("-23.45", CType(Field(form, "ChannelPower"), clsChannelPower).power)
+        End Using
+    End Sub
+
+    ' An event that starts in the same read as the subscribe reply and ends in the next one is
+    ' read whole, and so is the event that ends that next read while nothing more follows.
+    <Fact>
+    Public Sub EventsSplitAcrossReadsAreAllRead()
+        Dim done As New ManualResetEvent(False)
+        Dim address As IPAddress = PlayAnalyzer(
+            Sub(send)
+                send("{""response"":""subscribe""}" & vbLf & PciLine.Substring(0, 60))
+                Thread.Sleep(300)
+                send(PciLine.Substring(60) & PowerLine)
+                done.WaitOne(10000)
+            End Sub)
+        Using form As New frmDemodDisplay
+            Dim reader As Thread = StartReader(form, address)
+            Dim pci As clsPCIMeasurement = Nothing
+            Dim power As clsChannelPower = Nothing
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Do
+                Thread.Sleep(100)
+                pci = CType(Field(form, "NradPCI"), clsPCIMeasurement)
+                power = CType(Field(form, "ChannelPower"), clsChannelPower)
+            Loop Until (pci.cellId = 417 AndAlso power.power = "-23.45") OrElse sw.ElapsedMilliseconds > 3000
+            GetType(frmDemodDisplay).GetField("boolEscape", Flags).SetValue(form, True)
+            done.Set()
+            reader.Join(5000)
+
+            Assert.Equal(417, pci.cellId)
+            Assert.Equal("-23.45", power.power)
+        End Using
+    End Sub
 End Class
 
 ''' <summary>
