@@ -1,3 +1,5 @@
+Imports System.Drawing
+Imports System.Globalization
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
@@ -173,6 +175,84 @@ Public Class ViewerDemodTests
             Assert.Equal(417, pci.cellId)
             Assert.Equal("-23.45", power.power)
         End Using
+    End Sub
+End Class
+
+''' <summary>
+''' Demod Viewer: the spectrum pages drawn from the analyzer's trace (comma-separated dBm values).
+''' </summary>
+Public Class ViewerDemodPageTests
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Private Shared Function LoadedViewer() As frmDemodDisplay
+        Dim form As New frmDemodDisplay
+        GetType(frmDemodDisplay).GetMethod("frmDemodDisplay_Load", Flags).Invoke(form, {form, EventArgs.Empty})
+        Dim trace As clsTraceDisplay = TraceOf(form)
+        trace.StartFreq = 3550000000L
+        trace.StopFreq = 3650000000L
+        trace.IntegrationBW = 20000000L
+        trace.RefLevel = -10
+        Return form
+    End Function
+
+    Private Shared Function TraceOf(form As frmDemodDisplay) As clsTraceDisplay
+        Return CType(GetType(frmDemodDisplay).GetField("TraceDisplay", Flags).GetValue(form), clsTraceDisplay)
+    End Function
+
+    Private Shared Sub DrawPage(form As frmDemodDisplay, page As String, g As Graphics)
+        GetType(frmDemodDisplay).GetMethod(page, Flags).Invoke(form, {g, 40})
+    End Sub
+
+    ''' <summary>points dBm values with decimals, as the analyzer writes them.</summary>
+    Private Shared Function TraceData(points As Integer) As String
+        Return String.Join(",", Enumerable.Range(0, points).Select(Function(i) If(i Mod 2 = 0, "-55.25", "-62.75")))
+    End Function
+
+    ' The sweep goes from 551 to 101 points: each spectrum page draws the shorter trace.
+    <Fact>
+    Public Sub ShorterTraceIsDrawnOnEverySpectrumPage()
+        Using form As frmDemodDisplay = LoadedViewer(), bmp As New Bitmap(1000, 900), g As Graphics = Graphics.FromImage(bmp)
+            Dim trace As clsTraceDisplay = TraceOf(form)
+            For Each page As String In {"Draw5GChannelPower", "Draw5GOBW", "Draw5GEIRP", "DrawLTEChannelPowerSpectrum"}
+                trace.TraceData = TraceData(551)
+                DrawPage(form, page, g)
+                trace.TraceData = TraceData(101)
+                DrawPage(form, page, g)
+                Assert.Equal(101, trace.Points)
+            Next
+        End Using
+    End Sub
+
+    ' The levels are the analyzer's dot-decimal text: the plot comes out the same under a culture
+    ' that writes decimals with a comma.
+    <Fact>
+    Public Sub TraceIsDrawnAlikeUnderACommaDecimalCulture()
+        Dim plots As New List(Of Integer())
+        Dim culture As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Try
+            For Each c As CultureInfo In {CultureInfo.InvariantCulture, New CultureInfo("de-DE")}
+                Thread.CurrentThread.CurrentCulture = c
+                Using form As frmDemodDisplay = LoadedViewer(), bmp As New Bitmap(1000, 900), g As Graphics = Graphics.FromImage(bmp)
+                    TraceOf(form).TraceData = TraceData(551)
+                    ' The first draw takes the point count from the trace, the second plots it.
+                    DrawPage(form, "Draw5GChannelPower", g)
+                    DrawPage(form, "Draw5GChannelPower", g)
+                    ' Inside the plot frame (left 74, top 46, 360 high); the labels around it
+                    ' follow the culture.
+                    Dim width As Integer = CInt(GetType(frmDemodDisplay).GetField("rightMargin", Flags).GetValue(form)) - 74
+                    Dim pixels As New List(Of Integer)
+                    For y As Integer = 47 To 46 + 359
+                        For x As Integer = 75 To 74 + width - 1
+                            pixels.Add(bmp.GetPixel(x, y).ToArgb())
+                        Next
+                    Next
+                    plots.Add(pixels.ToArray())
+                End Using
+            Next
+        Finally
+            Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(plots(0), plots(1))
     End Sub
 End Class
 
