@@ -182,13 +182,7 @@ Public Class TraceMonitorJobTests
     <Fact>
     Public Sub ApplyingAMask_RecomputesTraceAndPortStatus()
         Ui.ClickChannel(1, 1)
-        Ui.Answers.AddDialog(Of frmApplyTo)(Sub(d) d.RadioButton1.Checked = True, Function(d) d.bttnOk)
-        Ui.Run(Sub()
-                   Dim m = Ui.Monitor
-                   m.chkLockParams.Checked = True
-                   m.comboMaskList.SelectedIndex = m.comboMaskList.FindStringExact("Tight")
-                   m.bttnApply.PerformClick()
-               End Sub)
+        ApplyTightMaskToTheChannel()
         ' Every Beta trace has its -40 dBm carrier above the -90 dBm mask.
         Assert.Equal(0L, CLng(Ui.Scalar("Beta.db", "SELECT SUM(Status) FROM Traces WHERE PortNumber=1")))
         Dim port = Ui.Rows("BaseStationMonitor.db", "SELECT Status, FailRate, MaskName FROM Ports WHERE BaseStationName='Beta' AND PortNumber=1")(0)
@@ -203,14 +197,8 @@ Public Class TraceMonitorJobTests
     <Fact>
     Public Sub ApplyingAMask_ToAChannelWithoutTracesLeavesItPassed()
         Ui.ClickChannel(0, 2)
-        Ui.Answers.AddDialog(Of frmApplyTo)(Sub(d) d.RadioButton1.Checked = True, Function(d) d.bttnOk)
         Try
-            Ui.Run(Sub()
-                       Dim m = Ui.Monitor
-                       m.chkLockParams.Checked = True
-                       m.comboMaskList.SelectedIndex = m.comboMaskList.FindStringExact("Tight")
-                       m.bttnApply.PerformClick()
-                   End Sub)
+            ApplyTightMaskToTheChannel()
             Dim port = Ui.Rows("BaseStationMonitor.db", "SELECT Status, MaskName FROM Ports WHERE BaseStationName='Alpha' AND PortNumber=2")(0)
             Assert.Equal("Tight", CStr(port(1)))
             Assert.Equal(1, CInt(port(0)))
@@ -218,6 +206,17 @@ Public Class TraceMonitorJobTests
             Ui.Run(Sub() Ui.Monitor.chkLockParams.Checked = False)
             MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET Status=1, MaskName='' WHERE BaseStationName='Alpha' AND PortNumber=2", "UPDATE BaseStations SET Status=1 WHERE BaseStationName='Alpha'")
         End Try
+    End Sub
+
+    ''' <summary>Applies the mask "Tight" to the clicked channel alone, with its parameters locked.</summary>
+    Private Sub ApplyTightMaskToTheChannel()
+        Ui.Answers.AddDialog(Of frmApplyTo)(Sub(d) d.RadioButton1.Checked = True, Function(d) d.bttnOk)
+        Ui.Run(Sub()
+                   Dim m = Ui.Monitor
+                   m.chkLockParams.Checked = True
+                   m.comboMaskList.SelectedIndex = m.comboMaskList.FindStringExact("Tight")
+                   m.bttnApply.PerformClick()
+               End Sub)
     End Sub
 
     ''' <summary>Opens the mask editor on Alpha 1's traces (showing Mask, if given), does Act, closes it.</summary>

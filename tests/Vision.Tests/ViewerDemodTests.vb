@@ -21,38 +21,19 @@ Public Class ViewerDemodTests
 
     <Fact>
     Public Sub StreamEventsAreReadIntoTheirMeasurementClasses()
-        ' Any 127.x address is this machine; a random one keeps parallel runs off each other's port.
-        Dim address As New IPAddress({127, 0, CByte(New Random().Next(1, 250)), 1})
-        Dim listener As New TcpListener(address, 24001)
-        listener.Start()
-        Dim analyzer As New Thread(
-            Sub()
-                Using client As TcpClient = listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream()
-                    Dim buffer(65535) As Byte
-                    Dim send = Sub(text As String)
-                                   Dim b As Byte() = Encoding.ASCII.GetBytes(text)
-                                   stream.Write(b, 0, b.Length)
-                               End Sub
-                    stream.Read(buffer, 0, buffer.Length)           ' bind
-                    send("{""response"":""bind""}" & vbLf)
-                    Thread.Sleep(200)
-                    stream.Read(buffer, 0, buffer.Length)           ' subscribe batch
-                    send("{""response"":""subscribe""}" & vbLf)
-                    Thread.Sleep(300)
-                    Try
-                        For n As Integer = 1 To 40
-                            send("{""event"":""PciMeasurement"",""id"":""1"",""value"":{""carrierId"":1,""cellId"":417,""cellIdGroup"":139,""sectorId"":0," &
-                                 """correctedCarrierFrequency"":3550000012.5,""frequencyError"":12.5,""timeOffset"":1250,""status"":{""statusNumber"":10,""statusMessage"":""Full Sync""}}}" & vbLf &
-                                 "{""event"":""ChannelPower"",""id"":""2"",""value"":{""power"":""-23.45"",""powerLimitFail"":""false"",""density"":""-103.5"",""densityLimitFail"":""true""}}" & vbLf &
-                                 "{""SweepTime"":""0.250"",""event"":""SweepTime""}" & vbLf)
-                            Thread.Sleep(100)
-                        Next
-                    Catch ex As IOException
-                        ' The form closed its end.
-                    End Try
-                End Using
-            End Sub) With {.IsBackground = True}
-        analyzer.Start()
+        Dim address As IPAddress = PlayAnalyzer(
+            Sub(send)
+                send("{""response"":""subscribe""}" & vbLf)
+                Thread.Sleep(300)
+                Try
+                    For n As Integer = 1 To 40
+                        send(PciLine & PowerLine & "{""SweepTime"":""0.250"",""event"":""SweepTime""}" & vbLf)
+                        Thread.Sleep(100)
+                    Next
+                Catch ex As IOException
+                    ' The form closed its end.
+                End Try
+            End Sub)
 
         Using form As New frmDemodDisplay
             GetType(frmDemodDisplay).GetMethod("frmDemodDisplay_Load", Flags).Invoke(form, {form, EventArgs.Empty})
@@ -71,7 +52,6 @@ Public Class ViewerDemodTests
             ' The escape flag ends the read loop after the next line.
             GetType(frmDemodDisplay).GetField("boolEscape", Flags).SetValue(form, True)
             reader.Join(5000)
-            listener.Stop()
 
             Assert.Equal(417, pci.cellId)
             Assert.Equal(139, pci.cellIdGroup)
