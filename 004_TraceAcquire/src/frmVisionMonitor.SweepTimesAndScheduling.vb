@@ -72,12 +72,15 @@ Partial Public Class frmVisionMonitor
                 strMsg &= "FROM Ports WHERE BaseStationName=@BaseStationName"
 
 
+                cmd.Dispose()
                 cmd = New SQLiteCommand(strMsg, cn)
                 cmd.Parameters.AddWithValue("@BaseStationName", strBaseStation)
+                Dim rd As SQLiteDataReader = Nothing
                 Try
-                    Dim rd As SQLiteDataReader = cmd.ExecuteReader
+                    rd = cmd.ExecuteReader
                     intChannel = 0
                     Do While rd.Read
+                        lngStartFreq = 0 : lngStopFreq = 0 : lngRBW = 0 : lngVBW = 0 : intTraceMode = 0 : intAverage = 0
                         If Not rd.IsDBNull(0) Then lngStartFreq = rd.GetValue(0)
                         If Not rd.IsDBNull(1) Then lngStopFreq = rd.GetValue(1)
                         If Not rd.IsDBNull(2) Then lngRBW = rd.GetValue(2)
@@ -127,6 +130,8 @@ Partial Public Class frmVisionMonitor
                 Catch ex As Exception
                     ' An error on one station is logged and the loop moves on to the next station.
                     LogMessage(ex.Message, strBaseStation, True)
+                Finally
+                    If rd IsNot Nothing Then rd.Dispose()
                 End Try
 
             Next i
@@ -304,9 +309,10 @@ Partial Public Class frmVisionMonitor
         Try
             ' OpenSubKey with True asks for write access under HKLM. Any failure here is reported
             ' as a permissions problem.
-            My.Computer.Registry.LocalMachine.OpenSubKey(
-                "SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).SetValue(
-                Application.ProductName, Application.ExecutablePath)
+            Using key As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(
+                "SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                key.SetValue(Application.ProductName, Application.ExecutablePath)
+            End Using
         Catch ex As Exception
             MsgBox("You do not have permission to make this change." & vbCrLf &
                    "You need to run as Administrator.", vbOKOnly + MsgBoxStyle.Critical)
@@ -319,8 +325,10 @@ Partial Public Class frmVisionMonitor
             ' The Run key is opened for writing, so without administrator rights this throws and
             ' the menu item is disabled. A missing value yields "", and File.Exists("") is False.
             ' An entry whose executable no longer exists also counts as not in startup.
-            strTest = My.Computer.Registry.LocalMachine.OpenSubKey(
-                "SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).GetValue(Application.ProductName, "")
+            Using key As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(
+                "SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                strTest = key.GetValue(Application.ProductName, "")
+            End Using
 
             ' Restores the base text from Tag, because an earlier failed check may have appended
             ' the administrator note.
@@ -342,9 +350,10 @@ Partial Public Class frmVisionMonitor
         ' called for a missing value.
         If IsInStartup() Then
             Try
-                My.Computer.Registry.LocalMachine.OpenSubKey(
-                    "SOFTWARE\Microsoft\Windows\CurrentVersion\Run",
-                    True).DeleteValue(Application.ProductName)
+                Using key As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(
+                    "SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                    key.DeleteValue(Application.ProductName)
+                End Using
             Catch ex As Exception
                 MsgBox("You do not have permission to make this change." & vbCrLf &
                        "You need to run as Administrator.", vbOKOnly + MsgBoxStyle.Critical)

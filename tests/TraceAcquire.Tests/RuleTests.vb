@@ -51,6 +51,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub SweepCheck_PortWithoutFrequenciesTakesNoneOfThePreviousPort()
+        Using inst As New FakeInstrument()
+            Using folder As New VisionFolder(inst.Url), form As New frmVisionMonitor()
+                VisionFolder.Exec(folder.Db & "/BaseStationMonitor.db", "UPDATE Ports SET StartFrequency=NULL, StopFrequency=NULL WHERE PortNumber=2")
+                Assert.True(CBool(CallOn(form, "VerifySweepTimes")))
+                Assert.Contains("Station1 Channel 2.    Span: 0 Hz.", File.ReadAllText(Path.Combine(folder.AppData, "Vision.log")))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ArchivePeriod_NextPointFollowsThePeriod()
         Using form As New frmVisionMonitor()
             Dim from = #1/3/2024 2:20:00 PM#                                  ' a Wednesday
