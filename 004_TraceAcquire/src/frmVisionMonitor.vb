@@ -61,7 +61,7 @@ Partial Public Class frmVisionMonitor
     '++++++++++++++++++++++
 
     Private CurrentArchiveMode As ArchiveModeEnum = ArchiveMode.ArchiveModeEnum.None
-    Private NextArchive As DateTime = DateSerial(1, 1, 2000)
+    Private NextArchive As DateTime = DateSerial(2000, 1, 1)
     ''' <summary>
     ''' Decimal megabyte: 1,000,000 bytes, not 1,048,576.
     ''' </summary>
