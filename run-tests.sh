@@ -20,9 +20,23 @@ for proj in $tests; do
   name=$(basename "${proj%.*}")
   dll=$(ls "$(dirname "$proj")"/bin/Debug/net48/"$name".dll 2>/dev/null | head -1)
   [ -n "$dll" ] || { echo "no test assembly for $proj"; status=1; continue; }
-  out=$(cd "$(dirname "$dll")" && xvfb-run -a -s "-screen 0 1280x1024x24" timeout -k 10 1200 mono "$runner" "$(basename "$dll")" -noappdomain 2>&1)
-  echo "$out"
-  line=$(echo "$out" | grep -E "^\s*=== TEST EXECUTION SUMMARY|Total: [0-9]+" | grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)
+  for try in 1 2; do
+    # A runner still up 30 s after its summary (a test thread left in a blocking call) is stopped.
+    log=$(mktemp)
+    (cd "$(dirname "$dll")" && exec xvfb-run -a -s "-screen 0 1280x1024x24" timeout -k 10 1200 mono "$runner" "$(basename "$dll")" -noappdomain) >"$log" 2>&1 &
+    pid=$!; after=0
+    while kill -0 $pid 2>/dev/null; do
+      grep -qE "Total: [0-9]+, Errors" "$log" && after=$((after + 1))
+      [ $after -gt 30 ] && { pkill -TERM -f "^mono $runner $(basename "$dll")"; sleep 5; pkill -KILL -f "^mono $runner $(basename "$dll")"; }
+      sleep 1
+    done
+    out=$(cat "$log"); rm -f "$log"
+    echo "$out"
+    line=$(echo "$out" | grep -E "^\s*=== TEST EXECUTION SUMMARY|Total: [0-9]+" | grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)
+    # A runner that stops without its summary (a native crash under Mono) runs once more.
+    [ -n "$line" ] || [ $try -eq 2 ] || { echo "no summary from $name: running it once more"; continue; }
+    break
+  done
   if [ -z "$line" ]; then echo "no summary from $name"; status=1; continue; fi
   n=$(echo "$line" | sed -E 's/Total: ([0-9]+).*/\1/')
   e=$(echo "$line" | sed -E 's/.*Errors: ([0-9]+).*/\1/')
