@@ -640,7 +640,7 @@ Public Class clsMonitorThreads
 
         If Not DatabaseManager.Check4MonitorDB() Then Exit Sub
 
-        Dim ImportFail As String = ""
+        Dim SQLStatement As String = ""
         Dim sql As String = ""
         Dim FailInsert As Long = -999
 
@@ -807,26 +807,26 @@ Public Class clsMonitorThreads
             sql &= cInfo.AttenuationLevel.ToString("F0") & ", "
             sql &= "@TraceData"
 
-            ImportFail = "Insert Into Traces "
-            ImportFail &= "(PortNumber, BaseStationName, TraceTime, StartFrequency, StopFrequency, RBW, VBW, ReferenceLevel, RefLevelOffset, AttenuationLevel, TraceData, Status"
+            SQLStatement = "Insert Into Traces "
+            SQLStatement &= "(PortNumber, BaseStationName, TraceTime, StartFrequency, StopFrequency, RBW, VBW, ReferenceLevel, RefLevelOffset, AttenuationLevel, TraceData, Status"
             ' FailFrequency and FailOverPower come from the run-wide maxima, not from this port
             ' alone.
             If iVer > 5 Then
-                ImportFail &= ", FailFrequency, FailOverPower) "
+                SQLStatement &= ", FailFrequency, FailOverPower) "
             Else
-                ImportFail &= ") "
+                SQLStatement &= ") "
             End If
-            ImportFail &= "Values (" & Channel.ToString("0", CultureInfo.InvariantCulture) & ", " & "@BaseStationName, " & sql & ", "
+            SQLStatement &= "Values (" & Channel.ToString("0", CultureInfo.InvariantCulture) & ", " & "@BaseStationName, " & sql & ", "
             ' Status is stored as 1 for pass and 0 for fail.
-            ImportFail &= (-CInt(cInfo.Status)).ToString("D", CultureInfo.InvariantCulture)
+            SQLStatement &= (-CInt(cInfo.Status)).ToString("D", CultureInfo.InvariantCulture)
             If iVer > 5 Then
-                ImportFail &= ", " & FailMaxFreq.ToString("D", CultureInfo.InvariantCulture) _
+                SQLStatement &= ", " & FailMaxFreq.ToString("D", CultureInfo.InvariantCulture) _
                     & ", " & FailMax.ToString("F2", CultureInfo.InvariantCulture) & ")"
             Else
-                ImportFail &= ")"
+                SQLStatement &= ")"
             End If
 
-            MainCom = New SQLiteCommand(ImportFail, MainDB)
+            MainCom = New SQLiteCommand(SQLStatement, MainDB)
             MainCom.Parameters.AddWithValue("@BaseStationName", BS.Name)
             MainCom.Parameters.AddWithValue("@TraceData", cInfo.TraceData)
 
@@ -955,10 +955,10 @@ Public Class clsMonitorThreads
                 sql &= ", FailCount=0"
             End If
 
-            ImportFail = "UPDATE Ports SET " & sql
-            ImportFail &= " WHERE BaseStationName=@BaseStationName"
-            ImportFail &= " AND PortNumber=" & Channel.ToString("D", CultureInfo.InvariantCulture)
-            MainCom = New SQLiteCommand(ImportFail, MainDB)
+            SQLStatement = "UPDATE Ports SET " & sql
+            SQLStatement &= " WHERE BaseStationName=@BaseStationName"
+            SQLStatement &= " AND PortNumber=" & Channel.ToString("D", CultureInfo.InvariantCulture)
+            MainCom = New SQLiteCommand(SQLStatement, MainDB)
             MainCom.Parameters.AddWithValue("@BaseStationName", BS.Name)
             Try
                 MainCom.ExecuteNonQuery()
@@ -1027,7 +1027,7 @@ Public Class clsMonitorThreads
 
         If DatabaseManager.OpenDB(MainDB) Then
             Dim MainCommand As SQLiteCommand
-            Dim errResponse As String = ""
+            Dim StationURL As String = ""
             Try
                 MainCommand = New SQLiteCommand("Select ErrorCount, URL FROM BaseStations WHERE BaseStationName=@BSName", MainDB)
                 MainCommand.Parameters.AddWithValue("@BSName", BSName)
@@ -1039,7 +1039,7 @@ Public Class clsMonitorThreads
                     If Reader.HasRows Then
                         newErrorCount = Reader.GetValue(0) + 1
                     End If
-                    errResponse = Reader.GetString(1)
+                    StationURL = Reader.GetString(1)
                     Reader.Close()
                 Else
                     newErrorCount = 0
@@ -1055,7 +1055,7 @@ Public Class clsMonitorThreads
 
                 ' Reset SCPI Port
                 If newErrorCount > 0 Then
-                    ResetSCPIPort(errResponse, BSName)
+                    ResetSCPIPort(StationURL, BSName)
                 End If
 
             Catch ex As Exception

@@ -535,11 +535,7 @@ Partial Public Class frmVisionMonitor
 
     End Function
 
-    ''' <summary>
-    ''' The argument is the whole parameter string "name,channel,index", not just the base station
-    ''' name.
-    ''' </summary>
-    Private Function GetTrace(ByVal BSName As String) As String
+    Private Function GetTrace(ByVal Parameters As String) As String
 
         Dim ParameterList() As String
         Dim ChannelNumber As Integer = 0
@@ -553,7 +549,7 @@ Partial Public Class frmVisionMonitor
         '   1)  Base Station Name
         '   2)  Channel Number
         '   3)  Date Index (Select trace, relative to reversed order since the most recent trace will be first)
-        ParameterList = BSName.Split(",")
+        ParameterList = Parameters.Split(",")
         If ParameterList.Length = 3 Then
             If Integer.TryParse(ParameterList(1), ChannelNumber) Then
                 'Get traces from DB
@@ -577,7 +573,7 @@ Partial Public Class frmVisionMonitor
 
     End Function
 
-    Private Function GetTimeChart(ByVal BSName As String) As Byte()
+    Private Function GetTimeChart(ByVal Parameters As String) As Byte()
 
         Dim ParameterList() As String
         Dim ChannelNumber As Integer = 0
@@ -591,7 +587,7 @@ Partial Public Class frmVisionMonitor
         'The request string consists of two parts:
         '   1)  Base Station Name
         '   2)  Channel Number
-        ParameterList = BSName.Split(",")
+        ParameterList = Parameters.Split(",")
         If ParameterList.Length = 2 Then
             If Integer.TryParse(ParameterList(1), ChannelNumber) Then
                 'Get traces from DB

@@ -362,19 +362,19 @@ Module modMonitor
     End Sub
 
     Public Function FormatFrequency(ByVal Freq As Int64) As String
-        Dim freqLong As Double = CDbl(Freq)
+        Dim freqHz As Double = CDbl(Freq)
         Dim freqStr As String = Freq.ToString & " Hz"
 
-        If Math.Abs(freqLong) > GHz Then
-            freqStr = (freqLong / GHz).ToString("F9")
+        If Math.Abs(freqHz) > GHz Then
+            freqStr = (freqHz / GHz).ToString("F9")
             freqStr = RemoveZeros(freqStr, 6)
             freqStr = freqStr + " GHz"
-        ElseIf Math.Abs(freqLong) > MHz Then
-            freqStr = (freqLong / MHz).ToString("F6")
+        ElseIf Math.Abs(freqHz) > MHz Then
+            freqStr = (freqHz / MHz).ToString("F6")
             freqStr = RemoveZeros(freqStr, 3)
             freqStr = freqStr + " MHz"
-        ElseIf Math.Abs(freqLong) > kHz Then
-            freqStr = (freqLong / kHz).ToString("F3")
+        ElseIf Math.Abs(freqHz) > kHz Then
+            freqStr = (freqHz / kHz).ToString("F3")
             freqStr = RemoveZeros(freqStr, 2)
             freqStr = freqStr + " kHz"
         Else
@@ -572,9 +572,9 @@ Module modMonitor
             CallerName = New System.Diagnostics.StackTrace().GetFrame(1).GetMethod().Name
             If IO.File.Exists(VisionLogFile) AndAlso LogFileInfo.Length > MaxLogFileSize Then
                 Dim LogTextLines() As String = IO.File.ReadAllLines(VisionLogFile)
-                Dim RemoveLines As Integer = (3 * LogTextLines.Length) / 4
-                Dim SaveLines(RemoveLines - 1) As String
-                Array.Copy(LogTextLines, LogTextLines.Length - RemoveLines, SaveLines, 0, RemoveLines)
+                Dim KeepLines As Integer = (3 * LogTextLines.Length) / 4
+                Dim SaveLines(KeepLines - 1) As String
+                Array.Copy(LogTextLines, LogTextLines.Length - KeepLines, SaveLines, 0, KeepLines)
                 IO.File.WriteAllLines(VisionLogFile, SaveLines)
             End If
             Dim LogString = ""
