@@ -133,8 +133,7 @@ Public Class DatabaseSchedulerViewModel
             DatabaseSchedulerService.CurrentScheduleSetupList.Clear()
             For Each child In JArray.Parse(File.ReadAllText(ScheduleSettingFile))
                 ' DirectCast throws if an array element is not a JSON object.
-                Dim jsonScheduleSetup = DirectCast(child, JObject)
-                DatabaseSchedulerService.CurrentScheduleSetupList.Add(New ScheduleSetupObjectModel(jsonScheduleSetup))
+                DatabaseSchedulerService.CurrentScheduleSetupList.Add(New ScheduleSetupObjectModel(DirectCast(child, JObject)))
             Next
             SchedulerSetupList.SetSchedulerSetupList(DatabaseSchedulerService.CurrentScheduleSetupList)
         End If

@@ -97,8 +97,7 @@ Public Class Monitor
             Dim sFullPipeName As String = Path.GetFullPath(String.Format("\\.\pipe\{0}", sPipeName))
             ' False when the pipe does not exist or all instances stay busy for the full second.
             If Not WaitNamedPipe(sFullPipeName, nTimeout) Then
-                Dim nError As Integer = Marshal.GetLastWin32Error()
-                Select Case nError
+                Select Case Marshal.GetLastWin32Error()
                     Case 0
                         Return False
                 End Select

@@ -339,7 +339,6 @@ Public Class clsMonitorThreads
     ''' </summary>
     Private Function SendSCPI(URL As String, Cmd As String, Optional TimeoutInMs As Integer = 5000) As String
         ' Send a command that returns a result
-        Dim InstrID As String = URL
 
         ' The ", " separators are parked as "||" while the local decimal separator becomes ".",
         ' then restored. With a comma decimal separator, "1,5, 2,5" becomes "1,5||2,5", then
@@ -353,8 +352,7 @@ Public Class clsMonitorThreads
         End If
         Try
             ' get Connection object
-            Dim hfc = ConnectionManager.GetConnection(InstrID)
-            Return hfc.DequeueResponse(Cmd, TimeoutInMs)
+            Return ConnectionManager.GetConnection(URL).DequeueResponse(Cmd, TimeoutInMs)
         Catch ex As Exception
             LogMessage("(" & Cmd & ") " & ex.Message, URL, True)
             Console.WriteLine($"{System.Reflection.MethodInfo.GetCurrentMethod()}{vbCrLf}{ex}")
@@ -378,8 +376,7 @@ Public Class clsMonitorThreads
         Dim FailureIndex = NetworkFailList.FindIndex(AddressOf ValidInstrumentFailure.Matches)
 
         If FailureIndex = -1 Then
-            Dim BSFailure = New Failures With {.MonitorName = BSName, .ReportFailCount = 1}
-            NetworkFailList.Add(BSFailure)
+            NetworkFailList.Add(New Failures With {.MonitorName = BSName, .ReportFailCount = 1})
         Else
             NetworkFailList.Item(FailureIndex).ReportFailCount += 1
         End If

@@ -115,8 +115,7 @@ Public Class frmLogViewer
         ' Text can arrive from other threads, and Invoke runs the append on the UI thread and
         ' waits for it.
         If Me.txtLog.InvokeRequired Then
-            Dim d As New SetTextDelegate(AddressOf SetText)
-            Me.txtLog.Invoke(d, New Object() {[Text]})
+            Me.txtLog.Invoke(New SetTextDelegate(AddressOf SetText), New Object() {[Text]})
         Else
             Me.txtLog.AppendText([Text] & vbCrLf)
         End If

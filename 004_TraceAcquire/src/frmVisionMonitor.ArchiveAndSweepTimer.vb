@@ -376,8 +376,7 @@ Partial Public Class frmVisionMonitor
             End If
         Else
             lblProcessStatus.Text = "Archive did not complete successfully."
-            Dim Msg As String = "Not all database files were successfully copied." & vbCrLf & "Do you want to view the log file?"
-            If Auto = False AndAlso MsgBox(Msg, MsgBoxStyle.YesNo + MsgBoxStyle.Critical) = MsgBoxResult.Yes Then
+            If Auto = False AndAlso MsgBox("Not all database files were successfully copied." & vbCrLf & "Do you want to view the log file?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical) = MsgBoxResult.Yes Then
                 If File.Exists(ArchiveLogFile) Then
                     If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", """" & ArchiveLogFile.Replace("\", "/") & """") Else Process.Start(ArchiveLogFile)
                 End If
@@ -428,8 +427,7 @@ Partial Public Class frmVisionMonitor
                             Try
                                 ' Rows with no usable start frequency or no trace data are
                                 ' deleted.
-                                Dim SQL As String = "DELETE FROM Traces WHERE (StartFrequency IS NULL) OR (StartFrequency=0) OR (TraceData IS NULL)"
-                                SQLCom = New SQLiteCommand(SQL, DB)
+                                SQLCom = New SQLiteCommand("DELETE FROM Traces WHERE (StartFrequency IS NULL) OR (StartFrequency=0) OR (TraceData IS NULL)", DB)
                                 SQLCom.ExecuteNonQuery()
                             Catch ex As Exception
                                 LogMessage(ex.Message, DB.Database, False) 'Adds message to log 
@@ -518,8 +516,7 @@ Partial Public Class frmVisionMonitor
                         If IsNothing(monitorsPerThread(j)) Then
                             monitorsPerThread(j) = New List(Of BaseStation)()
                         End If
-                        Dim currentBaseStation = Monitors(iCurrentListBaseIndex)
-                        monitorsPerThread(j).Add(currentBaseStation)
+                        monitorsPerThread(j).Add(Monitors(iCurrentListBaseIndex))
                         iCurrentListBaseIndex += 1
                         ' Both loops must stop once the last monitor is placed, or
                         ' Monitors(iCurrentListBaseIndex) would index past the end.

@@ -126,8 +126,7 @@ Partial Public Class frmVisionMonitor
             GetPingValue()
 
             'Read the BaseStation data into a class
-            Dim qstr As String = "SELECT BaseStationName, Description, URL, TracesDatabase, Contact, GroupName, Options FROM BaseStations"
-            query = New SQLiteCommand(qstr, Monitorconnection)
+            query = New SQLiteCommand("SELECT BaseStationName, Description, URL, TracesDatabase, Contact, GroupName, Options FROM BaseStations", Monitorconnection)
             Try
                 DBReader = query.ExecuteReader
             Catch ex As Exception
@@ -347,8 +346,7 @@ Partial Public Class frmVisionMonitor
 
         Monitorconnection.ConnectionString = String.Format(ConnectionString, MyDocs, DBName)
         If DatabaseManager.OpenDB(Monitorconnection) Then
-            Dim cmd As New SQLiteCommand(strCheck, Monitorconnection)
-            DBReader = cmd.ExecuteReader
+            DBReader = New SQLiteCommand(strCheck, Monitorconnection).ExecuteReader
             While DBReader.Read
                 Try
                     Dim baseName As String = DBReader.GetString(0)

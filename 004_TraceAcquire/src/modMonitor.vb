@@ -339,8 +339,7 @@ Module modMonitor
                 End If
                 If VisionSMTPAuthenticate Then
                     SmtpMail.UseDefaultCredentials = False
-                    Dim basicCredential As New System.Net.NetworkCredential(VisionSMTPUser, VisionSMTPPassword)
-                    SmtpMail.Credentials = basicCredential
+                    SmtpMail.Credentials = New System.Net.NetworkCredential(VisionSMTPUser, VisionSMTPPassword)
                     SmtpMail.EnableSsl = True
                 End If
                 LogMessage(String.Format("Sending {0} email to: {1}", EmailType, Recipients))
