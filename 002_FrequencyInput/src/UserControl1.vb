@@ -166,31 +166,31 @@ Public Class UserControl1
     Private Function FrequencyValue(ByVal strFreq As String) As Double
 
 
-        Dim tmp As Double = 0
+        Dim FreqHz As Double = 0
         Dim parts() As String = strFreq.Split(" "c)
         If parts.Length > 1 Then
 
-            If Double.TryParse(parts(0), NumberStyles.Any, ci, tmp) Then
+            If Double.TryParse(parts(0), NumberStyles.Any, ci, FreqHz) Then
 
                 Select Case parts(parts.Length - 1).Trim().ToLower
                     Case "thz"
-                        tmp *= THz
+                        FreqHz *= THz
                     Case "ghz"
-                        tmp *= GHz
+                        FreqHz *= GHz
                     Case "mhz"
-                        tmp *= MHz
+                        FreqHz *= MHz
                     Case "khz"
-                        tmp *= kHz
+                        FreqHz *= kHz
                 End Select
             End If
         Else
             ' With no unit, "." is turned into the local separator. This lets a "." typed on a
             ' comma-decimal machine still parse.
-            Double.TryParse(strFreq.Replace(".", SystemDot).Trim, tmp)
+            Double.TryParse(strFreq.Replace(".", SystemDot).Trim, FreqHz)
 
         End If
 
-        Return tmp
+        Return FreqHz
     End Function
 
     Private Sub UserControl1_EnabledChanged(sender As Object, e As EventArgs) Handles Me.EnabledChanged

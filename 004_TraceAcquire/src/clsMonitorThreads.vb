@@ -849,8 +849,8 @@ Public Class clsMonitorThreads
             sql &= ", Status=" & (-CInt(cInfo.Status)).ToString("D", CultureInfo.InvariantCulture)
             ' Violations are keyed "station - port", giving one entry per station port.
             Dim BSsearch = New Failures With {.MonitorName = BS.Name & " - " & Channel.ToString}
-            Dim sTemp = New FailureSearch(BSsearch.MonitorName)
-            Dim maskFailIndex As Integer = MaskViolationList.FindIndex(AddressOf sTemp.Matches)
+            Dim ViolationSearch = New FailureSearch(BSsearch.MonitorName)
+            Dim maskFailIndex As Integer = MaskViolationList.FindIndex(AddressOf ViolationSearch.Matches)
             If Not cInfo.Status Then
                 dbFailCount += 1
                 sql &= ", LastFail='" & Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "'"

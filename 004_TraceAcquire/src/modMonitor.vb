@@ -310,14 +310,14 @@ Module modMonitor
 
         Dim SmtpMail As New System.Net.Mail.SmtpClient(VisionSMTPClient, VisionSMTPPort)
         Try
-            Dim temp() As String = Recipients.Trim.Split(";"c)
-            Dim Recipient As String = temp(0)
+            Dim Addresses() As String = Recipients.Trim.Split(";"c)
+            Dim Recipient As String = Addresses(0)
             If Recipient.Length > 0 Then
                 Dim MailMessage As System.Net.Mail.MailMessage = New System.Net.Mail.MailMessage(EmailFromAddress, Recipient)
-                If temp.Length > 1 Then
-                    For I As Integer = 1 To temp.Length - 1
-                        If temp(I).Trim.Length > 0 Then
-                            MailMessage.CC.Add(temp(I).Trim)
+                If Addresses.Length > 1 Then
+                    For I As Integer = 1 To Addresses.Length - 1
+                        If Addresses(I).Trim.Length > 0 Then
+                            MailMessage.CC.Add(Addresses(I).Trim)
                         End If
                     Next
                 End If
