@@ -280,9 +280,7 @@ namespace HfComm
                     }
                 }
 
-                var response = _responseQueue.Dequeue();
-
-                return response.Response;
+                return this._responseQueue.Dequeue().Response;
             }
         }
         /// <summary>
