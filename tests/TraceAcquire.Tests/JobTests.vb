@@ -409,8 +409,7 @@ Public Class JobTests
         Using answer As New Windows.Forms.Timer With {.Interval = 150}
             AddHandler answer.Tick, Sub()
                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso answered.Add(x)).ToList()
-                                            Dim buttons = AllButtons(f)
-                                            buttons.First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text = "OK").PerformClick()
+                                            AllButtons(f).First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text = "OK").PerformClick()
                                         Next
                                     End Sub
             answer.Start()
