@@ -36,13 +36,13 @@ Module ReportManager
         ' Reports the drive that holds MyDocs, which the reports also show as the database path
         ' (its root: Mono takes only a mount point as a drive name).
         Dim myDriveInfo As New DriveInfo(Path.GetPathRoot(MyDocs))
-        If myDriveInfo.AvailableFreeSpace <= 1073741824 Then
-            If myDriveInfo.AvailableFreeSpace <= 1048576 Then
-                Return (myDriveInfo.AvailableFreeSpace / 1024).ToString("F2") & " KB"
+        If myDriveInfo.AvailableFreeSpace <= FileSizeUnit.FileSizeUnitEnum.GB Then
+            If myDriveInfo.AvailableFreeSpace <= FileSizeUnit.FileSizeUnitEnum.MB Then
+                Return (myDriveInfo.AvailableFreeSpace / FileSizeUnit.FileSizeUnitEnum.KB).ToString("F2") & " KB"
             End If
-            Return (myDriveInfo.AvailableFreeSpace / 1048576).ToString("F3") & " MB"
+            Return (myDriveInfo.AvailableFreeSpace / FileSizeUnit.FileSizeUnitEnum.MB).ToString("F3") & " MB"
         End If
-        Return (myDriveInfo.AvailableFreeSpace / 1073741824).ToString("F3") & " GB"
+        Return (myDriveInfo.AvailableFreeSpace / FileSizeUnit.FileSizeUnitEnum.GB).ToString("F3") & " GB"
     End Function
 
     ''' <summary>

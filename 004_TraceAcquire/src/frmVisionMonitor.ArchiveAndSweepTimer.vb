@@ -646,9 +646,9 @@ Partial Public Class frmVisionMonitor
             End If
         Else
             ' Bytes divided by 1024 gives KB.
-            LogMessage("Disk space is critically low! Skipping sweep. (" & (dInfo.AvailableFreeSpace / 1024).ToString("F2") & " KB)", "", False)
+            LogMessage("Disk space is critically low! Skipping sweep. (" & (dInfo.AvailableFreeSpace / FileSizeUnit.FileSizeUnitEnum.KB).ToString("F2") & " KB)", "", False)
             lblProcessStatus.ForeColor = Color.Red
-            lblProcessStatus.Text = "Disk space is critically low! Skipping Sweep. (" & (dInfo.AvailableFreeSpace / 1024).ToString("F2") & " KB)"
+            lblProcessStatus.Text = "Disk space is critically low! Skipping Sweep. (" & (dInfo.AvailableFreeSpace / FileSizeUnit.FileSizeUnitEnum.KB).ToString("F2") & " KB)"
             If chkMonitoring.Checked = True Then TimerGetAllTraces.Start()
         End If
 
