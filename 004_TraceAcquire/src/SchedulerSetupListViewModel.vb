@@ -9,7 +9,7 @@ Public Class SchedulerSetupListViewModel
         Me.UpdateSchedulerSetupList()
     End Sub
 
-    Private Sub SchedulerSetupListFlowLayoutPanel_ControlsChanged(sender As Object, e As ControlEventArgs) Handles SchedulerSetupListFlowLayoutPanel.ControlAdded
+    Private Sub SchedulerSetupListFlowLayoutPanel_ControlAdded(sender As Object, e As ControlEventArgs) Handles SchedulerSetupListFlowLayoutPanel.ControlAdded
         Dim ScheduleSetup As SchedulerSetupPanelViewModel = e.Control
 
         AddHandler ScheduleSetup.ScheduleSetupChanged, AddressOf UpdateSchedulerSetupList

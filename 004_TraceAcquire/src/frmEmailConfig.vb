@@ -11,7 +11,7 @@ Public Class frmEmailConfig
     ''' VisibleChanged also fires on Hide, so settings are loaded only when the form becomes
     ''' visible.
     ''' </summary>
-    Private Sub frmEmailConfig_FormOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+    Private Sub frmEmailConfig_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Me.Visible Then
             'Load configuration parameters. Initialize to current application setting.
             txtMailClient.Text = VisionSMTPClient

@@ -253,7 +253,7 @@ Partial Public Class frmVisionMonitor
     ''' VisibleChanged fires on both show and hide; settings are saved only when the dialog has been
     ''' hidden after OK.
     ''' </summary>
-    Private Function ConfigDialog_FormClosing(sender As Object, e As EventArgs) Handles EmailConfigDialog.VisibleChanged
+    Private Function EmailConfigDialog_VisibleChanged(sender As Object, e As EventArgs) Handles EmailConfigDialog.VisibleChanged
         If EmailConfigDialog.DialogResult = DialogResult.OK AndAlso
                 Not (EmailConfigDialog.Visible) Then
             'Save the settings.
