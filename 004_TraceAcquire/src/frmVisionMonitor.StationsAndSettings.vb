@@ -52,7 +52,7 @@ Partial Public Class frmVisionMonitor
             ' then NULL and such rows are never deleted. Both times are read in the same zone, so
             ' TraceTime must be stored as local time in a layout SQLite accepts.
             Dim qstr As String = "(strftime('%s','" & cmdtxt & "') - strftime('%s',TraceTime)) > " & MaxTraceAge.ToString
-            Dim UTC As String = "UPDATE Ports Set TraceCount=@N WHERE BaseStationName=@BS And PortNumber=@P"
+            Dim UpdateCountSQL As String = "UPDATE Ports Set TraceCount=@N WHERE BaseStationName=@BS And PortNumber=@P"
 
             query = New SQLiteCommand("SELECT BaseStationName, TracesDataBase FROM BaseStations", Monitorconnection)
             Try
@@ -73,7 +73,7 @@ Partial Public Class frmVisionMonitor
                         ' traces gets a count of 0, and rows for higher port numbers keep their
                         ' old count.
                         Dim cCount As Integer = CType(New SQLiteCommand("SELECT COUNT(*) FROM Traces WHERE PortNumber=" & i.ToString("D", CultureInfo.InvariantCulture), TracesConnection).ExecuteScalar, Integer)
-                        UpdateTraceCount = New SQLiteCommand(UTC, Monitorconnection)
+                        UpdateTraceCount = New SQLiteCommand(UpdateCountSQL, Monitorconnection)
                         UpdateTraceCount.Parameters.AddWithValue("@N", cCount)
                         UpdateTraceCount.Parameters.AddWithValue("@BS", BaseStation)
                         UpdateTraceCount.Parameters.AddWithValue("@P", i)
