@@ -74,7 +74,7 @@ Partial Public Class frmVisionMonitor
                     UpdateProgress(Sam.caPercent(blvGroupObj.Index / blvBaseStations.Items.Count, 0).ToString)
                     monBasestation = blvGroupObj.Tag
                     ' Every station in the group is processed on the same channel number, taken
-                    ' from the active subitem.
+                    ' from the active subitem, or channel 1 when each station has one channel.
                     TraceData = Sam.GetTracesFromDB(monBasestation.Name, If(Sam.MaxChannelsPerBS = 1, 1, Sam.ActiveSubitem.Index), toolbttnFailedOnly.Checked, comboMaskList.Text, Nothing)
                     SetMonitorToolstripLabelText(lblStatus, "Processing " & monBasestation.Name & " (" & Sam.ActiveSubitem.Index.ToString & ") ...", Me.BackColor, Color.Black)
                     ApplyMaskToChannel(TraceData, myMask)
@@ -96,7 +96,7 @@ Partial Public Class frmVisionMonitor
                     UpdateProgress(Sam.caPercent(blvObj.Index / blvBaseStations.Items.Count, 0).ToString)
                     monBasestation = blvObj.Tag
                     ' Every station in the list is processed on the one channel number of the
-                    ' active subitem.
+                    ' active subitem, or channel 1 when each station has one channel.
                     TraceData = Sam.GetTracesFromDB(monBasestation.Name, If(Sam.MaxChannelsPerBS = 1, 1, Sam.ActiveSubitem.Index), toolbttnFailedOnly.Checked, comboMaskList.Text, Nothing)
                     SetMonitorToolstripLabelText(lblStatus, "Processing " & monBasestation.Name & " (" & Sam.ActiveSubitem.Index.ToString & ") ...", Me.BackColor, Color.Black)
                     ApplyMaskToChannel(TraceData, myMask)

@@ -97,8 +97,8 @@ Partial Public Class frmVisionMonitor
                                 End If
                                 If OffLine < 0 Then OffLine = 0
                                 ' Clamp the offline level into the colour table, so any stored
-                                ' value picks a colour. With 5 colours, -3 becomes 0 and 9 becomes
-                                ' 4.
+                                ' value picks a colour. With the 3 colours, -3 becomes 0 and 9
+                                ' becomes 2.
                                 If OffLine >= OffLineColors.Count Then OffLine = OffLineColors.Count - 1
                                 blviM.BackColor = OffLineColors(OffLine)
 

@@ -19,8 +19,8 @@ Partial Public Class frmVisionMonitor
     ''' <summary>
     ''' Returns the trace power at the delta marker minus MarkerPower. TraceDeltaMarker.X is a
     ''' frequency offset turned into a bin offset from MarkerIndex. For example, 1001 levels over a
-    ''' 10 MHz span with X = 1 MHz gives CInt(100.1) = 100 bins. If that bin falls outside the
-    ''' trace, TraceDeltaMarker.Y is returned unchanged.
+    ''' 10 MHz span with X = 1 MHz gives 1000 / 10 MHz x 1 MHz = 100 bins. If that bin falls outside
+    ''' the trace, TraceDeltaMarker.Y is returned unchanged.
     ''' </summary>
     Private Function GetNewDeltaMarkerPower(ByVal MarkerIndex As Integer, ByVal MarkerPower As Single) As Single
         Dim TraceIndex As Integer = Me.HScrollBarPreview.Value
