@@ -477,7 +477,7 @@ Partial Public Class frmVisionMonitor
                     ' is 0 and FFT is 1. TimeOut is 10, Averaging 20 and TracePoints 501.
                     ' ChannelDelay and PowerOffset are 0, ViewTop is -9999 and ViewStep is -1.
                     Dim PortSQL As String = ", 1000000000, 2000000000, 1000000, 300000, -20.0, 0.0, 0.0, 0, '2000-01-01', '2000-01-01', 1, 0, 0, '', "
-                    PortSQL &= "0, 0, 1500000000, 0, 1, 10, 20, 501, 0, 0, " & (-9999).ToString & ", " & (-1).ToString
+                    PortSQL &= "0, 0, 1500000000, 0, 1, 10, 20, 501, 0, 0, " & Sam.NoUserDefinedReferenceLevel.ToString & ", " & Sam.NoUserDefineddBmStep.ToString
                     ' One inactive port row is added for each number from 1 to MaxChannelsPerBS.
                     ' Antenna is set to the port number and FailCount to 0, giving 30 values for
                     ' the 30 columns.

@@ -314,11 +314,11 @@ Partial Public Class frmVisionMonitor
                 G.DrawString(MyClipboard(J).RefLevelOffset.ToString("N1"), F, Brsh, X(6), RowHeight * (RowCount + 1), S)
                 ' Only trace modes 3, 4 and 5 have names. Any other value is shown as Normal.
                 Select Case MyClipboard(J).TraceMode
-                    Case 3
+                    Case TraceModes.Averaging
                         strMode = "Averaging"
-                    Case 4
+                    Case TraceModes.MinHold
                         strMode = "Min Hold"
-                    Case 5
+                    Case TraceModes.MaxHold
                         strMode = "Max Hold"
                     Case Else
                         strMode = "Normal"

@@ -333,7 +333,7 @@ Partial Public Class frmVisionMonitor
         ViewdBmPerDiv = TraceData.ViewdBmPerDiv
         ' -9999 marks that no view top is set. Any other value replaces the reference level for
         ' the image.
-        If TraceData.ViewTopdBm <> -9999 Then ReferenceLevel = TraceData.ViewTopdBm
+        If TraceData.ViewTopdBm <> Sam.NoUserDefinedReferenceLevel Then ReferenceLevel = TraceData.ViewTopdBm
         TextTime = TraceData.Times(TraceData.TraceCount - 1)
         Dim bmp As Bitmap = DrawTrace(TData, sFreq, eFreq, ReferenceLevel, 280, 160, 4, 4, TraceData.Mask, -1, TextTime, False, "", "", True, , , ViewdBmPerDiv)
         Dim ms As New IO.MemoryStream

@@ -25,7 +25,7 @@ Partial Public Class frmVisionMonitor
 
             Dim CurrentRefLevel As Single = TraceData.RefLevel(Index)
             ' -9999 means no view top is set, so the trace's own reference level is used.
-            If Not TraceData.ViewTopdBm = -9999 Then CurrentRefLevel = TraceData.ViewTopdBm
+            If Not TraceData.ViewTopdBm = Sam.NoUserDefinedReferenceLevel Then CurrentRefLevel = TraceData.ViewTopdBm
 
             Dim CaptureTime As String = TraceData.Times(Index)
             Dim CurrentdBmPerDiv As Integer = TraceData.ViewdBmPerDiv

@@ -177,7 +177,7 @@ Partial Public Class frmVisionMonitor
                     Dim GraticuleRightShift As Integer = 4 + (New VScrollBar).Width
                     Dim TopVal As Single = SelectedChannelTraceData.RefLevel(TraceIndx)
                     ' -9999 means no user reference level, so the trace's own level is used.
-                    If SelectedChannelTraceData.ViewTopdBm <> -9999 Then
+                    If SelectedChannelTraceData.ViewTopdBm <> Sam.NoUserDefinedReferenceLevel Then
                         TopVal = SelectedChannelTraceData.ViewTopdBm
                     End If
                     If Peak > 0.0 Then
@@ -210,18 +210,18 @@ Partial Public Class frmVisionMonitor
             If e.Y < GraphBounds.Top + (GraphBounds.Height / 4) OrElse e.Y > GraphBounds.Top + (3 * GraphBounds.Height) / 4 Then
                 ' -9999 means no user reference level is set. The trace's own reference level is
                 ' copied in first, so the 5 dB step starts from what is currently shown.
-                If SelectedChannelTraceData.ViewTopdBm = -9999 Then
+                If SelectedChannelTraceData.ViewTopdBm = Sam.NoUserDefinedReferenceLevel Then
                     SelectedChannelTraceData.ViewTopdBm = SelectedChannelTraceData.RefLevel(TraceIndx)
                 End If
                 ' Wheel up lowers the top of the graph by 5 dB and wheel down raises it.
                 SelectedChannelTraceData.ViewTopdBm -= 5 * Math.Sign(e.Delta)
             ElseIf e.Y < GraphBounds.Top + GraphBounds.Height Then
-                If SelectedChannelTraceData.ViewTopdBm = -9999 Then
+                If SelectedChannelTraceData.ViewTopdBm = Sam.NoUserDefinedReferenceLevel Then
                     SelectedChannelTraceData.ViewTopdBm = SelectedChannelTraceData.RefLevel(TraceIndx)
                 End If
                 ' -1 means the default of 10 dB per division. The scale is kept between 1 and 20
                 ' dB per division, and each step also moves the top by 5 dB.
-                If SelectedChannelTraceData.ViewdBmPerDiv = -1 Then SelectedChannelTraceData.ViewdBmPerDiv = 10
+                If SelectedChannelTraceData.ViewdBmPerDiv = Sam.NoUserDefineddBmStep Then SelectedChannelTraceData.ViewdBmPerDiv = 10
                 If e.Delta < 0 AndAlso SelectedChannelTraceData.ViewdBmPerDiv < 20 Then
                     SelectedChannelTraceData.ViewTopdBm += 5
                     SelectedChannelTraceData.ViewdBmPerDiv += 1

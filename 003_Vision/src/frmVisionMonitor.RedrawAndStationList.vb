@@ -80,7 +80,7 @@ Partial Public Class frmVisionMonitor
             ' Mode 4 keeps the lowest value per point. The first trace (k = 0) seeds every point
             ' and the output length follows the first trace. Example: "-50,-40" and "-55,-35" give
             ' "-50.0" then "-55.0,-40.0".
-            If TCTraceMode = 4 Then
+            If TCTraceMode = Sam.TraceModes.MinHold Then
                 Dim Minimums(Traces(0).Split(",").Length - 1) As Single
                 For k As Integer = 0 To TraceCount - 1
                     ClearTraceLength(Traces(k))
@@ -105,7 +105,7 @@ Partial Public Class frmVisionMonitor
                 ' DrawZoomedTrace path below.
                 TraceCount = 1
 
-            ElseIf TCTraceMode = 5 Then
+            ElseIf TCTraceMode = Sam.TraceModes.MaxHold Then
                 Dim Maximums(Traces(0).Split(",").Length - 1) As Single
                 For k As Integer = 0 To TraceCount - 1
                     ClearTraceLength(Traces(k))
@@ -126,7 +126,7 @@ Partial Public Class frmVisionMonitor
 
                 TraceCount = 1
 
-            ElseIf TCTraceMode = 3 Then
+            ElseIf TCTraceMode = Sam.TraceModes.Averaging Then
                 Dim Averages(Traces(0).Split(",").Length - 1) As Single
                 For k As Integer = 0 To TraceCount - 1
                     ClearTraceLength(Traces(k))
@@ -183,7 +183,7 @@ Partial Public Class frmVisionMonitor
             End If
             reflevel = SelectedChannelTraceData.RefLevel(TraceIndex)
             ' -9999 means no view top is set, so the first trace's reference level is used.
-            If SelectedChannelTraceData.ViewTopdBm <> -9999 Then
+            If SelectedChannelTraceData.ViewTopdBm <> Sam.NoUserDefinedReferenceLevel Then
                 reflevel = SelectedChannelTraceData.ViewTopdBm
             End If
             pctrPreview.Image = DrawZoomedTrace(Traces(0).Split(","), _
@@ -192,7 +192,7 @@ Partial Public Class frmVisionMonitor
                                 80, YAxisChars, SelectedChannelTraceData.Mask, SignalFrequency, TraceTime, False, "", lblTraceMarker.Text, True, SignalBandwidth, CurrentXmitterY, SelectedChannelTraceData.ViewdBmPerDiv, ZoomTraceGraph, tempDouble)
         ElseIf TraceCount > 1 And TraceIndex > -1 Then
             reflevel = SelectedChannelTraceData.RefLevel(TraceIndex)
-            If SelectedChannelTraceData.ViewTopdBm <> -9999 Then
+            If SelectedChannelTraceData.ViewTopdBm <> Sam.NoUserDefinedReferenceLevel Then
                 reflevel = SelectedChannelTraceData.ViewTopdBm
             End If
             Dim objbitmap2 As Bitmap = DrawTrace(Traces(0).Split(","), _
@@ -493,22 +493,22 @@ Partial Public Class frmVisionMonitor
     ''' </summary>
     Private Sub radioNormalTrace_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioNormalTrace.CheckedChanged
         If radioNormalTrace.Checked Then
-            SetraceMode(0)
+            SetraceMode(Sam.TraceModes.Normal)
         End If
     End Sub
     Private Sub radioMiniHoldTrace_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioMiniHoldTrace.CheckedChanged
         If radioMiniHoldTrace.Checked Then
-            SetraceMode(4)
+            SetraceMode(Sam.TraceModes.MinHold)
         End If
     End Sub
     Private Sub radioMaxHoldTrace_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioMaxHoldTrace.CheckedChanged
         If radioMaxHoldTrace.Checked Then
-            SetraceMode(5)
+            SetraceMode(Sam.TraceModes.MaxHold)
         End If
     End Sub
     Private Sub radioAverageTrace_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioAverageTrace.CheckedChanged
         If radioAverageTrace.Checked Then
-            SetraceMode(3)
+            SetraceMode(Sam.TraceModes.Averaging)
         End If
     End Sub
     ''' <summary>

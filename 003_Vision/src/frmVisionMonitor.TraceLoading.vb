@@ -96,7 +96,7 @@ Partial Public Class frmVisionMonitor
 
                 'Load the chart type from the settings table
                 Dim ChartType As Integer
-                ChartType = 4 '(default)
+                ChartType = TimeChartTypes.Day_1 '(default)
                 cmd = New SQLiteCommand("SELECT * FROM Settings", db)
                 rdr = cmd.ExecuteReader
                 If rdr.Read() Then
