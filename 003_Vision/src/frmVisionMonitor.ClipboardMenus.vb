@@ -4,7 +4,7 @@ Imports VisionAPI.ctlMapFileViewer
 Partial Public Class frmVisionMonitor
     Inherits System.Windows.Forms.Form
 
-    Private Sub SetTimeFrameToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SetTimeFrameToolStripMenuItem.Click
+    Private Sub SetTimeFrameToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetTimeFrameToolStripMenuItem.Click
         With Me
 
             ' set the time frame menu items based on the current TimeFrame 
@@ -46,7 +46,7 @@ Partial Public Class frmVisionMonitor
         SetTimeChartSize(TimeChartTypes.Day_2, True)
     End Sub
 
-    Private Sub WeekToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Days7ToolStripMenuItem.Click
+    Private Sub Days7ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Days7ToolStripMenuItem.Click
         SetTimeChartSize(TimeChartTypes.Day_7, True)
 
     End Sub
@@ -122,7 +122,7 @@ Partial Public Class frmVisionMonitor
         End If
     End Sub
 
-    Private Sub PasteChannelDetailsToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PasteChannelDetailsToolStripMenuItem.Click
+    Private Sub PasteChannelDetailsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PasteChannelDetailsToolStripMenuItem.Click
         ' pastes all details for the selected base station & channel 
         If Not IsNothing(ActiveSubitem) Then
             Dim Details As New PasteDetails

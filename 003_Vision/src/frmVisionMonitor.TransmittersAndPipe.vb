@@ -130,7 +130,7 @@ Partial Public Class frmVisionMonitor
     ''' Check marks are rebuilt from CursorMode each time the menu opens, so they follow changes
     ''' made elsewhere.
     ''' </summary>
-    Private Sub ToolStripDropDownButton2_DropDownOpening(sender As Object, e As EventArgs) Handles CursorDisplayDropDownButton.DropDownOpening
+    Private Sub CursorDisplayDropDownButton_DropDownOpening(sender As Object, e As EventArgs) Handles CursorDisplayDropDownButton.DropDownOpening
         FrequecnyAndPowerToolStripMenuItem.Checked = (Me.CursorMode = SpectrumCursorMode.Marker)
         OccupiedBandwidth3DBToolStripMenuItem.Checked = (Me.CursorMode = SpectrumCursorMode.OCCBW3)
         OccupiedBandwidth6dBToolStripMenuItem.Checked = (Me.CursorMode = SpectrumCursorMode.OCCBW6)

@@ -329,7 +329,7 @@ Partial Public Class frmWrapper
         CType(ContextMenuStrip1.SourceControl, Button).BringToFront()
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuFieldMasterProHomepage.Click
+    Private Sub menuFieldMasterProHomepage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuFieldMasterProHomepage.Click
 
     End Sub
 
