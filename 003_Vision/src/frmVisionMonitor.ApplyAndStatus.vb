@@ -241,7 +241,7 @@ Partial Public Class frmVisionMonitor
         Dim DBCommand As New SQLiteCommand
         Dim StatusCommand As New SQLiteCommand
         Dim BSReader As SQLiteDataReader
-        Dim PortReader As New SQLiteCommand
+        Dim PortQuery As New SQLiteCommand
         Dim GetBSCommand As String
 
         GetBSCommand = "Select BaseStationName from BaseStations"
@@ -260,9 +260,9 @@ Partial Public Class frmVisionMonitor
                     ' HH:mm:ss, which sorts in time order. A station with no LastFail gives MAX
                     ' NULL, nothing matches, and its LastFail stays as it was.
                     UpdateStatement = "SELECT LastFail FROM Ports WHERE LastFail=(SELECT MAX(LastFail) FROM Ports WHERE BaseStationName=@BSName)"
-                    PortReader = New SQLiteCommand(UpdateStatement, DBConnection)
-                    PortReader.Parameters.AddWithValue("@BSName", StationName)
-                    Dim RowsReader As SQLiteDataReader = PortReader.ExecuteReader
+                    PortQuery = New SQLiteCommand(UpdateStatement, DBConnection)
+                    PortQuery.Parameters.AddWithValue("@BSName", StationName)
+                    Dim RowsReader As SQLiteDataReader = PortQuery.ExecuteReader
                     If RowsReader.Read Then
                         FailDate = RowsReader.GetString(0)
                         UpdateStatement = "UPDATE BaseStations SET LastFail=@LastFail WHERE BaseStationName=@BSName"
@@ -273,7 +273,7 @@ Partial Public Class frmVisionMonitor
                         UpdateCommand.Dispose()
                     End If
                     RowsReader.Close()
-                    PortReader.Dispose()
+                    PortQuery.Dispose()
                 Catch ex As Exception
                     Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)
                 End Try
@@ -281,9 +281,9 @@ Partial Public Class frmVisionMonitor
                     'now update the status
                     Dim AnyFailed As Boolean = False
                     Dim BSName As String = BSReader.GetString(0)
-                    PortReader = New SQLiteCommand("SELECT Status FROM Ports WHERE BaseStationName=@BSName", DBConnection)
-                    PortReader.Parameters.AddWithValue("@BSName", BSName)
-                    Dim RowsReader As SQLiteDataReader = PortReader.ExecuteReader
+                    PortQuery = New SQLiteCommand("SELECT Status FROM Ports WHERE BaseStationName=@BSName", DBConnection)
+                    PortQuery.Parameters.AddWithValue("@BSName", BSName)
+                    Dim RowsReader As SQLiteDataReader = PortQuery.ExecuteReader
                     While RowsReader.Read And Not AnyFailed
                         ' AnyFailed turns True on the first port with Status 0, which is the stored
                         ' value for a failed port, and the loop stops there. The station then gets
@@ -302,7 +302,7 @@ Partial Public Class frmVisionMonitor
                     UpdateCommand.Dispose()
 
                     RowsReader.Close()
-                    PortReader.Dispose()
+                    PortQuery.Dispose()
                 Catch ex As Exception
                     Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)
                 End Try

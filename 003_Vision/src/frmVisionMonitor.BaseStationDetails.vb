@@ -48,7 +48,7 @@ Partial Public Class frmVisionMonitor
                     Dim FontSweeps10 As New Font("Arial", 10)
                     Dim FontSweeps9 As New Font("Arial", 9)
 
-                    Dim NoMaskBrush As New SolidBrush(Color.Black)
+                    Dim BarBrush As New SolidBrush(Color.Black)
 
                     Dim BlackPen As New Pen(Color.Black)
 
@@ -179,19 +179,19 @@ Partial Public Class frmVisionMonitor
                                         ' The stored value is a fail rate. Under 10% is green,
                                         ' under 35% is dark goldenrod, and anything higher is red.
                                         If FailRate < 0.1 Then
-                                            NoMaskBrush = New SolidBrush(Color.Green)
+                                            BarBrush = New SolidBrush(Color.Green)
                                             passTextBrush = New SolidBrush(Color.Green)
                                         ElseIf FailRate < 0.35 Then
-                                            NoMaskBrush = New SolidBrush(Color.DarkGoldenrod)
+                                            BarBrush = New SolidBrush(Color.DarkGoldenrod)
                                             passTextBrush = New SolidBrush(Color.DarkGoldenrod)
                                         Else
-                                            NoMaskBrush = New SolidBrush(Color.Red)
+                                            BarBrush = New SolidBrush(Color.Red)
                                             passTextBrush = New SolidBrush(Color.Red)
                                         End If
 
                                         ' The filled length is the pass share of the bar. BarWidth
                                         ' 84 with a fail rate of 0.25 fills 63 pixels.
-                                        g.FillRectangle(NoMaskBrush, 2, 26, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 13)
+                                        g.FillRectangle(BarBrush, 2, 26, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 13)
                                         g.DrawString(caPercent(1 - FailRate, 0), FontSweeps16, passTextBrush, 30, 2, passStringFormat)
 
                                         Sweeps = SQLReader.GetValue(2)
@@ -234,16 +234,16 @@ Partial Public Class frmVisionMonitor
                                         g.DrawRectangle(BlackPen, 1, 1, BarWidth + 1, 9)
 
                                         If SQLReader.IsDBNull(4) Then
-                                            NoMaskBrush = New SolidBrush(Color.Gray)
+                                            BarBrush = New SolidBrush(Color.Gray)
                                         Else
                                             If CSng(SQLReader.GetValue(4)) < 0.1 Then
-                                                NoMaskBrush = New SolidBrush(Color.Green)
+                                                BarBrush = New SolidBrush(Color.Green)
                                             ElseIf CSng(SQLReader.GetValue(4)) < 0.35 Then
-                                                NoMaskBrush = New SolidBrush(Color.DarkGoldenrod)
+                                                BarBrush = New SolidBrush(Color.DarkGoldenrod)
                                             Else
-                                                NoMaskBrush = New SolidBrush(Color.Red)
+                                                BarBrush = New SolidBrush(Color.Red)
                                             End If
-                                            g.FillRectangle(NoMaskBrush, 2, 2, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 8)
+                                            g.FillRectangle(BarBrush, 2, 2, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 8)
                                         End If
                                     End If
 
@@ -263,16 +263,16 @@ Partial Public Class frmVisionMonitor
                                         g.DrawRectangle(BlackPen, 1, 1, BarWidth + 1, 9)
 
                                         If SQLReader.IsDBNull(4) Then
-                                            NoMaskBrush = New SolidBrush(Color.Gray)
+                                            BarBrush = New SolidBrush(Color.Gray)
                                         ElseIf CSng(SQLReader.GetValue(4)) < 0.1 Then
-                                            NoMaskBrush = New SolidBrush(Color.Green)
+                                            BarBrush = New SolidBrush(Color.Green)
                                         ElseIf CSng(SQLReader.GetValue(4)) < 0.35 Then
-                                            NoMaskBrush = New SolidBrush(Color.DarkGoldenrod)
+                                            BarBrush = New SolidBrush(Color.DarkGoldenrod)
                                         Else
-                                            NoMaskBrush = New SolidBrush(Color.Red)
+                                            BarBrush = New SolidBrush(Color.Red)
                                         End If
 
-                                        g.FillRectangle(NoMaskBrush, 2, 2, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 8)
+                                        g.FillRectangle(BarBrush, 2, 2, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 8)
 
                                     End If
 
@@ -326,7 +326,7 @@ Partial Public Class frmVisionMonitor
                     FontSweeps16.Dispose()
                     FontSweeps10.Dispose()
                     FontSweeps9.Dispose()
-                    NoMaskBrush.Dispose()
+                    BarBrush.Dispose()
                     blvBaseStations.EndUpdate()
 
                     ' Any status message starting with "Cannot" is cleared once the loop has

@@ -24,20 +24,20 @@ Partial Public Class frmVisionMonitor
 
 		MovePreviewScrollBar(Y)
 
-		Dim BitmapIndicator5 As New Bitmap(pctrSpectrogramMarker.Width, pctrSpectrogramMarker.Height)
-		Dim g5 As Graphics = Graphics.FromImage(BitmapIndicator5)
+		Dim MarkerBitmap As New Bitmap(pctrSpectrogramMarker.Width, pctrSpectrogramMarker.Height)
+		Dim gMarker As Graphics = Graphics.FromImage(MarkerBitmap)
 
 		Using whitePen As New Pen(Color.White), grayPen As New Pen(Color.Gray), edgePen As New Pen(Color.White, 1)
-			g5.DrawLine(whitePen, 0, HScrollBarPreview.Value, 20, HScrollBarPreview.Value)
-			g5.DrawLine(grayPen, 0, 0, 0, BitmapIndicator5.Height)
-			g5.DrawLine(edgePen, BitmapIndicator5.Width - 1, 0, BitmapIndicator5.Width - 1, BitmapIndicator5.Height)
+			gMarker.DrawLine(whitePen, 0, HScrollBarPreview.Value, 20, HScrollBarPreview.Value)
+			gMarker.DrawLine(grayPen, 0, 0, 0, MarkerBitmap.Height)
+			gMarker.DrawLine(edgePen, MarkerBitmap.Width - 1, 0, MarkerBitmap.Width - 1, MarkerBitmap.Height)
 		End Using
 
 		Dim oldImage As Image = pctrSpectrogramMarker.BackgroundImage
-		pctrSpectrogramMarker.BackgroundImage = BitmapIndicator5
+		pctrSpectrogramMarker.BackgroundImage = MarkerBitmap
 		If oldImage IsNot Nothing Then oldImage.Dispose()
 
-		g5.Dispose()
+		gMarker.Dispose()
 	End Sub
 	Private Sub LoadSettings()
 		Try

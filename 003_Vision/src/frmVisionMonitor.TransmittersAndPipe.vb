@@ -32,11 +32,11 @@ Partial Public Class frmVisionMonitor
         Dim Start As Double = SelectedChannelTraceData.StartFreq(TraceIndex)
         Dim [Stop] As Double = SelectedChannelTraceData.StopFreq(TraceIndex)
         Dim ix As Integer = MarkerIndex + CInt(TraceDeltaMarker.X * ((vPowerLevels.Length - 1) / ([Stop] - Start)))
-        Dim tmpPower As Single = TraceDeltaMarker.Y
+        Dim DeltaPower As Single = TraceDeltaMarker.Y
         If ix >= 0 AndAlso ix < vPowerLevels.Length Then
-            tmpPower = rVal(vPowerLevels(ix)) - MarkerPower
+            DeltaPower = rVal(vPowerLevels(ix)) - MarkerPower
         End If
-        Return tmpPower
+        Return DeltaPower
     End Function
 #End Region
 #Region "BaseStations ListView"

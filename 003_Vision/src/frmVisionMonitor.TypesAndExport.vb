@@ -238,34 +238,34 @@ Partial Public Class frmVisionMonitor
     ''' </summary>
     Private Sub EditToolStripMenuItem_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.DropDownOpening
         ' Channel copy needs an active subitem. Monitor copy needs exactly one selected row.
-        Dim TraceSelected As Boolean = Not IsNothing(ActiveSubitem)
-        Dim ChannelSelected As Boolean = blvBaseStations.SelectedItems.Count = 1
+        Dim ChannelSelected As Boolean = Not IsNothing(ActiveSubitem)
+        Dim MonitorSelected As Boolean = blvBaseStations.SelectedItems.Count = 1
         Dim ChannelIsInClipboard As Boolean = ClipboardChannelIsStored()
         Dim ClipboardHasChannels As Boolean = ClipboardMonitorChannelCount() > 0
-        CopySelectedChannelDetailsToolStripMenuItem.Enabled = TraceSelected
-        CopySelectedMonitorDetailsAllChannelsToolStripMenuItem.Enabled = ChannelSelected
+        CopySelectedChannelDetailsToolStripMenuItem.Enabled = ChannelSelected
+        CopySelectedMonitorDetailsAllChannelsToolStripMenuItem.Enabled = MonitorSelected
 
 
-        ' The nested Ifs work as an AND: channel details (slot 0) must exist, a trace must be
+        ' The nested Ifs work as an AND: channel details (slot 0) must exist, a channel must be
         ' selected, and a channel must be stored.
-        PasteChannelDetailsToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(0)), False, If(Not TraceSelected, False, ChannelIsInClipboard))
+        PasteChannelDetailsToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(0)), False, If(Not ChannelSelected, False, ChannelIsInClipboard))
 
         ' Pasting to a group also needs at least one group in the list.
-        PasteChannelDetailsToEntireColumnInGroupToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(0)), False, If(Not TraceSelected, False, If(ChannelIsInClipboard, blvBaseStations.Groups.Count > 0, False)))
+        PasteChannelDetailsToEntireColumnInGroupToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(0)), False, If(Not ChannelSelected, False, If(ChannelIsInClipboard, blvBaseStations.Groups.Count > 0, False)))
 
 
-        PasteChannelDetailsToEntireColumnToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(0)), False, If(Not TraceSelected, False, ChannelIsInClipboard))
+        PasteChannelDetailsToEntireColumnToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(0)), False, If(Not ChannelSelected, False, ChannelIsInClipboard))
 
         ' Paste Monitor Details
-        PasteMonitorDetailsToSelectedMoniotorToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(1)), False, If(Not ChannelSelected, False, ClipboardHasChannels))
+        PasteMonitorDetailsToSelectedMoniotorToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(1)), False, If(Not MonitorSelected, False, ClipboardHasChannels))
 
-        PasteMonitorDetailsToMonitorsInGroupToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(1)), False, If(Not ChannelSelected, False, If(ClipboardHasChannels, blvBaseStations.Groups.Count > 0, False)))
+        PasteMonitorDetailsToMonitorsInGroupToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(1)), False, If(Not MonitorSelected, False, If(ClipboardHasChannels, blvBaseStations.Groups.Count > 0, False)))
 
         ' Pasting to all monitors needs no selection.
         PasteMonitorDetailsToAllMonitorsToolStripMenuItem.Enabled = If(IsNothing(MyClipboard(1)), False, ClipboardHasChannels)
 
-        CopyTraceDataToolStripMenuItem.Enabled = TraceSelected
-        ExportTraceDataToolStripMenuItem.Enabled = TraceSelected
+        CopyTraceDataToolStripMenuItem.Enabled = ChannelSelected
+        ExportTraceDataToolStripMenuItem.Enabled = ChannelSelected
 
     End Sub
 
