@@ -206,10 +206,10 @@ Partial Public Class frmWrapper
       End If
     ElseIf ArrayIndex > 3 Then
       Dim dist, dist1, dist2, LastDistance As Double
-      Dim mInfo0, mInfo1, mInfo2 As Integer
-      mInfo0 = 0
-      mInfo1 = 0
-      mInfo2 = 0
+      Dim Pick0, Pick1, Pick2 As Integer
+      Pick0 = 0
+      Pick1 = 0
+      Pick2 = 0
       dist = 0.0
       dist1 = Double.MaxValue
       dist2 = Double.MaxValue
@@ -219,39 +219,39 @@ Partial Public Class frmWrapper
         ' normally makes it the first pick.
         dist = Sam.DistanceBetween(Monitor1.Latitude, Monitor1.Longitude, aMonitors(i).Latitude, aMonitors(i).Longitude)
         ' Keeps the three smallest distances in order, dist1 <= dist2 <= LastDistance, with
-        ' mInfo0..mInfo2 as their indexes in aMonitors.
+        ' Pick0..Pick2 as their indexes in aMonitors.
         If dist < dist1 Then
           LastDistance = dist2
-          mInfo2 = mInfo1
+          Pick2 = Pick1
           dist2 = dist1
-          mInfo1 = mInfo0
+          Pick1 = Pick0
           dist1 = dist
-          mInfo0 = i
+          Pick0 = i
         ElseIf dist < dist2 Then
           LastDistance = dist2
-          mInfo2 = mInfo1
+          Pick2 = Pick1
           dist2 = dist
-          mInfo1 = i
+          Pick1 = i
         ElseIf dist < LastDistance Then
           LastDistance = dist
-          mInfo2 = i
+          Pick2 = i
         End If
       Next
       ' The third pick is then replaced by the monitor, other than the first two, with the
       ' smallest combined distance to both, e.g. 3 km and 4 km give 5.
       LastDistance = Double.MaxValue
       For i As Integer = 0 To ArrayIndex - 1
-        If i <> mInfo0 AndAlso i <> mInfo1 Then
-          dist1 = Sam.DistanceBetween(aMonitors(mInfo0).Latitude, aMonitors(mInfo0).Longitude, aMonitors(i).Latitude, aMonitors(i).Longitude)
-          dist2 = Sam.DistanceBetween(aMonitors(mInfo1).Latitude, aMonitors(mInfo1).Longitude, aMonitors(i).Latitude, aMonitors(i).Longitude)
+        If i <> Pick0 AndAlso i <> Pick1 Then
+          dist1 = Sam.DistanceBetween(aMonitors(Pick0).Latitude, aMonitors(Pick0).Longitude, aMonitors(i).Latitude, aMonitors(i).Longitude)
+          dist2 = Sam.DistanceBetween(aMonitors(Pick1).Latitude, aMonitors(Pick1).Longitude, aMonitors(i).Latitude, aMonitors(i).Longitude)
           dist1 = Math.Sqrt(Math.Pow(dist1, 2) + Math.Pow(dist2, 2))
           If dist1 < LastDistance Then
-            mInfo2 = i
+            Pick2 = i
             LastDistance = dist1
           End If
         End If
       Next
-    Return ({aMonitors(mInfo0), aMonitors(mInfo1), aMonitors(mInfo2)})
+    Return ({aMonitors(Pick0), aMonitors(Pick1), aMonitors(Pick2)})
     End If
 
     ' Reached only when no monitor is option enabled; aMonitors is then Nothing, which
