@@ -17,7 +17,7 @@ Public Class frmCPMMaskEdit
 
 #Region "FORM LOAD"
 
-    Private Sub frmMaskEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCPMMaskEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         txtOverlay.Visible = False
 

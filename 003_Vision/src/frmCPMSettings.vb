@@ -43,7 +43,7 @@ Public Class frmCPMSettings
         ShowDiskUsage()
     End Sub
 
-    Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCPMSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         chkAutorun.Enabled = CMPSam.boolCanSetRun
         lblDelayLabel.Enabled = CMPSam.boolCanSetRun
         ' The saved value must lie within 50 to 200, or TrackBar rejects it.

@@ -23,7 +23,7 @@ Public Class frmCrossPole
     Private GraphLeft As Integer = 58
     Private GraphWidth As Integer
     Friend ConnectionManager As New HfComm.HfConnectionManager 'By using "Friend" here and setting this object only once, instances of this form can share the connection pool (so an external connection can be applied to close all open instances).
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCrossPole_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Key As RegistryKey
         Dim Hostnames() As String
         Dim hostname As String
@@ -73,12 +73,12 @@ Public Class frmCrossPole
         MenuStrip1.SendToBack()
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmCrossPole_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim Key As RegistryKey
         Dim hostnames As String
         Dim i As Integer
 
-        ' A form closed without ever being shown never ran Form1_Load, so its lists are empty and
+        ' A form closed without ever being shown never ran frmCrossPole_Load, so its lists are empty and
         ' saving them would store -1 for RBW and VBW; the saved settings are left as they are.
         If Not Created Then Exit Sub
         Registry.CurrentUser.CreateSubKey("Software\Vision\CrossPole").Close()

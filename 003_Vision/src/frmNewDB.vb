@@ -321,7 +321,7 @@ Public Class frmNewDB
         End Try
     End Sub
 
-    Private Sub frmCreateDB_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmNewDB_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim regKey As RegistryKey
         ' Patterns are saved on every close, including Cancel and the title bar close button.
         Registry.CurrentUser.CreateSubKey("Software\Vision\DBCreator").Close()

@@ -19,7 +19,7 @@ Public Class frmRadio
     End Sub
 #End Region
 #Region "Form Load, Unload, Close and Resize events"
-    Private Sub frmStreamer_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRadio_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Attempt to reduce flicker
         Me.DoubleBuffered = True
 
@@ -388,7 +388,7 @@ Public Class frmRadio
         If RunTest AndAlso radioFMDeviation.Checked Then rsm.FMDeviationRestart()
     End Sub
 
-    Private Sub frmStreamer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmRadio_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' A Radio never opened in this run (its Load sets the interval) holds the designer's values,
         ' not the user's, so it leaves the stored settings as they are.
         If comboCombineTime.SelectedIndex < 0 Then Exit Sub

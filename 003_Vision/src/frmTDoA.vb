@@ -9,7 +9,7 @@ Public Class frmTDoA
     Dim LastLng As Single = -94.115
     Dim LastZoom As Integer = 4
 
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmTDoA_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Errors are only written to the console, so closing is never blocked.
         Try
             Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Vision\TDOA").Close()
@@ -29,7 +29,7 @@ Public Class frmTDoA
     End Sub
 
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmTDoA_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' The path is relative to the working directory, and a missing file only warns; loading
         ' continues.
         If System.IO.File.Exists(".\x64\NMathKernelx64.dll") = False Then

@@ -554,7 +554,7 @@ Public Class frmUtilities
         Cursor = Cursors.Default
         Return OKFlag
     End Function
-    Private Sub frmConverter_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmUtilities_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is off, so this fires only when the form itself has focus. Any key other than
         ' Escape clears the flag.
         EscapeButton = e.KeyCode = Keys.Escape
