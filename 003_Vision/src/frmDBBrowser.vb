@@ -379,7 +379,7 @@ Public Class frmDBBrowser
     ''' <summary>
     ''' DoubleClick carries no button information, so the last pressed button is recorded here.
     ''' </summary>
-    Private Sub lvFileList_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lvDBBrowser.MouseDown
+    Private Sub lvDBBrowser_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lvDBBrowser.MouseDown
         LastMouseButton = e.Button
     End Sub
 

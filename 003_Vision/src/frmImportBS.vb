@@ -313,14 +313,14 @@ Public Class frmImportBS
         End If
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioDelimSemiColon.CheckedChanged
+    Private Sub radioDelimSemiColon_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioDelimSemiColon.CheckedChanged
         If radioDelimSemiColon.Checked Then
             strDelimiter = ";"
             RedrawColumns()
         End If
     End Sub
 
-    Private Sub RadioButton2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioDelimTab.CheckedChanged
+    Private Sub radioDelimTab_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioDelimTab.CheckedChanged
         If radioDelimTab.Checked Then
             strDelimiter = vbTab
             RedrawColumns()

@@ -1426,7 +1426,7 @@ Public Class frmMaskEditor
         pnlNotice.Visible = False
     End Sub
 
-    Private Sub menuOffset02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+    Private Sub menuOffset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         menuOffset05.Click, menuOffset10.Click, menuOffset15.Click, menuOffset20.Click, _
         menuOffset25.Click, menuOffset30.Click, menuOffset40.Click, menuOffset50.Click, _
         menuOffset75.Click, menuOffset100.Click, menuOffset125.Click, menuOffset150.Click, _

@@ -479,7 +479,7 @@ Public Class frmNewDB
         OutlinePanel(e.Graphics, Panel1, 0, 0, 0, -2)
     End Sub
 
-    Private Sub GroupBox2_Paint(sender As Object, e As PaintEventArgs) Handles GroupBox1.Paint, GroupBox2.Paint
+    Private Sub GroupBox_Paint(sender As Object, e As PaintEventArgs) Handles GroupBox1.Paint, GroupBox2.Paint
         OutlineGroupBox(e.Graphics, DirectCast(sender, GroupBox), 0, 0, 0, 0)
     End Sub
 

@@ -14,7 +14,7 @@ Public Class frmRadio
     End Sub
 #End Region
 #Region "Form Events"
-    Private Sub GroupBox2_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles gbConfigure.Paint, gbStream.Paint, gbMeasure.Paint
+    Private Sub GroupBox_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles gbConfigure.Paint, gbStream.Paint, gbMeasure.Paint
         modMonitor.OutlineGroupBox(e.Graphics, DirectCast(sender, GroupBox), 0, 0, 0, 0)
     End Sub
 #End Region
@@ -210,7 +210,7 @@ Public Class frmRadio
             lvfiles.ResumeLayout()
         Next
     End Sub
-    Private Sub listView1_DoubleClick(sender As System.Object, e As System.EventArgs) Handles lvfiles.DoubleClick
+    Private Sub lvfiles_DoubleClick(sender As System.Object, e As System.EventArgs) Handles lvfiles.DoubleClick
         ' Only a single selection opens a file, using its associated application.
         If lvfiles.SelectedItems.Count <> 1 Then Exit Sub
 
@@ -222,7 +222,7 @@ Public Class frmRadio
     Private Const MB As Integer = 1048576
     Private Const KB As Integer = 1024
     Private OutputPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData)
-    Private Sub checkBox2_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkCombine.CheckedChanged
+    Private Sub chkCombine_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkCombine.CheckedChanged
         comboCombineTime.Enabled = chkCombine.Checked
     End Sub
 #End Region
@@ -650,7 +650,7 @@ Public Class frmRadio
         radio8Bit.Enabled = True
         radio16Bit.Enabled = True
     End Sub
-    Private Sub radio8bit_CheckChanged(sender As System.Object, e As System.EventArgs) Handles radio8Bit.CheckedChanged
+    Private Sub radio8Bit_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radio8Bit.CheckedChanged
         ' The stored choice is True only when FM and 16-bit are both checked at the moment the
         ' 8-bit button changes.
         radio16Bit.Tag = radioFM.Checked And radio16Bit.Checked

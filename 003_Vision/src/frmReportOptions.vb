@@ -25,7 +25,7 @@ Public Class frmReportOptions
         SetHtmlFile(txtHeaderFile)
     End Sub
 
-    Private Sub bttnFooterr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bttnFooter.Click
+    Private Sub bttnFooter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bttnFooter.Click
         SetHtmlFile(txtFooterFile)
     End Sub
     Private Sub SetHtmlFile(ByVal txtbox As TextBox)

@@ -815,7 +815,7 @@ Public Class frmUtilities
         End If
     End Sub
 
-    Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles pnlProcessLog.Paint, pnlGPSCoords.Paint, pnlAppSettings.Paint, pnlScriptFont.Paint,
+    Private Sub Panels_Paint(sender As Object, e As PaintEventArgs) Handles pnlProcessLog.Paint, pnlGPSCoords.Paint, pnlAppSettings.Paint, pnlScriptFont.Paint,
         pnlSCPIPanel.Paint, pnlPreferredBrowser.Paint, pnlAcquisition.Paint, pnlScreenshotOptions.Paint, pnlMaximumProbeCount.Paint
         Call OutlinePanel(e.Graphics, sender, 0, 0, 0, 0)
     End Sub
@@ -949,7 +949,7 @@ Public Class frmUtilities
     Private Sub VScrollBar1_Scroll(sender As Object, e As ScrollEventArgs) Handles VScrollBar1.Scroll
         lstProcessLog.Invalidate()
     End Sub
-    Private Sub PictureBox1_MouseWheel(sender As Object, e As MouseEventArgs) Handles lstProcessLog.MouseWheel
+    Private Sub lstProcessLog_MouseWheel(sender As Object, e As MouseEventArgs) Handles lstProcessLog.MouseWheel
         ' Each wheel notch of MouseWheelScrollDelta moves three lines. With the usual delta of
         ' 120, one notch up gives 3 * 120 / 120 = 3 lines toward the top. The result is clamped
         ' because setting Value outside Minimum..Maximum throws.
