@@ -137,7 +137,7 @@ Public Class frmCrossPole
         Dim BotTrace() As String
         Dim TopPower() As Single
         Dim BotPower() As Single
-        Dim Xtop As Single
+        Dim MarkerFraction As Single
         Dim y As Single
         Dim DottedPen As Pen
         Dim x As Single
@@ -329,44 +329,44 @@ Public Class frmCrossPole
             ' Gives the marker position as a fraction of the span. Marker 820 in 800-900 gives
             ' 0.2, and with 501 points CInt(100) selects index 100. Markers outside the span
             ' fail the index check and are not drawn.
-            Xtop = (updnMarker1.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt((TopPower.Length - 1) * Xtop)
+            MarkerFraction = (updnMarker1.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
+            xLine = CInt((TopPower.Length - 1) * MarkerFraction)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower1.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
-                x = GraphLeft + (Xtop * GraphWidth)
+                x = GraphLeft + (MarkerFraction * GraphWidth)
                 e.Graphics.DrawLine(DottedPen, x, GraphTop, x, GraphTop + GraphHeightTrace)
             End If
         End If
 
         DottedPen.Color = Color.AliceBlue
         If chkMarker2.Checked Then
-            Xtop = (updnMarker2.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt((TopPower.Length - 1) * Xtop)
+            MarkerFraction = (updnMarker2.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
+            xLine = CInt((TopPower.Length - 1) * MarkerFraction)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower2.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
-                x = GraphLeft + (Xtop * GraphWidth)
+                x = GraphLeft + (MarkerFraction * GraphWidth)
                 e.Graphics.DrawLine(DottedPen, x, GraphTop, x, GraphTop + GraphHeightTrace)
             End If
         End If
 
         DottedPen.Color = Color.LightGreen
         If chkMarker3.Checked Then
-            Xtop = (updnMarker3.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt((TopPower.Length - 1) * Xtop)
+            MarkerFraction = (updnMarker3.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
+            xLine = CInt((TopPower.Length - 1) * MarkerFraction)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower3.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
-                x = GraphLeft + (Xtop * GraphWidth)
+                x = GraphLeft + (MarkerFraction * GraphWidth)
                 e.Graphics.DrawLine(DottedPen, x, GraphTop, x, GraphTop + GraphHeightTrace)
             End If
         End If
 
         DottedPen.Color = Color.LightPink
         If chkMarker4.Checked Then
-            Xtop = (updnMarker4.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
-            xLine = CInt((TopPower.Length - 1) * Xtop)
+            MarkerFraction = (updnMarker4.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
+            xLine = CInt((TopPower.Length - 1) * MarkerFraction)
             If (xLine >= 0) AndAlso (xLine < TopPower.Length) Then
                 lblMarkerPower4.Text = (TopPower(xLine) - BotPower(xLine)).ToString("F2", ci) & " dB"
-                x = GraphLeft + (Xtop * GraphWidth)
+                x = GraphLeft + (MarkerFraction * GraphWidth)
                 e.Graphics.DrawLine(DottedPen, x, GraphTop, x, GraphTop + GraphHeightTrace)
             End If
         End If

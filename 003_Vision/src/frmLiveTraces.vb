@@ -139,13 +139,13 @@ Public Class frmLiveTraces
         ' are checked only for the SCPI error text.
         If TraceData.Length > 10 Then
             If TraceData(0).StartsWith("#") Then
-                Dim tmp As Integer = 1
+                Dim DigitLen As Integer = 1
                 ' A leading "#" header is a digit giving the count of length digits that follow.
-                ' Those digits are stripped. Example: "#3123-45.6" with tmp = 3 becomes
+                ' Those digits are stripped. Example: "#3123-45.6" with DigitLen = 3 becomes
                 ' Substring(5) = "-45.6".
-                Integer.TryParse(TraceData(0).Substring(1, 1), tmp)
-                If tmp + 2 <= TraceData(0).Length Then
-                    TraceData(0) = TraceData(0).Substring(tmp + 2)
+                Integer.TryParse(TraceData(0).Substring(1, 1), DigitLen)
+                If DigitLen + 2 <= TraceData(0).Length Then
+                    TraceData(0) = TraceData(0).Substring(DigitLen + 2)
                 Else
                     ' When the header cannot be stripped, the first value is replaced by the
                     ' second.
@@ -250,28 +250,28 @@ Public Class frmLiveTraces
         ' since that floor, Peak is the lowest point after it, and LeftIndex/PeakIndex/RightIndex
         ' mark the edges. Only one branch of the If/ElseIf chain applies per point, and a new high
         ' takes precedence.
-        Dim ss As Single = -999
+        Dim PointLevel As Single = -999
         For n As Integer = 1 To dataList.Length - 1
             'step through the trace data array looking for peaks
 
-            ss = dataList(n)
+            PointLevel = dataList(n)
 
-            If ss > ActualPeak Then
+            If PointLevel > ActualPeak Then
                 'this point is higher than the highest value found thus far
-                ActualPeak = ss
-                Peak = ss
+                ActualPeak = PointLevel
+                Peak = PointLevel
                 PeakIndex = n
-            ElseIf ss < RefLevel AndAlso ActualPeak <= (RefLevel + dBDown) Then
+            ElseIf PointLevel < RefLevel AndAlso ActualPeak <= (RefLevel + dBDown) Then
                 'this point is lower than threshold.  Consider this a new reference level
-                RefLevel = ss
-                Peak = ss
+                RefLevel = PointLevel
+                Peak = PointLevel
                 ' The highest point is counted from the new floor, so a peak lower than an earlier
                 ' one is still found.
-                ActualPeak = ss
+                ActualPeak = PointLevel
                 LeftIndex = n
-            ElseIf ss < Peak AndAlso ActualPeak >= (RefLevel + dBDown) AndAlso PeakIndex > LeftIndex Then
+            ElseIf PointLevel < Peak AndAlso ActualPeak >= (RefLevel + dBDown) AndAlso PeakIndex > LeftIndex Then
                 'this point is lower than the highest value found thus far
-                Peak = ss
+                Peak = PointLevel
                 RightIndex = n
             End If
 
@@ -338,7 +338,7 @@ Public Class frmLiveTraces
                             ' range. This also keeps the division below nonzero.
                             If st > 0 AndAlso Mask.TraceMask.Length > 0 AndAlso Mask.StopFreq > Mask.StartFreq Then
                                 Dim msk As String() = Mask.TraceMask.Split(",")
-                                Dim mskFreq As Single
+                                Dim mskLevel As Single
                                 Dim mskIndex As Integer = 0
                                 For pt As Integer = LeftIndex To RightIndex
                                     ' Converts point pt to MHz, then to a position across the mask
@@ -346,8 +346,8 @@ Public Class frmLiveTraces
                                     ' bounds must share the MHz units of st. Indexes outside the
                                     ' mask are skipped.
                                     mskIndex = CInt((((st + (sp - st) * pt / (dataList.Length - 1)) - Mask.StartFreq) * (msk.Length - 1) / (Mask.StopFreq - Mask.StartFreq)))
-                                    If mskIndex >= 0 AndAlso mskIndex < msk.Length AndAlso Single.TryParse(FixDotCharacter(msk(mskIndex)), NumberStyles.Any, ci, mskFreq) Then
-                                        If dataList(pt) > mskFreq Then
+                                    If mskIndex >= 0 AndAlso mskIndex < msk.Length AndAlso Single.TryParse(FixDotCharacter(msk(mskIndex)), NumberStyles.Any, ci, mskLevel) Then
+                                        If dataList(pt) > mskLevel Then
                                             violation = True
                                             Exit For
                                         End If
@@ -390,9 +390,9 @@ Public Class frmLiveTraces
                 End If
                 ' Restarts the search state at the current point, so the next peak is looked for
                 ' only to the right of this one and never shares points with it.
-                Peak = ss
-                RefLevel = ss
-                ActualPeak = ss
+                Peak = PointLevel
+                RefLevel = PointLevel
+                ActualPeak = PointLevel
                 LeftIndex = n
                 PeakIndex = n
                 RightIndex = n

@@ -31,15 +31,15 @@ Public Class frmRadio
 
         ' FormatFrequency returns "value units". If there is no units token, the label falls back
         ' to MHz.
-        Dim dbl() As String = Sam.FormatFrequency(My.Settings.radioFrequency).Split(" "c)
-        txtFrequency.Text = dbl(0)
-        If dbl.Length > 1 Then lblFrequencyUnits.Text = dbl(1) Else lblFrequencyUnits.Text = "MHz"
-        dbl = Sam.FormatFrequency(My.Settings.radioStartFreq).Split(" "c)
-        txtStartFreq.Text = dbl(0)
-        If dbl.Length > 1 Then lblStartFreqUnits.Text = dbl(1) Else lblStartFreqUnits.Text = "MHz"
-        dbl = Sam.FormatFrequency(My.Settings.radioStopFreq).Split(" "c)
-        txtStopFreq.Text = dbl(0)
-        If dbl.Length > 1 Then lblStopFreqUnits.Text = dbl(1) Else lblStopFreqUnits.Text = "MHz"
+        Dim ValueAndUnits() As String = Sam.FormatFrequency(My.Settings.radioFrequency).Split(" "c)
+        txtFrequency.Text = ValueAndUnits(0)
+        If ValueAndUnits.Length > 1 Then lblFrequencyUnits.Text = ValueAndUnits(1) Else lblFrequencyUnits.Text = "MHz"
+        ValueAndUnits = Sam.FormatFrequency(My.Settings.radioStartFreq).Split(" "c)
+        txtStartFreq.Text = ValueAndUnits(0)
+        If ValueAndUnits.Length > 1 Then lblStartFreqUnits.Text = ValueAndUnits(1) Else lblStartFreqUnits.Text = "MHz"
+        ValueAndUnits = Sam.FormatFrequency(My.Settings.radioStopFreq).Split(" "c)
+        txtStopFreq.Text = ValueAndUnits(0)
+        If ValueAndUnits.Length > 1 Then lblStopFreqUnits.Text = ValueAndUnits(1) Else lblStopFreqUnits.Text = "MHz"
 
         ' updnAntennaPort's minimum is 1, and assigning a value below Minimum throws.
         updnAntennaPort.Value = Math.Max(1, My.Settings.radioAntPort)
@@ -322,7 +322,7 @@ Public Class frmRadio
                         ' nMaxVal starts at 10, so small counts never stretch to full height and
                         ' the scale divisor is never zero.
                         Dim nMaxVal As Integer = 10, nPixel As Integer, nY As Integer, nX As Integer, gHistogram As Graphics
-                        Dim nPixelsPerUnit As Integer, nBarHW As Integer
+                        Dim nBarHeight As Integer, nBarHW As Integer
                         For Each nPixel In Histogram
                             If nPixel > nMaxVal Then nMaxVal = nPixel
                         Next
@@ -336,13 +336,13 @@ Public Class frmRadio
                         If nBarHW < 1 Then nBarHW = 1
                         For nPixel = 0 To Histogram.Length - 1
                             nX = CInt(2 + nPixel * (nBarHW + 2))
-                            nPixelsPerUnit = Histogram(nPixel)
+                            nBarHeight = Histogram(nPixel)
                             ' Scales counts into the client height minus 10 px top and bottom. For
                             ' example, with a 132 px height and nMaxVal 56, a count of 28 becomes
                             ' 28 * 112 / 56 = 56 px.
-                            nPixelsPerUnit = CInt(nPixelsPerUnit * ((pnlHistogram.ClientSize.Height - 2 * 10) / nMaxVal))
-                            nY = pnlHistogram.ClientSize.Height - (nPixelsPerUnit - 1)
-                            gHistogram.FillRectangle(brushHistogram, nX, nY, nBarHW, nPixelsPerUnit)
+                            nBarHeight = CInt(nBarHeight * ((pnlHistogram.ClientSize.Height - 2 * 10) / nMaxVal))
+                            nY = pnlHistogram.ClientSize.Height - (nBarHeight - 1)
+                            gHistogram.FillRectangle(brushHistogram, nX, nY, nBarHW, nBarHeight)
                         Next
 
                         Dim dblResult As Single = 0
@@ -538,9 +538,9 @@ Public Class frmRadio
         If lFreq > 1000000 Then
             lFreq = 100000L * CInt(lFreq / 100000)
         End If
-        Dim dbl() As String = Sam.FormatFrequency(lFreq).Split(" "c)
-        txtFrequency.Text = dbl(0)
-        If dbl.Length > 1 Then lblFrequencyUnits.Text = dbl(1).Trim
+        Dim ValueAndUnits() As String = Sam.FormatFrequency(lFreq).Split(" "c)
+        txtFrequency.Text = ValueAndUnits(0)
+        If ValueAndUnits.Length > 1 Then lblFrequencyUnits.Text = ValueAndUnits(1).Trim
     End Sub
 
     Private Sub lvMeasureResults_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles lvMeasureResults.KeyDown
