@@ -51,15 +51,15 @@ Public Class frmAddMany
   End Sub
 
   Private Sub SetChannelSpan()
-    Dim Tmp1 As Single
-    Dim Tmp2 As Single
+    Dim StartFreq As Single
+    Dim StopFreq As Single
     ' Checking for a value above 0 protects the division by the channel count. The control's
     ' minimum is already 1.
-    If Single.TryParse(txtStartFreq.Text, NumberStyles.Any, ci, Tmp1) AndAlso _
-       Single.TryParse(txtStopFreq.Text, NumberStyles.Any, ci, Tmp2) AndAlso _
+    If Single.TryParse(txtStartFreq.Text, NumberStyles.Any, ci, StartFreq) AndAlso _
+       Single.TryParse(txtStopFreq.Text, NumberStyles.Any, ci, StopFreq) AndAlso _
        Me.updnChannel.Value > 0 Then
-      If Tmp2 > Tmp1 Then
-        Dim Span As Single = Tmp2 - Tmp1
+      If StopFreq > StartFreq Then
+        Dim Span As Single = StopFreq - StartFreq
         If chkSplitFrequencies.Checked Then
           Span /= Convert.ToSingle(updnChannel.Value)
         End If

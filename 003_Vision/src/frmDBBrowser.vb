@@ -250,20 +250,20 @@ Public Class frmDBBrowser
     Private Sub DeleteSelectedDatabases()
 
         Dim index As Integer
-        Dim FileCount As Integer = 0
+        Dim FailedDeletes As Integer = 0
 
         If lvDBBrowser.SelectedItems.Count > 0 Then
             Dim Response = MsgBox("Delete the selected databases?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Delete Files?")
             If Response = MsgBoxResult.Yes Then
 
-                FileCount = 0
+                FailedDeletes = 0
                 ' The loop runs backwards because Remove shrinks SelectedItems. Counting forwards
                 ' would skip every other row.
                 For index = lvDBBrowser.SelectedItems.Count - 1 To 0 Step -1
 
 
                     ' Every .db file in the row's folder is deleted, not only the listed file. The
-                    ' row is removed even if some deletes fail; FileCount counts only those
+                    ' row is removed even if some deletes fail; FailedDeletes counts only those
                     ' failures.
                     Dim Files() As String = Directory.GetFiles(Path.GetDirectoryName(lvDBBrowser.SelectedItems(index).SubItems(0).Text), "*.db")
 
@@ -271,14 +271,14 @@ Public Class frmDBBrowser
                         Try
                             System.IO.File.Delete(File)
                         Catch ex As Exception
-                            FileCount += 1
+                            FailedDeletes += 1
                         End Try
                     Next
 
                     lvDBBrowser.SelectedItems(index).Remove()
                 Next
 
-                If FileCount > 0 Then
+                If FailedDeletes > 0 Then
                     MsgBox("Not all of the files could be deleted." & vbCrLf & "Some files may be in use.", MsgBoxStyle.Information, "Deletion Error")
                 End If
 

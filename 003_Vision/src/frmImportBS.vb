@@ -253,7 +253,7 @@ Public Class frmImportBS
         End If
         _count = Math.Max(0, DataSet.Length - intFirstItem)
 
-        Dim rows(6) As String
+        Dim ColumnText(6) As String
 
         For x = intFirstItem To DataSet.Length - 1
             columns = DataSet(x).Split(CChar(strDelimiter))
@@ -261,49 +261,49 @@ Public Class frmImportBS
             If columns.Length > 0 Then
                 ' These text boxes are the import source: SetaList reads the values back out of
                 ' them, so what is shown, after trimming and line skipping, is what gets imported.
-                rows(0) &= columns(0).Trim & vbCrLf
+                ColumnText(0) &= columns(0).Trim & vbCrLf
             Else
-                rows(0) &= vbCrLf
+                ColumnText(0) &= vbCrLf
             End If
             If columns.Length > 1 Then
-                rows(1) &= columns(1).Trim & vbCrLf
+                ColumnText(1) &= columns(1).Trim & vbCrLf
             Else
-                rows(1) &= vbCrLf
+                ColumnText(1) &= vbCrLf
             End If
             If columns.Length > 2 Then
-                rows(2) &= columns(2).Trim & vbCrLf
+                ColumnText(2) &= columns(2).Trim & vbCrLf
             Else
-                rows(2) &= vbCrLf
+                ColumnText(2) &= vbCrLf
             End If
             If columns.Length > 3 Then
-                rows(3) &= columns(3).Trim & vbCrLf
+                ColumnText(3) &= columns(3).Trim & vbCrLf
             Else
-                rows(3) &= vbCrLf
+                ColumnText(3) &= vbCrLf
             End If
             If columns.Length > 4 Then
-                rows(4) &= columns(4).Trim & vbCrLf
+                ColumnText(4) &= columns(4).Trim & vbCrLf
             Else
-                rows(4) &= vbCrLf
+                ColumnText(4) &= vbCrLf
             End If
             If columns.Length > 5 Then
-                rows(5) &= columns(5).Trim & vbCrLf
+                ColumnText(5) &= columns(5).Trim & vbCrLf
             Else
-                rows(5) &= vbCrLf
+                ColumnText(5) &= vbCrLf
             End If
             If columns.Length > 6 Then
-                rows(6) &= columns(6).Trim & vbCrLf
+                ColumnText(6) &= columns(6).Trim & vbCrLf
             Else
-                rows(6) &= vbCrLf
+                ColumnText(6) &= vbCrLf
             End If
         Next
 
-        txtCol1.Text = rows(0)
-        txtCol2.Text = rows(1)
-        txtCol3.Text = rows(2)
-        txtCol4.Text = rows(3)
-        txtCol5.Text = rows(4)
-        txtCol6.Text = rows(5)
-        txtCol7.Text = rows(6)
+        txtCol1.Text = ColumnText(0)
+        txtCol2.Text = ColumnText(1)
+        txtCol3.Text = ColumnText(2)
+        txtCol4.Text = ColumnText(3)
+        txtCol5.Text = ColumnText(4)
+        txtCol6.Text = ColumnText(5)
+        txtCol7.Text = ColumnText(6)
     End Sub
 
     Private Sub radioDelimComma_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioDelimComma.CheckedChanged

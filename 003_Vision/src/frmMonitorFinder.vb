@@ -117,7 +117,7 @@ Public Class frmMonitorFinder
             'MonitorListFromUDP now has the return data from 
             'all the monitors that tagged themselves as
             'SCPI capable.  Now query the system comm DNS to get hostname.
-            Dim tmp As String
+            Dim DnsReply As String
             Dim mListViewGroup As ListViewGroup
             Dim lsvItem As ListViewItem
 
@@ -181,12 +181,12 @@ Public Class frmMonitorFinder
                             If LicenseData.Contains("/400") OrElse LicenseData.Contains("/0400") OrElse LicenseData.Contains("/9400") Then
                                 lsvItem = lvMonitorsFound.Items.Add(mString(5))
                                 lsvItem.Group = mListViewGroup
-                                tmp = SendSCPI(":SYSTem:COMMunicate:LAN:DNS?", mString(5))
+                                DnsReply = SendSCPI(":SYSTem:COMMunicate:LAN:DNS?", mString(5))
                                 ' The DNS reply is used only if it has a comma followed by at
                                 ' least two more characters. Its first field becomes the hostname;
                                 ' otherwise the address is shown instead.
-                                If tmp.IndexOf(",") > -1 AndAlso tmp.Length > tmp.IndexOf(",") + 2 Then
-                                    lsvItem.SubItems.Add(tmp.Split(",".ToCharArray)(0).Trim)
+                                If DnsReply.IndexOf(",") > -1 AndAlso DnsReply.Length > DnsReply.IndexOf(",") + 2 Then
+                                    lsvItem.SubItems.Add(DnsReply.Split(",".ToCharArray)(0).Trim)
                                 Else
                                     If mString.Length > 5 Then
                                         lsvItem.SubItems.Add(mString(5))

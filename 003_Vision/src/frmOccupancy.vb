@@ -217,7 +217,7 @@ Public Class frmOccupancy
                                 ' be quoted.
                                 TraceString = AllTraces.Traces(Trace).Replace("""", "")
                                 Dim TraceArray() As String = TraceString.Split(","c)
-                                Dim LastFreqModulo As Integer = -1
+                                Dim LastBin As Integer = -1
 
                                 ReDim PointPower(0 To TraceArray.Length - 1)
                                 For Point = 0 To PointPower.Length - 1
@@ -243,9 +243,9 @@ Public Class frmOccupancy
                                             ' each trace once per bin it touches, while Power(Bin,
                                             ' 4) counts every reading. The Count column therefore
                                             ' shows traces, not readings.
-                                            If Bin > LastFreqModulo Then
+                                            If Bin > LastBin Then
                                                 Power(Bin, 0) += 1 'Sample counter
-                                                LastFreqModulo = Bin
+                                                LastBin = Bin
                                             End If
                                             If sglPower < Power(Bin, 1) Then Power(Bin, 1) = sglPower 'power for minimum
                                             If sglPower > Power(Bin, 2) Then Power(Bin, 2) = sglPower 'power for maximum
@@ -664,7 +664,7 @@ Public Class frmOccupancy
     ''' focus to the next control.
     ''' </summary>
     Private Sub TextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtStartFreq.KeyPress, txtStopFreq.KeyPress, txtUsageThreshold.KeyPress, txtChannelWidth.KeyPress
-        Dim Temp As TextBox = CType(sender, TextBox)
+        Dim txtbox As TextBox = CType(sender, TextBox)
 
 
         If Not IsNumeric(e.KeyChar) Then
@@ -672,8 +672,8 @@ Public Class frmOccupancy
                 SelectNextControl(CType(sender, TextBox), True, True, False, True)
                 e.Handled = True
             ElseIf e.KeyChar <> ControlChars.Back AndAlso Not Char.IsControl(e.KeyChar) Then
-                If Not (e.KeyChar = "-" AndAlso Temp.Text.IndexOf("-") = -1 AndAlso Temp.SelectionStart = 0) Then
-                    If Not (e.KeyChar = SystemDot AndAlso Temp.Text.IndexOf(SystemDot) = -1) Then e.Handled = True
+                If Not (e.KeyChar = "-" AndAlso txtbox.Text.IndexOf("-") = -1 AndAlso txtbox.SelectionStart = 0) Then
+                    If Not (e.KeyChar = SystemDot AndAlso txtbox.Text.IndexOf(SystemDot) = -1) Then e.Handled = True
                 End If
             End If
         End If
