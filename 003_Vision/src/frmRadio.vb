@@ -197,11 +197,11 @@ Public Class frmRadio
             lvi.SubItems.Add(fi.CreationTime.ToString("G"))
             ' Strict comparisons, so exactly 1024 bytes still shows in bytes. For example,
             ' 1,500,000 bytes / 1,048,576 gives 1.43 MB.
-            If fi.Length > 1073741824 Then
+            If fi.Length > GB Then
                 lvi.SubItems.Add((fi.Length / GB).ToString("N2") & " GB")
-            ElseIf fi.Length > 1048576 Then
+            ElseIf fi.Length > MB Then
                 lvi.SubItems.Add((fi.Length / MB).ToString("N2") & " MB")
-            ElseIf fi.Length > 1024 Then
+            ElseIf fi.Length > KB Then
                 lvi.SubItems.Add((fi.Length / KB).ToString("N2") & " KB")
             Else
                 lvi.SubItems.Add(fi.Length.ToString("N") & " Bytes")
