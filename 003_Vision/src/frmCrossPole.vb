@@ -327,7 +327,7 @@ Public Class frmCrossPole
         DottedPen.Color = Color.LightBlue
         If chkMarker1.Checked Then
             ' Gives the marker position as a fraction of the span. Marker 820 in 800-900 gives
-            ' 0.2, and with 501 points CInt(100) selects index 100. Markers outside the span
+            ' 0.2, and with 501 points CInt(500 * 0.2) selects index 100. Markers outside the span
             ' fail the index check and are not drawn.
             MarkerFraction = (updnMarker1.Value - updnStartFreq.Value) / (updnStopFreq.Value - updnStartFreq.Value)
             xLine = CInt((TopPower.Length - 1) * MarkerFraction)
