@@ -219,13 +219,13 @@ Public Class frmSpectrogram
             ' keeps the earlier trace. For example, with times 10:00:00 and 10:00:10 and a
             ' SyncTime of 10:00:04, the differences are 4 and 6, giving index 0. An unparsable
             ' time string throws.
-            Dim a As Long = Math.Abs(DateAndTime.DateDiff(DateInterval.Second, SyncTime, DateTime.Parse(TraceData.Times(0))))
-            Dim b As Long
+            Dim NearestDiff As Long = Math.Abs(DateAndTime.DateDiff(DateInterval.Second, SyncTime, DateTime.Parse(TraceData.Times(0))))
+            Dim Diff As Long
 
             For i As Integer = 1 To TraceData.TraceCount - 1
-                b = Math.Abs(DateAndTime.DateDiff(DateInterval.Second, SyncTime, DateTime.Parse(TraceData.Times(i))))
-                If (b < a) Then
-                    a = b
+                Diff = Math.Abs(DateAndTime.DateDiff(DateInterval.Second, SyncTime, DateTime.Parse(TraceData.Times(i))))
+                If (Diff < NearestDiff) Then
+                    NearestDiff = Diff
                     iIndex = i
                 End If
             Next
