@@ -300,8 +300,8 @@ Public Class frmLiveTraces
                 Dim violation As Boolean = False
 
                 If boolViolationsOnly AndAlso Not IsNothing(Mask) Then
-                    Dim st As Single = TraceInfo.StartFreq / 1000000
-                    Dim sp As Single = TraceInfo.StopFreq / 1000000
+                    Dim st As Single = TraceInfo.StartFreq / MHz
+                    Dim sp As Single = TraceInfo.StopFreq / MHz
 
                     Select Case Mask.MaskType
                         Case MaskTypes.Segmented

@@ -904,8 +904,8 @@ Public Class frmMaskEditor
                 RefLevel = ReferenceTraces.RefLevel(TracePointer)
                 Dim VertDivisions As Integer = 10
                 RefBottom = RefLevel - (VertDivisions * 10)
-                RefStartFreq = CSng(ReferenceTraces.StartFreq(TracePointer) / 1000000)
-                RefStopFreq = CSng(ReferenceTraces.StopFreq(TracePointer) / 1000000)
+                RefStartFreq = CSng(ReferenceTraces.StartFreq(TracePointer) / MHz)
+                RefStopFreq = CSng(ReferenceTraces.StopFreq(TracePointer) / MHz)
                 RefTraceTimeStamp = ReferenceTraces.Times(TracePointer)
                 ReDim Trace(sa.Length - 1)
                 For i As Integer = 0 To Trace.Length - 1
@@ -931,9 +931,9 @@ Public Class frmMaskEditor
         If MaskType = MaskTypes.Segmented Then
             If lvMaskSegments.Items.Count > 0 Then
                 sSQL = "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, StartFreq_1, StartPwr_1, StopFreq_1, StopPwr_1, Lower_1) VALUES (@MaskName, " & 1 & ", " & CInt(MaskType).ToString
-                sSQL &= ", " & CLng(1000000 * CDbl(lvMaskSegments.Items(0).SubItems(0).Text))
+                sSQL &= ", " & CLng(MHz * CDbl(lvMaskSegments.Items(0).SubItems(0).Text))
                 sSQL &= ", " & CLng(100 * CDbl(lvMaskSegments.Items(0).SubItems(2).Text))
-                sSQL &= ", " & CLng(1000000 * CDbl(lvMaskSegments.Items(0).SubItems(1).Text))
+                sSQL &= ", " & CLng(MHz * CDbl(lvMaskSegments.Items(0).SubItems(1).Text))
                 sSQL &= ", " & CLng(100 * CDbl(lvMaskSegments.Items(0).SubItems(2).Text))
                 sSQL &= ", " & If(lvMaskSegments.Items(0).SubItems(3).Text = "↓", 1, 0)
                 sSQL &= ")"
@@ -947,7 +947,7 @@ Public Class frmMaskEditor
             sSQL = "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1, Lower_1) "
             sSQL &= "VALUES (@MaskName, " & 0 & ", 1, @TraceMask, "
             ' Trace-mask start and stop are written in Hz, converted from the MHz used on screen.
-            sSQL &= (RefStartFreq * 1000000).ToString("F3", cinv) & ", " & (RefStopFreq * 1000000).ToString("F3", cinv) & ", 0)"
+            sSQL &= (RefStartFreq * MHz).ToString("F3", cinv) & ", " & (RefStopFreq * MHz).ToString("F3", cinv) & ", 0)"
             maskGroup = "lvgTraceMasks"
         End If
         RefConn.ConnectionString = String.Format(ConnectionString, My.Settings.ActiveDBPath, DBName)
@@ -1017,9 +1017,9 @@ Public Class frmMaskEditor
                 Dim sNumber As String = ""
                 For i As Integer = 0 To lvMaskSegments.Items.Count - 1
                     sNumber = (i + 1).ToString
-                    sFields &= ", StartFreq_" & sNumber & "=" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString
+                    sFields &= ", StartFreq_" & sNumber & "=" & CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString
                     sFields &= ", StartPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
-                    sFields &= ", StopFreq_" & sNumber & "=" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString
+                    sFields &= ", StopFreq_" & sNumber & "=" & CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString
                     sFields &= ", StopPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
                     sFields &= ", Lower_" & sNumber & "=" & If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString
                 Next
@@ -1029,18 +1029,18 @@ Public Class frmMaskEditor
                 ' {100000000;110000000;-4500;0}. SegmentCount still carries the real count.
                 Dim sTraceMask As String = ""
                 For i As Integer = 0 To lvMaskSegments.Items.Count - 1
-                    sTraceMask &= "{" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString & ";"
-                    sTraceMask &= CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString & ";"
+                    sTraceMask &= "{" & CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString & ";"
+                    sTraceMask &= CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString & ";"
                     sTraceMask &= CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString & ";"
                     sTraceMask &= If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString & "}"
                 Next
                 sFields &= ", TraceMask=" & Chr(34) & sTraceMask & Chr(34)
-                sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
-                sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
+                sFields &= ", StartFreq_1=" & CLng(MHz * CurrentMask.StartFreq).ToString("D", cinv)
+                sFields &= ", StopFreq_1=" & CLng(MHz * CurrentMask.StopFreq).ToString("D", cinv)
             ElseIf CurrentMask.MaskType = MaskTypes.TraceMask Then
                 sFields &= ", TraceMask=@TraceMask"
-                sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
-                sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
+                sFields &= ", StartFreq_1=" & CLng(MHz * CurrentMask.StartFreq).ToString("D", cinv)
+                sFields &= ", StopFreq_1=" & CLng(MHz * CurrentMask.StopFreq).ToString("D", cinv)
             End If
             RefCmd = New SQLite.SQLiteCommand("UPDATE LimitLines SET " & sFields & " WHERE LimitLineName=@MaskName", RefConn)
             RefCmd.Parameters.AddWithValue("@MaskName", MaskName)
@@ -1104,27 +1104,27 @@ Public Class frmMaskEditor
                     Dim sNumber As String = ""
                     For i As Integer = 0 To lvMaskSegments.Items.Count - 1
                         sNumber = (i + 1).ToString
-                        sFields &= ", StartFreq_" & sNumber & "=" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString
+                        sFields &= ", StartFreq_" & sNumber & "=" & CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString
                         sFields &= ", StartPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
-                        sFields &= ", StopFreq_" & sNumber & "=" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString
+                        sFields &= ", StopFreq_" & sNumber & "=" & CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString
                         sFields &= ", StopPwr_" & sNumber & "=" & CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString
                         sFields &= ", Lower_" & sNumber & "=" & If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString
                     Next
                 ElseIf CurrentMask.MaskType = MaskTypes.Segmented Then
                     Dim sTraceMask As String = ""
                     For i As Integer = 0 To lvMaskSegments.Items.Count - 1
-                        sTraceMask &= "{" & CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString & ";"
-                        sTraceMask &= CLng(1000000 * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString & ";"
+                        sTraceMask &= "{" & CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(0).Text)).ToString & ";"
+                        sTraceMask &= CLng(MHz * CDbl(lvMaskSegments.Items(i).SubItems(1).Text)).ToString & ";"
                         sTraceMask &= CLng(100 * CDbl(lvMaskSegments.Items(i).SubItems(2).Text)).ToString & ";"
                         sTraceMask &= If(lvMaskSegments.Items(i).SubItems(3).Text = "↓", 1, 0).ToString & "}"
                     Next
                     sFields &= ", TraceMask=" & Chr(34) & sTraceMask & Chr(34)
-                    sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
-                    sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
+                    sFields &= ", StartFreq_1=" & CLng(MHz * CurrentMask.StartFreq).ToString("D", cinv)
+                    sFields &= ", StopFreq_1=" & CLng(MHz * CurrentMask.StopFreq).ToString("D", cinv)
                 ElseIf CurrentMask.MaskType = MaskTypes.TraceMask Then
                     sFields &= ", TraceMask=@TraceMask"
-                    sFields &= ", StartFreq_1=" & CLng(1000000 * CurrentMask.StartFreq).ToString("D", cinv)
-                    sFields &= ", StopFreq_1=" & CLng(1000000 * CurrentMask.StopFreq).ToString("D", cinv)
+                    sFields &= ", StartFreq_1=" & CLng(MHz * CurrentMask.StartFreq).ToString("D", cinv)
+                    sFields &= ", StopFreq_1=" & CLng(MHz * CurrentMask.StopFreq).ToString("D", cinv)
                 End If
                 RefCmd = New SQLite.SQLiteCommand("UPDATE LimitLines SET " & sFields & " WHERE LimitLineName=@MaskName", RefConn)
                 RefCmd.Parameters.AddWithValue("@MaskName", CurrentMask.MaskName)
@@ -1139,9 +1139,9 @@ Public Class frmMaskEditor
                     For i As Integer = 0 To CurrentMask.SegCount - 1
                         sNumber = (i + 1).ToString
                         sSegments &= ", StartFreq_" & sNumber & ", StartPwr_" & sNumber & ", StopFreq_" & sNumber & ", StopPwr_" & sNumber & ", Lower_" & sNumber
-                        sValues &= ", " & (1000000 * CurrentMask.Segments(i).Freq1).ToString("F0", cinv)
+                        sValues &= ", " & (MHz * CurrentMask.Segments(i).Freq1).ToString("F0", cinv)
                         sValues &= ", " & (100 * CurrentMask.Segments(i).Amplitude).ToString("F2", cinv)
-                        sValues &= ", " & (1000000 * CurrentMask.Segments(i).Freq2).ToString("F0", cinv)
+                        sValues &= ", " & (MHz * CurrentMask.Segments(i).Freq2).ToString("F0", cinv)
                         sValues &= ", " & (100 * CurrentMask.Segments(i).Amplitude).ToString("F2", cinv)
                         sValues &= ", " & (If(CurrentMask.Segments(i).Lower = True, 1, 0)).ToString("F0", cinv)
                     Next
@@ -1152,22 +1152,22 @@ Public Class frmMaskEditor
                 ElseIf CurrentMask.MaskType = MaskTypes.Segmented Then
                     Dim sTraceMask As String = ""
                     For i As Integer = 0 To CurrentMask.SegCount - 1
-                        sTraceMask &= "{" & (1000000 * CurrentMask.Segments(i).Freq1).ToString("F0", cinv) & ";"
-                        sTraceMask &= (1000000 * CurrentMask.Segments(i).Freq2).ToString("F0", cinv) & ";"
+                        sTraceMask &= "{" & (MHz * CurrentMask.Segments(i).Freq1).ToString("F0", cinv) & ";"
+                        sTraceMask &= (MHz * CurrentMask.Segments(i).Freq2).ToString("F0", cinv) & ";"
                         sTraceMask &= (100 * CurrentMask.Segments(i).Amplitude).ToString("F2", cinv) & ";"
                         sTraceMask &= (If(CurrentMask.Segments(i).Lower = True, 1, 0)) & "}"
                     Next
                     sSegments = "(LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1)"
                     sValues = "(@MaskName, " & CurrentMask.SegCount.ToString("F0") & ", 0, " & Chr(34) & sTraceMask & Chr(34)
-                    sValues &= ", " & CLng(1000000 * CurrentMask.StartFreq).ToString("F0", cinv)
-                    sValues &= ", " & CLng(1000000 * CurrentMask.StopFreq).ToString("F0", cinv) & ")"
+                    sValues &= ", " & CLng(MHz * CurrentMask.StartFreq).ToString("F0", cinv)
+                    sValues &= ", " & CLng(MHz * CurrentMask.StopFreq).ToString("F0", cinv) & ")"
                     RefCmd = New SQLite.SQLiteCommand("INSERT INTO LimitLines " & sSegments & " VALUES " & sValues, RefConn)
                     RefCmd.Parameters.AddWithValue("@MaskName", CurrentMask.MaskName)
                 ElseIf CurrentMask.MaskType = MaskTypes.TraceMask Then
                     sSegments = "(LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1)"
                     sValues = "(@MaskName, 0, 1, @TraceMask"
-                    sValues &= ", " & CLng(1000000 * CurrentMask.StartFreq).ToString("F0", cinv)
-                    sValues &= ", " & CLng(1000000 * CurrentMask.StopFreq).ToString("F0", cinv) & ")"
+                    sValues &= ", " & CLng(MHz * CurrentMask.StartFreq).ToString("F0", cinv)
+                    sValues &= ", " & CLng(MHz * CurrentMask.StopFreq).ToString("F0", cinv) & ")"
                     RefCmd = New SQLite.SQLiteCommand("INSERT INTO LimitLines " & sSegments & " VALUES " & sValues, RefConn)
                     RefCmd.Parameters.AddWithValue("@MaskName", CurrentMask.MaskName)
                     RefCmd.Parameters.AddWithValue("@TraceMask", CurrentMask.TraceMask)
@@ -1484,8 +1484,8 @@ Public Class frmMaskEditor
                                         If saFields.Length > 3 + (i2 * 3) Then Single.TryParse(FixDotCharacter(saFields(3 + (i2 * 3))), Globalization.NumberStyles.Any, ci, CurrentMask.Segments(i2).Freq1)
                                         If saFields.Length > 4 + (i2 * 3) Then Single.TryParse(FixDotCharacter(saFields(4 + (i2 * 3))), Globalization.NumberStyles.Any, ci, CurrentMask.Segments(i2).Freq2)
                                         If saFields.Length > 5 + (i2 * 3) Then Single.TryParse(FixDotCharacter(saFields(5 + (i2 * 3))), Globalization.NumberStyles.Any, ci, CurrentMask.Segments(i2).Amplitude)
-                                        CurrentMask.Segments(i2).Freq1 /= 1000000
-                                        CurrentMask.Segments(i2).Freq2 /= 1000000
+                                        CurrentMask.Segments(i2).Freq1 /= MHz
+                                        CurrentMask.Segments(i2).Freq2 /= MHz
                                     Next
                                 Else
                                     ' Loop for the number of segments in this mask.
@@ -1493,8 +1493,8 @@ Public Class frmMaskEditor
                                         If saFields.Length > 3 + (i2 * 4) Then Single.TryParse(FixDotCharacter(saFields(3 + (i2 * 4))), Globalization.NumberStyles.Any, ci, CurrentMask.Segments(i2).Freq1)
                                         If saFields.Length > 4 + (i2 * 4) Then Single.TryParse(FixDotCharacter(saFields(4 + (i2 * 4))), Globalization.NumberStyles.Any, ci, CurrentMask.Segments(i2).Freq2)
                                         If saFields.Length > 5 + (i2 * 4) Then Single.TryParse(FixDotCharacter(saFields(5 + (i2 * 4))), Globalization.NumberStyles.Any, ci, CurrentMask.Segments(i2).Amplitude)
-                                        CurrentMask.Segments(i2).Freq1 /= 1000000
-                                        CurrentMask.Segments(i2).Freq2 /= 1000000
+                                        CurrentMask.Segments(i2).Freq1 /= MHz
+                                        CurrentMask.Segments(i2).Freq2 /= MHz
                                         CurrentMask.Segments(i2).Amplitude /= 100
                                         If saFields.Length > 6 + (i2 * 4) Then
                                             Dim temp As Integer = 0
@@ -1509,8 +1509,8 @@ Public Class frmMaskEditor
                             If saFields.Length > 4 Then
                                 Single.TryParse(FixDotCharacter(saFields(2)), Globalization.NumberStyles.Any, ci, CurrentMask.StartFreq)
                                 Single.TryParse(FixDotCharacter(saFields(3)), Globalization.NumberStyles.Any, ci, CurrentMask.StopFreq)
-                                CurrentMask.StartFreq /= 1000000
-                                CurrentMask.StopFreq /= 1000000
+                                CurrentMask.StartFreq /= MHz
+                                CurrentMask.StopFreq /= MHz
                                 CurrentMask.TraceMask = saFields(4)
                             End If
                         End If
@@ -1560,8 +1560,8 @@ Public Class frmMaskEditor
                 If CurrentMask.MaskType = MaskTypes.Segmented Then
                     str0 &= CurrentMask.SegCount
                     For i As Integer = 0 To CurrentMask.SegCount - 1
-                        str0 &= vbTab & (1000000 * CurrentMask.Segments(i).Freq1).ToString("F0")
-                        str0 &= vbTab & (1000000 * CurrentMask.Segments(i).Freq2).ToString("F0")
+                        str0 &= vbTab & (MHz * CurrentMask.Segments(i).Freq1).ToString("F0")
+                        str0 &= vbTab & (MHz * CurrentMask.Segments(i).Freq2).ToString("F0")
                         str0 &= vbTab & (100 * CurrentMask.Segments(i).Amplitude).ToString("F0")
                         ' In VB, CInt(True) is -1, so negating it writes 1 for a lower limit and 0
                         ' for an upper one.
@@ -1569,8 +1569,8 @@ Public Class frmMaskEditor
                     Next
                     str0 &= vbCrLf
                 Else
-                    str0 &= (1000000 * CurrentMask.StartFreq).ToString("F0") & vbTab
-                    str0 &= (1000000 * CurrentMask.StopFreq).ToString("F0") & vbTab
+                    str0 &= (MHz * CurrentMask.StartFreq).ToString("F0") & vbTab
+                    str0 &= (MHz * CurrentMask.StopFreq).ToString("F0") & vbTab
                     str0 &= CurrentMask.TraceMask & vbCrLf
                 End If
             Next
