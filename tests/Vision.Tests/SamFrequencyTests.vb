@@ -29,9 +29,7 @@ Public Class SamFrequencyTests
     ' latitude may be written with a minus sign instead of a letter.
     <Fact>
     Public Sub DegreesAndMinutesKeepTheSignOfNegativeDegrees()
-        Dim west As String = "-122° 45.816' W"
-        Assert.Equal(-122.7636, Vision.Sam.DecimalFromDegreesMinutesSeconds(west), 4)
-        Dim north As String = "37° 33.680' N"
-        Assert.Equal(37.56133, Vision.Sam.DecimalFromDegreesMinutesSeconds(north), 4)
+        Assert.Equal(-122.7636, Vision.Sam.DecimalFromDegreesMinutesSeconds("-122° 45.816' W"), 4)
+        Assert.Equal(37.56133, Vision.Sam.DecimalFromDegreesMinutesSeconds("37° 33.680' N"), 4)
     End Sub
 End Class

@@ -328,10 +328,8 @@ Friend Class DialogAnswers
     Public Sub AddFile(name As String)
         Add(Function(f)
                 If Not f.GetType().FullName.Contains("CommonDialog") Then Return False
-                Dim boxes = AllControls(f).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*")).ToList()
-                boxes.Last().Text = name
-                Dim ok = AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open")
-                ok.PerformClick()
+                AllControls(f).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*")).ToList().Last().Text = name
+                AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
                 Return True
             End Function)
     End Sub

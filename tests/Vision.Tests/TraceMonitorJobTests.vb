@@ -142,8 +142,7 @@ Public Class TraceMonitorJobTests
                    Assert.Equal(MonitorUi.AlphaTraces - 1, viewer.HScrollBar1.Maximum)
                    Assert.Equal("  <Monitor Name=""Alpha"" Channel=""1"" Mask=""Wide"" URL=""" & Ui.Urls(0) & """ />" & vbCrLf, viewer.GetConfiguration())
                    ' Its window menu's "Clear Limit Line" drops the mask.
-                   Dim clear = viewer.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Clear Limit Line")
-                   clear.PerformClick()
+                   viewer.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Clear Limit Line").PerformClick()
                    Assert.Contains("Mask="""" ", viewer.GetConfiguration())
                    viewer.Close()
                End Sub)
