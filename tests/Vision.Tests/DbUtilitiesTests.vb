@@ -237,7 +237,7 @@ Public Class DbUtilitiesTests
             Utilities.radioScreenShotDiskFile.PerformClick()
             Utilities.updnMaxProbeCount.Value = 7
             Assert.True(s.DegMinSec)
-            Assert.Equal(1, s.ScreenShotDestination)
+            Assert.Equal(CInt(Sam.ScreenShotDestinations.DiskFile), s.ScreenShotDestination)
             Assert.Equal(7, s.MaxProbeCount)
         Finally
             s.DegMinSec = CBool(before(0))

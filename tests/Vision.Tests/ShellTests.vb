@@ -203,7 +203,7 @@ Public Class ShellTests
     Public Sub ScreenshotOfTheShownToolIsSavedToTheFolder()
         Dim settings = Vision.My.MySettings.Default
         Dim before = (settings.ScreenShotDestination, settings.ScreenShotFolder)
-        settings.ScreenShotDestination = 1
+        settings.ScreenShotDestination = Vision.Sam.ScreenShotDestinations.DiskFile
         settings.ScreenShotFolder = Path.Combine(Path.GetTempPath(), "vshot-" & Guid.NewGuid().ToString("N"))
         Dim shell = NewShell()
         Try

@@ -256,7 +256,7 @@ Public Class ViewerLocatorTests
         MakeDatabase(("North", urls(0), -50, -60), ("East", urls(1), -50, -60), ("South", urls(2), -50, -60))
         Using monitor As New frmVisionMonitor, loc As frmLocator = OpenLocator(monitor, "North", "East", "South")
             loc.bttnReset.PerformClick()
-            loc.cmboTraceMode.SelectedIndex = 5
+            loc.cmboTraceMode.SelectedIndex = Sam.TraceModes.MaxHold
             loc.bttnApplyAll.PerformClick()
         End Using
         For k As Integer = 0 To 2
