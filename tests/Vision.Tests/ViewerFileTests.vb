@@ -221,7 +221,7 @@ Public Class ViewerFileTests
         IO.File.WriteAllLines(file, lines)
         Dim kml As String = Path.Combine(Folder, "drive.kml")
         WithViewer(Sub(fv, answers)
-                       fv.comboFileLocation.SelectedIndex = 2
+                       fv.comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile
                        fv.OpenCPMFile(file)
                        fv.lvCPMFilelist.Items(0).Selected = True
                        fv.ToolStripButtonCoverageMap.PerformClick()

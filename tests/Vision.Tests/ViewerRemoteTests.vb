@@ -83,7 +83,7 @@ Public Class ViewerRemoteTests
 
     ''' <summary>Remote mode on the monitor, its folder tree listed and the folder 2024 chosen.</summary>
     Private Shared Sub OpenFolder(fv As frmFileViewer)
-        fv.comboFileLocation.SelectedIndex = 0
+        fv.comboFileLocation.SelectedIndex = Sam.FileModes.RemoteRSM
         fv.txtRemoteHostName.Text = Host
         fv.bttnRefreshRemoteFileList.PerformClick()
         Dim node As TreeNode = Assert.Single(fv.treeRemoteFolders.Nodes(0).Nodes.Cast(Of TreeNode)())
@@ -146,7 +146,7 @@ Public Class ViewerRemoteTests
                         Assert.Equal(New Date(2024, 5, 2, 9, 30, s), IO.File.GetLastWriteTime(file))
                         Assert.True(IO.File.Exists(Path.Combine(Folder, "trace" & s & ".rsm")))
                     Next
-                    Assert.Equal(2, fv.comboFileLocation.SelectedIndex)
+                    Assert.Equal(CInt(Sam.FileModes.CPMFile), fv.comboFileLocation.SelectedIndex)
                     Dim channel = CType(Assert.Single(fv.lvCPMFilelist.Items.Cast(Of ListViewItem)()).Tag, CPMSweepDefinition)
                     Assert.Equal(3, channel.SweepCount)
                 Finally
@@ -166,7 +166,7 @@ Public Class ViewerRemoteTests
         ViewerFileTests.WithViewer(
             Sub(fv, answers)
                 fv.txtRemoteHostName.Text = Host
-                fv.comboFileLocation.SelectedIndex = 2
+                fv.comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile
                 fv.OpenCPMFile(cpm)
                 fv.lvCPMFilelist.Items(0).Selected = True
                 ' The Live button shows, within the window.
