@@ -120,7 +120,7 @@ Public Class DbCreatorTests
         Assert.Equal(2L, Scalar(main, "SELECT COUNT(*) FROM Groups"))
         ' Hz in the database, MHz in the definition; the carrier is the Frequency column.
         Assert.Equal(850000000.0, Scalar(main, "SELECT StartFrequency FROM Ports WHERE BaseStationName='North Site' AND PortNumber=2"))
-        Assert.Equal(5L, Scalar(main, "SELECT TraceMode FROM Ports WHERE BaseStationName='North Site' AND PortNumber=2"))
+        Assert.Equal(CLng(Sam.TraceModes.MaxHold), Scalar(main, "SELECT TraceMode FROM Ports WHERE BaseStationName='North Site' AND PortNumber=2"))
 
         For Each site In {"North Site", "South Site"}
             Dim traceDb As String = CStr(Scalar(main, "SELECT TracesDataBase FROM BaseStations WHERE BaseStationName='" & site & "'"))
