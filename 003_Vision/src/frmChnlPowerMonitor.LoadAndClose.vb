@@ -87,27 +87,27 @@ Partial Public Class frmChnlPowerMonitor
 
                 Try
                     Dim clickPoint As Point = Me.PointToClient(Cursor.Position)
-                    Dim GraphHeightTotal As Integer
-                    Dim ListColumn As Integer
-                    Dim FormHeight As Integer
-                    Dim FormWidth As Integer
+                    Dim GraphRow As Integer
+                    Dim GraphColumn As Integer
+                    Dim CellHeight As Integer
+                    Dim CellWidth As Integer
 
-                    Dim ChannelIndex As Integer = getChannelIndex(clickPoint, GraphHeightTotal, ListColumn, FormHeight, FormWidth)
+                    Dim ChannelIndex As Integer = getChannelIndex(clickPoint, GraphRow, GraphColumn, CellHeight, CellWidth)
 
                     'Graph coordinates
-                    Dim GraphYPos As Integer = (GraphHeightTotal + 1) * FormHeight - (clickPoint.Y - Panel1.Height)
+                    Dim GraphYPos As Integer = (GraphRow + 1) * CellHeight - (clickPoint.Y - Panel1.Height)
                     ' X is relative to the left edge of the clicked graph column. For example,
-                    ' ListColumn 2, FormWidth 300 and click X 650 give 50.
-                    Dim GraphXPos As Integer = clickPoint.X - ListColumn * FormWidth
+                    ' GraphColumn 2, CellWidth 300 and click X 650 give 50.
+                    Dim GraphXPos As Integer = clickPoint.X - GraphColumn * CellWidth
 
                     If ChannelIndex >= 0 AndAlso ChannelIndex < blvChannelList.Items.Count Then
 
                         ' The click only counts inside the plot band: between GraphTop and
                         ' GraphTop + GraphHeight from the cell bottom, right of GraphLeft, and 4
                         ' pixels short of the right edge.
-                        If (GraphYPos > FormHeight - GraphHeight - GraphTop) AndAlso _
-                        (GraphYPos < FormHeight - GraphTop) _
-                        And (GraphXPos > GraphLeft) AndAlso (GraphXPos < FormWidth - 4) Then
+                        If (GraphYPos > CellHeight - GraphHeight - GraphTop) AndAlso _
+                        (GraphYPos < CellHeight - GraphTop) _
+                        And (GraphXPos > GraphLeft) AndAlso (GraphXPos < CellWidth - 4) Then
 
                             ' The frequency comes from the coordinate label, not from the click
                             ' position, so the label must already show the cursor frequency before
@@ -232,16 +232,16 @@ Partial Public Class frmChnlPowerMonitor
             Me.Top = objreg.GetValue("WindowTop", Me.Top)
             Me.Left = objreg.GetValue("WindowLeft", Me.Left)
 
-            Dim topToCheck As New Point(Me.Left, Me.Top)
+            Dim topLeftToCheck As New Point(Me.Left, Me.Top)
             ' This pulls the window back onto the screen. For example, screen height 1080, window
             ' height 800 and top 500 give a top of 280.
-            If Me.Top > Screen.GetBounds(topToCheck).Bottom - Me.Height Then
-                Me.Top = Screen.GetBounds(topToCheck).Bottom - Me.Height
+            If Me.Top > Screen.GetBounds(topLeftToCheck).Bottom - Me.Height Then
+                Me.Top = Screen.GetBounds(topLeftToCheck).Bottom - Me.Height
             End If
 
-            topToCheck = New Point(Me.Left, Me.Top)
-            If Me.Left > Screen.GetBounds(topToCheck).Right - Me.Width Then
-                Me.Left = Screen.GetBounds(topToCheck).Right - Me.Width
+            topLeftToCheck = New Point(Me.Left, Me.Top)
+            If Me.Left > Screen.GetBounds(topLeftToCheck).Right - Me.Width Then
+                Me.Left = Screen.GetBounds(topLeftToCheck).Right - Me.Width
             End If
 
             Me.blvChannelList.SuspendLayout()
