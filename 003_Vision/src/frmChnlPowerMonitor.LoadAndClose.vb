@@ -290,8 +290,8 @@ Partial Public Class frmChnlPowerMonitor
             If File.Exists(strFilename) Then
 
                 ' A .cpc path given on the command line takes precedence over the saved file. It
-                ' is only checked when the saved file exists, and the whole argument string must
-                ' be the path.
+                ' is only checked when the saved file exists, and the whole argument string, less
+                ' surrounding spaces and quotes, must be the path.
                 Dim cmdFile As String = Command().Trim().Trim(""""c)
                 If cmdFile.ToLower().EndsWith("cpc") _
                     AndAlso File.Exists(cmdFile) Then
