@@ -13,7 +13,7 @@ Imports System.Threading
 Partial Public Class frmChnlPowerMonitor
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) _
+    Private Sub frmChnlPowerMonitor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) _
         Handles Me.FormClosing
 
         CPM_Module.CPMStopListening = True

@@ -383,7 +383,7 @@ Partial Public Class frmChnlPowerMonitor
             End Try
         End If
     End Sub
-    Private Sub Form1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
+    Private Sub frmChnlPowerMonitor_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         If radioShowSweep.Checked AndAlso Not pctrExplodeImage1.Visible Then
 
             ' Shift or Ctrl with the wheel moves the marker of the channel under the pointer by
