@@ -3,7 +3,7 @@ Partial Public Class frmSimulator
     Inherits System.Windows.Forms.Form
 
     '// This is function that activates to start the application
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub frmSimulator_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' Mono raises Load again when the shown form is made an MDI child; the listeners already run.
         If ResetRSM IsNot Nothing Then Return
         ' Added so that so the list box is a drop target.
@@ -77,7 +77,7 @@ Partial Public Class frmSimulator
 
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmSimulator_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         'Save the last used configuration
         Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Vision\SetInterferer")
         ' SetValue rejects Nothing, so an unsaved configuration is stored as an empty name. That
