@@ -258,7 +258,7 @@ Partial Public Class frmSimulator
     ''' boxes. The noise, shape and frequency-hopper controls are not in this list. Their values are
     ''' only read on the next call to ConfigureAllMonitors.
     ''' </summary>
-    Private Sub bttnApply_Click(sender As Object, e As EventArgs) Handles updnInterfererBandwidth1.ValueChanged, updnInterfererRefLevel1.ValueChanged, updnInterfererFrequency1.ValueChanged, txtInterfererLongitude1.LostFocus, txtInterfererLatitude1.LostFocus, chkOmni.CheckedChanged, chkAmplitudeModulation.CheckedChanged, txtOptions.LostFocus, chkUseInterferer1.CheckedChanged, chkUseInterferer2.CheckedChanged, txtInterfererLongitude2.LostFocus, txtInterfererLatitude2.LostFocus, updnInterfererBandwidth2.ValueChanged, updnInterfererFrequency2.ValueChanged, updnInterfererRefLevel2.ValueChanged
+    Private Sub SimulatorSettings_Changed(sender As Object, e As EventArgs) Handles updnInterfererBandwidth1.ValueChanged, updnInterfererRefLevel1.ValueChanged, updnInterfererFrequency1.ValueChanged, txtInterfererLongitude1.LostFocus, txtInterfererLatitude1.LostFocus, chkOmni.CheckedChanged, chkAmplitudeModulation.CheckedChanged, txtOptions.LostFocus, chkUseInterferer1.CheckedChanged, chkUseInterferer2.CheckedChanged, txtInterfererLongitude2.LostFocus, txtInterfererLatitude2.LostFocus, updnInterfererBandwidth2.ValueChanged, updnInterfererFrequency2.ValueChanged, updnInterfererRefLevel2.ValueChanged
         ConfigureAllMonitors()
     End Sub
 
