@@ -257,7 +257,7 @@ Partial Public Class frmChnlPowerMonitor
         ' pointer in the menu Tag. It never changes selection.
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If radioShowSweep.Checked Then
-                Me.MarkerContextMenu.Tag = getChannelIndex(e.Location, ColIndx, RowIndx, height, width)
+                Me.MarkerContextMenu.Tag = getChannelIndex(e.Location, RowIndx, ColIndx, height, width)
                 If CInt(Me.MarkerContextMenu.Tag) >= 0 AndAlso CInt(Me.MarkerContextMenu.Tag) < blvChannelList.Items.Count Then
                     Me.MarkerContextMenu.Show(e.X + Me.Left, e.Y + Me.Top + Me.Panel1.Height)
                 End If
