@@ -272,9 +272,9 @@ Partial Public Class frmChnlPowerMonitor
             Return ListViewCombo
 
         ElseIf eventArgs.SubItem.Index = bcolRefLevel.DisplayIndex Then
-            Dim freq As New TextBoxNumericEmbeddedControl(True, False, False, False)
-            freq.Text = sender.text
-            Return freq
+            Dim ListViewNumeric As New TextBoxNumericEmbeddedControl(True, False, False, False)
+            ListViewNumeric.Text = sender.text
+            Return ListViewNumeric
 
         ElseIf eventArgs.SubItem.Index = bcoldBperDiv.DisplayIndex Then
             Dim ListViewCombo As New ComponentOwl.BetterListView.BetterListViewComboBoxEmbeddedControl
@@ -291,9 +291,9 @@ Partial Public Class frmChnlPowerMonitor
             Return ListViewCombo
 
         ElseIf eventArgs.SubItem.Index = bcolDisplayPoints.DisplayIndex Then
-            Dim freq As New TextBoxNumericEmbeddedControl(True, True, True, False)
-            freq.Text = sender.text
-            Return freq
+            Dim ListViewNumeric As New TextBoxNumericEmbeddedControl(True, True, True, False)
+            ListViewNumeric.Text = sender.text
+            Return ListViewNumeric
 
         ElseIf eventArgs.SubItem.Index = bcolTraceMode.DisplayIndex Then
             Dim ListViewCombo As New ComponentOwl.BetterListView.BetterListViewComboBoxEmbeddedControl
