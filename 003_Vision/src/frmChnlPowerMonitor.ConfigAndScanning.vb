@@ -427,7 +427,7 @@ Partial Public Class frmChnlPowerMonitor
       Item.SubItems(bcolPassRate.DisplayIndex).Text = ""
 
       HostToFind = ChannelDef.Hostname
-      Dim j As Integer = Hosts.FindIndex(AddressOf FindURL)
+      Dim j As Integer = Hosts.FindIndex(AddressOf IsHostToFind)
       If j = -1 Then
         Hosts.Add(ChannelDef.Hostname)
         Sets.Add(New List(Of CMPSam.ChannelDefinition))
@@ -500,7 +500,7 @@ Partial Public Class frmChnlPowerMonitor
   ''' <summary>
   ''' Under Option Compare Text this comparison ignores case.
   ''' </summary>
-  Private Function FindURL(ByVal s As String) As Boolean
+  Private Function IsHostToFind(ByVal s As String) As Boolean
     Return s = HostToFind
   End Function
 
