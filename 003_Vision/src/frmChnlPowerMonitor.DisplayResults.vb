@@ -55,8 +55,8 @@ Partial Public Class frmChnlPowerMonitor
                     ' gives 100 * 1.128 / 1001, about 0.113.
                     dblAllPower *= (dblStopFreq - dblStartFreq) / sngResBW * (1.128 / sngData.Length) 'knowledge and justification for 1.128 constant is in OBW_Occupied_BW.doc(x)
                     'Get occupied bandwidth:
-                    Dim sngFreq1 As Single
-                    Dim sngFreq2 As Single
+                    Dim sngLowBin As Single
+                    Dim sngHighBin As Single
                     Dim dblPercentOBW As Double = 0.0
                     Dim i As Integer
                     ' Walks in from the low edge until 1% of the scaled total is reached; the
@@ -66,16 +66,16 @@ Partial Public Class frmChnlPowerMonitor
                         dblPercentOBW += 10 ^ (sngData(i) / 10)
                         If dblPercentOBW >= 0.01 * dblAllPower Then Exit For
                     Next
-                    sngFreq1 = i
+                    sngLowBin = i
                     dblPercentOBW = 0.0
                     For i = sngData.Length - 2 To 1 Step -1
                         dblPercentOBW += 10 ^ (sngData(i) / 10)
                         If dblPercentOBW >= 0.01 * dblAllPower Then Exit For
                     Next
-                    sngFreq2 = i
+                    sngHighBin = i
                     ' Bin gap over point count times span in MHz, times 1e6 for Hz, e.g. bins 400
                     ' to 600 of 1001 over 1 MHz gives about 199800 Hz.
-                    Dim OBW As Double = 1000000 * (sngFreq2 - sngFreq1) / sngData.Length * (dblStopFreq - dblStartFreq)
+                    Dim OBW As Double = 1000000 * (sngHighBin - sngLowBin) / sngData.Length * (dblStopFreq - dblStartFreq)
                     ' Converted to dBm only after the occupied-bandwidth search, which needs the
                     ' linear sum.
                     dblAllPower = 10 * Math.Log10(dblAllPower)
@@ -247,7 +247,7 @@ Partial Public Class frmChnlPowerMonitor
                         ' saved, and again when the chosen file does not exist yet (a new folder or
                         ' New File picks a name without creating it).
                         If Save2Filename.Length = 0 OrElse Not File.Exists(Save2Filename) Then SetSaveFilename(True)
-                        Dim activityaction() As String = {"Pass", "Fail"}
+                        Dim strPassFail() As String = {"Pass", "Fail"}
                         ' Delimiters in the description are replaced so the columns stay aligned.
                         Dim strDelimitedLine As String = blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolDescription.DisplayIndex).Text.Replace(Delimiter, " ") & Delimiter
                         strDelimitedLine &= blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolHostname.DisplayIndex).Text & Delimiter
@@ -256,7 +256,7 @@ Partial Public Class frmChnlPowerMonitor
                         strDelimitedLine &= dblAllPower.ToString("F2", cinv) & Delimiter
                         ' In VB, CInt(True) is -1, so negating it picks index 1 ("Fail") and False
                         ' picks index 0 ("Pass").
-                        strDelimitedLine &= activityaction(-CInt(boolFailed))
+                        strDelimitedLine &= strPassFail(-CInt(boolFailed))
                         ' GPS commas become column breaks; a delimiter is appended when none is
                         ' present, so GPS always fills at least two columns.
                         GPS = GPS.Replace(",", Delimiter)
