@@ -66,15 +66,15 @@ Partial Public Class frmChnlPowerMonitor
 
 		Dim FontBrush As New SolidBrush(Color.White)
 		Dim fontFont As New Font("Arial", 9.0F)
-		Dim YellowPen As New Pen(Color.Yellow)
-		Dim GrayPen As New Pen(Color.Gray)
+		Dim TracePen As New Pen(Color.Yellow)
+		Dim LinePen As New Pen(Color.Gray)
 
 		' Paper and file output use a white background with a black trace.
 		If Destination = ImageDestination.Printer OrElse Destination = ImageDestination.File Then
 			FontBrush.Color = Color.Black
 			g2.Clear(Color.White)
-			YellowPen.Color = Color.Black
-			GrayPen.Color = Color.LightGray
+			TracePen.Color = Color.Black
+			LinePen.Color = Color.LightGray
 		Else
 			g2.Clear(Color.FromArgb(255, 35, 35, 35))
 		End If
@@ -107,8 +107,8 @@ Partial Public Class frmChnlPowerMonitor
 				fontFont.Dispose()
 				g2.Dispose()
 				FontBrush.Dispose()
-				YellowPen.Dispose()
-				GrayPen.Dispose()
+				TracePen.Dispose()
+				LinePen.Dispose()
 				bmp.Dispose()
 				Exit Sub
 			End If
@@ -133,11 +133,11 @@ Partial Public Class frmChnlPowerMonitor
 			Dim sf2 As New StringFormat
 			sf2.Alignment = StringAlignment.Near
 
-			g2.DrawLine(GrayPen, GraphLeft, GraphTop, GraphLeft, GraphTop + GraphHeight)
-			g2.DrawLine(GrayPen, GraphLeft + GraphWidth, GraphTop, GraphLeft + GraphWidth, GraphTop + GraphHeight)
+			g2.DrawLine(LinePen, GraphLeft, GraphTop, GraphLeft, GraphTop + GraphHeight)
+			g2.DrawLine(LinePen, GraphLeft + GraphWidth, GraphTop, GraphLeft + GraphWidth, GraphTop + GraphHeight)
 			For t As Integer = 0 To 10
 				LineLocY = GraphTop + (t * GraphHeight \ 10)
-				g2.DrawLine(GrayPen, GraphLeft, LineLocY, GraphLeft + GraphWidth, LineLocY)
+				g2.DrawLine(LinePen, GraphLeft, LineLocY, GraphLeft + GraphWidth, LineLocY)
 			Next
 
 			Dim HalfChar As Integer = g2.MeasureString("0", fontFont).Height / 2.0F - 1
@@ -193,7 +193,7 @@ Partial Public Class frmChnlPowerMonitor
 					If PosY >= GraphTop + GraphHeight Then PosY = GraphTop + GraphHeight - 1
 					' The 999 start value skips the segment for the first point, which has no
 					' predecessor.
-					If prevY < 999 Then g2.DrawLine(YellowPen, PreviousX, prevY, PosX, PosY)
+					If prevY < 999 Then g2.DrawLine(TracePen, PreviousX, prevY, PosX, PosY)
 					prevY = PosY
 					XOffset += 1
 					PreviousX = PosX
@@ -236,7 +236,7 @@ Partial Public Class frmChnlPowerMonitor
 					PosY = GraphTop + GraphHeight * (RefLevel - PwrTag.Value(t).Power) / (RefLevel - MinLevel)
 					If PosY <= GraphTop Then PosY = GraphTop + 1
 					If PosY >= GraphTop + GraphHeight Then PosY = GraphTop + GraphHeight - 1
-					If prevY < 999 Then g2.DrawLine(YellowPen, GraphLeft + XOffset - 1, prevY, GraphLeft + XOffset, PosY)
+					If prevY < 999 Then g2.DrawLine(TracePen, GraphLeft + XOffset - 1, prevY, GraphLeft + XOffset, PosY)
 					prevY = PosY
 					XOffset += 1
 				Next
@@ -257,9 +257,9 @@ Partial Public Class frmChnlPowerMonitor
 				MapX = 0
 				MapY = 0
 			ElseIf Destination = ImageDestination.Normal Then
-				GrayPen.Color = Color.Black
-				GrayPen.Width = 1
-				g2.DrawRectangle(GrayPen, 0, 0, ImgWidth - 2, ImgHeight - 2)
+				LinePen.Color = Color.Black
+				LinePen.Width = 1
+				g2.DrawRectangle(LinePen, 0, 0, ImgWidth - 2, ImgHeight - 2)
 			End If
 
 
@@ -270,8 +270,8 @@ Partial Public Class frmChnlPowerMonitor
 			sf2.Dispose()
 			fontFont.Dispose()
 			g2.Dispose()
-			YellowPen.Dispose()
-			GrayPen.Dispose()
+			TracePen.Dispose()
+			LinePen.Dispose()
 
 			g.DrawImage(bmp, MapX, MapY, bmp.Width, bmp.Height)
 			Application.DoEvents()
@@ -459,14 +459,14 @@ Partial Public Class frmChnlPowerMonitor
 			Single.TryParse(e.SubItem.Text, Globalization.NumberStyles.Any, Sam.ci, dBm)
 			' Bar width is 100 + dBm clamped to 0..100: -35 dBm gives 65 px, 0 dBm or more fills
 			' it.
-			Dim Width As Integer = Math.Min(Math.Max(100 + dBm, 0), 100)
+			Dim BarWidth As Integer = Math.Min(Math.Max(100 + dBm, 0), 100)
 			e.Graphics.FillRectangle(Brushes.Black, StartPoint.X, StartPoint.Y, 100, 14)
 
 			' A true Tag draws the bar red instead of blue.
 			If CBool(e.SubItem.Tag) Then
-				e.Graphics.FillRectangle(Brushes.Red, StartPoint.X, StartPoint.Y, Width, 14)
+				e.Graphics.FillRectangle(Brushes.Red, StartPoint.X, StartPoint.Y, BarWidth, 14)
 			Else
-				e.Graphics.FillRectangle(Brushes.Blue, StartPoint.X, StartPoint.Y, Width, 14)
+				e.Graphics.FillRectangle(Brushes.Blue, StartPoint.X, StartPoint.Y, BarWidth, 14)
 			End If
 			Dim FontBrush As New SolidBrush(Color.White)
 			e.Graphics.DrawString(e.SubItem.Text & " dBm", blvChannelList.Font, FontBrush, StartPoint)
