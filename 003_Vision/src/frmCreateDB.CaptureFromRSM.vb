@@ -364,13 +364,13 @@ Partial Public Class frmCreateDB
         ' Scroll to the end of the listview
         lstOutput.Items(lstOutput.Items.Count - 1).EnsureVisible()
     End Sub
-    Private Function OpenDB(cmdSQLite As SQLiteConnection) As Boolean
+    Private Function OpenDB(cnSQLite As SQLiteConnection) As Boolean
         Dim success As Boolean = False
         ' The open is tried up to five times, with DoEvents and no delay between attempts. The
         ' result is False if all five fail.
         For i As Integer = 1 To 5
             Try
-                cmdSQLite.Open()
+                cnSQLite.Open()
                 success = True
             Catch ex As Exception
                 Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod(), ex.Message)

@@ -325,31 +325,31 @@ Partial Public Class frmCreateDB
         End If
     End Sub
 
-    Private Sub DisplayChannels(ByVal Chnl As Integer)
+    Private Sub DisplayChannels(ByVal MonitorIdx As Integer)
         ' Records which monitor the displayed channel rows belong to.
-        blvChannels.Tag = Chnl
-        If IsNothing(MonitorList(Chnl).Channels) Then
+        blvChannels.Tag = MonitorIdx
+        If IsNothing(MonitorList(MonitorIdx).Channels) Then
             blvChannels.Items.Clear()
             Exit Sub
         End If
         blvChannels.BeginUpdate()
         blvChannels.Items.Clear()
-        For Idx = 0 To MonitorList(Chnl).Channels.Count - 1
-            Dim NewItem As BetterListView.BetterListViewItem = blvChannels.Items.Add(MonitorList(Chnl).Channels(Idx).AntennaPort.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).StartFreq.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).StopFreq.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).RBW.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).VBW.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).RefLevel.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).RefLevelOffset.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).AttenuationLevel.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).ScanStatus.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).MaskName)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).TraceMode)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).Sector.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).CarrierFreq.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).Preamp.ToString)
-            NewItem.SubItems.Add(MonitorList(Chnl).Channels(Idx).FFT.ToString)
+        For Idx = 0 To MonitorList(MonitorIdx).Channels.Count - 1
+            Dim NewItem As BetterListView.BetterListViewItem = blvChannels.Items.Add(MonitorList(MonitorIdx).Channels(Idx).AntennaPort.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).StartFreq.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).StopFreq.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).RBW.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).VBW.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).RefLevel.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).RefLevelOffset.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).AttenuationLevel.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).ScanStatus.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).MaskName)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).TraceMode)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).Sector.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).CarrierFreq.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).Preamp.ToString)
+            NewItem.SubItems.Add(MonitorList(MonitorIdx).Channels(Idx).FFT.ToString)
         Next
         blvChannels.EndUpdate()
     End Sub
