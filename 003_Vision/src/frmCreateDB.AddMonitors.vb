@@ -140,14 +140,14 @@ Partial Public Class frmCreateDB
         Dim FoundRSM As New frmMonitorFinder
         If FoundRSM.ShowDialog = DialogResult.OK AndAlso FoundRSM.lvMonitorsFound.CheckedItems.Count > 0 Then
             Dim nextIndex As Integer = 1
-            Dim temp As Integer
+            Dim rsmNumber As Integer
             If Not IsNothing(MonitorList) Then
                 For Each PI As ProbeInfo In MonitorList
                     ' New names continue after the highest existing "RSM n". With "RSM 3" and "RSM
                     ' 7" already present, the next names are "RSM 8" and "RSM 9". Names outside
                     ' this pattern are ignored.
-                    If PI.Name.StartsWith("RSM ") AndAlso Integer.TryParse(PI.Name.Substring(4).Trim, temp) AndAlso temp >= nextIndex Then
-                        nextIndex = temp + 1
+                    If PI.Name.StartsWith("RSM ") AndAlso Integer.TryParse(PI.Name.Substring(4).Trim, rsmNumber) AndAlso rsmNumber >= nextIndex Then
+                        nextIndex = rsmNumber + 1
                     End If
                 Next
             End If

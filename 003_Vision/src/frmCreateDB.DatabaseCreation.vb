@@ -171,17 +171,17 @@ Partial Public Class frmCreateDB
                             End If
                             'Get the limit line data values
                             If LLReader.FieldCount > 100 Then
-                                Dim FieldCnt As Integer = 0
+                                Dim FieldIdx As Integer = 0
                                 ' Reusing i is harmless here because the station loop has ended.
                                 For i = 1 To 21
                                     ' Columns go ID, LimitLineName, SegmentCount, MaskType,
                                     ' TraceMask, then four per segment, so segment i starts at 1 +
                                     ' 4*i: i=1 gives column 5 (StartFreq_1), +2 is StopFreq_1 (7),
                                     ' +3 is StopPwr_1 (8). StartPwr is not read.
-                                    FieldCnt = 1 + 4 * i
-                                    If LLReader.IsDBNull(FieldCnt) = False Then MaskData &= "," & LLReader.GetValue(FieldCnt).ToString() ' StartFreq_1
-                                    If LLReader.IsDBNull(FieldCnt + 2) = False Then MaskData &= "," & LLReader.GetValue(FieldCnt + 2).ToString()  'StopFreq_1
-                                    If LLReader.IsDBNull(FieldCnt + 3) = False Then MaskData &= "," & LLReader.GetValue(FieldCnt + 3).ToString() 'Limit
+                                    FieldIdx = 1 + 4 * i
+                                    If LLReader.IsDBNull(FieldIdx) = False Then MaskData &= "," & LLReader.GetValue(FieldIdx).ToString() ' StartFreq_1
+                                    If LLReader.IsDBNull(FieldIdx + 2) = False Then MaskData &= "," & LLReader.GetValue(FieldIdx + 2).ToString()  'StopFreq_1
+                                    If LLReader.IsDBNull(FieldIdx + 3) = False Then MaskData &= "," & LLReader.GetValue(FieldIdx + 3).ToString() 'Limit
                                     ' Lower_1 to Lower_21 follow all 84 segment columns, so
                                     ' Lower_i sits at 88 + i: Lower_1 is column 89 and Lower_21 is
                                     ' column 109.
@@ -192,12 +192,12 @@ Partial Public Class frmCreateDB
                                     MaskData = MaskData.Substring(1)
                                 End If
                             Else
-                                Dim FieldCnt As Integer = 0
+                                Dim FieldIdx As Integer = 0
                                 For i = 1 To 21
-                                    FieldCnt = 1 + 4 * i
-                                    If LLReader.IsDBNull(FieldCnt) = False Then MaskData &= "," & LLReader.GetValue(FieldCnt).ToString()
-                                    If LLReader.IsDBNull(FieldCnt + 2) = False Then MaskData &= "," & LLReader.GetValue(FieldCnt + 2).ToString()
-                                    If LLReader.IsDBNull(FieldCnt + 3) = False Then MaskData &= "," & LLReader.GetValue(FieldCnt + 3).ToString()
+                                    FieldIdx = 1 + 4 * i
+                                    If LLReader.IsDBNull(FieldIdx) = False Then MaskData &= "," & LLReader.GetValue(FieldIdx).ToString()
+                                    If LLReader.IsDBNull(FieldIdx + 2) = False Then MaskData &= "," & LLReader.GetValue(FieldIdx + 2).ToString()
+                                    If LLReader.IsDBNull(FieldIdx + 3) = False Then MaskData &= "," & LLReader.GetValue(FieldIdx + 3).ToString()
                                 Next
                                 MaskData = MaskData.Substring(1) ' remove the first comma
                             End If
@@ -352,7 +352,7 @@ Partial Public Class frmCreateDB
             Try
                 cmd.ExecuteNonQuery()
                 Dim j As Integer = 0
-                Dim CorrectValueString As String = "0"
+                Dim TraceModeCode As String = "0"
 
                 For Each Port As ChannelDetails In Monitor.Channels
                     ' PortNumber is the channel's 1-based position in Channels. The source
@@ -363,17 +363,17 @@ Partial Public Class frmCreateDB
                     ' before the plain "Min" and "Max" ones. The codes 0 to 5 are the ScanMode
                     ' indexes used when loading.
                     If Port.TraceMode.StartsWith("Nor", StringComparison.CurrentCultureIgnoreCase) Then
-                        CorrectValueString = "0"
+                        TraceModeCode = "0"
                     ElseIf Port.TraceMode.Contains("g Min") Then
-                        CorrectValueString = "1"
+                        TraceModeCode = "1"
                     ElseIf Port.TraceMode.Contains("g Max") Then
-                        CorrectValueString = "2"
+                        TraceModeCode = "2"
                     ElseIf Port.TraceMode.Contains("Ave") Then
-                        CorrectValueString = "3"
+                        TraceModeCode = "3"
                     ElseIf Port.TraceMode.Contains("Min") Then
-                        CorrectValueString = "4"
+                        TraceModeCode = "4"
                     ElseIf Port.TraceMode.Contains("Max") Then
-                        CorrectValueString = "5"
+                        TraceModeCode = "5"
                     End If
 
                     Dim FieldStr As String = "BaseStationName, PortNumber, StartFrequency, StopFrequency, RBW, VBW, ReferenceLevel, RefLevelOffset"
@@ -392,7 +392,7 @@ Partial Public Class frmCreateDB
                     Vals &= ", " & Port.RefLevelOffset.ToString("F2", Sam.cinv) & ", " & Port.AttenuationLevel.ToString("F0")
                     ' CInt(True) is -1 in VB, so negating it stores 1 for True and 0 for False.
                     Vals &= ", 0, " & Chr(39) & "1/1/2000" & Chr(39) & ", " & Chr(39) & "1/1/2000" & Chr(39) & ", 0, 0.0, " & (-CInt(Port.ScanStatus)).ToString("F0")
-                    Vals &= ", @MaskName, " & CorrectValueString & ", " & Port.Sector.ToString("F0") & ", " & (1000000.0 * Port.CarrierFreq).ToString("F6", Sam.cinv)
+                    Vals &= ", @MaskName, " & TraceModeCode & ", " & Port.Sector.ToString("F0") & ", " & (1000000.0 * Port.CarrierFreq).ToString("F6", Sam.cinv)
                     Vals &= ", " & (-CInt(Port.Preamp)).ToString("F0") & ", " & (-CInt(Port.FFT)).ToString("F0") & ", " & "10"
                     ' TimeOut (10), ChannelDelay, PowerOffset, ViewTop, ViewStep and FailCount get
                     ' fixed values here. The values read for them in OpenMDB4Definition are not

@@ -320,7 +320,7 @@ Partial Public Class frmCreateDB
 
         blvmasks.Items.Clear()
         blvMaskData.Clear()
-        Dim MaskTypes As String() = {"Segmented", "Trace Data"}
+        Dim MaskTypeNames As String() = {"Segmented", "Trace Data"}
         For Each mask In MaskList
             ' The first three comma fields are name, type index and segment count; GetFirstParam
             ' strips them. The Tag keeps only the remaining data fields, which InsertMasks appends
@@ -329,7 +329,7 @@ Partial Public Class frmCreateDB
             Dim masktype = CInt(GetFirstParam(mask, ","))
             ' The type must be 0 (Segmented) or 1 (Trace Data); any other value raises an index
             ' error.
-            itm.SubItems.Add(MaskTypes(masktype))
+            itm.SubItems.Add(MaskTypeNames(masktype))
             itm.SubItems.Add(GetFirstParam(mask, ","))
             itm.Tag = mask
         Next
