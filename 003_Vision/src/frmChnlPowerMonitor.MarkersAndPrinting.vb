@@ -104,7 +104,7 @@ Partial Public Class frmChnlPowerMonitor
 		If My.Computer.Keyboard.AltKeyDown Then
 			' This starting value fails the "> 0" test, so no delta is written if parsing leaves
 			' it untouched.
-			Dim MarkerFreq As Double = -9999999
+			Dim MarkerFreq As Double = Sam.NoMarker
 			If My.Computer.Keyboard.CtrlKeyDown Then
 				If Double.TryParse(blvChannelList.Items(Index).SubItems(bcolMarker1Freq.DisplayIndex).Text, Globalization.NumberStyles.Any, Sam.ci, MarkerFreq) Then
 					If MarkerFreq > 0 Then

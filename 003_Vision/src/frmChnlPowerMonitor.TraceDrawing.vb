@@ -185,13 +185,13 @@ Partial Public Class frmChnlPowerMonitor
         ' Marker cells are in MHz and are scaled to Hz to match StartFreq and StopFreq. Each
         ' active marker reserves 32 pixels, two 16-pixel text lines, for its Marker and Delta
         ' rows.
-        If Mark1 <> -9999999.0 AndAlso Mark1 <> 0 AndAlso GraphHeight > 60 Then
+        If Mark1 <> Sam.NoMarker AndAlso Mark1 <> 0 AndAlso GraphHeight > 60 Then
             GraphHeight -= 32
             Mark1 *= 1000000.0
             Delt1 *= 1000000.0
         End If
 
-        If Mark2 <> -9999999.0 AndAlso Mark2 <> 0 AndAlso GraphHeight > 60 Then
+        If Mark2 <> Sam.NoMarker AndAlso Mark2 <> 0 AndAlso GraphHeight > 60 Then
             GraphHeight -= 32
             Mark2 *= 1000000.0
             Delt2 *= 1000000.0
@@ -408,7 +408,7 @@ Partial Public Class frmChnlPowerMonitor
         Dim yText As Integer = GraphTop + GraphHeight + 30
         ' The second test also catches the unset value after scaling: -9999999 MHz times 1e6,
         ' integer-divided by 1e6, gives -9999999 again.
-        If Mark1 <> -9999999.0 AndAlso CLng(Mark1) \ 1000000L <> -9999999L Then
+        If Mark1 <> Sam.NoMarker AndAlso CLng(Mark1) \ 1000000L <> Sam.NoMarker Then
 
             pLine.Color = Color.Lime
 
@@ -425,7 +425,7 @@ Partial Public Class frmChnlPowerMonitor
                 yText += 16
             End If
 
-            If Delt1 <> -9999999.0 AndAlso CLng(Delt1) \ 1000000L <> -9999999L Then
+            If Delt1 <> Sam.NoMarker AndAlso CLng(Delt1) \ 1000000L <> Sam.NoMarker Then
 
                 pLine.Color = Color.Cyan
 
@@ -450,7 +450,7 @@ Partial Public Class frmChnlPowerMonitor
 
         End If
 
-        If Mark2 <> -9999999.0 AndAlso CLng(Mark2) \ 1000000L <> -9999999L Then
+        If Mark2 <> Sam.NoMarker AndAlso CLng(Mark2) \ 1000000L <> Sam.NoMarker Then
 
             pLine.Color = Color.Orange
 
@@ -465,7 +465,7 @@ Partial Public Class frmChnlPowerMonitor
                 yText += 16
             End If
 
-            If Delt2 <> -9999999.0 AndAlso CLng(Delt2) \ 1000000L <> -9999999L Then
+            If Delt2 <> Sam.NoMarker AndAlso CLng(Delt2) \ 1000000L <> Sam.NoMarker Then
 
                 pLine.Color = Color.Chocolate
 

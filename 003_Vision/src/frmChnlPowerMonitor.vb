@@ -108,7 +108,7 @@ Partial Public Class frmChnlPowerMonitor
 	''' The dBm threshold at whrich the next VHIm/s chart will be saved.
 	''' </summary>
 	''' <remarks></remarks>
-	Friend iRSSIValue As Integer = 0
+	Friend iRSSIValue As Integer = RSSIValue.Average
 
 	''' <summary>
 	''' The imageformat to use when saving the real-time congestion chart to a separate file
