@@ -35,7 +35,7 @@ Partial Public Class frmChnlPowerMonitor
                     Single.TryParse(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcoldBperDiv.DisplayIndex).Text, NumberStyles.Any, ci, intdBPerDiv)
 
                     ' RBW converted to MHz to match the start and stop frequencies.
-                    Dim sngResBW As Single = CSng(GetFrequency(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolRBW.DisplayIndex).Text) / 1000000.0)
+                    Dim sngResBW As Single = CSng(GetFrequency(blvChannelList.Items(ChannelDef.ListIndex).SubItems(bcolRBW.DisplayIndex).Text) / MHz)
 
                     Dim sngData(strTraces.Length - 1) As Single
                     Dim sngTemp As Single
@@ -75,7 +75,7 @@ Partial Public Class frmChnlPowerMonitor
                     sngHighBin = i
                     ' Bin gap over point count times span in MHz, times 1e6 for Hz, e.g. bins 400
                     ' to 600 of 1001 over 1 MHz gives about 199800 Hz.
-                    Dim OBW As Double = 1000000 * (sngHighBin - sngLowBin) / sngData.Length * (dblStopFreq - dblStartFreq)
+                    Dim OBW As Double = MHz * (sngHighBin - sngLowBin) / sngData.Length * (dblStopFreq - dblStartFreq)
                     ' Converted to dBm only after the occupied-bandwidth search, which needs the
                     ' linear sum.
                     dblAllPower = 10 * Math.Log10(dblAllPower)
@@ -298,8 +298,8 @@ Partial Public Class frmChnlPowerMonitor
                     End If
                     lblRunTime.Text = TotalElapsed.Elapsed.ToString("dd\.hh\:mm\:ss")
                     '************************************************
-                    ChannelDef.StartFreq = dblStartFreq * 1000000
-                    ChannelDef.StopFreq = dblStopFreq * 1000000
+                    ChannelDef.StartFreq = dblStartFreq * MHz
+                    ChannelDef.StopFreq = dblStopFreq * MHz
                     ChannelDef.strTrace = strTrace
                     ChannelDef.MinHoldTraceData = MinHoldTraceData
                     ChannelDef.MaxHoldTraceData = MaxHoldTraceData
@@ -316,7 +316,7 @@ Partial Public Class frmChnlPowerMonitor
                             If boolDrawPvT Then
                                 DrawPvT(g, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Normal)
                             Else
-                                DrawTrace(g, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed, intdBPerDiv,
+                                DrawTrace(g, strTrace, dblStartFreq * MHz, dblStopFreq * MHz, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed, intdBPerDiv,
                                           -1, -1, False, False, MinHoldTraceData, MaxHoldTraceData)
                             End If
                         End Using
@@ -331,7 +331,7 @@ Partial Public Class frmChnlPowerMonitor
                                     If boolDrawPvT Then
                                         DrawPvT(g, ChannelDef.ListIndex, sngRefLevel, intdBPerDiv, strDescription, ChannelDef.UpperLimit.ToString, ChannelDef.LowerLimit.ToString, ImageDestination.Expanded)
                                     Else
-                                        DrawTrace(g, strTrace, dblStartFreq * 1000000, dblStopFreq * 1000000, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed,
+                                        DrawTrace(g, strTrace, dblStartFreq * MHz, dblStopFreq * MHz, sngRefLevel, CSng(dblAllPower), CSng(OBW), ChannelDef.ListIndex, strDescription, ChannelDef.UpperMask, ChannelDef.LowerMask, boolFailed,
                                                   intdBPerDiv, -1, -1, True, False, MinHoldTraceData, MaxHoldTraceData)
                                     End If
                                 End Using

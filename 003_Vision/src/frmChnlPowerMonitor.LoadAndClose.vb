@@ -115,7 +115,7 @@ Partial Public Class frmChnlPowerMonitor
                             Dim strFreq As String = lblGraphCoordinates.Text.Split(",")(0)
                             ' GetFrequency's result is divided by 1,000,000, so 915000000 is shown
                             ' as "915.00000" with the F5 format.
-                            Dim FreqMHz As Double = GetFrequency(strFreq) / 1000000.0
+                            Dim FreqMHz As Double = GetFrequency(strFreq) / MHz
 
                             If e.KeyCode = Keys.ControlKey Then
                                 ' The subitem is picked by the column's DisplayIndex, so this

@@ -32,7 +32,7 @@ Partial Public Class frmChnlPowerMonitor
 					' The top of the plot is RefLevel and the height covers 10 divisions. Example:
 					' RefLevel 0, 10 dB/div and the mouse halfway down reads -50 dBm.
 					Dim dBlevel As Single = CSng(Channel.RefLevel - ((e.Y - GraphTop) / ExplodedHeight * (10 * Channel.dBPerDiv)))
-					lblGraphCoordinates.Text = (Freq / 1000000).ToString("F2") & " MHz, " & dBlevel.ToString("F1") & " dBm "
+					lblGraphCoordinates.Text = (Freq / MHz).ToString("F2") & " MHz, " & dBlevel.ToString("F1") & " dBm "
 					PctBox.Cursor = Cursors.Cross
 				Else
 					PctBox.Cursor = Cursors.Default
@@ -69,7 +69,7 @@ Partial Public Class frmChnlPowerMonitor
 				Dim Channel As CMPSam.ChannelDefinition = CType(blvChannelList.Items(I).Tag, CMPSam.ChannelDefinition)
 				' Trace frequencies are in Hz, while the marker columns hold MHz.
 				Dim Freq As Double = Channel.StartFreq + CDbl((e.X - GraphLeft) / ExplodedWidth * (Channel.StopFreq - Channel.StartFreq))
-				Freq /= 1000000
+				Freq /= MHz
 				SetMarkerPosition(Freq, I)
 				RedrawSingleGraph(I, -1, -1)
 			End If
@@ -201,7 +201,7 @@ Partial Public Class frmChnlPowerMonitor
 			' Maps the peak's point index onto the span, dividing by the point count minus one. Example: 101
 			' points, peak at index 50, 100 to 200 MHz gives 150.00000 MHz.
 			Dim MarkerFreq As Double = channel.StartFreq + PowerIndex / (strPowers.Length - 1) * (channel.StopFreq - channel.StartFreq)
-			MarkerFreq /= 1000000
+			MarkerFreq /= MHz
 			blvChannelList.Items(Index).SubItems(MarkerDisplayIndex).Text = MarkerFreq.ToString("F5")
 			RedrawSingleGraph(Index, -1, -1)
 		End If

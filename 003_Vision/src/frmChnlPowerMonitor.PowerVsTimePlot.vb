@@ -383,16 +383,16 @@ Partial Public Class frmChnlPowerMonitor
 	Function FormatFrequency(Freq As Long) As String
 		Dim dfreq As Double = Freq
 		Dim str As String = Freq.ToString & " Hz"
-		If Math.Abs(dfreq) > 1000000000 Then
-			str = (dfreq / 1000000000.0).ToString("F9", Sam.ci)
+		If Math.Abs(dfreq) > GHz Then
+			str = (dfreq / GHz).ToString("F9", Sam.ci)
 			str = Sam.RemoveZeros(str, 6)
 			str &= " GHz"
-		ElseIf Math.Abs(dfreq) > 1000000 Then
-			str = (dfreq / 1000000.0).ToString("F6", Sam.ci)
+		ElseIf Math.Abs(dfreq) > MHz Then
+			str = (dfreq / MHz).ToString("F6", Sam.ci)
 			str = Sam.RemoveZeros(str, 3)
 			str &= " MHz"
-		ElseIf Math.Abs(dfreq) > 1000 Then
-			str = (dfreq / 1000.0).ToString("F3", Sam.ci)
+		ElseIf Math.Abs(dfreq) > kHz Then
+			str = (dfreq / kHz).ToString("F3", Sam.ci)
 			str = Sam.RemoveZeros(str, 2)
 			str &= " kHz"
 		Else
@@ -422,9 +422,9 @@ Partial Public Class frmChnlPowerMonitor
 		Dim freq As Double = 0
 		Double.TryParse(sStr(0).Trim, Globalization.NumberStyles.Any, Sam.ci, freq)
 		If sStr.Length > 1 Then
-			If sStr(1).Trim.ToUpper = "GHZ" Then freq *= 1000000000
-			If sStr(1).Trim.ToUpper = "MHZ" Then freq *= 1000000
-			If sStr(1).Trim.ToUpper = "KHZ" Then freq *= 1000
+			If sStr(1).Trim.ToUpper = "GHZ" Then freq *= GHz
+			If sStr(1).Trim.ToUpper = "MHZ" Then freq *= MHz
+			If sStr(1).Trim.ToUpper = "KHZ" Then freq *= kHz
 		End If
 		Return freq
 	End Function

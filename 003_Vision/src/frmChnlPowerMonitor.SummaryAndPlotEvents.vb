@@ -109,13 +109,13 @@ Partial Public Class frmChnlPowerMonitor
                     ' read.
                     Double.TryParse(xmlR.ReadElementContentAsString(), NumberStyles.Any, cinv, MaskSegments(SegmentCount).StartFreq)
                     If MaskSegments(SegmentCount).StartFreq >= 1000000.0 Then
-                        MaskSegments(SegmentCount).StartFreq /= 1000000.0
+                        MaskSegments(SegmentCount).StartFreq /= MHz
                     End If
                 End If
                 If xmlR.ReadToFollowing("StopFreq") = True Then
                     Double.TryParse(xmlR.ReadElementContentAsString(), NumberStyles.Any, cinv, MaskSegments(SegmentCount).StopFreq)
                     If MaskSegments(SegmentCount).StopFreq >= 1000000.0 Then
-                        MaskSegments(SegmentCount).StopFreq /= 1000000.0
+                        MaskSegments(SegmentCount).StopFreq /= MHz
                     End If
                 End If
                 If xmlR.ReadToFollowing("Level") = True Then
@@ -279,7 +279,7 @@ Partial Public Class frmChnlPowerMonitor
         ' Example: a 100 to 110 MHz span with GraphLeft 40 and GraphWidth 400, clicked at x 240 in
         ' the cell, gives 105 MHz.
         Dim MarkerFrequency As Single = chnl.StartFreq + (CDbl((markerLeft - Me.GraphLeft)) / (Me.GraphWidth)) * (chnl.StopFreq - chnl.StartFreq)
-        MarkerFrequency = MarkerFrequency / 1000000.0F
+        MarkerFrequency = MarkerFrequency / MHz
         SetMarkerPosition(MarkerFrequency, PlotIndx)
         Exit Sub
       End If
@@ -359,7 +359,7 @@ Partial Public Class frmChnlPowerMonitor
                         ' bottom to RefLevel at the top. Example: RefLevel 0 dBm at 10 dB/div,
                         ' with the pointer halfway up, gives -50 dBm.
                         Dim YAmpl As Single = chnl.RefLevel - 10 * chnl.dBPerDiv + (yTop - yTopGraph) / GraphHeight * (10 * chnl.dBPerDiv)
-                        lblGraphCoordinates.Text = (XFreq / 1000000.0F).ToString("F2") & " MHz, " & YAmpl.ToString("F1") & " dBm "
+                        lblGraphCoordinates.Text = (XFreq / MHz).ToString("F2") & " MHz, " & YAmpl.ToString("F1") & " dBm "
 
                         ' The crosshair is drawn only while the left button is held, and that cell
                         ' is remembered so it can be cleared later.

@@ -13,7 +13,7 @@ Partial Public Class frmChnlPowerMonitor
         ' Values of 10,000,000 or more are taken as hertz and scaled, so 15000000 becomes 15 MHz;
         ' smaller values pass through as megahertz.
         If freq >= 10000000.0! Then
-            freq /= 1000000.0!
+            freq /= MHz
             ' The cell is rewritten in megahertz with six decimals, as the
             ' command keeps six decimals.
             blvi.SubItems(bcolStartFreq.DisplayIndex).Text = freq.ToString("F6", Sam.ci)
@@ -22,7 +22,7 @@ Partial Public Class frmChnlPowerMonitor
         ' freq is reused here; a failed parse gives 0, not the start frequency.
         Single.TryParse(blvi.SubItems(bcolStopFreq.DisplayIndex).Text, Globalization.NumberStyles.Any, Sam.ci, freq)
         If freq >= 10000000.0! Then
-            freq /= 1000000.0!
+            freq /= MHz
             blvi.SubItems(bcolStopFreq.DisplayIndex).Text = freq.ToString("F6", Sam.ci)
         End If
         sweepstring &= freq.ToString("F6", Sam.cinv) & " MHz, "

@@ -187,14 +187,14 @@ Partial Public Class frmChnlPowerMonitor
         ' rows.
         If Mark1 <> Sam.NoMarker AndAlso Mark1 <> 0 AndAlso GraphHeight > 60 Then
             GraphHeight -= 32
-            Mark1 *= 1000000.0
-            Delt1 *= 1000000.0
+            Mark1 *= MHz
+            Delt1 *= MHz
         End If
 
         If Mark2 <> Sam.NoMarker AndAlso Mark2 <> 0 AndAlso GraphHeight > 60 Then
             GraphHeight -= 32
-            Mark2 *= 1000000.0
-            Delt2 *= 1000000.0
+            Mark2 *= MHz
+            Delt2 *= MHz
         End If
 
         GraphTop = 22
@@ -328,8 +328,8 @@ Partial Public Class frmChnlPowerMonitor
 
                 ' Mask frequencies are in MHz. With a 100 to 110 MHz span on a 500-pixel graph,
                 ' 105 MHz lands 250 pixels right of GraphLeft.
-                GraphX = CInt(GraphLeft + (GraphWidth * ((m.StartFreq * 1000000.0) - StartFreq) / (StopFreq - StartFreq)))
-                GraphX2 = CInt(GraphLeft + (GraphWidth * ((m.StopFreq * 1000000.0) - StartFreq) / (StopFreq - StartFreq)))
+                GraphX = CInt(GraphLeft + (GraphWidth * ((m.StartFreq * MHz) - StartFreq) / (StopFreq - StartFreq)))
+                GraphX2 = CInt(GraphLeft + (GraphWidth * ((m.StopFreq * MHz) - StartFreq) / (StopFreq - StartFreq)))
                 ' A level maps linearly between RefLevel and RefLevelBelow. With height 200,
                 ' RefLevel 0 and 10 dB/div, a -30 level sits 60 pixels below GraphTop.
                 GraphY = GraphTop + (GraphHeight * (RefLevel - m.Level) / (RefLevel - RefLevelBelow))
@@ -347,8 +347,8 @@ Partial Public Class frmChnlPowerMonitor
 
             For Each m As MaskDef In MaskSegments
 
-                GraphX = CInt(GraphLeft + (GraphWidth * ((m.StartFreq * 1000000.0) - StartFreq) / (StopFreq - StartFreq)))
-                GraphX2 = CInt(GraphLeft + (GraphWidth * ((m.StopFreq * 1000000.0) - StartFreq) / (StopFreq - StartFreq)))
+                GraphX = CInt(GraphLeft + (GraphWidth * ((m.StartFreq * MHz) - StartFreq) / (StopFreq - StartFreq)))
+                GraphX2 = CInt(GraphLeft + (GraphWidth * ((m.StopFreq * MHz) - StartFreq) / (StopFreq - StartFreq)))
                 GraphY = GraphTop + (GraphHeight * (RefLevel - m.Level) / (RefLevel - RefLevelBelow))
                 If GraphY > GraphTop AndAlso GraphY < GraphTop + GraphHeight Then
                     g1.DrawLine(Pens.MediumSeaGreen, GraphX, GraphY, GraphX2, GraphY)
@@ -408,7 +408,7 @@ Partial Public Class frmChnlPowerMonitor
         Dim yText As Integer = GraphTop + GraphHeight + 30
         ' The second test also catches the unset value after scaling: -9999999 MHz times 1e6,
         ' integer-divided by 1e6, gives -9999999 again.
-        If Mark1 <> Sam.NoMarker AndAlso CLng(Mark1) \ 1000000L <> Sam.NoMarker Then
+        If Mark1 <> Sam.NoMarker AndAlso CLng(Mark1) \ MHz <> Sam.NoMarker Then
 
             pLine.Color = Color.Lime
 
@@ -425,7 +425,7 @@ Partial Public Class frmChnlPowerMonitor
                 yText += 16
             End If
 
-            If Delt1 <> Sam.NoMarker AndAlso CLng(Delt1) \ 1000000L <> Sam.NoMarker Then
+            If Delt1 <> Sam.NoMarker AndAlso CLng(Delt1) \ MHz <> Sam.NoMarker Then
 
                 pLine.Color = Color.Cyan
 
@@ -450,7 +450,7 @@ Partial Public Class frmChnlPowerMonitor
 
         End If
 
-        If Mark2 <> Sam.NoMarker AndAlso CLng(Mark2) \ 1000000L <> Sam.NoMarker Then
+        If Mark2 <> Sam.NoMarker AndAlso CLng(Mark2) \ MHz <> Sam.NoMarker Then
 
             pLine.Color = Color.Orange
 
@@ -465,7 +465,7 @@ Partial Public Class frmChnlPowerMonitor
                 yText += 16
             End If
 
-            If Delt2 <> Sam.NoMarker AndAlso CLng(Delt2) \ 1000000L <> Sam.NoMarker Then
+            If Delt2 <> Sam.NoMarker AndAlso CLng(Delt2) \ MHz <> Sam.NoMarker Then
 
                 pLine.Color = Color.Chocolate
 
