@@ -283,20 +283,20 @@ Partial Public Class frmSimulator
                     Dim lVal As Long
                     ' The file holds hertz and the control holds megahertz, e.g. 433920000 becomes
                     ' 433.92. Non-numeric text leaves the control unchanged.
-                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererFrequency1, CDec(lVal / 1000000))
+                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererFrequency1, CDec(lVal / MHz))
 
                 ElseIf Line.StartsWith("<Freq2>", StringComparison.CurrentCultureIgnoreCase) Then
                     Dim lVal As Long
-                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererFrequency2, CDec(lVal / 1000000))
+                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererFrequency2, CDec(lVal / MHz))
 
                 ElseIf Line.StartsWith("<BW1>", StringComparison.CurrentCultureIgnoreCase) Then
                     Dim lVal As Long
                     ' Hertz to kilohertz, e.g. 25000 becomes 25.
-                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererBandwidth1, CDec(lVal / 1000))
+                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererBandwidth1, CDec(lVal / kHz))
 
                 ElseIf Line.StartsWith("<BW2>", StringComparison.CurrentCultureIgnoreCase) Then
                     Dim lVal As Long
-                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererBandwidth2, CDec(lVal / 1000))
+                    If Long.TryParse(TagValue, lVal) Then UpDownSetValue(updnInterfererBandwidth2, CDec(lVal / kHz))
 
                 ElseIf Line.StartsWith("<Source1Active>", StringComparison.CurrentCultureIgnoreCase) Then
                     Boolean.TryParse(TagValue, chkSource1.Checked)

@@ -129,11 +129,11 @@ Partial Public Class frmSimulator
         End If
 
         ' Frequency is entered in MHz and stored in Hz. For example, 100.5 gives 100,500,000.
-        Interferer1Freq = updnInterfererFrequency1.Value * 1000000
+        Interferer1Freq = updnInterfererFrequency1.Value * MHz
         ' Bandwidth is entered in kHz and stored in Hz. For example, 25 gives 25,000.
-        Interferer1Width = updnInterfererBandwidth1.Value * 1000
-        Interferer2Freq = updnInterfererFrequency2.Value * 1000000
-        Interferer2Width = updnInterfererBandwidth2.Value * 1000
+        Interferer1Width = updnInterfererBandwidth1.Value * kHz
+        Interferer2Freq = updnInterfererFrequency2.Value * MHz
+        Interferer2Width = updnInterfererBandwidth2.Value * kHz
 
         OmniMonitors = chkOmni.Checked
         boolFreqHopper = chkFrequencyHopper.Checked

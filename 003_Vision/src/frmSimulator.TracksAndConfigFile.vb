@@ -492,11 +492,11 @@ Partial Public Class frmSimulator
             strSave &= "<Power1>" & updnInterfererRefLevel1.Value.ToString("F1", cinv) & "</Power1>" & vbCrLf
             ' Frequency is written as the control value times 1,000,000 with no decimals, so 100.5
             ' becomes "100500000". Bandwidth on the next line uses a factor of 1000.
-            strSave &= "<Freq1>" & (1000000 * updnInterfererFrequency1.Value).ToString("F0", cinv) & "</Freq1>" & vbCrLf
-            strSave &= "<BW1>" & (1000 * updnInterfererBandwidth1.Value).ToString("F0", cinv) & "</BW1>" & vbCrLf
+            strSave &= "<Freq1>" & (MHz * updnInterfererFrequency1.Value).ToString("F0", cinv) & "</Freq1>" & vbCrLf
+            strSave &= "<BW1>" & (kHz * updnInterfererBandwidth1.Value).ToString("F0", cinv) & "</BW1>" & vbCrLf
             strSave &= "<Power2>" & (updnInterfererRefLevel2.Value).ToString("F1", cinv) & "</Power2>" & vbCrLf
-            strSave &= "<Freq2>" & (1000000 * updnInterfererFrequency2.Value).ToString("F0", cinv) & "</Freq2>" & vbCrLf
-            strSave &= "<BW2>" & (1000 * updnInterfererBandwidth2.Value).ToString("F0", cinv) & "</BW2>" & vbCrLf
+            strSave &= "<Freq2>" & (MHz * updnInterfererFrequency2.Value).ToString("F0", cinv) & "</Freq2>" & vbCrLf
+            strSave &= "<BW2>" & (kHz * updnInterfererBandwidth2.Value).ToString("F0", cinv) & "</BW2>" & vbCrLf
             strSave &= "<Source1Active>" & chkSource1.Checked.ToString & "</Source1Active>" & vbCrLf
             strSave &= "<Source2Active>" & chkSource2.Checked.ToString & "</Source2Active>" & vbCrLf
             strSave &= "<Source1Mobile>" & chkSource1Mobile.Checked.ToString & "</Source1Mobile>" & vbCrLf
