@@ -38,9 +38,9 @@ Partial Public Class frmCreateDB
                         If MaskPoints.Length > (0 + k * 4) Then Double.TryParse(MaskPoints(0 + k * 4), System.Globalization.NumberStyles.Any, Sam.ci, LowerFreq)
                         If MaskPoints.Length > (1 + k * 4) Then Double.TryParse(MaskPoints(1 + k * 4), System.Globalization.NumberStyles.Any, Sam.ci, UpperFreq)
                         If MaskPoints.Length > (2 + k * 4) Then Single.TryParse(MaskPoints(2 + k * 4), System.Globalization.NumberStyles.Any, Sam.ci, Amplitude)
-                        lvItm = blvMaskData.Items.Add((LowerFreq / 1000000).ToString("F3", Sam.ci))
+                        lvItm = blvMaskData.Items.Add((LowerFreq / MHz).ToString("F3", Sam.ci))
                         lvItm.AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
-                        lvItm.SubItems.Add((UpperFreq / 1000000).ToString("F3", Sam.ci)).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
+                        lvItm.SubItems.Add((UpperFreq / MHz).ToString("F3", Sam.ci)).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                         lvItm.SubItems.Add((Amplitude / 100).ToString).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                         If MaskPoints.Length > (3 + k * 4) Then
                             Dim pasfail As Integer = 0
@@ -58,9 +58,9 @@ Partial Public Class frmCreateDB
                         If MaskPoints.Length > (3 + k * 3) Then Double.TryParse(FixDotCharacter(MaskPoints(3 + k * 3)), System.Globalization.NumberStyles.Any, Sam.ci, LowerFreq)
                         If MaskPoints.Length > (4 + k * 3) Then Double.TryParse(FixDotCharacter(MaskPoints(4 + k * 3)), System.Globalization.NumberStyles.Any, Sam.ci, UpperFreq)
                         If MaskPoints.Length > (5 + k * 3) Then Single.TryParse(FixDotCharacter(MaskPoints(5 + k * 3)), System.Globalization.NumberStyles.Any, Sam.ci, Amplitude)
-                        lvItm = blvMaskData.Items.Add((LowerFreq / 1000000).ToString("F3", Sam.ci))
+                        lvItm = blvMaskData.Items.Add((LowerFreq / MHz).ToString("F3", Sam.ci))
                         lvItm.AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
-                        lvItm.SubItems.Add((UpperFreq / 1000000).ToString("F3", Sam.ci)).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
+                        lvItm.SubItems.Add((UpperFreq / MHz).ToString("F3", Sam.ci)).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                         lvItm.SubItems.Add(Amplitude.ToString).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                         lvItm.SubItems.Add("↑")
                     Next
@@ -80,7 +80,7 @@ Partial Public Class frmCreateDB
                         ' Row k maps to Start + (Stop - Start) * (k - 2) / (Length - 3). For
                         ' example, with 10 fields, Start 100000000 and Stop 200000000, row k = 6
                         ' gives 100 + 100 * 4 / 7 = 157.142857 MHz.
-                        Dim freqitm As ComponentOwl.BetterListView.BetterListViewItem = blvMaskData.Items.Add(((StartFreq + (((StopFreq - StartFreq) * (k - 2)) / (maskDetails.Length - 3))) / 1000000).ToString("F6"))
+                        Dim freqitm As ComponentOwl.BetterListView.BetterListViewItem = blvMaskData.Items.Add(((StartFreq + (((StopFreq - StartFreq) * (k - 2)) / (maskDetails.Length - 3))) / MHz).ToString("F6"))
                         freqitm.AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                         freqitm.SubItems.Add(maskDetails(k)).AlignHorizontal = ComponentOwl.BetterListView.TextAlignmentHorizontal.Centered
                     Next

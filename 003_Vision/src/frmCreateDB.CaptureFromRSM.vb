@@ -138,10 +138,10 @@ Partial Public Class frmCreateDB
                             MonitorList(im).Channels(0).AntennaPort = 1
                             ' Start and stop are divided by 1,000,000 and RBW and VBW by 1,000.
                             ' For example, 88,000,000 becomes 88 and 30,000 becomes 30.
-                            MonitorList(im).Channels(0).StartFreq = startfreq / 1000000.0
-                            MonitorList(im).Channels(0).StopFreq = stopfreq / 1000000.0
-                            MonitorList(im).Channels(0).RBW = rbw / 1000.0
-                            MonitorList(im).Channels(0).VBW = vbw / 1000.0
+                            MonitorList(im).Channels(0).StartFreq = startfreq / MHz
+                            MonitorList(im).Channels(0).StopFreq = stopfreq / MHz
+                            MonitorList(im).Channels(0).RBW = rbw / kHz
+                            MonitorList(im).Channels(0).VBW = vbw / kHz
                             MonitorList(im).Channels(0).RefLevel = reflevel
                             MonitorList(im).Channels(0).RefLevelOffset = reflevelo
                             MonitorList(im).Channels(0).AttenuationLevel = atten
@@ -278,10 +278,10 @@ Partial Public Class frmCreateDB
                         ' ReDim replaces this monitor's channels with a single one.
                         ReDim MonitorList(m).Channels(0)
                         MonitorList(m).Channels(0).AntennaPort = 1
-                        MonitorList(m).Channels(0).StartFreq = startfreq / 1000000.0
-                        MonitorList(m).Channels(0).StopFreq = stopfreq / 1000000.0
-                        MonitorList(m).Channels(0).RBW = rbw / 1000.0
-                        MonitorList(m).Channels(0).VBW = vbw / 1000.0
+                        MonitorList(m).Channels(0).StartFreq = startfreq / MHz
+                        MonitorList(m).Channels(0).StopFreq = stopfreq / MHz
+                        MonitorList(m).Channels(0).RBW = rbw / kHz
+                        MonitorList(m).Channels(0).VBW = vbw / kHz
                         MonitorList(m).Channels(0).RefLevel = reflevel
                         MonitorList(m).Channels(0).RefLevelOffset = reflevelo
                         MonitorList(m).Channels(0).AttenuationLevel = atten

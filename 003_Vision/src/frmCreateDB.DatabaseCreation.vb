@@ -86,12 +86,12 @@ Partial Public Class frmCreateDB
                         If ChannelReader.IsDBNull(2) = False Then MonitorList(i).Channels(k).AntennaPort = CInt(ChannelReader.GetValue(2))
                         ' Ports stores Hz and this converts to MHz, for example 88000000 becomes
                         ' 88. CLng drops any fraction of a Hz first.
-                        If ChannelReader.IsDBNull(3) = False Then MonitorList(i).Channels(k).StartFreq = CLng(ChannelReader.GetValue(3)) / 1000000
-                        If ChannelReader.IsDBNull(4) = False Then MonitorList(i).Channels(k).StopFreq = CLng(ChannelReader.GetValue(4)) / 1000000
+                        If ChannelReader.IsDBNull(3) = False Then MonitorList(i).Channels(k).StartFreq = CLng(ChannelReader.GetValue(3)) / MHz
+                        If ChannelReader.IsDBNull(4) = False Then MonitorList(i).Channels(k).StopFreq = CLng(ChannelReader.GetValue(4)) / MHz
                         ' Hz to kHz, for example 10000 becomes 10. InsertBS multiplies by 1000
                         ' again on the way out.
-                        If ChannelReader.IsDBNull(5) = False Then MonitorList(i).Channels(k).RBW = CLng(ChannelReader.GetValue(5)) / 1000  ' For kHz
-                        If ChannelReader.IsDBNull(6) = False Then MonitorList(i).Channels(k).VBW = CLng(ChannelReader.GetValue(6)) / 1000 'For kHz
+                        If ChannelReader.IsDBNull(5) = False Then MonitorList(i).Channels(k).RBW = CLng(ChannelReader.GetValue(5)) / kHz  ' For kHz
+                        If ChannelReader.IsDBNull(6) = False Then MonitorList(i).Channels(k).VBW = CLng(ChannelReader.GetValue(6)) / kHz 'For kHz
                         If ChannelReader.IsDBNull(7) = False Then MonitorList(i).Channels(k).RefLevel = CSng(ChannelReader.GetValue(7))
                         If ChannelReader.IsDBNull(8) = False Then MonitorList(i).Channels(k).RefLevelOffset = CSng(ChannelReader.GetValue(8))
                         If ChannelReader.FieldCount > 30 AndAlso ChannelReader.IsDBNull(30) = False Then MonitorList(i).Channels(k).AttenuationLevel = CSng(ChannelReader.GetValue(30))
@@ -101,7 +101,7 @@ Partial Public Class frmCreateDB
                         ' IndexOutOfRangeException and stops the load.
                         If ChannelReader.IsDBNull(16) = False Then MonitorList(i).Channels(k).TraceMode = ScanMode(CInt(ChannelReader.GetValue(16)))
                         If ChannelReader.IsDBNull(17) = False Then MonitorList(i).Channels(k).Sector = CInt(ChannelReader.GetValue(17))
-                        If ChannelReader.IsDBNull(18) = False Then MonitorList(i).Channels(k).CarrierFreq = CLng(ChannelReader.GetValue(18)) / 1000000
+                        If ChannelReader.IsDBNull(18) = False Then MonitorList(i).Channels(k).CarrierFreq = CLng(ChannelReader.GetValue(18)) / MHz
                         If ChannelReader.IsDBNull(19) = False Then MonitorList(i).Channels(k).Preamp = CBool(ChannelReader.GetValue(19))
                         If ChannelReader.IsDBNull(20) = False Then MonitorList(i).Channels(k).Averaging = CInt(ChannelReader.GetValue(20))
                         If ChannelReader.IsDBNull(21) = False Then MonitorList(i).Channels(k).TracePoints = CInt(ChannelReader.GetValue(21))
@@ -385,14 +385,14 @@ Partial Public Class frmCreateDB
                     ' MHz back to Hz, for example 88 becomes 88000000.000000. The value is
                     ' formatted with Sam.cinv because it is pasted into the SQL text, not passed
                     ' as a parameter.
-                    Vals &= ", " & (1000000.0 * Port.StartFreq).ToString("F6", Sam.cinv) & ", " & (1000000.0 * Port.StopFreq).ToString("F6", Sam.cinv)
+                    Vals &= ", " & (MHz * Port.StartFreq).ToString("F6", Sam.cinv) & ", " & (MHz * Port.StopFreq).ToString("F6", Sam.cinv)
                     ' F0 output has no decimal separator, so these integer-style values are
                     ' formatted without a culture argument.
-                    Vals &= ", " & (1000.0 * Port.RBW).ToString("F0") & ", " & (1000.0 * Port.VBW).ToString("F0") & ", " & Port.RefLevel.ToString("F2", Sam.cinv)
+                    Vals &= ", " & (kHz * Port.RBW).ToString("F0") & ", " & (kHz * Port.VBW).ToString("F0") & ", " & Port.RefLevel.ToString("F2", Sam.cinv)
                     Vals &= ", " & Port.RefLevelOffset.ToString("F2", Sam.cinv) & ", " & Port.AttenuationLevel.ToString("F0")
                     ' CInt(True) is -1 in VB, so negating it stores 1 for True and 0 for False.
                     Vals &= ", 0, " & Chr(39) & "1/1/2000" & Chr(39) & ", " & Chr(39) & "1/1/2000" & Chr(39) & ", 0, 0.0, " & (-CInt(Port.ScanStatus)).ToString("F0")
-                    Vals &= ", @MaskName, " & TraceModeCode & ", " & Port.Sector.ToString("F0") & ", " & (1000000.0 * Port.CarrierFreq).ToString("F6", Sam.cinv)
+                    Vals &= ", @MaskName, " & TraceModeCode & ", " & Port.Sector.ToString("F0") & ", " & (MHz * Port.CarrierFreq).ToString("F6", Sam.cinv)
                     Vals &= ", " & (-CInt(Port.Preamp)).ToString("F0") & ", " & (-CInt(Port.FFT)).ToString("F0") & ", " & "10"
                     ' TimeOut (10), ChannelDelay, PowerOffset, ViewTop, ViewStep and FailCount get
                     ' fixed values here. The values read for them in OpenMDB4Definition are not
@@ -485,10 +485,10 @@ Partial Public Class frmCreateDB
                             ' The year-first, fixed-width text means sorting TraceTime as text
                             ' also sorts it by time.
                             cmd.Parameters.AddWithValue("@TraceTime", testDate.ToString("yyyy-MM-dd HH:mm:ss"))
-                            cmd.Parameters.AddWithValue("@StartFrequency", 1000000.0 * Val(aryMon(1)))
-                            cmd.Parameters.AddWithValue("@StopFrequency", 1000000.0 * Val(aryMon(2)))
-                            cmd.Parameters.AddWithValue("@RBW", 1000.0 * Val(aryMon(3)))
-                            cmd.Parameters.AddWithValue("@VBW", 1000.0 * Val(aryMon(4)))
+                            cmd.Parameters.AddWithValue("@StartFrequency", MHz * Val(aryMon(1)))
+                            cmd.Parameters.AddWithValue("@StopFrequency", MHz * Val(aryMon(2)))
+                            cmd.Parameters.AddWithValue("@RBW", kHz * Val(aryMon(3)))
+                            cmd.Parameters.AddWithValue("@VBW", kHz * Val(aryMon(4)))
                             cmd.Parameters.AddWithValue("@ReferenceLevel", aryMon(5).Trim)
                             cmd.Parameters.AddWithValue("@RefLevelOffset", aryMon(6).Trim)
                             ' CInt rounds Rnd() * TraceLen, so any index from 0 to TraceLen can be

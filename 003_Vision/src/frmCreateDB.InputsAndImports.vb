@@ -65,9 +65,9 @@ Partial Public Class frmCreateDB
                     If Chnl.AntennaPort < 1 OrElse Chnl.AntennaPort > 24 Then LogIt("Error: Invalid channel number" & ErrorMsg & ". Must be an integer value (1, 24). Cannot process.", MessageType.Error) : VerifyAllInputs = False
                     ' Example: a start of 88 MHz becomes 88,000,000 Hz, which lies within 9 kHz to
                     ' 54 GHz.
-                    If Chnl.StartFreq * 1000000 < MinFrequency OrElse Chnl.StartFreq * 1000000 > MaxFrequency Then LogIt("Error: Invalid start frequency " & ErrorMsg & ". Must be positive and less than 54 GHz. Cannot process.", MessageType.Error) : VerifyAllInputs = False
-                    If Chnl.StopFreq * 1000000 < MinFrequency OrElse Chnl.StopFreq * 1000000 > MaxFrequency Then LogIt("Error: Invalid stop frequency " & ErrorMsg & ". Must be positive and less than 54 GHz. Cannot process.", MessageType.Error) : VerifyAllInputs = False
-                    If Chnl.StartFreq * 1000000 >= Chnl.StopFreq * 1000000 Then LogIt("Error: Start frequency must be less than stop frequency " & ErrorMsg & ". Cannot process.", MessageType.Error) : VerifyAllInputs = False
+                    If Chnl.StartFreq * MHz < MinFrequency OrElse Chnl.StartFreq * MHz > MaxFrequency Then LogIt("Error: Invalid start frequency " & ErrorMsg & ". Must be positive and less than 54 GHz. Cannot process.", MessageType.Error) : VerifyAllInputs = False
+                    If Chnl.StopFreq * MHz < MinFrequency OrElse Chnl.StopFreq * MHz > MaxFrequency Then LogIt("Error: Invalid stop frequency " & ErrorMsg & ". Must be positive and less than 54 GHz. Cannot process.", MessageType.Error) : VerifyAllInputs = False
+                    If Chnl.StartFreq * MHz >= Chnl.StopFreq * MHz Then LogIt("Error: Start frequency must be less than stop frequency " & ErrorMsg & ". Cannot process.", MessageType.Error) : VerifyAllInputs = False
                     ' RBW and VBW are in kHz, so 0.001 is 1 Hz. That is also why RBW * 1000 is
                     ' shown as a frequency below.
                     If Chnl.RBW < 0.001 Then LogIt("Error: Invalid RBW " & ErrorMsg & ". Value out of range (1 Hz to 3 MHz). Cannot process.", MessageType.Error) : VerifyAllInputs = False
@@ -76,7 +76,7 @@ Partial Public Class frmCreateDB
                     ' gives 20 and fails.
                     If Chnl.RBW / Chnl.VBW > 10 Then LogIt("Error: RBW/VBW ratio. " & ErrorMsg & ". Ratio cannot be over 10. Cannot process.", MessageType.Error) : VerifyAllInputs = False
                     ' The span is in Hz. Example: 88 to 108 MHz gives 20,000,000.
-                    Dim Span As Long = (Chnl.StopFreq - Chnl.StartFreq) * 1000000
+                    Dim Span As Long = (Chnl.StopFreq - Chnl.StartFreq) * MHz
                     Dim BWErrorMsg As String = "Error: RBW too small for frequency span {0}.  RBW: {1}; Span: {2}. Cannot process."
                     ' Each pair reads "an RBW below X kHz is allowed only up to a span of Y Hz".
                     ' On this model, an RBW below 0.01 kHz is rejected whatever the span. Example:
@@ -85,7 +85,7 @@ Partial Public Class frmCreateDB
                     If Probe.Model.Contains("MS2710") Then
                         If Chnl.RBW < 0.01 OrElse (Chnl.RBW < 0.03 AndAlso Span > 40000) OrElse (Chnl.RBW < 0.1 AndAlso Span > 379000) OrElse (Chnl.RBW < 0.3 AndAlso Span > 2250000) OrElse
                            (Chnl.RBW < 1 AndAlso Span > 28500000) OrElse (Chnl.RBW < 3 AndAlso Span > 225000000) OrElse (Chnl.RBW < 10 AndAlso Span > 2854000000) Then
-                            LogIt(String.Format(BWErrorMsg, ErrorMsg, FormatFrequency(Chnl.RBW * 1000, ""), FormatFrequency(Span, "")), MessageType.Error) : VerifyAllInputs = False
+                            LogIt(String.Format(BWErrorMsg, ErrorMsg, FormatFrequency(Chnl.RBW * kHz, ""), FormatFrequency(Span, "")), MessageType.Error) : VerifyAllInputs = False
                         End If
                     Else
                         ' For other models there is no floor beyond the 1 Hz check above. Example:
@@ -93,7 +93,7 @@ Partial Public Class frmCreateDB
                         If (Chnl.RBW < 0.003 AndAlso Span > 10000) OrElse (Chnl.RBW < 0.01 AndAlso Span > 30000) OrElse (Chnl.RBW < 0.03 AndAlso Span > 100000) OrElse
                            (Chnl.RBW < 0.1 AndAlso Span > 1200000) OrElse (Chnl.RBW < 0.3 AndAlso Span > 10000000) OrElse (Chnl.RBW < 1 AndAlso Span > 45500000) OrElse (Chnl.RBW < 3 AndAlso Span > 270000000) OrElse
                            (Chnl.RBW < 10 AndAlso Span > 1000000000) OrElse (Chnl.RBW < 30 AndAlso Span > 4350000000) OrElse (Chnl.RBW < 100 AndAlso Span > 17450000000) Then
-                            LogIt(String.Format(BWErrorMsg, ErrorMsg, FormatFrequency(Chnl.RBW * 1000, ""), FormatFrequency(Span, "")), MessageType.Error) : VerifyAllInputs = False
+                            LogIt(String.Format(BWErrorMsg, ErrorMsg, FormatFrequency(Chnl.RBW * kHz, ""), FormatFrequency(Span, "")), MessageType.Error) : VerifyAllInputs = False
                         End If
                     End If
                     If Chnl.RefLevel > 120 Then LogIt("Error: Invalid reference level " & ErrorMsg & ". Value over range. Cannot process.", MessageType.Error) : VerifyAllInputs = False
@@ -107,7 +107,7 @@ Partial Public Class frmCreateDB
                     If Chnl.Sector > 360 Then LogIt("Error: Invalid sector " & ErrorMsg & ". Value must be in the range (0, 360). Cannot process.", MessageType.Error) : VerifyAllInputs = False
                     ' Carrier frequency is in MHz, like start and stop, and gets the same Hz range
                     ' check.
-                    Dim CarrierFreq As Long = Chnl.CarrierFreq * 1000000
+                    Dim CarrierFreq As Long = Chnl.CarrierFreq * MHz
                     If CarrierFreq < MinFrequency OrElse CarrierFreq > MaxFrequency Then LogIt("Error: Invalid carrier freqeuncy " & ErrorMsg & ". Cannot process.", MessageType.Error) : VerifyAllInputs = False
                 Next
             End If

@@ -399,19 +399,19 @@ Partial Public Class frmCreateDB
     Private Function FormatFrequency(ByVal Freq As Long, Optional ByVal Format As String = "") As String
         Dim dFreq As Double = Freq
         Dim strFreq As String = Freq.ToString & " Hz"
-        If Math.Abs(dFreq) > 1000000000.0 Then
+        If Math.Abs(dFreq) > GHz Then
             If Format.Length = 0 Then Format = "F9"
-            strFreq = (dFreq / 1000000000.0).ToString(Format, ci)
+            strFreq = (dFreq / GHz).ToString(Format, ci)
             strFreq = RemoveZeros(strFreq, 6)
             strFreq &= " GHz"
-        ElseIf Math.Abs(dFreq) > 1000000.0 Then
+        ElseIf Math.Abs(dFreq) > MHz Then
             If Format.Length = 0 Then Format = "F6"
-            strFreq = (dFreq / 1000000.0).ToString(Format, ci)
+            strFreq = (dFreq / MHz).ToString(Format, ci)
             strFreq = RemoveZeros(strFreq, 3)
             strFreq &= " MHz"
-        ElseIf Math.Abs(dFreq) > 1000.0 Then
+        ElseIf Math.Abs(dFreq) > kHz Then
             If Format.Length = 0 Then Format = "F3"
-            strFreq = (dFreq / 1000.0).ToString(Format, ci)
+            strFreq = (dFreq / kHz).ToString(Format, ci)
             strFreq = RemoveZeros(strFreq, 2)
             strFreq &= " kHz"
         Else
