@@ -28,9 +28,7 @@ Partial Public Class frmCreateDB
         'begin open the new database
         '******************************************
 
-        Dim DBPath As String = Path.GetDirectoryName(Filename)
-        Dim DBName As String = Path.GetFileName(Filename)
-        Dim con As SQLiteConnection = New SQLiteConnection(String.Format(ConnectionString, DBPath, DBName))
+        Dim con As SQLiteConnection = New SQLiteConnection(String.Format(ConnectionString, Path.GetDirectoryName(Filename), Path.GetFileName(Filename)))
         Dim cmd As SQLiteCommand
         Dim dr As SQLiteDataReader
         Dim ChannelCmd As SQLiteCommand

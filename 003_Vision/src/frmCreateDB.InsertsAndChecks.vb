@@ -145,8 +145,7 @@ Partial Public Class frmCreateDB
                         If Long.TryParse(GetFirstParam(mask, ",").Trim, System.Globalization.NumberStyles.Any, cinv, startFrq) AndAlso
                             Long.TryParse(GetFirstParam(mask, ",").Trim, System.Globalization.NumberStyles.Any, cinv, stopFrq) Then
                             values = values & ", @StartFreq_1, @StopFreq_1, @TraceMask"
-                            Dim sql As String = "INSERT INTO LimitLines (" & columns & ") VALUES (" & values & ")"
-                            Dim clsCmd As New SQLiteCommand(sql, clsDb)
+                            Dim clsCmd As New SQLiteCommand("INSERT INTO LimitLines (" & columns & ") VALUES (" & values & ")", clsDb)
                             clsCmd.Parameters.AddWithValue("@LimitLineName", maskName)
                             clsCmd.Parameters.AddWithValue("@MaskType", ToSqlNumber(maskType))
                             clsCmd.Parameters.AddWithValue("@SegmentCount", ToSqlNumber(segmentCount))
@@ -293,8 +292,7 @@ Partial Public Class frmCreateDB
             col += 1
         Next
         'Copy the first monitor channel settings to changes for every other monitor
-        Dim maxmons = MonitorList.Count - 1
-        For mon As Integer = 1 To maxmons
+        For mon As Integer = 1 To MonitorList.Count - 1
             ReDim MonitorList(mon).Channels(0 To PortList.Count - 1)
             For col = 0 To PortList.Count - 1
                 MonitorList(mon).Channels(col).AntennaPort = MonitorList(0).Channels(col).AntennaPort

@@ -193,8 +193,7 @@ Partial Public Class frmCreateDB
 						itm.Tag = encrypted
 					End If
 
-					Dim idString As String = SendSCPI("*IDN?" & vbNewLine, URI)
-					itm.SubItems(0).Tag = idString
+					itm.SubItems(0).Tag = SendSCPI("*IDN?" & vbNewLine, URI)
 				End If
 			End If
 		Next
@@ -228,8 +227,7 @@ Partial Public Class frmCreateDB
 				' Removes from the last collected index backwards, so the indices still to be
 				' handled stay valid only if they were collected in ascending order.
 				For A As Integer = monitors.Count - 1 To 0 Step -1
-					Dim m As Integer = monitors(A)
-					For I As Integer = m To MonitorList.Count - 2
+					For I As Integer = monitors(A) To MonitorList.Count - 2
 						MonitorList(I) = MonitorList(I + 1)
 						MonitorList(I).Channels = MonitorList(I + 1).Channels
 					Next
@@ -318,8 +316,7 @@ Partial Public Class frmCreateDB
 
 				' Same backwards removal as for monitors.
 				For A As Integer = delete.Count - 1 To 0 Step -1
-					Dim chan As Integer = delete(A)
-					For I As Integer = chan To MonitorList(monitor).Channels.Count - 2
+					For I As Integer = delete(A) To MonitorList(monitor).Channels.Count - 2
 						MonitorList(monitor).Channels(I) = MonitorList(monitor).Channels(I + 1)
 					Next
 				Next
