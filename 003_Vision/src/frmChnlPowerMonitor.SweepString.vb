@@ -14,8 +14,8 @@ Partial Public Class frmChnlPowerMonitor
         ' smaller values pass through as megahertz.
         If freq >= 10000000.0! Then
             freq /= MHz
-            ' The cell is rewritten in megahertz with six decimals, as the
-            ' command keeps six decimals.
+            ' The cell is rewritten in megahertz with six decimals, the same value the command
+            ' sends.
             blvi.SubItems(bcolStartFreq.DisplayIndex).Text = freq.ToString("F6", Sam.ci)
         End If
         sweepstring &= freq.ToString("F6", Sam.cinv) & " MHz, "
