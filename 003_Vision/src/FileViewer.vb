@@ -266,8 +266,8 @@ Partial Public Class frmFileViewer
                                 newline = newline.Replace("%CHPWR%", chnlPower.ToString("F2"))
                                 ' Hz to MHz: 2400000000 is written as "2400.000000", using the
                                 ' current culture's decimal separator.
-                                newline = newline.Replace("%STARTFREQ%", (lngStartFreq / 1000000).ToString("F6"))   ' convert to MHz scale
-                                newline = newline.Replace("%STOPFREQ%", (lngStopFreq / 1000000).ToString("F6"))
+                                newline = newline.Replace("%STARTFREQ%", (lngStartFreq / MHz).ToString("F6"))   ' convert to MHz scale
+                                newline = newline.Replace("%STOPFREQ%", (lngStopFreq / MHz).ToString("F6"))
                                 newline = newline.Replace("%OCCBW%", "")
 
                                 IO.File.AppendAllText(DstFile, newline & vbCr & vbLf)

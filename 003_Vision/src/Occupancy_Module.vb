@@ -72,28 +72,28 @@ Module Occupancy_Module
                         Case "StartFrequency" 'startfreq=2400
                             Dim d As Double
                             If Double.TryParse(value, NumberStyles.Any, ci, d) Then
-                                frmMain.txtStartFreq.Text = CSng(d / 1000 ^ 2).ToString("F4")
+                                frmMain.txtStartFreq.Text = CSng(d / MHz).ToString("F4")
                             End If
                             If Double.TryParse(frmMain.txtStartFreq.Text, NumberStyles.Any, ci, d) Then
-                                reply = (d * 1000 ^ 2).ToString("F0")
+                                reply = (d * MHz).ToString("F0")
                             End If
 
                         Case "StopFrequency"
                             Dim d As Double
                             If Double.TryParse(value, NumberStyles.Any, ci, d) Then
-                                frmMain.txtStopFreq.Text = CSng(d / 1000 ^ 2).ToString("F4")
+                                frmMain.txtStopFreq.Text = CSng(d / MHz).ToString("F4")
                             End If
                             If Double.TryParse(frmMain.txtStopFreq.Text, NumberStyles.Any, ci, d) Then
-                                reply = (d * 1000 ^ 2).ToString("F0")
+                                reply = (d * MHz).ToString("F0")
                             End If
 
                         Case "ChannelWidth" ' channelwidth=120000
                             Dim n As Long
                             If Long.TryParse(value, n) Then
-                                frmMain.txtChannelWidth.Text = CSng(n / 1000).ToString("F3")
+                                frmMain.txtChannelWidth.Text = CSng(n / kHz).ToString("F3")
                             End If
                             If Single.TryParse(frmMain.txtChannelWidth.Text, NumberStyles.Any, ci, sngChannelWidth) Then
-                                reply = (sngChannelWidth * 1000).ToString("F0")
+                                reply = (sngChannelWidth * kHz).ToString("F0")
                             End If
 
                         Case "Threshold" ' Threshold=-92.0
