@@ -182,9 +182,9 @@ Partial Module Sam
           Catch ex As Exception
           End Try
           Try
-            DBCommand.CommandText = "ALTER TABLE Ports ADD COLUMN ViewStep INTEGER DEFAULT " & (-1).ToString("F0")
+            DBCommand.CommandText = "ALTER TABLE Ports ADD COLUMN ViewStep INTEGER DEFAULT " & NoUserDefineddBmStep.ToString("F0")
             DBCommand.ExecuteNonQuery()
-            DBCommand.CommandText = "UPDATE Ports SET ViewStep=" & (-1).ToString("F0")
+            DBCommand.CommandText = "UPDATE Ports SET ViewStep=" & NoUserDefineddBmStep.ToString("F0")
             DBCommand.ExecuteNonQuery()
           Catch ex As Exception
           End Try

@@ -308,7 +308,7 @@ Partial Module Sam
                     ' opposite status lands in it, and a sample with the same status leaves it as
                     ' it is. TraceIndex and TimeStamp always come from the last sample in the
                     ' cell.
-                    If TimeChart(CellNumber).State > 0 Then
+                    If TimeChart(CellNumber).State > ChannelState.NoData Then
                         If TraceData.Status(i) = True And TimeChart(CellNumber).State = ChannelState.Detect_Occupancy Then
                             TimeChart(CellNumber).State = ChannelState.Present
                         ElseIf TraceData.Status(i) = False And TimeChart(CellNumber).State = ChannelState.Cleared Then

@@ -317,7 +317,7 @@ Partial Module Sam
                             Y0 = Top + (RefLevel - Seg.Amplitude) / (RefLevel - RefLevelMin) * GraphHeight
                             ' A segment far outside the span can map to a pixel beyond the Integer
                             ' range; such a segment is not drawn.
-                            If Math.Abs(X0) < 2147483647 AndAlso Math.Abs(X1) < 2147483647 Then
+                            If Math.Abs(X0) < Integer.MaxValue AndAlso Math.Abs(X1) < Integer.MaxValue Then
                                 g.DrawLine(pg, X0, Y0, X1, Y0)
                             End If
                         Next
