@@ -274,7 +274,7 @@ Partial Module Sam
 
         Dim t As Integer = ((last.Hour * 60) + last.Minute) * 60
         t += last.Second
-        Dim bottomRow As Integer = CInt(t \ SecondsPerRow) + 1
+        Dim bottomRow As Integer = t \ SecondsPerRow + 1
         Dim d As Date = DateSerial(last.Year, last.Month, last.Day)
         ' The window starts Rows + StartRow rows before the end of the row holding the last
         ' sample, counted from that day's midnight, so with StartRow 0 the last sample falls in
