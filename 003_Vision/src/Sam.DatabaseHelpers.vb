@@ -34,7 +34,7 @@ Partial Module Sam
 	Public Function GetChannelDelay(ByVal MonitorName As String, ByVal Channel As Integer) As Integer
 		Dim cnnSQLite As New SQLiteConnection
 		Dim cmdSQLite As New SQLiteCommand
-		Dim tmp As Object
+		Dim DelayValue As Object
 		Dim Delay As Integer
 		
 		If Not Check4MonitorDB() Then Return 0
@@ -43,13 +43,13 @@ Partial Module Sam
 		If OpenDB(cnnSQLite) Then
 			cmdSQLite = New SQLiteCommand("SELECT ChannelDelay FROM Ports WHERE BaseStationName=@MonitorName AND PortNumber=" & Channel.ToString, cnnSQLite)
 			cmdSQLite.Parameters.AddWithValue("@MonitorName", MonitorName)
-			tmp = cmdSQLite.ExecuteScalar
+			DelayValue = cmdSQLite.ExecuteScalar
 			cnnSQLite.Close()
-			If IsNothing(tmp) OrElse tmp Is DBNull.Value Then
+			If IsNothing(DelayValue) OrElse DelayValue Is DBNull.Value Then
 				Delay = 0
 			Else
 				' A failed parse leaves Delay at 0.
-				Integer.TryParse(tmp, Delay)
+				Integer.TryParse(DelayValue, Delay)
 			End If
 		End If
 		Return Delay
@@ -417,9 +417,9 @@ Partial Module Sam
 		Dim rdrSQLite As SQLiteDataReader
 		Dim iCount As Integer
 		Dim cmdSQLite As New SQLiteCommand
-		Dim b As New Stopwatch
+		Dim OpenTimer As New Stopwatch
 		
-		b.Start()
+		OpenTimer.Start()
 		OpenDB = False
 		For iCount = 1 To 5
 			Try
@@ -437,20 +437,20 @@ Partial Module Sam
 					rdrSQLite.Close()
 				Else
 					cmdSQLite.CommandText = "SELECT COUNT(*) FROM Traces WHERE PortNumber=0"
-					Dim iCommand As Integer = cmdSQLite.ExecuteScalar
+					Dim ProbeCount As Integer = cmdSQLite.ExecuteScalar
 				End If
 				
 				OpenDB = True
 				Exit For
 			Catch ex As Exception
-				Console.WriteLine("{0} ({1}) - {2}", Reflection.MethodBase.GetCurrentMethod(), b.ElapsedMilliseconds, ex.Message)
+				Console.WriteLine("{0} ({1}) - {2}", Reflection.MethodBase.GetCurrentMethod(), OpenTimer.ElapsedMilliseconds, ex.Message)
 				Pause(0.05)
 			End Try
 		Next
 		' rdrSQLite stays Nothing when the Traces probe was used or every attempt failed.
 		If rdrSQLite IsNot Nothing Then rdrSQLite.Dispose()
 		If cmdSQLite IsNot Nothing Then cmdSQLite.Dispose()
-		b.Stop()
+		OpenTimer.Stop()
 	End Function
 	
 	''' <summary>
@@ -662,15 +662,15 @@ Partial Module Sam
 						End If
 						' Get current count for the port
 						cmdMSQLite = New SQLiteCommand("SELECT COUNT(*) FROM Traces WHERE PortNumber=" & S, cnnMSQLite)
-						Dim iCount As Integer = cmdMSQLite.ExecuteScalar
+						Dim CountBefore As Integer = cmdMSQLite.ExecuteScalar
 						' Example: MaxRows = 1000 and 1200 rows give iLimit = 450. Row 451's ID
 						' becomes StartRow and the 450 lower IDs are deleted, leaving 750.
-						Dim iLimit As Long = CLng(iCount - 0.75 * MaxRows)
+						Dim iLimit As Long = CLng(CountBefore - 0.75 * MaxRows)
 						' Delete 1/4 traces from the oldest ones
 						cmdMSQLite = New SQLiteCommand("SELECT ID FROM Traces WHERE PortNumber=" & S & " ORDER BY ID", cnnMSQLite)
 						rdrMSQLite = cmdMSQLite.ExecuteReader
 						Dim iRow As Integer = 0
-						Dim cmdDel As String = Nothing
+						Dim DeleteSql As String = Nothing
 						StartRow = -1
 						Do While rdrMSQLite.Read
 							iRow += 1
@@ -684,21 +684,21 @@ Partial Module Sam
 						rdrMSQLite.Close()
 						' StartRow stays -1 only when the channel has no rows.
 						If StartRow > -1 Then
-							cmdDel = "DELETE FROM Traces WHERE ID<" & StartRow.ToString("D", cinv)
-							cmdDel &= " AND PortNumber=" & S
-							DeleteCommand = New SQLiteCommand(cmdDel, cnnMSQLite)
+							DeleteSql = "DELETE FROM Traces WHERE ID<" & StartRow.ToString("D", cinv)
+							DeleteSql &= " AND PortNumber=" & S
+							DeleteCommand = New SQLiteCommand(DeleteSql, cnnMSQLite)
 							DeleteCommand.ExecuteNonQuery()
 						End If
 						' New count
 						cmdMSQLite = New SQLiteCommand("SELECT COUNT(*) FROM Traces WHERE PortNumber=" & S, cnnMSQLite)
-						Dim iCount2 As Integer = cmdMSQLite.ExecuteScalar
+						Dim CountAfter As Integer = cmdMSQLite.ExecuteScalar
 						
 						' Update database count
-						cmdUSQLite = New SQLiteCommand(CountUpdateSql.Replace("%N%", iCount2.ToString("D", cinv)).Replace("%P%", S), cnnPSQLite)
+						cmdUSQLite = New SQLiteCommand(CountUpdateSql.Replace("%N%", CountAfter.ToString("D", cinv)).Replace("%P%", S), cnnPSQLite)
 						cmdUSQLite.Parameters.AddWithValue("@BSName", BSName)
 						cmdUSQLite.ExecuteNonQuery()
-						TrimmedCount = iCount - iCount2
-						RaiseEvent ProcessText(String.Format("Trimming Channel {0} of {1}. Max count: {2}; Current count: {3}; Trimmed by: {4}", a, BSName, MaxRows, iCount2, TrimmedCount))
+						TrimmedCount = CountBefore - CountAfter
+						RaiseEvent ProcessText(String.Format("Trimming Channel {0} of {1}. Max count: {2}; Current count: {3}; Trimmed by: {4}", a, BSName, MaxRows, CountAfter, TrimmedCount))
 					Next
 					cnnMSQLite.Close()
 					' Lets the label and form repaint between base stations during a long trim.
