@@ -206,12 +206,12 @@ Partial Module Sam
             ' Every *.db in the folder except the monitor database gets the new Traces columns.
             ' Each file and each column has its own Try, so a file that throws does not stop the
             ' files after it.
-            Dim Str() As String = IO.Directory.GetFiles(My.Settings.ActiveDBPath, "*.db")
+            Dim DBFiles() As String = IO.Directory.GetFiles(My.Settings.ActiveDBPath, "*.db")
             Dim n As Integer = 0
-            Do While n <= Str.Length - 1
-              If Str(n).EndsWith(DBName) = False Then
+            Do While n <= DBFiles.Length - 1
+              If DBFiles(n).EndsWith(DBName) = False Then
                 Try
-                  DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(Str(n)), IO.Path.GetFileName(Str(n)))
+                  DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(DBFiles(n)), IO.Path.GetFileName(DBFiles(n)))
                   DBcn2.Open()
                   DBCommand2.Connection = DBcn2
                   Try
@@ -270,12 +270,12 @@ Partial Module Sam
           Dim DBcn2 As SQLite.SQLiteConnection = New SQLite.SQLiteConnection
           Dim DBCommand2 As SQLite.SQLiteCommand = New SQLite.SQLiteCommand
           Try
-            Dim Str() As String = IO.Directory.GetFiles(My.Settings.ActiveDBPath, "*.db")
+            Dim DBFiles() As String = IO.Directory.GetFiles(My.Settings.ActiveDBPath, "*.db")
             Dim n As Integer = 0
-            Do While n <= Str.Length - 1
-              If Str(n).EndsWith(DBName) = False Then
+            Do While n <= DBFiles.Length - 1
+              If DBFiles(n).EndsWith(DBName) = False Then
                 Try
-                  DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(Str(n)), IO.Path.GetFileName(Str(n)))
+                  DBcn2.ConnectionString = String.Format(Sam.ConnectionString, IO.Path.GetDirectoryName(DBFiles(n)), IO.Path.GetFileName(DBFiles(n)))
                   DBcn2.Open()
                   DBCommand2.Connection = DBcn2
                   DBCommand2.CommandText = "ALTER TABLE Traces ADD COLUMN AttenuationLevel REAL"
