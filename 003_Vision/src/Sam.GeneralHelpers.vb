@@ -291,7 +291,7 @@ Partial Module Sam
     End Function
 
     Public Function DegreesMinutesSecondsFromDecimal(ByVal dblDecimal As Double, ByVal Mode As Integer, Optional Radians As Boolean = True) As String
-        Dim sDecimal As Double
+        Dim dblAngle As Double
         Dim dblD As Double
         Dim dblM As Double
         Dim dblS As Double
@@ -305,33 +305,33 @@ Partial Module Sam
 
         Dim sDir As String
 
-        sDecimal = dblDecimal
+        dblAngle = dblDecimal
 
         sDir = ""
         ' Radians defaults to True, so callers passing degrees must set it to False.
         If Radians Then
             '   180 deg  blah
-            '   pi       sDecimal
-            sDecimal = 180 * sDecimal / PI
+            '   pi       dblAngle
+            dblAngle = 180 * dblAngle / PI
         End If
 
         ' Mode 1 labels a longitude with E/W, and any other value labels a latitude with N/S. The
         ' sign is dropped below and carried only by the letter.
         If Mode = 1 Then
-            If sDecimal < 0 Then
+            If dblAngle < 0 Then
                 sDir = " W"
             Else
                 sDir = " E"
             End If
         Else
-            If sDecimal < 0 Then
+            If dblAngle < 0 Then
                 sDir = " S"
             Else
                 sDir = " N"
             End If
         End If
 
-        sDecimal = Math.Abs(sDecimal)
+        dblAngle = Math.Abs(dblAngle)
 
         ' These markers are among the separators DecimalFromDegreesMinutesSeconds splits on, so
         ' output made with Radians False parses back to the same degrees.
@@ -341,8 +341,8 @@ Partial Module Sam
 
         ' For example, 37.5 degrees gives 37, then 0.5 * 60 = 30 minutes and 0 seconds, printed as
         ' 37° 30’ .00" N because "##.00" drops a zero integer part.
-        dblD = Math.Truncate(sDecimal)
-        dblM = (sDecimal - dblD) * 60
+        dblD = Math.Truncate(dblAngle)
+        dblM = (dblAngle - dblD) * 60
         dblS = dblM - Math.Truncate(dblM)
         dblM = Math.Truncate(dblM)
 
