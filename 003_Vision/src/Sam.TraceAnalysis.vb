@@ -475,77 +475,77 @@ Partial Module Sam
     ''' returned.
     ''' </summary>
     Friend Function ParseRSMTrace(strRSMFilecontents As String) As TraceDescription
-        Dim s As New TraceDescription
+        Dim RSMTrace As New TraceDescription
         If Not strRSMFilecontents.StartsWith("<") Then
             If strRSMFilecontents.IndexOf("<") > -1 Then
                 strRSMFilecontents = strRSMFilecontents.Substring(strRSMFilecontents.IndexOf("<"))
             Else
-                Return s
+                Return RSMTrace
             End If
         End If
-        s.TimeStamp = GetTimeStampFromXML(strRSMFilecontents)
+        RSMTrace.TimeStamp = GetTimeStampFromXML(strRSMFilecontents)
         Dim xmlDoc As New Xml.XmlDocument
         Try
             xmlDoc.LoadXml(strRSMFilecontents)
             Dim nodes As Xml.XmlNodeList = xmlDoc.SelectNodes("//Model/@value")
-            If Not IsNothing(nodes(0)) Then s.Model = nodes(0).Value
+            If Not IsNothing(nodes(0)) Then RSMTrace.Model = nodes(0).Value
             nodes = xmlDoc.SelectNodes("//Description/@value")
-            If Not IsNothing(nodes(0)) Then s.Description = nodes(0).Value
+            If Not IsNothing(nodes(0)) Then RSMTrace.Description = nodes(0).Value
             nodes = xmlDoc.SelectNodes("//Latitude/@value")
             ' Coordinates are parsed with invariant culture; a value that fails to parse leaves 0.
-            If Not IsNothing(nodes(0)) Then Single.TryParse(nodes(0).Value, Globalization.NumberStyles.AllowDecimalPoint + Globalization.NumberStyles.AllowExponent + Globalization.NumberStyles.AllowLeadingSign + Globalization.NumberStyles.AllowTrailingSign + Globalization.NumberStyles.AllowThousands, cinv, s.GPS.Y)
+            If Not IsNothing(nodes(0)) Then Single.TryParse(nodes(0).Value, Globalization.NumberStyles.AllowDecimalPoint + Globalization.NumberStyles.AllowExponent + Globalization.NumberStyles.AllowLeadingSign + Globalization.NumberStyles.AllowTrailingSign + Globalization.NumberStyles.AllowThousands, cinv, RSMTrace.GPS.Y)
             nodes = xmlDoc.SelectNodes("//Longitude/@value")
-            If Not IsNothing(nodes(0)) Then Single.TryParse(nodes(0).Value, Globalization.NumberStyles.AllowDecimalPoint + Globalization.NumberStyles.AllowExponent + Globalization.NumberStyles.AllowLeadingSign + Globalization.NumberStyles.AllowTrailingSign + Globalization.NumberStyles.AllowThousands, cinv, s.GPS.X)
+            If Not IsNothing(nodes(0)) Then Single.TryParse(nodes(0).Value, Globalization.NumberStyles.AllowDecimalPoint + Globalization.NumberStyles.AllowExponent + Globalization.NumberStyles.AllowLeadingSign + Globalization.NumberStyles.AllowTrailingSign + Globalization.NumberStyles.AllowThousands, cinv, RSMTrace.GPS.X)
             nodes = xmlDoc.SelectNodes("//Setting[@id='SwitchAntennaMux']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, s.Antenna)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, RSMTrace.Antenna)
             nodes = xmlDoc.SelectNodes("//Setting[@id='StartFrequency']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, s.StartFreq)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, RSMTrace.StartFreq)
             nodes = xmlDoc.SelectNodes("//Setting[@id='StopFrequency']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, s.StopFreq)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, RSMTrace.StopFreq)
             nodes = xmlDoc.SelectNodes("//Setting[@id='CenterFrequency']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, s.CenterFreq)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, RSMTrace.CenterFreq)
             nodes = xmlDoc.SelectNodes("//Setting[@id='Span']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, s.Span)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, RSMTrace.Span)
             nodes = xmlDoc.SelectNodes("//Setting[@id='RBW']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, s.RBW)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Long.TryParse(nodes(0).Attributes("value").Value, RSMTrace.RBW)
             nodes = xmlDoc.SelectNodes("//Setting[@id='VBW']")
             If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then
                 Dim t As Double
                 Double.TryParse(nodes(0).Attributes("value").Value, Globalization.NumberStyles.Any, cinv, t)
-                s.VBW = CLng(t)
+                RSMTrace.VBW = CLng(t)
             End If
             nodes = xmlDoc.SelectNodes("//Setting[@id='SenseAverageType']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then s.TraceMode = nodes(0).Attributes("value").Value
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then RSMTrace.TraceMode = nodes(0).Attributes("value").Value
             nodes = xmlDoc.SelectNodes("//Setting[@id='SweepMode']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then s.SweepMode = nodes(0).Attributes("value").Value
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then RSMTrace.SweepMode = nodes(0).Attributes("value").Value
             nodes = xmlDoc.SelectNodes("//Setting[@id='DisplayPointCount']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Integer.TryParse(nodes(0).Attributes("value").Value, s.TracePoints)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Integer.TryParse(nodes(0).Attributes("value").Value, RSMTrace.TracePoints)
             nodes = xmlDoc.SelectNodes("//Setting[@id='DisplayReferenceLevel']")
-            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Single.TryParse(nodes(0).Attributes("value").Value, Globalization.NumberStyles.Any, cinv, s.RefLevel)
+            If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then Single.TryParse(nodes(0).Attributes("value").Value, Globalization.NumberStyles.Any, cinv, RSMTrace.RefLevel)
             ' TraceType is read only when SenseAverageType gave nothing.
-            If IsNothing(s.TraceMode) OrElse s.TraceMode.Length = 0 Then
+            If IsNothing(RSMTrace.TraceMode) OrElse RSMTrace.TraceMode.Length = 0 Then
                 nodes = xmlDoc.SelectNodes("//Setting[@id='TraceType']")
-                If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then s.TraceMode = nodes(0).Attributes("value").Value
+                If Not IsNothing(nodes(0)) AndAlso Not IsNothing(nodes(0).Attributes("value")) Then RSMTrace.TraceMode = nodes(0).Attributes("value").Value
             End If
             nodes = xmlDoc.SelectNodes("//TraceData/Point/@value")
             ' If the plain path does not give DisplayPointCount points, the Trace1 trace is tried
             ' by exact name and then by partial name.
-            If nodes.Count <> s.TracePoints Then nodes = xmlDoc.SelectNodes("//Traces/Trace[name='Trace1']/TraceData/Point/@value")
-            If nodes.Count <> s.TracePoints Then nodes = xmlDoc.SelectNodes("//Traces/Trace[contains(@name,'Trace1')]/TraceData/Point/@value")
-            ReDim s.DataArray(0 To nodes.Count - 1)
+            If nodes.Count <> RSMTrace.TracePoints Then nodes = xmlDoc.SelectNodes("//Traces/Trace[name='Trace1']/TraceData/Point/@value")
+            If nodes.Count <> RSMTrace.TracePoints Then nodes = xmlDoc.SelectNodes("//Traces/Trace[contains(@name,'Trace1')]/TraceData/Point/@value")
+            ReDim RSMTrace.DataArray(0 To nodes.Count - 1)
             For i As Integer = 0 To nodes.Count - 1
-                Single.TryParse(nodes(i).Value, style, cinv, s.DataArray(i))
+                Single.TryParse(nodes(i).Value, style, cinv, RSMTrace.DataArray(i))
             Next
             If nodes.Count > 1 Then
                 Dim MeanPower As Single = 0
                 ' The sums run over TracePoints, not over the number of parsed values.
-                For i As Integer = 0 To s.TracePoints - 1
-                    MeanPower += CSng(10 ^ (s.DataArray(i) / 10))
+                For i As Integer = 0 To RSMTrace.TracePoints - 1
+                    MeanPower += CSng(10 ^ (RSMTrace.DataArray(i) / 10))
                 Next
-                MeanPower /= s.TracePoints
+                MeanPower /= RSMTrace.TracePoints
                 ' Mean linear power times span/RBW. A mean of 1e-6 over a 1 MHz span at 10 kHz RBW
                 ' gives 1e-4, i.e. -40 dB.
-                MeanPower = MeanPower * (s.StopFreq - s.StartFreq) / s.RBW
+                MeanPower = MeanPower * (RSMTrace.StopFreq - RSMTrace.StartFreq) / RSMTrace.RBW
                 Dim OBW As Single = 0
                 ' OBWPercent is a fraction: 0.99 leaves 0.5 % of the power outside each edge.
                 Dim OBWThresh As Single = MeanPower * (1 - OBWPercent) / 2
@@ -553,31 +553,31 @@ Partial Module Sam
                 Dim highestbin As Integer
                 ' lowestbin is the first bin where the running sum from the low edge passes the
                 ' threshold; highestbin does the same from the top.
-                For lowestbin = 0 To s.TracePoints - 1
-                    OBW += CSng(10 ^ (s.DataArray(lowestbin) / 10))
+                For lowestbin = 0 To RSMTrace.TracePoints - 1
+                    OBW += CSng(10 ^ (RSMTrace.DataArray(lowestbin) / 10))
                     If OBW > OBWThresh Then Exit For
                 Next
                 OBW = 0
-                For highestbin = s.TracePoints - 1 To 0 Step -1
-                    OBW += CSng(10 ^ (s.DataArray(highestbin) / 10))
+                For highestbin = RSMTrace.TracePoints - 1 To 0 Step -1
+                    OBW += CSng(10 ^ (RSMTrace.DataArray(highestbin) / 10))
                     If OBW > OBWThresh Then Exit For
                 Next
                 ' Bin to frequency: with start 100 MHz, span 1 MHz and 1000 points, bin 5 gives
                 ' 100.005 MHz.
-                s.OBWStartFreq = CSng(s.StartFreq + (lowestbin / s.TracePoints) * s.Span)
-                s.OBWStopFreq = CSng(s.StartFreq + (highestbin / s.TracePoints) * s.Span)
-                s.OBW = s.OBWStopFreq - s.OBWStartFreq
-                s.ChannelPower = CSng(10 * Math.Log10(MeanPower))
+                RSMTrace.OBWStartFreq = CSng(RSMTrace.StartFreq + (lowestbin / RSMTrace.TracePoints) * RSMTrace.Span)
+                RSMTrace.OBWStopFreq = CSng(RSMTrace.StartFreq + (highestbin / RSMTrace.TracePoints) * RSMTrace.Span)
+                RSMTrace.OBW = RSMTrace.OBWStopFreq - RSMTrace.OBWStartFreq
+                RSMTrace.ChannelPower = CSng(10 * Math.Log10(MeanPower))
             Else
-                s.OBWStartFreq = 0
-                s.OBWStopFreq = 0
-                s.OBW = 0
-                s.ChannelPower = 0
+                RSMTrace.OBWStartFreq = 0
+                RSMTrace.OBWStopFreq = 0
+                RSMTrace.OBW = 0
+                RSMTrace.ChannelPower = 0
             End If
         Catch ex As Exception
             MsgBox("Failed to parse the selected file." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
-        Return s
+        Return RSMTrace
     End Function
     Friend Function GetRSMFileTime(strXMLFile As String) As Date
         'extracts the TimeStamp for RSM file
