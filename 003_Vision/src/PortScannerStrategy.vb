@@ -122,7 +122,6 @@ Public Class PortScannerStrategy
   End Function
 
   Public Sub UpdateChannel(traceData As String, channelIndex As Integer, channelDefinition As CMPSam.ChannelDefinition, gpsInfo As String)
-    'if you change this function change PreviewChannelSingleScan() too
     'compare to previous scan Min/MaxHold data and update with new points that "exceed"
     Dim strTraceData() As String = traceData.Split(","c)
     Dim MinHoldTraceData(), MaxHoldTraceData() As Single

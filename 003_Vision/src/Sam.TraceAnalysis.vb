@@ -38,13 +38,13 @@ Partial Module Sam
                     End If
                 Next
             Next
-            'determine the bin nearest the frequency of interestACTIVE- 3khz 
+            ' the bin 1 kHz below the frequency of interest
             Dim FreqBinActiveStart As Integer = FreqBin - CInt(1000 * ptsCount / (StopFreq - StartFreq))
             ' The outer windows run from 1 kHz to 300 Hz away from FreqBin on each side. The
             ' middle window spans the ±300 Hz between them. With 1001 points over 50 kHz that is
             ' 20 and 6 bins.
             Dim FreqBinActiveStop As Integer = FreqBin - CInt(300 * ptsCount / (StopFreq - StartFreq))
-            'determine the bin nearest the frequency of interest active  +3khz 
+            ' the bin 300 Hz above the frequency of interest
             Dim FreqBinActivePStart As Integer = FreqBin + CInt(300 * ptsCount / (StopFreq - StartFreq))
             Dim FreqBinActivePStop As Integer = FreqBin + CInt(1000 * ptsCount / (StopFreq - StartFreq))
             Dim PeakActive As Single = -200
