@@ -125,10 +125,10 @@ Partial Module Sam
       x = start_x + i * width_axis \ 10
       gr.DrawLine(penGrid, x, start_y, x, start_y + height_axis)
     Next
-    Dim dummy As SizeF = gr.MeasureString("0", gridfont)
-    Dim first_y As Integer = CInt(dummy.Height / 2 - 1)
-    dummy = gr.MeasureString("0", gridfont)
-    Dim act_y As Integer = CInt(dummy.Height + 4)
+    Dim TextSize As SizeF = gr.MeasureString("0", gridfont)
+    Dim first_y As Integer = CInt(TextSize.Height / 2 - 1)
+    TextSize = gr.MeasureString("0", gridfont)
+    Dim act_y As Integer = CInt(TextSize.Height + 4)
     ' Pads the scale by 20% of the data range at each end. Example: min -80 and max -60 give a
     ' scale of -84 to -56, at 2.8 per division.
     Dim UpperLevel As Single = MaxLevel + Math.Abs(0.2 * (MaxLevel - MinLevel))
@@ -149,12 +149,12 @@ Partial Module Sam
     Dim strMaxLevel = "Max:" + MaxLevel.ToString("F3")
     Dim strMinLevel = "Min:" + MinLevel.ToString("F3")
     Dim strMeanLevel = "Mean:" + MeanLevel.ToString("F3")
-    dummy = gr.MeasureString(strMaxLevel, gridfont)
-    Dim dx_MaxLevel As Integer = CInt(dummy.Width)
-    dummy = gr.MeasureString(strMeanLevel, gridfont)
-    Dim dx_MeanLevel As Integer = CInt(dummy.Width)
-    dummy = gr.MeasureString(strMinLevel, gridfont)
-    Dim dx_MinLevel As Integer = CInt(dummy.Width)
+    TextSize = gr.MeasureString(strMaxLevel, gridfont)
+    Dim dx_MaxLevel As Integer = CInt(TextSize.Width)
+    TextSize = gr.MeasureString(strMeanLevel, gridfont)
+    Dim dx_MeanLevel As Integer = CInt(TextSize.Width)
+    TextSize = gr.MeasureString(strMinLevel, gridfont)
+    Dim dx_MinLevel As Integer = CInt(TextSize.Width)
     ' All three labels are drawn only when they fit with 20% to spare, then two; otherwise only
     ' the middle one.
     If Width > 1.2 * (dx_MaxLevel + dx_MeanLevel + dx_MinLevel) Then
@@ -248,10 +248,10 @@ Partial Module Sam
       x_old = start_x + i * width_axis \ 10
       gr.DrawLine(penGrid, x_old, start_y, x_old, start_y + height_axis)
     Next
-    Dim dummy As SizeF = gr.MeasureString("0", gridfont)
-    Dim first_y As Integer = CInt(dummy.Height / 2 - 1)
-    dummy = gr.MeasureString("0", gridfont)
-    Dim act_y As Integer = CInt(dummy.Height + 4)
+    Dim TextSize As SizeF = gr.MeasureString("0", gridfont)
+    Dim first_y As Integer = CInt(TextSize.Height / 2 - 1)
+    TextSize = gr.MeasureString("0", gridfont)
+    Dim act_y As Integer = CInt(TextSize.Height + 4)
     Dim last_y As Integer = -90
     For i As Integer = 0 To 10
       y = start_y + i * height_axis \ 10 - first_y
@@ -264,12 +264,12 @@ Partial Module Sam
     Next
 
 
-    dummy = gr.MeasureString(start_str, gridfont)
-    Dim dx_left As Integer = CInt(dummy.Width)
-    dummy = gr.MeasureString(stop_str, gridfont)
-    Dim dx_right As Integer = CInt(dummy.Width)
-    dummy = gr.MeasureString(center_str, gridfont)
-    Dim dx_center As Integer = CInt(dummy.Width)
+    TextSize = gr.MeasureString(start_str, gridfont)
+    Dim dx_left As Integer = CInt(TextSize.Width)
+    TextSize = gr.MeasureString(stop_str, gridfont)
+    Dim dx_right As Integer = CInt(TextSize.Width)
+    TextSize = gr.MeasureString(center_str, gridfont)
+    Dim dx_center As Integer = CInt(TextSize.Width)
     If Width > 1.2 * (dx_left + dx_right + dx_center) Then
       gr.DrawString(start_str, gridfont, Brushes.White, start_x, CSng(start_y + height_axis + 2))
       gr.DrawString(stop_str, gridfont, Brushes.White, start_x + width_axis, CSng(start_y + height_axis + 2), AxisFormat)
@@ -517,10 +517,10 @@ Partial Module Sam
       gr.DrawLine(penGrid, x_old, start_y, x_old, start_y + height_axis)
     Next
 
-    Dim dummy As SizeF = gr.MeasureString("0", gridfont)
-    Dim first_y As Integer = CInt(dummy.Height / 2 - 1)
-    dummy = gr.MeasureString("0", gridfont)
-    Dim act_y As Integer = CInt(dummy.Height + 4)
+    Dim TextSize As SizeF = gr.MeasureString("0", gridfont)
+    Dim first_y As Integer = CInt(TextSize.Height / 2 - 1)
+    TextSize = gr.MeasureString("0", gridfont)
+    Dim act_y As Integer = CInt(TextSize.Height + 4)
     Dim last_y As Integer = -90
     For i As Integer = 0 To 10
       y = start_y + i * height_axis \ 10 - first_y
@@ -530,12 +530,12 @@ Partial Module Sam
       End If
     Next
 
-    dummy = gr.MeasureString(start_str, gridfont)
-    Dim dx_left As Integer = CInt(dummy.Width)
-    dummy = gr.MeasureString(stop_str, gridfont)
-    Dim dx_right As Integer = CInt(dummy.Width)
-    dummy = gr.MeasureString(center_str, gridfont)
-    Dim dx_center As Integer = CInt(dummy.Width)
+    TextSize = gr.MeasureString(start_str, gridfont)
+    Dim dx_left As Integer = CInt(TextSize.Width)
+    TextSize = gr.MeasureString(stop_str, gridfont)
+    Dim dx_right As Integer = CInt(TextSize.Width)
+    TextSize = gr.MeasureString(center_str, gridfont)
+    Dim dx_center As Integer = CInt(TextSize.Width)
     If Width > 1.2 * (dx_left + dx_right + dx_center) Then
       gr.DrawString(start_str, gridfont, Brushes.White, start_x, CSng(start_y + height_axis + 2))
       gr.DrawString(stop_str, gridfont, Brushes.White, CSng(start_x + width_axis), CSng(start_y + height_axis + 2), AxisFormat)
