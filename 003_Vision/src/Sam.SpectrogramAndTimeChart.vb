@@ -422,9 +422,9 @@ Partial Module Sam
         ' The extra 80 px on the right hold the row labels, and the 46 px below hold the ticks and
         ' text.
         Dim MyBitmap As New Bitmap((BlocksPerRow * BlockSize) + 80, (Rows * BlockSize) + 46)
-        Dim e As Graphics = Graphics.FromImage(MyBitmap)
-        e.Clear(Color.White)
-        e.FillRectangle(BlankBrush, 1, 1, (BlocksPerRow * BlockSize) + 1, (Rows * BlockSize) + 10)
+        Dim g As Graphics = Graphics.FromImage(MyBitmap)
+        g.Clear(Color.White)
+        g.FillRectangle(BlankBrush, 1, 1, (BlocksPerRow * BlockSize) + 1, (Rows * BlockSize) + 10)
         Dim x As Integer = 0
 
         Dim r As Integer = 240
@@ -433,34 +433,34 @@ Partial Module Sam
             ' CInt(True) is -1 in Visual Basic, so ticks are 3 px on odd blocks, 6 px on even ones
             ' and 9 px on every fourth.
             r = 3 - (3 * CInt(i Mod 2 = 0)) - (3 * CInt(i Mod 4 = 0))
-            e.DrawLine(BorderPen, x, (Rows * BlockSize) - r + 10, x, (Rows * BlockSize) + 10)
+            g.DrawLine(BorderPen, x, (Rows * BlockSize) - r + 10, x, (Rows * BlockSize) + 10)
         Next
 
         If DateTime1.Length > 0 Then
-            e.DrawString(DateTime1, smallFont, BlankBrush, 12, (Rows * BlockSize) + 14)
-            x = CInt((BlocksPerRow * BlockSize) - (12 + e.MeasureString(DateTime2, smallFont).Width))
-            e.DrawString(DateTime2, smallFont, BlankBrush, x, (Rows * BlockSize) + 14)
+            g.DrawString(DateTime1, smallFont, BlankBrush, 12, (Rows * BlockSize) + 14)
+            x = CInt((BlocksPerRow * BlockSize) - (12 + g.MeasureString(DateTime2, smallFont).Width))
+            g.DrawString(DateTime2, smallFont, BlankBrush, x, (Rows * BlockSize) + 14)
         Else
             x = 2
             Do While x <= 22
-                e.DrawString(x.ToString("00") & ":00", smallFont, BlankBrush, (6 * BlockSize) + ((x - 2) * (4 * BlockSize)), (Rows * BlockSize) + 14)
+                g.DrawString(x.ToString("00") & ":00", smallFont, BlankBrush, (6 * BlockSize) + ((x - 2) * (4 * BlockSize)), (Rows * BlockSize) + 14)
                 x += 2
             Loop
         End If
 
         If FirstChartDate > Date.MinValue Then
-            e.DrawString(FirstChartDate.ToString, smallFont, BlankBrush, 12, (Rows * BlockSize) + 30)
+            g.DrawString(FirstChartDate.ToString, smallFont, BlankBrush, 12, (Rows * BlockSize) + 30)
         End If
 
         If LastChartDate > Date.MinValue Then
             ' x still holds the left edge of DateTime2, so the last date lines up under it.
-            e.DrawString(LastChartDate.ToString, smallFont, BlankBrush, x, (Rows * BlockSize) + 30)
+            g.DrawString(LastChartDate.ToString, smallFont, BlankBrush, x, (Rows * BlockSize) + 30)
         End If
 
         ' Draw horizontal borders
         BorderPen.Color = Color.FromArgb(255, 32, 32, 32)
         For i = 1 To Rows - 1
-            e.DrawLine(BorderPen, 1, BlockSize * i + 1, (BlocksPerRow * BlockSize) + 2, BlockSize * i + 1)
+            g.DrawLine(BorderPen, 1, BlockSize * i + 1, (BlocksPerRow * BlockSize) + 2, BlockSize * i + 1)
         Next
 
         ' Draw time labels to the right of the Time Chart
@@ -469,7 +469,7 @@ Partial Module Sam
         ' fractional: 0.25 gives 0.5 (N1), and 1.5 gives 3 (N0).
         If Int(2.0! * DateTimeScale) < 2.0! * DateTimeScale Then f = "N1"
         For i = 2 To Rows Step 2
-            e.DrawString((DateTimeOffset + (i * DateTimeScale)).ToString(f, CultureInfo.CurrentCulture) _
+            g.DrawString((DateTimeOffset + (i * DateTimeScale)).ToString(f, CultureInfo.CurrentCulture) _
                      , smallFont, BlankBrush, (BlocksPerRow * BlockSize) + 5, BlockSize \ 2 + (i - 2) * BlockSize)
         Next
 
@@ -477,7 +477,7 @@ Partial Module Sam
         Dim sTemp() As String = DateTime3.Split(" "c)
         Dim v As Integer = BlockSize \ 2
         For Each s In sTemp
-            e.DrawString(s, smallFont, BlankBrush, (BlocksPerRow * BlockSize) + 27, v)
+            g.DrawString(s, smallFont, BlankBrush, (BlocksPerRow * BlockSize) + 27, v)
             v += (4 + BlockSize)
         Next
 
@@ -527,8 +527,8 @@ Partial Module Sam
             End If
 
             If TimeChart(i).State > ChannelState.NoData Then
-                e.FillRectangle(TimeChartOccBrush, a, y, BlockSize - 2, BlockSize - 2)
-                If TimeChart(i).Selected Then e.DrawRectangle(BorderPen, (a - 1), (y - 1), BlockSize - 2, BlockSize - 2)
+                g.FillRectangle(TimeChartOccBrush, a, y, BlockSize - 2, BlockSize - 2)
+                If TimeChart(i).Selected Then g.DrawRectangle(BorderPen, (a - 1), (y - 1), BlockSize - 2, BlockSize - 2)
             End If
         Next
 
@@ -536,7 +536,7 @@ Partial Module Sam
         BorderPen.Dispose()
         TimeChartOccBrush.Dispose()
         smallFont.Dispose()
-        e.Dispose()
+        g.Dispose()
         Return MyBitmap
     End Function
 

@@ -591,10 +591,10 @@ End Structure
                     rgbValues(pos + 1) = c.G
                     rgbValues(pos + 2) = c.B
                 Else
-                    Dim a = ColorMap(-200)
-                    rgbValues(pos) = a.R
-                    rgbValues(pos + 1) = a.G
-                    rgbValues(pos + 2) = a.B
+                    Dim NoDataColor = ColorMap(-200)
+                    rgbValues(pos) = NoDataColor.R
+                    rgbValues(pos + 1) = NoDataColor.G
+                    rgbValues(pos + 2) = NoDataColor.B
                 End If
             Next
             Row -= 1
