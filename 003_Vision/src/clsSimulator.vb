@@ -1186,7 +1186,7 @@ Friend Class clsSimulator
             ' This writes the StopFreq field itself, so building a trace can change the stop
             ' frequency later reported to clients. The guard keeps every index calculation below
             ' from dividing by zero.
-            If StopFreq <= StartFreq Then StopFreq = StartFreq + 1000000
+            If StopFreq <= StartFreq Then StopFreq = StartFreq + MHz
             If Signal1Shape = 0 Then
                 ' Gaussian shape, with lam0 as the centre index and w as the width in points.
                 ' Example: 551 points over 742 to 761 MHz with the interferer at 751 MHz gives
@@ -1240,7 +1240,7 @@ Friend Class clsSimulator
                     PwrOfSignal2 /= (30 - Math.Abs(Angle - 120) / 4.14)
                 End If
             End If
-            If StopFreq <= StartFreq Then StopFreq = StartFreq + 1000000
+            If StopFreq <= StartFreq Then StopFreq = StartFreq + MHz
 
             If Signal2Shape = 0 Then
                 Dim lam0 As Double = ((data.Count) * (Interferer2Freq - StartFreq)) / (StopFreq - StartFreq)
@@ -1444,9 +1444,9 @@ Friend Class clsSimulator
         If ia.Length > 1 Then
             ia(1) = ia(1).ToUpper.Trim
             If ia(1) = "KHZ" Then
-                w *= 1000
+                w *= kHz
             ElseIf ia(1) = "MHZ" Then
-                w *= 1000000
+                w *= MHz
             End If
         End If
         Return w
