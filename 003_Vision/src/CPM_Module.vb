@@ -286,15 +286,15 @@ Module CPM_Module
                         Case "MaxFileSize"
                             Dim intValue As Integer = -1
                             If Integer.TryParse(strValue, intValue) Then
-                                frmMain.MaxFileSizeMB = CLng(intValue) * 1000000
+                                frmMain.MaxFileSizeBytes = CLng(intValue) * 1000000
                             End If
-                            strReply = (frmMain.MaxFileSizeMB / 1000000).ToString
+                            strReply = (frmMain.MaxFileSizeBytes / 1000000).ToString
                         Case "DiskSpaceMin"
                             Dim intValue As Long = -1
                             If Long.TryParse(strValue, intValue) Then
-                                frmMain.DiskSpaceMinimumMB = intValue * 1000000000
+                                frmMain.DiskSpaceMinimumBytes = intValue * 1000000000
                             End If
-                            strReply = (frmMain.DiskSpaceMinimumMB / 1000000000).ToString
+                            strReply = (frmMain.DiskSpaceMinimumBytes / 1000000000).ToString
                         Case "ScanOnStartup"
                             If Boolean.TryParse(strValue, boolSetting) Then
                                 frmMain.SetAutoRunShortcut(boolSetting)

@@ -44,8 +44,8 @@ Partial Public Class frmChnlPowerMonitor
 
             objreg.SetValue("AutoSaveFormat", AutoSaveFormat)
 
-            objreg.SetValue("MinFreeSpace", DiskSpaceMinimumMB)
-            objreg.SetValue("MaxFileSize", MaxFileSizeMB)
+            objreg.SetValue("MinFreeSpace", DiskSpaceMinimumBytes)
+            objreg.SetValue("MaxFileSize", MaxFileSizeBytes)
             objreg.SetValue("OutputPath", OutputPath)
             objreg.SetValue("FileViewer", FileViewer)
 
@@ -215,8 +215,8 @@ Partial Public Class frmChnlPowerMonitor
             If str = ImageFormat.Gif.ToString Then AutoSaveFormat = ImageFormat.Gif
             If str = ImageFormat.Bmp.ToString Then AutoSaveFormat = ImageFormat.Bmp
 
-            DiskSpaceMinimumMB = objreg.GetValue("MinFreeSpace", DiskSpaceMinimumMB)
-            MaxFileSizeMB = objreg.GetValue("MaxFileSize", MaxFileSizeMB)
+            DiskSpaceMinimumBytes = objreg.GetValue("MinFreeSpace", DiskSpaceMinimumBytes)
+            MaxFileSizeBytes = objreg.GetValue("MaxFileSize", MaxFileSizeBytes)
 
             str = objreg.GetValue("OutputPath", OutputPath)
             If Directory.Exists(str) Then OutputPath = str

@@ -47,10 +47,10 @@ Partial Public Class frmChnlPowerMonitor
 
 		SettingsForm.chkReloadLastCPC.Checked = boolReloadCPC
 		SettingsForm.lblOutputPath.Text = OutputPath
-		' DiskSpaceMinimumMB holds bytes, so dividing by 1,000,000,000 shows GB. For example,
+		' Dividing DiskSpaceMinimumBytes by 1,000,000,000 shows GB. For example,
 		' 5,000,000,000 shows as "5 GB".
-		SettingsForm.comboFreeSpace.Text = (DiskSpaceMinimumMB \ 1000000000).ToString("F0") & " GB"
-		SettingsForm.comboMaxFileSize.Text = (MaxFileSizeMB \ 1000000).ToString("F0") & " MB"
+		SettingsForm.comboFreeSpace.Text = (DiskSpaceMinimumBytes \ 1000000000).ToString("F0") & " GB"
+		SettingsForm.comboMaxFileSize.Text = (MaxFileSizeBytes \ 1000000).ToString("F0") & " MB"
 		SettingsForm.comboSavePeriod.SelectedIndex = FileSavePeriod
 
 		' The stored value is clamped to 0..1 before it is used as a combo index.
@@ -102,9 +102,9 @@ Partial Public Class frmChnlPowerMonitor
 			' Reset save filename in case output path was changed.
 			SetSaveFilename(False)
 
-			' MaxFileSizeMB holds bytes: "100 MB" is stored as 100,000,000. As at the free-space
+			' "100 MB" is stored in MaxFileSizeBytes as 100,000,000. As at the free-space
 			' limit, a text that does not parse sets it to 0.
-			If (Long.TryParse(SettingsForm.comboMaxFileSize.Text.Split(" "c)(0), MaxFileSizeMB)) Then MaxFileSizeMB *= 1000000
+			If (Long.TryParse(SettingsForm.comboMaxFileSize.Text.Split(" "c)(0), MaxFileSizeBytes)) Then MaxFileSizeBytes *= 1000000
 
 			FileSavePeriod = SettingsForm.comboSavePeriod.SelectedIndex
 			If (SettingsForm.radioStartNewAtTime.Checked) Then FileSaveTrigger = FileSaveTriggers.FileTime Else FileSaveTrigger = FileSaveTriggers.FileSize
@@ -119,7 +119,7 @@ Partial Public Class frmChnlPowerMonitor
 
 			' "5 GB" parses to 5 and is stored as 5,000,000,000 bytes. If the first word is not a
 			' whole number, TryParse sets the value to 0.
-			If (Long.TryParse(SettingsForm.comboFreeSpace.Text.Split(" "c)(0), DiskSpaceMinimumMB)) Then DiskSpaceMinimumMB *= 1000000000
+			If (Long.TryParse(SettingsForm.comboFreeSpace.Text.Split(" "c)(0), DiskSpaceMinimumBytes)) Then DiskSpaceMinimumBytes *= 1000000000
 			' Run the free-space check now so a new minimum or output path takes effect without
 			' waiting for the timer.
 			timerFreeSpace_Tick(sender, e)
@@ -165,7 +165,7 @@ Partial Public Class frmChnlPowerMonitor
 		' Oldest files are deleted first, and the last, newest file is never deleted even if space
 		' stays below the minimum. Free space is read again after each attempt, so deleting stops
 		' as soon as the minimum is met.
-		While index < (fileNames.Count - 1) AndAlso lngFreeSpace < DiskSpaceMinimumMB
+		While index < (fileNames.Count - 1) AndAlso lngFreeSpace < DiskSpaceMinimumBytes
 			Console.WriteLine("Deleting " & fileNames.GetByIndex(index))
 			Try
 				File.Delete(CStr(fileNames.GetByIndex(index)))
@@ -185,7 +185,7 @@ Partial Public Class frmChnlPowerMonitor
 
 		If (boolRunning) Then
 			If (Me.FileSaveTrigger = FileSaveTriggers.FileSize) Then
-				If File.Exists(Save2Filename) AndAlso (New FileInfo(Save2Filename).Length > MaxFileSizeMB) Then
+				If File.Exists(Save2Filename) AndAlso (New FileInfo(Save2Filename).Length > MaxFileSizeBytes) Then
 					' Force NewFile for this call only, so a size or time rollover starts a new
 					' file even in Append mode. The user's chosen mode is put back afterwards.
 					Dim mem = FileSaveMode

@@ -18,8 +18,8 @@ Partial Public Class frmChnlPowerMonitor
     ''' <summary>
     ''' Int64 is needed because 5,000,000,000 is larger than the Integer maximum of 2,147,483,647.
     ''' </summary>
-    Friend DiskSpaceMinimumMB As Int64 = 5000000000
-    Friend MaxFileSizeMB As Int64 = 100000000   '100 Megabytes
+    Friend DiskSpaceMinimumBytes As Int64 = 5000000000
+    Friend MaxFileSizeBytes As Int64 = 100000000   '100 Megabytes
     ''' <summary>
     ''' Evaluated once, when the form instance is created. The folder name is appended to the user's
     ''' Documents path with a backslash.

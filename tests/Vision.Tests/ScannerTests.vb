@@ -407,7 +407,7 @@ Public Class ScannerTests
         Dim form = Scanner(Cpc("size.cpc", Probe(1, "A", "127.0.0.1:9005", "100.000000", "101.000000", "10 kHz", "None", "None")))
         Dim server As Thread = ServePipe(form)
         Assert.Equal("3000", PipeExchange("VisionScannerPipe", "MaxFileSize", "3000"))
-        Assert.Equal(3000000000L, form.MaxFileSizeMB)
+        Assert.Equal(3000000000L, form.MaxFileSizeBytes)
         PipeExchange("VisionScannerPipe", "Close", "")
         Assert.True(server.Join(5000))
         form.Dispose()
