@@ -35,7 +35,7 @@ Module CPM_Module
         AddHandler frmMain.ExitVision, Sub() frmMain.Close()
         sw.Start()
 
-        Call frmMain.Form1_Load(New Object, New EventArgs)
+        Call frmMain.frmChnlPowerMonitor_Load(New Object, New EventArgs)
 
         Dim cmdFile As String = Command().Trim().Trim(""""c)
         If System.IO.File.Exists(cmdFile) Then

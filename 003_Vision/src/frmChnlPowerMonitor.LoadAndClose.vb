@@ -146,7 +146,7 @@ Partial Public Class frmChnlPowerMonitor
 
     End Sub
 
-    Friend Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Friend Sub frmChnlPowerMonitor_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles MyBase.Load
 
         MenuStrip1.SendToBack()

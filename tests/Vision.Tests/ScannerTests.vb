@@ -282,7 +282,7 @@ Public Class ScannerTests
         Using monitor As New ScannerMonitor("/407", ScannerMonitor.Flat(101, -50))
             ' The settings dialog reads the column widths that the form's Load keeps.
             Dim form As New frmChnlPowerMonitor()
-            form.Form1_Load(form, EventArgs.Empty)
+            form.frmChnlPowerMonitor_Load(form, EventArgs.Empty)
             form.OutputPath = Folder & Path.DirectorySeparatorChar
             form.LoadConfigFile(Cpc("settings.cpc", Probe(1, "Uplink", monitor.Host, "100.000000", "101.000000", "10 kHz", "None", "None")))
             Using ok As New Windows.Forms.Timer With {.Interval = 150}
