@@ -558,7 +558,7 @@ Partial Module Sam
     ''' Returns how many ports reference the mask, so 0 means unused. It also returns 0 when the
     ''' database is missing.
     ''' </summary>
-    Public Function MaskNotInUse(ByVal Maskname As String) As Integer
+    Public Function MaskUseCount(ByVal Maskname As String) As Integer
         If Not Check4MonitorDB() Then Return 0
 
         Dim UseCount As Integer = 0

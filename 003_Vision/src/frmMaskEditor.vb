@@ -1589,7 +1589,7 @@ Public Class frmMaskEditor
     End Sub
 
     ''' <summary>
-    ''' MaskNotInUse returns how many channels use the mask, and 0 gives the plain prompt.
+    ''' A MaskUseCount of 0 gives the plain prompt.
     ''' CurrentMask is cleared before the list item is removed. The removal raises
     ''' SelectedIndexChanged with nothing selected, and the name is then already gone, so no save
     ''' prompt appears for the deleted mask.
@@ -1597,7 +1597,7 @@ Public Class frmMaskEditor
     Private Sub bttnCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnCut.Click
         If lvMasks.SelectedItems.Count <> 1 Then Exit Sub
         Dim sMask As String = lvMasks.SelectedItems(0).Text
-        Dim maskUsed As Integer = MaskNotInUse(sMask)
+        Dim maskUsed As Integer = MaskUseCount(sMask)
         Dim message As String = ""
         If maskUsed = 0 Then
             message = "Remove the selected mask (" & sMask & ")?"
