@@ -28,53 +28,53 @@ Partial Public Class frmVisionMonitor
             ' Values below 1 MHz are shown in kHz with 3 decimals, below 1 GHz in MHz with 4, and
             ' the rest in GHz with 6. For example, 1500000 Hz shows as "1.5000" MHz with Tag
             ' 1000000.
-            If MyClipboard(Index).StartFreq < 1000000L Then
-                txtStartFreq.Text = (MyClipboard(Index).StartFreq / 1000).ToString("F3", Sam.ci)
+            If MyClipboard(Index).StartFreq < MHz Then
+                txtStartFreq.Text = (MyClipboard(Index).StartFreq / kHz).ToString("F3", Sam.ci)
                 lblStartFrequencyUnits.Text = "kHz"
-                lblStartFrequencyUnits.Tag = 1000L
-            ElseIf MyClipboard(Index).StartFreq < 1000000000L Then
-                txtStartFreq.Text = (MyClipboard(Index).StartFreq / 1000000.0).ToString("F4", Sam.ci)
+                lblStartFrequencyUnits.Tag = kHz
+            ElseIf MyClipboard(Index).StartFreq < GHz Then
+                txtStartFreq.Text = (MyClipboard(Index).StartFreq / MHz).ToString("F4", Sam.ci)
                 lblStartFrequencyUnits.Text = "MHz"
-                lblStartFrequencyUnits.Tag = 1000000L
+                lblStartFrequencyUnits.Tag = MHz
             Else
-                txtStartFreq.Text = (MyClipboard(Index).StartFreq / 1000000000.0).ToString("F6", Sam.ci)
+                txtStartFreq.Text = (MyClipboard(Index).StartFreq / GHz).ToString("F6", Sam.ci)
                 lblStartFrequencyUnits.Text = "GHz"
-                lblStartFrequencyUnits.Tag = 1000000000L
+                lblStartFrequencyUnits.Tag = GHz
             End If
-            If MyClipboard(Index).StopFreq < 1000000L Then
-                txtStopFreq.Text = (MyClipboard(Index).StopFreq / 1000).ToString("F3", Sam.ci)
+            If MyClipboard(Index).StopFreq < MHz Then
+                txtStopFreq.Text = (MyClipboard(Index).StopFreq / kHz).ToString("F3", Sam.ci)
                 lblStopFrequencyUnits.Text = "kHz"
-                lblStopFrequencyUnits.Tag = 1000L
-            ElseIf MyClipboard(Index).StartFreq < 1000000000L Then
-                txtStopFreq.Text = (MyClipboard(Index).StopFreq / 1000000.0).ToString("F4", Sam.ci)
+                lblStopFrequencyUnits.Tag = kHz
+            ElseIf MyClipboard(Index).StartFreq < GHz Then
+                txtStopFreq.Text = (MyClipboard(Index).StopFreq / MHz).ToString("F4", Sam.ci)
                 lblStopFrequencyUnits.Text = "MHz"
-                lblStopFrequencyUnits.Tag = 1000000L
+                lblStopFrequencyUnits.Tag = MHz
             Else
-                txtStopFreq.Text = (MyClipboard(Index).StopFreq / 1000000000.0).ToString("F6", Sam.ci)
+                txtStopFreq.Text = (MyClipboard(Index).StopFreq / GHz).ToString("F6", Sam.ci)
                 lblStopFrequencyUnits.Text = "GHz"
-                lblStopFrequencyUnits.Tag = 1000000000L
+                lblStopFrequencyUnits.Tag = GHz
             End If
             ' VBW is stored in Hz but shown in kHz, so 300000 shows as "300.00".
-            txtRBW.Text = (MyClipboard(Index).RBW / 1000).ToString("F", Sam.ci)
-            txtVBW.Text = (MyClipboard(Index).VBW / 1000).ToString("F", Sam.ci)
+            txtRBW.Text = (MyClipboard(Index).RBW / kHz).ToString("F", Sam.ci)
+            txtVBW.Text = (MyClipboard(Index).VBW / kHz).ToString("F", Sam.ci)
             txtReferenceLevel.Text = MyClipboard(Index).RefLevel.ToString("N1", Sam.ci)
             txtRefLevelOffset.Text = MyClipboard(Index).RefLevelOffset.ToString("N1", Sam.ci)
             txtAttenuationLevel.Text = MyClipboard(Index).AttenuationLevel.ToString("N1", Sam.ci)
             txtTracePoints.Text = MyClipboard(Index).TracePoints.ToString("F0")
             chkPreamp.Checked = MyClipboard(Index).Preamp
             chkFFT.Checked = MyClipboard(Index).FFT
-            If MyClipboard(Index).CarrierFreq < 1000000L Then
-                txtFrequency.Text = (MyClipboard(Index).CarrierFreq / 1000).ToString("F3", Sam.ci)
+            If MyClipboard(Index).CarrierFreq < MHz Then
+                txtFrequency.Text = (MyClipboard(Index).CarrierFreq / kHz).ToString("F3", Sam.ci)
                 lblFrequencyUnits.Text = "kHz"
-                lblFrequencyUnits.Tag = 1000L
-            ElseIf MyClipboard(Index).CarrierFreq < 1000000000L Then
-                txtFrequency.Text = (MyClipboard(Index).CarrierFreq / 1000000.0).ToString("F4", Sam.ci)
+                lblFrequencyUnits.Tag = kHz
+            ElseIf MyClipboard(Index).CarrierFreq < GHz Then
+                txtFrequency.Text = (MyClipboard(Index).CarrierFreq / MHz).ToString("F4", Sam.ci)
                 lblFrequencyUnits.Text = "MHz"
-                lblFrequencyUnits.Tag = 1000000L
+                lblFrequencyUnits.Tag = MHz
             Else
-                txtFrequency.Text = (MyClipboard(Index).CarrierFreq / 1000000000.0).ToString("F6", Sam.ci)
+                txtFrequency.Text = (MyClipboard(Index).CarrierFreq / GHz).ToString("F6", Sam.ci)
                 lblFrequencyUnits.Text = "GHz"
-                lblFrequencyUnits.Tag = 1000000000L
+                lblFrequencyUnits.Tag = GHz
             End If
         End If
         If PasteWhat.SectorDirection Then

@@ -306,10 +306,10 @@ Partial Public Class frmVisionMonitor
                 End If
                 ' Frequencies are divided by 1,000,000 with three decimals, so 935200000 shows as
                 ' 935.200. RBW and VBW are divided by 1,000.
-                G.DrawString((MyClipboard(J).StartFreq / 1000000).ToString("N3"), F, Brsh, X(1), RowHeight * (RowCount + 1), S)
-                G.DrawString((MyClipboard(J).StopFreq / 1000000).ToString("N3"), F, Brsh, X(2), RowHeight * (RowCount + 1), S)
-                G.DrawString((MyClipboard(J).RBW / 1000).ToString("N3"), F, Brsh, X(3), RowHeight * (RowCount + 1), S)
-                G.DrawString((MyClipboard(J).VBW / 1000).ToString("N3"), F, Brsh, X(4), RowHeight * (RowCount + 1), S)
+                G.DrawString((MyClipboard(J).StartFreq / MHz).ToString("N3"), F, Brsh, X(1), RowHeight * (RowCount + 1), S)
+                G.DrawString((MyClipboard(J).StopFreq / MHz).ToString("N3"), F, Brsh, X(2), RowHeight * (RowCount + 1), S)
+                G.DrawString((MyClipboard(J).RBW / kHz).ToString("N3"), F, Brsh, X(3), RowHeight * (RowCount + 1), S)
+                G.DrawString((MyClipboard(J).VBW / kHz).ToString("N3"), F, Brsh, X(4), RowHeight * (RowCount + 1), S)
                 G.DrawString(MyClipboard(J).RefLevel.ToString("N1"), F, Brsh, X(5), RowHeight * (RowCount + 1), S)
                 G.DrawString(MyClipboard(J).RefLevelOffset.ToString("N1"), F, Brsh, X(6), RowHeight * (RowCount + 1), S)
                 ' Only trace modes 3, 4 and 5 have names. Any other value is shown as Normal.
@@ -326,7 +326,7 @@ Partial Public Class frmVisionMonitor
                 G.DrawString(strMode, F, Brsh, X(7), RowHeight * (RowCount + 1), S)
                 G.DrawString(MyClipboard(J).Sector.ToString("F0") & "°", F, Brsh, X(8), RowHeight * (RowCount + 1), S)
                 ' Only this column is formatted with ci.
-                G.DrawString((MyClipboard(J).CarrierFreq / 1000000).ToString("N3", ci), F, Brsh, X(9), RowHeight * (RowCount + 1), S)
+                G.DrawString((MyClipboard(J).CarrierFreq / MHz).ToString("N3", ci), F, Brsh, X(9), RowHeight * (RowCount + 1), S)
                 G.DrawString(MyClipboard(J).MaskName, F, Brsh, X(10), RowHeight * (RowCount + 1), S)
                 G.DrawString(MyClipboard(J).Preamp.ToString, F, Brsh, X(11), RowHeight * (RowCount + 1), S)
                 G.DrawString(MyClipboard(J).FFT.ToString, F, Brsh, X(12), RowHeight * (RowCount + 1), S)
