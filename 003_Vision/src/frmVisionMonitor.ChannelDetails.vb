@@ -159,50 +159,50 @@ Partial Public Class frmVisionMonitor
                     reader.Read()
 
                     Freq = CType(reader.GetValue(3), Long)
-                    If Freq < 1000000 Then
-                        txtStartFreq.Text = CSng(Freq / 1000).ToString("F3", ci)
+                    If Freq < MHz Then
+                        txtStartFreq.Text = CSng(Freq / kHz).ToString("F3", ci)
                         lblStartFrequencyUnits.Text = "kHz"
                         ' Each units label's Tag holds the multiplier back to Hz.
                         ' CheckFrequencyRange and UpdateChannelDetails multiply the text by it, so
                         ' the Tag must always match the unit used for the text.
-                        lblStartFrequencyUnits.Tag = 1000L
-                    ElseIf Freq < 1000000000 Then
-                        txtStartFreq.Text = CSng(Freq / 1000000).ToString("F4", ci)
+                        lblStartFrequencyUnits.Tag = kHz
+                    ElseIf Freq < GHz Then
+                        txtStartFreq.Text = CSng(Freq / MHz).ToString("F4", ci)
                         lblStartFrequencyUnits.Text = "MHz"
-                        lblStartFrequencyUnits.Tag = 1000000L
+                        lblStartFrequencyUnits.Tag = MHz
                     Else
-                        txtStartFreq.Text = CSng(Freq / 1000000000).ToString("F6", ci)
+                        txtStartFreq.Text = CSng(Freq / GHz).ToString("F6", ci)
                         lblStartFrequencyUnits.Text = "GHz"
-                        lblStartFrequencyUnits.Tag = 1000000000L
+                        lblStartFrequencyUnits.Tag = GHz
                     End If
                     Freq = CType(reader.GetValue(4), Long)
-                    If Freq < 1000000 Then
-                        txtStopFreq.Text = CSng(Freq / 1000).ToString("F3", ci)
+                    If Freq < MHz Then
+                        txtStopFreq.Text = CSng(Freq / kHz).ToString("F3", ci)
                         lblStopFrequencyUnits.Text = "kHz"
-                        lblStopFrequencyUnits.Tag = 1000L
-                    ElseIf Freq < 1000000000 Then
-                        txtStopFreq.Text = CSng(Freq / 1000000).ToString("F4", ci)
+                        lblStopFrequencyUnits.Tag = kHz
+                    ElseIf Freq < GHz Then
+                        txtStopFreq.Text = CSng(Freq / MHz).ToString("F4", ci)
                         lblStopFrequencyUnits.Text = "MHz"
-                        lblStopFrequencyUnits.Tag = 1000000L
+                        lblStopFrequencyUnits.Tag = MHz
                     Else
-                        txtStopFreq.Text = CSng(Freq / 1000000000).ToString("F6", ci)
+                        txtStopFreq.Text = CSng(Freq / GHz).ToString("F6", ci)
                         lblStopFrequencyUnits.Text = "GHz"
-                        lblStopFrequencyUnits.Tag = 1000000000L
+                        lblStopFrequencyUnits.Tag = GHz
                     End If
 
-                    If CType(reader.GetValue(5), Single) < 1000 Then
-                        txtRBW.Text = (CType(reader.GetValue(5), Single) / 1000).ToString("F3", ci)
+                    If CType(reader.GetValue(5), Single) < kHz Then
+                        txtRBW.Text = (CType(reader.GetValue(5), Single) / kHz).ToString("F3", ci)
                     Else
                         ' RBW and VBW are stored in Hz and shown in kHz. Below 1000 Hz three
                         ' decimals are kept (300 shows as 0.300). From 1000 Hz up the kHz value is
                         ' rounded to a whole number, and CLng rounds halves to even, so 2500 Hz
                         ' shows as 2.
-                        txtRBW.Text = CLng(CType(reader.GetValue(5), Single) / 1000).ToString("F0", ci)
+                        txtRBW.Text = CLng(CType(reader.GetValue(5), Single) / kHz).ToString("F0", ci)
                     End If
-                    If CType(reader.GetValue(6), Single) < 1000 Then
-                        txtVBW.Text = (CType(reader.GetValue(6), Single) / 1000).ToString("F3", ci)
+                    If CType(reader.GetValue(6), Single) < kHz Then
+                        txtVBW.Text = (CType(reader.GetValue(6), Single) / kHz).ToString("F3", ci)
                     Else
-                        txtVBW.Text = CLng(CType(reader.GetValue(6), Single) / 1000).ToString("F0", ci)
+                        txtVBW.Text = CLng(CType(reader.GetValue(6), Single) / kHz).ToString("F0", ci)
                     End If
                     txtReferenceLevel.Text = (CType(reader.GetValue(7), Single)).ToString("N1", ci)
                     txtRefLevelOffset.Text = (CType(reader.GetValue(8), Single)).ToString("N1", ci)
@@ -243,21 +243,21 @@ Partial Public Class frmVisionMonitor
                     If reader.IsDBNull(18) Then
                         txtFrequency.Text = ""
                         lblFrequencyUnits.Text = "MHz"
-                        lblFrequencyUnits.Tag = 1000000L
+                        lblFrequencyUnits.Tag = MHz
                     Else
                         Freq = CType(reader.GetValue(18), Long)
-                        If Freq < 1000000 Then
-                            txtFrequency.Text = CSng(Freq / 1000).ToString("F3", ci)
+                        If Freq < MHz Then
+                            txtFrequency.Text = CSng(Freq / kHz).ToString("F3", ci)
                             lblFrequencyUnits.Text = "kHz"
-                            lblFrequencyUnits.Tag = 1000L
-                        ElseIf Freq < 1000000000 Then
-                            txtFrequency.Text = CSng(Freq / 1000000).ToString("F4", ci)
+                            lblFrequencyUnits.Tag = kHz
+                        ElseIf Freq < GHz Then
+                            txtFrequency.Text = CSng(Freq / MHz).ToString("F4", ci)
                             lblFrequencyUnits.Text = "MHz"
-                            lblFrequencyUnits.Tag = 1000000L
+                            lblFrequencyUnits.Tag = MHz
                         Else
-                            txtFrequency.Text = CSng(Freq / 1000000000).ToString("F6", ci)
+                            txtFrequency.Text = CSng(Freq / GHz).ToString("F6", ci)
                             lblFrequencyUnits.Text = "GHz"
-                            lblFrequencyUnits.Tag = 1000000000L
+                            lblFrequencyUnits.Tag = GHz
                         End If
                     End If
                     ' This must run after all three frequency texts and their unit Tags are set,
@@ -380,7 +380,7 @@ Partial Public Class frmVisionMonitor
 
             Dim lclRBW As Double
             Double.TryParse(txtRBW.Text, NumberStyles.Any, ci, lclRBW)
-            value = value & ", RBW=" & CLng(1000 * lclRBW).ToString("F0", cinv)
+            value = value & ", RBW=" & CLng(kHz * lclRBW).ToString("F0", cinv)
             Dim lclVBW As Double
             Double.TryParse(txtVBW.Text, NumberStyles.Any, ci, lclVBW)
             ' This caps the RBW/VBW ratio at 10: RBW 100 with VBW 5 gives 20, so VBW becomes 10. A
@@ -392,11 +392,11 @@ Partial Public Class frmVisionMonitor
                 ' is up, so it waits until they are read.
                 Dim Ticking As Boolean = TimerMonitor.Enabled
                 TimerMonitor.Stop()
-                MsgBox("The RBW/VBW ratio cannot be larger than 10." & vbNewLine & vbNewLine & "VBW will be set to: " & FormatFrequency(lclVBW * 1000), MsgBoxStyle.Information, "Parameter Error")
+                MsgBox("The RBW/VBW ratio cannot be larger than 10." & vbNewLine & vbNewLine & "VBW will be set to: " & FormatFrequency(lclVBW * kHz), MsgBoxStyle.Information, "Parameter Error")
                 TimerMonitor.Enabled = Ticking
                 txtVBW.Text = lclVBW.ToString
             End If
-            value = value & ", VBW=" & CLng(1000 * lclVBW).ToString("F0", cinv)
+            value = value & ", VBW=" & CLng(kHz * lclVBW).ToString("F0", cinv)
 
             Double.TryParse(txtReferenceLevel.Text, NumberStyles.Any, ci, lclFreq)
             value = value & ", ReferenceLevel=" & lclFreq.ToString("F3", cinv)

@@ -72,13 +72,13 @@ Partial Public Class frmVisionMonitor
         Sam.TextBoxKeyPress(sender, e, Me, False)
         If e.KeyChar.ToString.ToUpper = "K" Then
             lbl.Text = "kHz"
-            lbl.Tag = 1000L
+            lbl.Tag = kHz
         ElseIf e.KeyChar.ToString.ToUpper = "M" Then
             lbl.Text = "MHz"
-            lbl.Tag = 1000000L
+            lbl.Tag = MHz
         ElseIf e.KeyChar.ToString.ToUpper = "G" Then
             lbl.Text = "GHz"
-            lbl.Tag = 1000000000L
+            lbl.Tag = GHz
         End If
     End Sub
 
@@ -402,18 +402,18 @@ Partial Public Class frmVisionMonitor
 
         ' Text and Tag must change together, because the next Leave multiplies the text by this
         ' Tag. For example, 500,000 Hz shows "500.000" kHz with Tag 1000.
-        If d < 1000000 Then
-            tb.Text = (d / 1000).ToString("F3", ci)
+        If d < MHz Then
+            tb.Text = (d / kHz).ToString("F3", ci)
             lbl.Text = "kHz"
-            lbl.Tag = 1000L
-        ElseIf d < 1000000000 Then
-            tb.Text = (d / 1000000).ToString("F4", ci)
+            lbl.Tag = kHz
+        ElseIf d < GHz Then
+            tb.Text = (d / MHz).ToString("F4", ci)
             lbl.Text = "MHz"
-            lbl.Tag = 1000000L
+            lbl.Tag = MHz
         Else
-            tb.Text = (d / 1000000000).ToString("F4", ci)
+            tb.Text = (d / GHz).ToString("F4", ci)
             lbl.Text = "GHz"
-            lbl.Tag = 1000000000L
+            lbl.Tag = GHz
         End If
     End Sub
 
