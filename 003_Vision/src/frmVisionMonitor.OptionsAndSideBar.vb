@@ -235,8 +235,8 @@ Partial Public Class frmVisionMonitor
                     RetData &= vbTab & vbTab & "<Antenna>" & CD.Antenna.ToString & "</Antenna>" & vbCrLf
                     ' Frequencies are held in Hz and written in MHz using the invariant culture.
                     ' For example, 98100000 becomes "98.100000" on any locale.
-                    RetData &= vbTab & vbTab & "<StartFreq>" & (ChanDets.StartFreq / 1000000).ToString("F6", cinv) & "</StartFreq>" & vbCrLf
-                    RetData &= vbTab & vbTab & "<StopFreq>" & (ChanDets.StopFreq / 1000000).ToString("F6", cinv) & "</StopFreq>" & vbCrLf
+                    RetData &= vbTab & vbTab & "<StartFreq>" & (ChanDets.StartFreq / MHz).ToString("F6", cinv) & "</StartFreq>" & vbCrLf
+                    RetData &= vbTab & vbTab & "<StopFreq>" & (ChanDets.StopFreq / MHz).ToString("F6", cinv) & "</StopFreq>" & vbCrLf
                     RetData &= vbTab & vbTab & "<RBW>" & FormatFrequency(ChanDets.RBW) & "</RBW>" & vbCrLf
                     RetData &= vbTab & vbTab & "<VBW>" & FormatFrequency(ChanDets.VBW) & "</VBW>" & vbCrLf
                     RetData &= vbTab & vbTab & "<RefLevel>" & ChanDets.RefLevel.ToString("N1") & "</RefLevel>" & vbCrLf

@@ -303,7 +303,7 @@ Partial Public Class frmVisionMonitor
                 pbSigIDProgress.Style = ProgressBarStyle.Continuous
                 ' The call returns the result itself, while progress arrives through rsm_AMUpdate.
                 ' The full bar is held for a quarter second before it is reset.
-                AMResults = (rsm.AMModulation(SelectedFrequencyMHz * 1000000, 5)).ToString("F2", ci) & "%"
+                AMResults = (rsm.AMModulation(SelectedFrequencyMHz * MHz, 5)).ToString("F2", ci) & "%"
                 pbSigIDProgress.Value = 100
                 Pause(0.25)
                 pbSigIDProgress.Value = 0
@@ -327,7 +327,7 @@ Partial Public Class frmVisionMonitor
                 rsm.URL = Monitor.URL
                 ' Capture runs for the ten seconds of WaitWithProgressBar and is stopped before
                 ' the deviation is read.
-                rsm.StartFMDeviation((SelectedFrequencyMHz) * 1000000, 300)
+                rsm.StartFMDeviation((SelectedFrequencyMHz) * MHz, 300)
                 pbSigIDProgress.Style = ProgressBarStyle.Continuous
                 WaitWithProgressBar(10)
                 rsm.StopFMDeviation()

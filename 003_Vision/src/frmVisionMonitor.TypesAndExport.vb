@@ -109,8 +109,8 @@ Partial Public Class frmVisionMonitor
                 Dim s As String() = SelectedChannelTraceData.Traces(intTrace).Split(","c)
                 ' Stored frequencies are divided by 1,000,000 to get MHz, e.g. 100000000 becomes
                 ' 100.000000.
-                Dim StartFreq As Double = SelectedChannelTraceData.StartFreq(intTrace) / 1000000.0
-                Dim StopFreq As Double = SelectedChannelTraceData.StopFreq(intTrace) / 1000000.0
+                Dim StartFreq As Double = SelectedChannelTraceData.StartFreq(intTrace) / MHz
+                Dim StopFreq As Double = SelectedChannelTraceData.StopFreq(intTrace) / MHz
 
                 ' For example, start 100 and stop 110 give centre 105 and span 10, all in MHz.
                 Dim CenterFreq As Double = (StopFreq + StartFreq) / 2
