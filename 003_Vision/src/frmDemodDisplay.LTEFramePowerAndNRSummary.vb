@@ -35,7 +35,7 @@ Partial Public Class frmDemodDisplay
             gfx.DrawLine(gridPen, x1, y0, x1, y0 + yBox)
         Next i
 
-        Dim minP As Single = -20
+        Dim topDbm As Single = -20
         Dim x01 As Integer = x0 + 1
         ' Plotting starts only when the array exists and its first sample has a value, because
         ' that sample is the starting point of the first segment.
@@ -44,13 +44,13 @@ Partial Public Class frmDemodDisplay
             ' Power maps linearly onto the box, with -20 dBm at the top and -120 dBm at the
             ' bottom, over 100 dB. For example, with yBox = 360, -70 dBm gives y0 + 50 / 100 * 358
             ' + 1 = y0 + 180. Values outside that range are not clipped and fall outside the box.
-            y1 = y0 + (minP - CSng(FramePower.traceMeasurementPower(0))) / 100 * (yBox - 2) + 1
+            y1 = y0 + (topDbm - CSng(FramePower.traceMeasurementPower(0))) / 100 * (yBox - 2) + 1
             For ii As Integer = 1 To FramePower.traceMeasurementPower.Length - 1
                 ' Sample ii sits at fraction ii / (Length - 1) of the inner width, so the first
                 ' and last samples land on the box edges. With a single sample the loop body never
                 ' runs and nothing is plotted.
                 x2 = x0 + ii / (FramePower.traceMeasurementPower.Length - 1) * (xBox - 2) + 1
-                y2 = y0 + (minP - CSng(FramePower.traceMeasurementPower(ii))) / 100 * (yBox - 2) + 1
+                y2 = y0 + (topDbm - CSng(FramePower.traceMeasurementPower(ii))) / 100 * (yBox - 2) + 1
                 gfx.DrawLine(Pens.Yellow, x01, y1, x2, y2)
                 y1 = y2
                 x01 = x2

@@ -50,7 +50,7 @@ Partial Public Class frmDemodDisplay
         Next
 
         Dim pwr As Single
-        Dim bw As Single = -20
+        Dim topDbm As Single = -20
         Dim x1 As Integer = left + 1
         Dim x2 As Integer
 
@@ -61,13 +61,13 @@ Partial Public Class frmDemodDisplay
 
             Else
                 pwr = CSng(FramePower.traceMeasurementPower(0))
-                y = CInt(top + (bw - pwr) / 100 * (height - 2) + 1)
+                y = CInt(top + (topDbm - pwr) / 100 * (height - 2) + 1)
 
                 For i As Integer = 1 To FramePower.traceMeasurementPower.Length - 1
                     x2 = CInt(left + (i / (FramePower.traceMeasurementPower.Length - 1)) * (width - 2) + 1)
 
                     pwr = CSng(FramePower.traceMeasurementPower(i))
-                    bot = CInt(top + (bw - pwr) / 100 * (height - 2) + 1)
+                    bot = CInt(top + (topDbm - pwr) / 100 * (height - 2) + 1)
                     g2.DrawLine(Pens.Yellow, x1, y, x2, bot)
 
                     x1 = x2

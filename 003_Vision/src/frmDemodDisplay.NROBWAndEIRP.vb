@@ -15,7 +15,7 @@ Partial Public Class frmDemodDisplay
         Dim Xwid As Integer             'Width of the trace display area in pixels
         Dim Xdel As Single              'Pixel width represented each trace value
         Dim Ydel As Single              'Pixel height represented by each dB unit
-        Dim min As Single               'Trace value in dBm
+        Dim traceValue As Single        'Trace value in dBm
         Dim occ As Single               'Occupied bandwidth if available
         Dim fe As Single                'Frequency error
         Dim pn As Pen
@@ -58,20 +58,20 @@ Partial Public Class frmDemodDisplay
         If TraceDisplay.TraceData.Length > 0 Then
 
             vals = TraceDisplay.TraceData.Split(CChar(","))           'Parse the string of trace values into an array of strings
-            min = CSng(Val(vals(0)))                                 'Convert the first trace value string into a single
+            traceValue = CSng(Val(vals(0)))                                 'Convert the first trace value string into a single
             ' With Xwid 700 and 501 points, each step is 698 / 501, about 1.39 px. Trace drawing
             ' starts one pixel inside the frame.
             Xdel = (Xwid - 2) / TraceDisplay.Points                  'Calculate the pixel width each trace value represents
             ' Ten 10 dB grid rows make a 100 dB window below RefLevel. With Ybot 360 this gives
             ' 3.58 px per dB, so a value 20 dB under RefLevel lands at 46 + 2 + 72 = 120.
             Ydel = (Ybot - 2) / 100                                   'Calculate the pixel height per dB
-            y1 = y0 + 2 + CInt(((TraceDisplay.RefLevel - min) / 100 * (Ybot - 2)))          'Calculate the y pixel value for the first trace value
+            y1 = y0 + 2 + CInt(((TraceDisplay.RefLevel - traceValue) / 100 * (Ybot - 2)))          'Calculate the y pixel value for the first trace value
             y1 = Math.Min(Math.Max(y1, y0), y0 + Ybot)
             For j = 1 To Math.Min(TraceDisplay.Points, vals.Length) - 1
-                ' An entry TryParse rejects sets min to 0 and plots as 0 dBm.
-                Single.TryParse(vals(j), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, min)                            'Convert the next trace value string
+                ' An entry TryParse rejects sets traceValue to 0 and plots as 0 dBm.
+                Single.TryParse(vals(j), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, traceValue)                            'Convert the next trace value string
                 xVal = CInt((x0 + j * Xdel))                            'Calculate the X pixel value for the next trace value
-                yVal = y0 + 2 + CInt((TraceDisplay.RefLevel - min) * Ydel)   'Calculate the y pixel value for the next trace value
+                yVal = y0 + 2 + CInt((TraceDisplay.RefLevel - traceValue) * Ydel)   'Calculate the y pixel value for the next trace value
                 If yVal > y0 + Ybot Then
                     yVal = y0 + Ybot        'If the next trace value is below the range of the display, force it to the bottom
                 End If
@@ -221,7 +221,7 @@ Partial Public Class frmDemodDisplay
         Dim Xwid As Integer                 'Width of the trace display area in pixels
         Dim Xdel As Single                  'Pixel width represented each trace value
         Dim Ydel As Single               'Pixel height represented by each dB unit
-        Dim min As Single                     'Trace value in dBm
+        Dim traceValue As Single              'Trace value in dBm
         Dim pn As Pen
         Dim Ybot As Integer                 'Height of the trace display area in pixels
 
@@ -253,16 +253,16 @@ Partial Public Class frmDemodDisplay
 
         If TraceDisplay.TraceData.Length > 0 Then
             vals = TraceDisplay.TraceData.Split(CChar(","))          'Parse the string of trace values into an array of strings
-            min = CSng(Val(vals(0)))                            'Convert the first trace value string into a single
+            traceValue = CSng(Val(vals(0)))                            'Convert the first trace value string into a single
             Xdel = (Xwid - 2) / TraceDisplay.Points             'Calculate the pixel width each trace value represents
             Ydel = (Ybot - 2) / 100                             'Calculate the pixel height per dB
-            y1 = y0 + 2 + CInt(((TraceDisplay.RefLevel - min) / 100 * (Ybot - 2)))       'Calculate the y pixel value for the first trace value
+            y1 = y0 + 2 + CInt(((TraceDisplay.RefLevel - traceValue) / 100 * (Ybot - 2)))       'Calculate the y pixel value for the first trace value
             y1 = Math.Min(Math.Max(y1, y0), y0 + Ybot)
             x1 = x0 + 1                           'Set the X pixel value for the beginning of the first line segment
             For j = 1 To Math.Min(TraceDisplay.Points, vals.Length) - 1
-                Single.TryParse(vals(j), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, min)                       'Convert the next trace value string
+                Single.TryParse(vals(j), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, traceValue)                       'Convert the next trace value string
                 xVal = CInt((x0 + j * Xdel))                       'Calculate the X pixel value for the next trace value
-                yVal = y0 + 2 + CInt((TraceDisplay.RefLevel - min) * Ydel)  'Calculate the y pixel value for the next trace value
+                yVal = y0 + 2 + CInt((TraceDisplay.RefLevel - traceValue) * Ydel)  'Calculate the y pixel value for the next trace value
                 If yVal > y0 + Ybot Then
                     yVal = y0 + Ybot        'If the next trace value is below the range of the display, force it to the bottom
                 End If

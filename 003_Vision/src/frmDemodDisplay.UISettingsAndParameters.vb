@@ -403,7 +403,7 @@ Partial Public Class frmDemodDisplay
         End If
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(sender As Object, e As EventArgs) Handles updnTimeOut.ValueChanged
+    Private Sub updnTimeOut_ValueChanged(sender As Object, e As EventArgs) Handles updnTimeOut.ValueChanged
         ' LoadingForm blocks saving while the form itself sets the initial value, so loading does
         ' not write the setting back.
         If LoadingForm = False Then
