@@ -163,8 +163,7 @@ Partial Public Class frmDemodDisplay
                     ' buffer still holds bytes from earlier, longer reads. ASCII decoding gives
                     ' one character per byte, so the byte count is also the character count. Bytes
                     ' above 127 come out as "?".
-                    Dim xStr As String = System.Text.Encoding.ASCII.GetString(ReadBuffer).Substring(0, ReadStream).Replace(Chr(0), "")
-                    strData &= xStr
+                    strData &= System.Text.Encoding.ASCII.GetString(ReadBuffer).Substring(0, ReadStream).Replace(Chr(0), "")
                     'This is a hack as sometimes Raptor sends two JSON resultss on a single line with no \n between them
                     strData = strData.Replace("}{", "}" & vbLf & "{")
 

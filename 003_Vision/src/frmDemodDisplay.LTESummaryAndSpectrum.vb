@@ -298,8 +298,7 @@ Partial Public Class frmDemodDisplay
             If OccupiedBandwidth.channelPower = Sam.strMissingValue OrElse Not IsNumeric(OccupiedBandwidth.channelPower) Then
                 g.DrawString("--", PlainFont, Brushes.Black, x(1), y, CenterJustify)
             Else
-                Dim chPwr As Single = CSng(Val(OccupiedBandwidth.channelPower))
-                g.DrawString(FormatdBm(chPwr, "dBm"), PlainFont, Brushes.Black, x(1), y, CenterJustify)
+                g.DrawString(FormatdBm(CSng(Val(OccupiedBandwidth.channelPower)), "dBm"), PlainFont, Brushes.Black, x(1), y, CenterJustify)
             End If
             y += 1.2 * dy
             g.DrawString("RS Power", BoldFont, Brushes.Black, x(0), y, CenterJustify)
