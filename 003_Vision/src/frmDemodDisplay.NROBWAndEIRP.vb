@@ -394,18 +394,18 @@ Partial Public Class frmDemodDisplay
         If Value = Sam.decMissingValue Then Return strTemp
         ' Units are chosen by magnitude, so negative values such as frequency offsets get the same
         ' unit as positive ones.
-        If Math.Abs(dblValue) >= 1000000000 Then
+        If Math.Abs(dblValue) >= Sam.GHz Then
             ' The fixed culture in Sam.ci keeps the decimal separator the same whatever the
             ' machine culture is.
-            strTemp = (dblValue / 1000000000).ToString("F2", Sam.ci)
+            strTemp = (dblValue / Sam.GHz).ToString("F2", Sam.ci)
             strTemp = Sam.RemoveZeros(strTemp, 6)
             strTemp &= " GHz"
-        ElseIf Math.Abs(dblValue) >= 1000000 Then
-            strTemp = (dblValue / 1000000).ToString("F2", Sam.ci)
+        ElseIf Math.Abs(dblValue) >= Sam.MHz Then
+            strTemp = (dblValue / Sam.MHz).ToString("F2", Sam.ci)
             strTemp = Sam.RemoveZeros(strTemp, 3)
             strTemp &= " MHz"
-        ElseIf Math.Abs(dblValue) >= 1000 Then
-            strTemp = (dblValue / 1000).ToString("F2", Sam.ci)
+        ElseIf Math.Abs(dblValue) >= Sam.kHz Then
+            strTemp = (dblValue / Sam.kHz).ToString("F2", Sam.ci)
             strTemp = Sam.RemoveZeros(strTemp, 2)
             strTemp &= " kHz"
         Else
