@@ -31,7 +31,8 @@ Partial Public Class frmDemodDisplay
 
         ' Any exception while plotting points is discarded, so the table below is still drawn.
         Try
-            ' This pen is used only when no modulation branch matches. It is still disposed below.
+            ' Each modulation branch disposes this pen and draws with a new one; when no branch
+            ' matches, it is only disposed below.
             Dim Pn As Pen = New Pen(Color.FromArgb(28, 160, 185, 240))
             If TraceDisplay.ConstModulation = Sam.ModulationTypes.qpsk AndAlso Constellation.qpsk IsNot Nothing Then
                 Console.WriteLine("QPSK: " & UBound(Constellation.qpsk))

@@ -236,8 +236,7 @@ Partial Public Class frmDemodDisplay
                 xLast = x
                 y2 = y
             Next
-            ' Points takes the received count after drawing. The label below and the next call
-            ' both use it.
+            ' Points takes the received count after drawing, for the label below.
             TraceDisplay.Points = t.Length
         End If
 

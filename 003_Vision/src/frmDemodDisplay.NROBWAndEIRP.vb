@@ -409,8 +409,8 @@ Partial Public Class frmDemodDisplay
             strTemp = Sam.RemoveZeros(strTemp, 2)
             strTemp &= " kHz"
         Else
-            ' This branch uses the current culture. A value such as 999.6 passes the kHz test but
-            ' rounds to "1000 Hz".
+            ' This branch uses the current culture. A value such as 999.6 is below the kHz limit
+            ' but rounds to "1000 Hz".
             strTemp = Value.ToString("F0")
             strTemp &= " Hz"
         End If

@@ -163,7 +163,7 @@ Partial Class frmDemodDisplay
 #End Region
 
     ''' <summary>
-    ''' This control the looping of the 
+    ''' Set to stop the event subscription loop and the trace polling loop.
     ''' </summary>
     Dim boolEscape As Boolean = False
 
