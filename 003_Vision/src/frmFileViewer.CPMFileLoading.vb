@@ -418,7 +418,7 @@ Partial Public Class frmFileViewer
         End If
     End Sub
 
-    Private Sub chkTraceMarker_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblTraceViewMarker.CheckedChanged
+    Private Sub lblTraceViewMarker_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblTraceViewMarker.CheckedChanged
         ' Unchecking the main marker also unchecks the delta, and the delta is visible only while
         ' the main marker is checked.
         If Not lblTraceViewMarker.Checked Then lblTraceDeltaMarker.Checked = False
@@ -430,7 +430,7 @@ Partial Public Class frmFileViewer
         If ViewMode = ViewModes.PowerVsTime Then DrawCPMPowerBars(-1)
     End Sub
 
-    Private Sub chkTraceDeltaMarker_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblTraceDeltaMarker.CheckedChanged
+    Private Sub lblTraceDeltaMarker_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblTraceDeltaMarker.CheckedChanged
         ' In a one-line If, the Else part takes every colon-separated statement after it, so the
         ' delta frequency, the trace delta marker and PvTDeltaMarker are all reset only when the
         ' box is unchecked.

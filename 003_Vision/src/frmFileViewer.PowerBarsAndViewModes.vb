@@ -301,7 +301,7 @@ Partial Public Class frmFileViewer
     ''' Redraws with False while the thumb moves. The MouseUp and KeyUp handlers redraw with True
     ''' when it is released.
     ''' </summary>
-    Private Sub TrackBar1_Scroll(sender As Object, e As EventArgs) Handles TrackBarFreqMarker.Scroll
+    Private Sub TrackBarFreqMarker_Scroll(sender As Object, e As EventArgs) Handles TrackBarFreqMarker.Scroll
         ThreeDX = TrackBarX.Value
         ThreeDY = TrackBarY.Value
         ThreeDZ = TrackBarZ.Value
@@ -408,7 +408,7 @@ Partial Public Class frmFileViewer
 
     End Sub
 
-    Private Sub Panel2_Paint(sender As Object, e As PaintEventArgs) Handles pnl3DSpectrogram.Paint
+    Private Sub pnl3DSpectrogram_Paint(sender As Object, e As PaintEventArgs) Handles pnl3DSpectrogram.Paint
         ' bitmap3D must be set before this panel first paints. The image is offset by (width -
         ' MinX - MaxX) \ 2, and likewise vertically.
         e.Graphics.DrawImage(bitmap3D, (pnl3DSpectrogram.Width - MinX - MaxX) \ 2, (pnl3DSpectrogram.Height - MinY - MaxY) \ 2)
@@ -662,29 +662,29 @@ Partial Public Class frmFileViewer
     End Sub
 
 
-    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButtonTraceOnly.Click
+    Private Sub ToolStripButtonTraceOnly_Click(sender As Object, e As EventArgs) Handles ToolStripButtonTraceOnly.Click
         ViewMode = Sam.ViewModes.Trace
         SetViewMode()
     End Sub
 
-    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripButton3DSpectrogram.Click
+    Private Sub ToolStripButton3DSpectrogram_Click(sender As Object, e As EventArgs) Handles ToolStripButton3DSpectrogram.Click
         ViewMode = Sam.ViewModes.ThreeDSpectrogram
         SetViewMode()
     End Sub
 
-    Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles ToolStripButtonCoverageMap.Click
+    Private Sub ToolStripButtonCoverageMap_Click(sender As Object, e As EventArgs) Handles ToolStripButtonCoverageMap.Click
         ViewMode = Sam.ViewModes.BreadcrumbMap
         SetViewMode()
         Fit2Range()
         pnlCrumbControl.Visible = True
     End Sub
 
-    Private Sub ToolStripButton4_Click(sender As Object, e As EventArgs) Handles ToolStripButtonTraceSpectrogram.Click
+    Private Sub ToolStripButtonTraceSpectrogram_Click(sender As Object, e As EventArgs) Handles ToolStripButtonTraceSpectrogram.Click
         ViewMode = Sam.ViewModes.TraceAndSpectrogram
         SetViewMode()
     End Sub
 
-    Private Sub ToolStripButton5_Click(sender As Object, e As EventArgs) Handles ToolStripButtonMonitorMap.Click
+    Private Sub ToolStripButtonMonitorMap_Click(sender As Object, e As EventArgs) Handles ToolStripButtonMonitorMap.Click
         ViewMode = Sam.ViewModes.MonitorMap
         SetViewMode()
         Fit2Range()
