@@ -47,9 +47,9 @@ Partial Public Class frmFileViewer
         Application.DoEvents()
 
         Dim pt As PointF
-        Dim fl As Single
+        Dim ChannelPower As Single
         Dim tempdate As Date
-        Dim Summary2(-1), Summary(-1) As String
+        Dim Fields(-1), Summary(-1) As String
         Dim SR As System.IO.StreamReader
         Dim ReadFileByStream As Boolean = False
         Dim FI As New System.IO.FileInfo(Filename)
@@ -112,24 +112,24 @@ Partial Public Class frmFileViewer
             End If
 
 
-            Summary2 = ReadLine.Split(CPM_Delimiter)
+            Fields = ReadLine.Split(CPM_Delimiter)
             ' Only lines with more than eight fields and a numeric last field count as sweep
             ' records; any other line, headers included, is passed over.
-            If Summary2.Length > 8 AndAlso IsNumeric(Summary2(Summary2.Length - 1)) Then
+            If Fields.Length > 8 AndAlso IsNumeric(Fields(Fields.Length - 1)) Then
                 ' Records are grouped by description, hostname and channel together, so the same
                 ' channel from two hosts makes two list entries.
-                Dim description As String = (Summary2(0) & "_" & Summary2(1) & "_" & Summary2(2))
+                Dim description As String = (Fields(0) & "_" & Fields(1) & "_" & Fields(2))
 
                 Dim collectionid As Integer = FileSummaryList.IndexOf(description)
                 'Initialize a new scan entry
                 If collectionid = -1 Then
                     FileSummaryList.Add(description)
                     Collection = New CPMSweepDefinition
-                    Collection.Description = Summary2(0)
-                    Collection.Hostname = Summary2(1)
-                    Integer.TryParse(Summary2(2), style, cinv, Collection.Channel)
-                    If Summary2.Length > 9 Then Single.TryParse(Summary2(9), style, cinv, Collection.StartFreq)
-                    If Summary2.Length > 10 Then Single.TryParse(Summary2(10), style, cinv, Collection.StopFreq)
+                    Collection.Description = Fields(0)
+                    Collection.Hostname = Fields(1)
+                    Integer.TryParse(Fields(2), style, cinv, Collection.Channel)
+                    If Fields.Length > 9 Then Single.TryParse(Fields(9), style, cinv, Collection.StartFreq)
+                    If Fields.Length > 10 Then Single.TryParse(Fields(10), style, cinv, Collection.StopFreq)
                     ' Start and stop frequencies come in MHz and are stored in Hz. Example: 2412.5
                     ' becomes 2412500000.
                     Collection.StartFreq *= 1000000.0!
@@ -137,18 +137,18 @@ Partial Public Class frmFileViewer
                     Collection.SweepCount = 1
 
                     Collection.ChnlPwr = New List(Of Single)
-                    Single.TryParse(Summary2(4), style, cinv, fl)
-                    Collection.ChnlPwr.Add(fl)
+                    Single.TryParse(Fields(4), style, cinv, ChannelPower)
+                    Collection.ChnlPwr.Add(ChannelPower)
 
                     Collection.GPS = New List(Of PointF)
                     ' Field 6 goes to Y and field 7 to X. City lookup and the map rely on this
                     ' order.
-                    Single.TryParse(Summary2(6), style, cinv, pt.Y)
-                    Single.TryParse(Summary2(7), style, cinv, pt.X)
+                    Single.TryParse(Fields(6), style, cinv, pt.Y)
+                    Single.TryParse(Fields(7), style, cinv, pt.X)
                     Collection.GPS.Add(pt)
 
                     Collection.TimeStamp = New List(Of Date)
-                    If Date.TryParse(Summary2(3), tempdate) Then
+                    If Date.TryParse(Fields(3), tempdate) Then
                         Collection.TimeStamp.Add(tempdate)
                     Else
                         ' A timestamp that will not parse is replaced by the load time, which
@@ -156,12 +156,12 @@ Partial Public Class frmFileViewer
                         Collection.TimeStamp.Add(Now)
                     End If
 
-                    If Summary2.Length > 12 Then
-                        Single.TryParse(Summary2(11), style, cinv, Collection.RefLevel)
+                    If Fields.Length > 12 Then
+                        Single.TryParse(Fields(11), style, cinv, Collection.RefLevel)
 
                         ' The trace keeps the raw text from field 12 to the end of the line,
                         ' delimiters included, so it can be split up later.
-                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Summary2, 0, 12).Length + 1)
+                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Fields, 0, 12).Length + 1)
                         Collection.Traces = New List(Of String)
                         Collection.Traces.Add(measurements)
                         Collection.TraceCount += 1
@@ -174,26 +174,26 @@ Partial Public Class frmFileViewer
                     Collection = NewList(collectionid)
                     Collection.SweepCount += 1
 
-                    If Single.TryParse(Summary2(4), style, cinv, fl) Then
-                        Collection.ChnlPwr.Add(fl)
+                    If Single.TryParse(Fields(4), style, cinv, ChannelPower) Then
+                        Collection.ChnlPwr.Add(ChannelPower)
                     Else
                         ' A channel power that will not parse in a later sweep is stored as -200
                         ' so the power list stays aligned with sweep count, GPS and timestamps.
                         Collection.ChnlPwr.Add(-200.0)
                     End If
 
-                    Single.TryParse(Summary2(6), style, cinv, pt.Y)
-                    Single.TryParse(Summary2(7), style, cinv, pt.X)
+                    Single.TryParse(Fields(6), style, cinv, pt.Y)
+                    Single.TryParse(Fields(7), style, cinv, pt.X)
                     Collection.GPS.Add(pt)
 
-                    If Date.TryParse(Summary2(3), tempdate) Then
+                    If Date.TryParse(Fields(3), tempdate) Then
                         Collection.TimeStamp.Add(tempdate)
                     Else
                         Collection.TimeStamp.Add(Now)
                     End If
 
-                    If Summary2.Length > 12 Then
-                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Summary2, 0, 12).Length + 1)
+                    If Fields.Length > 12 Then
+                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Fields, 0, 12).Length + 1)
                         Collection.Traces.Add(measurements)
                         Collection.TraceCount += 1
                     End If
@@ -301,14 +301,14 @@ Partial Public Class frmFileViewer
             If Not IsNothing(CurrentTrace.DataArray) AndAlso GraphRec.Contains(e.X, e.Y) Then
                 ' The frequency is interpolated across TraceRec and the bin across the data
                 ' points. Example: 1001 points with a click halfway across gives index 500.
-                Dim StartFreq As Single = TraceRec.Left + (TraceRec.Width * (e.X - GraphRec.Left)) / GraphRec.Width
+                Dim CursorFreq As Single = TraceRec.Left + (TraceRec.Width * (e.X - GraphRec.Left)) / GraphRec.Width
                 Dim Index As Integer = CInt(((CurrentTrace.DataArray.Length() - 1) * (e.X - GraphRec.Left)) / GraphRec.Width)
                 Dim Pwr As Single = CurrentTrace.DataArray(Index)
                 ' A Shift-click places the delta marker, measured from the main marker, but only
                 ' while the main marker is on.
                 If lblTraceViewMarker.Checked AndAlso My.Computer.Keyboard.ShiftKeyDown Then
                     DeltaIndex = Index
-                    DeltaFreq = StartFreq - CurrentTrace.Marker
+                    DeltaFreq = CursorFreq - CurrentTrace.Marker
                     Dim DeltaPwr As Single = Pwr - MarkerPwr
                     lblTraceDeltaMarker.Checked = True
                     CurrentTrace.DeltaMarker = CType(DeltaFreq, Long)
@@ -316,8 +316,8 @@ Partial Public Class frmFileViewer
                     pctrTrace_Resize(sender, New System.EventArgs)
                 Else
                     MarkerPwr = Pwr
-                    CurrentTrace.Marker = CType(StartFreq, Long)
-                    lblTraceViewMarker.Text = lblTraceViewMarker.Tag.ToString & Pwr.ToString("F2", ci) & " dBm @ " & FormatFrequency(CLng(StartFreq))
+                    CurrentTrace.Marker = CType(CursorFreq, Long)
+                    lblTraceViewMarker.Text = lblTraceViewMarker.Tag.ToString & Pwr.ToString("F2", ci) & " dBm @ " & FormatFrequency(CLng(CursorFreq))
                     ' Moving the main marker carries the delta marker along by the same number of
                     ' bins. The old marker index is subtracted to get the offset, and the new
                     ' index is added back. Example: marker 100 and delta 150 give an offset of 50;
@@ -369,30 +369,30 @@ Partial Public Class frmFileViewer
 
         Else
             If Not IsNothing(CurrentTrace.DataArray) AndAlso GraphRec.Contains(e.X, e.Y) Then
-                Dim StartFreq As Single = TraceRec.Left + (TraceRec.Width * (e.X - GraphRec.Left)) / GraphRec.Width
+                Dim CursorFreq As Single = TraceRec.Left + (TraceRec.Width * (e.X - GraphRec.Left)) / GraphRec.Width
                 Dim MarkerIndex As Integer = CInt(((CurrentTrace.DataArray.Length() - 1) * (e.X - GraphRec.Left)) / GraphRec.Width)
                 Dim Pwr As Single = CurrentTrace.DataArray(MarkerIndex)
 
                 ' Hovering updates the main readout only while no marker is fixed. Once the main
                 ' marker is fixed, hovering shows the delta from MarkerFreq.
                 If Not lblTraceDeltaMarker.Checked AndAlso Not lblTraceViewMarker.Checked Then
-                    MarkerFreq = StartFreq
+                    MarkerFreq = CursorFreq
                     MarkerPwr = Pwr
-                    lblTraceViewMarker.Text = lblTraceViewMarker.Tag.ToString & Pwr.ToString("F2", ci) & " dBm @ " & FormatFrequency(CLng(StartFreq))
+                    lblTraceViewMarker.Text = lblTraceViewMarker.Tag.ToString & Pwr.ToString("F2", ci) & " dBm @ " & FormatFrequency(CLng(CursorFreq))
                 ElseIf Not lblTraceDeltaMarker.Checked Then
-                    DeltaFreq = StartFreq - MarkerFreq
+                    DeltaFreq = CursorFreq - MarkerFreq
                     Dim DeltaPwr As Single = Pwr - MarkerPwr
                     lblTraceDeltaMarker.Text = lblTraceDeltaMarker.Tag.ToString & DeltaPwr.ToString("F2", ci) & " dB @ " & FormatFrequency(CLng(DeltaFreq))
                 End If
             Else
                 ' Without trace data only the frequency under the cursor can be shown.
                 If GraphRec.Contains(e.X, e.Y) AndAlso Not (FileMode = FileModes.CPMFile AndAlso lvCPMFilelist.SelectedItems.Count = 1) Then
-                    Dim StartFreq As Single = TraceRec.Left + (TraceRec.Width * (e.X - GraphRec.Left)) / GraphRec.Width
+                    Dim CursorFreq As Single = TraceRec.Left + (TraceRec.Width * (e.X - GraphRec.Left)) / GraphRec.Width
                     If Not lblTraceDeltaMarker.Checked AndAlso Not lblTraceViewMarker.Checked Then
-                        MarkerFreq = StartFreq
-                        lblTraceViewMarker.Text = lblTraceViewMarker.Tag.ToString & FormatFrequency(CLng(StartFreq))
+                        MarkerFreq = CursorFreq
+                        lblTraceViewMarker.Text = lblTraceViewMarker.Tag.ToString & FormatFrequency(CLng(CursorFreq))
                     ElseIf Not lblTraceDeltaMarker.Checked Then
-                        DeltaFreq = StartFreq - MarkerFreq
+                        DeltaFreq = CursorFreq - MarkerFreq
                         lblTraceDeltaMarker.Text = lblTraceDeltaMarker.Tag.ToString & FormatFrequency(CLng(DeltaFreq))
                     End If
                 ElseIf FileMode = FileModes.CPMFile AndAlso lvCPMFilelist.SelectedItems.Count = 1 AndAlso GraphRec.Contains(e.X, e.Y) Then
