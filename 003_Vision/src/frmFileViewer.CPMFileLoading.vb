@@ -118,18 +118,18 @@ Partial Public Class frmFileViewer
             If Fields.Length > 8 AndAlso IsNumeric(Fields(Fields.Length - 1)) Then
                 ' Records are grouped by description, hostname and channel together, so the same
                 ' channel from two hosts makes two list entries.
-                Dim description As String = (Fields(0) & "_" & Fields(1) & "_" & Fields(2))
+                Dim description As String = (Fields(CPM_Description) & "_" & Fields(CPM_Hostname) & "_" & Fields(CPM_Channel))
 
                 Dim collectionid As Integer = FileSummaryList.IndexOf(description)
                 'Initialize a new scan entry
                 If collectionid = -1 Then
                     FileSummaryList.Add(description)
                     Collection = New CPMSweepDefinition
-                    Collection.Description = Fields(0)
-                    Collection.Hostname = Fields(1)
-                    Integer.TryParse(Fields(2), style, cinv, Collection.Channel)
-                    If Fields.Length > 9 Then Single.TryParse(Fields(9), style, cinv, Collection.StartFreq)
-                    If Fields.Length > 10 Then Single.TryParse(Fields(10), style, cinv, Collection.StopFreq)
+                    Collection.Description = Fields(CPM_Description)
+                    Collection.Hostname = Fields(CPM_Hostname)
+                    Integer.TryParse(Fields(CPM_Channel), style, cinv, Collection.Channel)
+                    If Fields.Length > CPM_StartFreq Then Single.TryParse(Fields(CPM_StartFreq), style, cinv, Collection.StartFreq)
+                    If Fields.Length > CPM_StopFreq Then Single.TryParse(Fields(CPM_StopFreq), style, cinv, Collection.StopFreq)
                     ' Start and stop frequencies come in MHz and are stored in Hz. Example: 2412.5
                     ' becomes 2412500000.
                     Collection.StartFreq *= 1000000.0!
@@ -137,18 +137,18 @@ Partial Public Class frmFileViewer
                     Collection.SweepCount = 1
 
                     Collection.ChnlPwr = New List(Of Single)
-                    Single.TryParse(Fields(4), style, cinv, ChannelPower)
+                    Single.TryParse(Fields(CPM_ChannelPower), style, cinv, ChannelPower)
                     Collection.ChnlPwr.Add(ChannelPower)
 
                     Collection.GPS = New List(Of PointF)
-                    ' Field 6 goes to Y and field 7 to X. City lookup and the map rely on this
-                    ' order.
-                    Single.TryParse(Fields(6), style, cinv, pt.Y)
-                    Single.TryParse(Fields(7), style, cinv, pt.X)
+                    ' The latitude goes to Y and the longitude to X. City lookup and the map rely
+                    ' on this order.
+                    Single.TryParse(Fields(CPM_Latitude), style, cinv, pt.Y)
+                    Single.TryParse(Fields(CPM_Longitude), style, cinv, pt.X)
                     Collection.GPS.Add(pt)
 
                     Collection.TimeStamp = New List(Of Date)
-                    If Date.TryParse(Fields(3), tempdate) Then
+                    If Date.TryParse(Fields(CPM_TimeStamp), tempdate) Then
                         Collection.TimeStamp.Add(tempdate)
                     Else
                         ' A timestamp that will not parse is replaced by the load time, which
@@ -156,12 +156,12 @@ Partial Public Class frmFileViewer
                         Collection.TimeStamp.Add(Now)
                     End If
 
-                    If Fields.Length > 12 Then
-                        Single.TryParse(Fields(11), style, cinv, Collection.RefLevel)
+                    If Fields.Length > CPM_Trace Then
+                        Single.TryParse(Fields(CPM_RefLevel), style, cinv, Collection.RefLevel)
 
-                        ' The trace keeps the raw text from field 12 to the end of the line,
-                        ' delimiters included, so it can be split up later.
-                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Fields, 0, 12).Length + 1)
+                        ' The trace keeps the raw text from the CPM_Trace field to the end of the
+                        ' line, delimiters included, so it can be split up later.
+                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Fields, 0, CPM_Trace).Length + 1)
                         Collection.Traces = New List(Of String)
                         Collection.Traces.Add(measurements)
                         Collection.TraceCount += 1
@@ -174,7 +174,7 @@ Partial Public Class frmFileViewer
                     Collection = NewList(collectionid)
                     Collection.SweepCount += 1
 
-                    If Single.TryParse(Fields(4), style, cinv, ChannelPower) Then
+                    If Single.TryParse(Fields(CPM_ChannelPower), style, cinv, ChannelPower) Then
                         Collection.ChnlPwr.Add(ChannelPower)
                     Else
                         ' A channel power that will not parse in a later sweep is stored as -200
@@ -182,18 +182,18 @@ Partial Public Class frmFileViewer
                         Collection.ChnlPwr.Add(-200.0)
                     End If
 
-                    Single.TryParse(Fields(6), style, cinv, pt.Y)
-                    Single.TryParse(Fields(7), style, cinv, pt.X)
+                    Single.TryParse(Fields(CPM_Latitude), style, cinv, pt.Y)
+                    Single.TryParse(Fields(CPM_Longitude), style, cinv, pt.X)
                     Collection.GPS.Add(pt)
 
-                    If Date.TryParse(Fields(3), tempdate) Then
+                    If Date.TryParse(Fields(CPM_TimeStamp), tempdate) Then
                         Collection.TimeStamp.Add(tempdate)
                     Else
                         Collection.TimeStamp.Add(Now)
                     End If
 
-                    If Fields.Length > 12 Then
-                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Fields, 0, 12).Length + 1)
+                    If Fields.Length > CPM_Trace Then
+                        Dim measurements As String = ReadLine.Substring(String.Join(CPM_Delimiter, Fields, 0, CPM_Trace).Length + 1)
                         Collection.Traces.Add(measurements)
                         Collection.TraceCount += 1
                     End If
