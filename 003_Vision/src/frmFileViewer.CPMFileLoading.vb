@@ -132,8 +132,8 @@ Partial Public Class frmFileViewer
                     If Fields.Length > CPM_StopFreq Then Single.TryParse(Fields(CPM_StopFreq), style, cinv, Collection.StopFreq)
                     ' Start and stop frequencies come in MHz and are stored in Hz. Example: 2412.5
                     ' becomes 2412500000.
-                    Collection.StartFreq *= 1000000.0!
-                    Collection.StopFreq *= 1000000.0!
+                    Collection.StartFreq *= MHz
+                    Collection.StopFreq *= MHz
                     Collection.SweepCount = 1
 
                     Collection.ChnlPwr = New List(Of Single)
@@ -423,8 +423,7 @@ Partial Public Class frmFileViewer
         ' the main marker is checked.
         If Not lblTraceViewMarker.Checked Then lblTraceDeltaMarker.Checked = False
         lblTraceDeltaMarker.Visible = lblTraceViewMarker.Checked
-        ' -9999999 is the value this form uses for an unset marker.
-        If lblTraceViewMarker.Checked Then CurrentTrace.Marker = CType(MarkerFreq, Long) Else CurrentTrace.Marker = -9999999
+        If lblTraceViewMarker.Checked Then CurrentTrace.Marker = CType(MarkerFreq, Long) Else CurrentTrace.Marker = NoMarker
         pctrTrace_Resize(sender, New System.EventArgs)
         If Not lblTraceViewMarker.Checked Then PvTMarker = -1
         If ViewMode = ViewModes.PowerVsTime Then DrawCPMPowerBars(-1)
@@ -434,7 +433,7 @@ Partial Public Class frmFileViewer
         ' In a one-line If, the Else part takes every colon-separated statement after it, so the
         ' delta frequency, the trace delta marker and PvTDeltaMarker are all reset only when the
         ' box is unchecked.
-        If lblTraceDeltaMarker.Checked Then CurrentTrace.DeltaMarker = CType(DeltaFreq, Long) Else DeltaFreq = -9999999 : CurrentTrace.DeltaMarker = -9999999 : PvTDeltaMarker = -1
+        If lblTraceDeltaMarker.Checked Then CurrentTrace.DeltaMarker = CType(DeltaFreq, Long) Else DeltaFreq = NoMarker : CurrentTrace.DeltaMarker = NoMarker : PvTDeltaMarker = -1
         pctrTrace_Resize(sender, New System.EventArgs)
         If ViewMode = ViewModes.PowerVsTime Then DrawCPMPowerBars(-1)
     End Sub

@@ -42,8 +42,8 @@ Partial Public Class frmFileViewer
             CurrentTrace.StartFreq = CLng(CPM.StartFreq)
             CurrentTrace.StopFreq = CLng(CPM.StopFreq)
             CurrentTrace.RefLevel = CPM.RefLevel
-            CurrentTrace.Marker = -9999999
-            CurrentTrace.DeltaMarker = -9999999
+            CurrentTrace.Marker = NoMarker
+            CurrentTrace.DeltaMarker = NoMarker
 
             ' These labels are overwritten for every sweep, so afterwards they show the last
             ' selected sweep.
