@@ -68,12 +68,12 @@ Partial Public Class frmFileViewer
 
                 ' Cells fill row by row. With 3 columns, the fifth sweep (I = 4) goes to column 1,
                 ' row 1.
-                CPMGraphics.DrawImage(DrawTrace(CurrentTrace, xw, yw, Color.Yellow, chkDisplayMaxHold.Checked, chkDisplayMinHold.Checked, chkDisplayMean.Checked), (I Mod NumHoriz) * xw, CInt(I \ NumHoriz) * yw)
+                CPMGraphics.DrawImage(DrawTrace(CurrentTrace, xw, yw, Color.Yellow, chkDisplayMaxHold.Checked, chkDisplayMinHold.Checked, chkDisplayMean.Checked), (I Mod NumHoriz) * xw, (I \ NumHoriz) * yw)
             ElseIf radioTraceAll.Checked Then
                 If PlayTraces_Playing Then
-                    CPMGraphics.DrawImage(DrawMultipleTraces(CPM, xw, yw, HScrollBar1.Value), (I Mod NumHoriz) * xw, CInt(I \ NumHoriz) * yw)
+                    CPMGraphics.DrawImage(DrawMultipleTraces(CPM, xw, yw, HScrollBar1.Value), (I Mod NumHoriz) * xw, (I \ NumHoriz) * yw)
                 Else
-                    CPMGraphics.DrawImage(DrawMultipleTraces(CPM, xw, yw, -1), (I Mod NumHoriz) * xw, CInt(I \ NumHoriz) * yw)
+                    CPMGraphics.DrawImage(DrawMultipleTraces(CPM, xw, yw, -1), (I Mod NumHoriz) * xw, (I \ NumHoriz) * yw)
                 End If
                 ' Refreshing inside the loop shows the overlay grid filling in one cell at a time.
                 pctrTrace.BackgroundImage = CPMBitmap

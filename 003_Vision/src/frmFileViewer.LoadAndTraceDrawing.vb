@@ -537,8 +537,7 @@ Partial Public Class frmFileViewer
          lblTraceMarker.Text = iTraceMarker.ToString("F0")
          ' The time is counted back from the current clock, one minute per trace index, not read
          ' from the file.
-         Dim Y As DateTime = DateAdd(DateInterval.Minute, -iTraceMarker, Now) ' Adjust to get true time being displayed
-         lblMarkerTimeStamp.Text = Y.ToString("M/dd/yy h:mm tt")
+         lblMarkerTimeStamp.Text = DateAdd(DateInterval.Minute, -iTraceMarker, Now).ToString("M/dd/yy h:mm tt")
          lblFreqMarker.Text = Sam.FormatFrequency(CLng(Freq1 + iFreqMarker * (Freq2 - Freq1) / (PCount)))
          lblMarkerPower.Text = Pwrs(iTraceMarker, iFreqMarker).ToString("F1", Sam.ci) & " dBm"
          pen.Dispose()
