@@ -574,8 +574,8 @@ Partial Public Class frmFileViewer
     End Sub
 
     Private Sub SetViewMode()
-        ' Re-entry guard: a call made while one is running returns at once. Every exit path must
-        ' reset InProcess, or all later calls are ignored.
+        ' Re-entry guard: a call made while one is running returns at once. The Finally below
+        ' resets InProcess on every exit path, so later calls are not ignored.
         Static InProcess As Boolean = False
         If InProcess = True Then Exit Sub
         InProcess = True

@@ -26,8 +26,8 @@ Partial Public Class frmFileViewer
 
     Private Sub comboFileLocation_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comboFileLocation.SelectedIndexChanged
         If comboFileLocation.SelectedIndex > -1 Then
-            ' The list order must match the Sam.FileModes values. Elsewhere in this form, index 1
-            ' is used as local and 2 as CPM.
+            ' The list order must match the Sam.FileModes values. Elsewhere in this form the index
+            ' is set from a Sam.FileModes value.
             Sam.FileMode = CType(comboFileLocation.SelectedIndex, Sam.FileModes)
         End If
         pnlMarkerTable.Visible = True
