@@ -276,12 +276,12 @@ Partial Public Class frmLocator
                 If channel.Times.Count >= 1 Then
                     ' Differences are counted in whole seconds. Only a strictly smaller difference
                     ' replaces the current best, so on a tie the earlier trace wins.
-                    Dim MillisecDiff As Long = Math.Abs(DateDiff(DateInterval.Second, Date2Sync, DateTime.Parse(channel.Times(0))))
-                    Dim CurrentTime As Long
+                    Dim MinSecondsDiff As Long = Math.Abs(DateDiff(DateInterval.Second, Date2Sync, DateTime.Parse(channel.Times(0))))
+                    Dim SecondsDiff As Long
                     For j = 1 To channel.TraceCount - 1
-                        CurrentTime = Math.Abs(DateDiff(DateInterval.Second, Date2Sync, DateTime.Parse(channel.Times(j))))
-                        If CurrentTime < MillisecDiff Then
-                            MillisecDiff = CurrentTime
+                        SecondsDiff = Math.Abs(DateDiff(DateInterval.Second, Date2Sync, DateTime.Parse(channel.Times(j))))
+                        If SecondsDiff < MinSecondsDiff Then
+                            MinSecondsDiff = SecondsDiff
                             i = j
                         End If
                     Next
@@ -309,16 +309,16 @@ Partial Public Class frmLocator
             ' Times are reduced to milliseconds since midnight, so the date is ignored. For
             ' example, 01:02:03.004 becomes 4 + 1000 * (3 + 60 * (2 + 60 * 1)) = 3,723,004. Traces
             ' on either side of midnight therefore look far apart.
-            Dim MillisecDiff As Long = (Date2Sync.Millisecond + 1000 * (Date2Sync.Second + 60 * (Date2Sync.Minute + 60 * Date2Sync.Hour)))
+            Dim SyncMillisec As Long = (Date2Sync.Millisecond + 1000 * (Date2Sync.Second + 60 * (Date2Sync.Minute + 60 * Date2Sync.Hour)))
             Dim CurrentTime As DateTime
-            Dim MillisecDiff2 As Long
+            Dim TraceMillisec As Long
             Dim lngMinMillisecDiff As Long = Long.MaxValue
             ' The scan covers every live trace, starting at index 0.
             For j = 0 To LiveData.TraceCount - 1
                 CurrentTime = LiveData.Times(j)
-                MillisecDiff2 = (CurrentTime.Millisecond + 1000 * (CurrentTime.Second + 60 * (CurrentTime.Minute + 60 * CurrentTime.Hour)))
-                If Math.Abs(MillisecDiff - MillisecDiff2) < lngMinMillisecDiff Then
-                    lngMinMillisecDiff = Math.Abs(MillisecDiff - MillisecDiff2)
+                TraceMillisec = (CurrentTime.Millisecond + 1000 * (CurrentTime.Second + 60 * (CurrentTime.Minute + 60 * CurrentTime.Hour)))
+                If Math.Abs(SyncMillisec - TraceMillisec) < lngMinMillisecDiff Then
+                    lngMinMillisecDiff = Math.Abs(SyncMillisec - TraceMillisec)
                     i = j
                 End If
             Next

@@ -131,9 +131,9 @@ Partial Public Class frmLocator
     ''' either way, so a bad entry reverts to the last good value with six decimals.
     ''' </summary>
     Private Sub SetSourceFreqFromEntry()
-        Dim FreqXmitterHz As Double = 0
-        If Double.TryParse(txtSourceFrequency.Text, NumberStyles.Any, ci, FreqXmitterHz) Then
-            FreqXmitter = FreqXmitterHz * 1000000
+        Dim FreqXmitterMHz As Double = 0
+        If Double.TryParse(txtSourceFrequency.Text, NumberStyles.Any, ci, FreqXmitterMHz) Then
+            FreqXmitter = FreqXmitterMHz * 1000000
         End If
         txtSourceFrequency.Text = (FreqXmitter / 1000000).ToString("F6", ci)
         RedrawAllPanels(Not chkShowDatabase.Checked)
