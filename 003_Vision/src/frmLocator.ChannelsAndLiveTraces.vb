@@ -21,7 +21,7 @@ Partial Public Class frmLocator
         Next
         Me.FreqXmitter = Channels(0).CarrierFreq
         ' Hz are shown as MHz with six decimals. For example, 145500000 becomes 145.500000.
-        Me.txtSourceFrequency.Text = (FreqXmitter / 1000000).ToString("F6", ci)
+        Me.txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
         For i = 0 To 2
             If (Channels.Count > i AndAlso Not IsNothing(Channels(i))) Then
                 Me.Channels(i).Active = True
@@ -98,7 +98,7 @@ Partial Public Class frmLocator
                 If chkPeakTrack.Checked Then
                     FreqXmitter = Sam.TrackPeak(values, StartFreq, StopFreq, FreqXmitter)
                 End If
-                Me.txtSourceFrequency.Text = (FreqXmitter / 1000000).ToString("F6", ci)
+                Me.txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
             End If
             SelectedPnl.Invalidate()
         End If
@@ -538,7 +538,7 @@ Partial Public Class frmLocator
                     If chkPeakTrack.Checked Then
                         Me.FreqXmitter = Sam.TrackPeak(values, StartFrequency, StopFrequency, Me.FreqXmitter)
                     End If
-                    Me.txtSourceFrequency.Text = (FreqXmitter / 1000000).ToString("F6", ci)
+                    Me.txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
 
                     Dim Bmp As Bitmap
                     REM Draw the monitor name

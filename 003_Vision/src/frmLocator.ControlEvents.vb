@@ -133,9 +133,9 @@ Partial Public Class frmLocator
     Private Sub SetSourceFreqFromEntry()
         Dim FreqXmitterMHz As Double = 0
         If Double.TryParse(txtSourceFrequency.Text, NumberStyles.Any, ci, FreqXmitterMHz) Then
-            FreqXmitter = FreqXmitterMHz * 1000000
+            FreqXmitter = FreqXmitterMHz * MHz
         End If
-        txtSourceFrequency.Text = (FreqXmitter / 1000000).ToString("F6", ci)
+        txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
         RedrawAllPanels(Not chkShowDatabase.Checked)
     End Sub
     Private Sub chkSynchronize_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSynchronize.CheckedChanged

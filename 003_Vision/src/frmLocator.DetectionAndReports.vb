@@ -123,22 +123,22 @@ Partial Public Class frmLocator
         ' Sweep settings are always taken from the monitor on panel 1.
         MyCD = Sam.GetChannelDetails(CType(pnlUnit1.Tag, Sam.ChannelData).MonitorName, comboMonitor1.SelectedIndex + 1)
 
-        If MyCD.RBW < 1000 Then
+        If MyCD.RBW < Sam.kHz Then
             ' Values below 1000 show in Hz, below 1000000 in kHz, and larger ones in MHz. N0
             ' rounds away any fraction, so 1500 Hz shows as a whole number of kHz.
             cmboRBW.Text = (MyCD.RBW).ToString("N0") & " Hz"
-        ElseIf MyCD.RBW < 1000000 Then
-            cmboRBW.Text = (MyCD.RBW / 1000).ToString("N0") & " kHz"
+        ElseIf MyCD.RBW < Sam.MHz Then
+            cmboRBW.Text = (MyCD.RBW / Sam.kHz).ToString("N0") & " kHz"
         Else
-            cmboRBW.Text = (MyCD.RBW / 1000000).ToString("N0") & " MHz"
+            cmboRBW.Text = (MyCD.RBW / Sam.MHz).ToString("N0") & " MHz"
         End If
 
-        If MyCD.VBW < 1000 Then
+        If MyCD.VBW < Sam.kHz Then
             cmboVBW.Text = (MyCD.VBW).ToString("N0") & " Hz"
-        ElseIf MyCD.VBW < 1000000 Then
-            cmboVBW.Text = (MyCD.VBW / 1000).ToString("N0") & " kHz"
+        ElseIf MyCD.VBW < Sam.MHz Then
+            cmboVBW.Text = (MyCD.VBW / Sam.kHz).ToString("N0") & " kHz"
         Else
-            cmboVBW.Text = (MyCD.VBW / 1000000).ToString("N0") & "" & " MHz"
+            cmboVBW.Text = (MyCD.VBW / Sam.MHz).ToString("N0") & "" & " MHz"
         End If
 
         txtStartFreq.Text = Sam.Frequency2MHz(MyCD.StartFreq)

@@ -112,9 +112,9 @@ Partial Public Class frmLocator
             If Not IsNothing(pnlUnit1.Tag) AndAlso c.StartFreq.Length > 0 Then
                 ' The value is in Hz and shown in MHz with six decimals, e.g. 98500000 becomes
                 ' "98.500000".
-                Me.txtStartFreq.Text = (c.StartFreq(c.StartFreq.Length - 1) / 1000000.0#).ToString("F6", Sam.ci)
+                Me.txtStartFreq.Text = (c.StartFreq(c.StartFreq.Length - 1) / Sam.MHz).ToString("F6", Sam.ci)
                 Me.txtStartFreq.SelectionStart = 0
-                Me.txtStopFreq.Text = (c.StopFreq(c.StopFreq.Length - 1) / 1000000.0#).ToString("F6", Sam.ci)
+                Me.txtStopFreq.Text = (c.StopFreq(c.StopFreq.Length - 1) / Sam.MHz).ToString("F6", Sam.ci)
                 Me.txtStopFreq.SelectionStart = 0
                 Me.txtReferenceLevel.Text = c.RefLevel(c.RefLevel.Length - 1).ToString("F2", Sam.ci)
                 Me.txtRefLevelOffset.Text = (0).ToString("F1", Sam.ci)
@@ -122,9 +122,9 @@ Partial Public Class frmLocator
                 ' The unit is picked by size and the value rounded to whole units, e.g. 30000
                 ' shows "30 kHz" and 300 shows "300 Hz".
                 If RBW > 999999 Then
-                    Me.cmboRBW.Text = (RBW / 1000000.0#).ToString("F0") & " MHz"
+                    Me.cmboRBW.Text = (RBW / Sam.MHz).ToString("F0") & " MHz"
                 ElseIf RBW > 999 Then
-                    Me.cmboRBW.Text = (RBW / 1000.0#).ToString("F0") & " kHz"
+                    Me.cmboRBW.Text = (RBW / Sam.kHz).ToString("F0") & " kHz"
                 Else
                     Me.cmboRBW.Text = RBW.ToString("F0") & " Hz"
                 End If

@@ -332,8 +332,8 @@ Partial Public Class frmLocator
         Dim ReturnValue As String = "", d1 As Double, d2 As Double
         ' The text boxes hold MHz. The commands are sent in Hz.
         If Double.TryParse(txtStartFreq.Text, d1) AndAlso Double.TryParse(txtStopFreq.Text, d2) Then
-            d1 *= 1000000
-            d2 *= 1000000
+            d1 *= MHz
+            d2 *= MHz
             ' Empty selections are filled with defaults, and the defaults are written back into
             ' the controls so the command list has values.
             If cmboRBW.SelectedIndex < 0 Then cmboRBW.SelectedIndex = 6

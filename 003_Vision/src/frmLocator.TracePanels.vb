@@ -138,7 +138,7 @@ Partial Public Class frmLocator
 
         ' FreqXmitter is held in Hz and shown in MHz with six decimals, i.e. 1 Hz resolution.
         ' 433920000 shows as "433.920000".
-        txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
+        txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
 
         ' Any change of the selected frequency turns the heat map off.
         chkHeatMap.Checked = False
@@ -290,7 +290,7 @@ Partial Public Class frmLocator
             Next
             ' Point 0 maps to StartFreq and the last point to StopFreq.
             FreqXmitter = (ClosestMax / (d.Length - 1)) * (StopFreq - StartFreq) + StartFreq
-            txtSourceFrequency.Text = (FreqXmitter / 1000000.0).ToString("F6", ci)
+            txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
 
             chkHeatMap.Checked = False
             RedrawAllPanels()
@@ -307,7 +307,7 @@ Partial Public Class frmLocator
         If X > 32 And X < pnlUnit1.ClientSize.Width - 4 Then
             FreqXmitter = ((((X - GraphLeft) / (pnlUnit1.ClientSize.Width - (GraphLeft + 4)))) * (MaxFreq - MinFreq)) + MinFreq
 
-            txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
+            txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
 
             Dim DataSep As Char = ","c
             Dim d() As String
@@ -478,7 +478,7 @@ Partial Public Class frmLocator
                 FreqXmitter = TrackPeak(strTraces, StartFreq, StopFreq, FreqXmitter)
             End If
 
-            txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
+            txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
 
             ' The name strip is as tall as comboMonitor1 and sits above the trace. The trace is
             ' drawn below it and excludes the strip and scroll bar heights.
@@ -545,7 +545,7 @@ Partial Public Class frmLocator
             If chkPeakTrack.Checked Then
                 FreqXmitter = TrackPeak(strTraces, StartFreq, StopFreq, FreqXmitter)
             End If
-            txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
+            txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
 
             Using TraceImage As Image = DrawTrace(strTraces, StartFreq, StopFreq, RefLevel, pnl.ClientSize.Width, pnl.ClientSize.Height - HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
             FreqXmitter, Times, False, PowerS, "", False, 0,
@@ -589,7 +589,7 @@ Partial Public Class frmLocator
             If chkPeakTrack.Checked Then
                 FreqXmitter = TrackPeak(Traces, Freq1, Freq2, FreqXmitter)
             End If
-            txtSourceFrequency.Text = (FreqXmitter / 1000000.0F).ToString("F6", ci)
+            txtSourceFrequency.Text = (FreqXmitter / MHz).ToString("F6", ci)
 
             Using TraceImage As Image = DrawTrace(Traces, Freq1, Freq2, RefLevel, Pnl.ClientSize.Width, Pnl.ClientSize.Height + -adj * HScrollBar1.Height - comboMonitor1.Height, GraphLeft, 4, Nothing,
             FreqXmitter, Times, SelectedGraph, Power.ToString("F1", ci) & " dBm", "", False, 0,
