@@ -338,8 +338,8 @@ Partial Public Class frmLocator
             DetectionModeChanged = DetectionMode <> LocaterMode.ThreeMonitorPoA AndAlso DetectionMode <> LocaterMode.AmplitudeModulation
             DetectionMode = LocaterMode.AmplitudeModulation
         Else
-            ' DetectionMode starts at 0, which is OneMonitorAoA, so the first call with
-            ' one-monitor checked reports no change. ThreeMonitorAoA is never chosen here.
+            ' DetectionMode starts as ThreeMonitorPoA, so the first call with one-monitor
+            ' checked reports a change. ThreeMonitorAoA is never chosen here.
             DetectionModeChanged = DetectionMode <> LocaterMode.OneMonitorAoA
             DetectionMode = LocaterMode.OneMonitorAoA
         End If
