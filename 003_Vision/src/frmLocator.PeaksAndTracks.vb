@@ -329,11 +329,11 @@ Partial Public Class frmLocator
     End Sub
 
     Private Function SendSCPI2Monitor(ByVal URL As String, ByVal Index As Integer) As Boolean
-        Dim ReturnValue As String = "", d1 As Double, d2 As Double
+        Dim ReturnValue As String = "", StartHz As Double, StopHz As Double
         ' The text boxes hold MHz. The commands are sent in Hz.
-        If Double.TryParse(txtStartFreq.Text, d1) AndAlso Double.TryParse(txtStopFreq.Text, d2) Then
-            d1 *= MHz
-            d2 *= MHz
+        If Double.TryParse(txtStartFreq.Text, StartHz) AndAlso Double.TryParse(txtStopFreq.Text, StopHz) Then
+            StartHz *= MHz
+            StopHz *= MHz
             ' Empty selections are filled with defaults, and the defaults are written back into
             ' the controls so the command list has values.
             If cmboRBW.SelectedIndex < 0 Then cmboRBW.SelectedIndex = 6
@@ -344,8 +344,8 @@ Partial Public Class frmLocator
             If txtRefLevelOffset.Text.Length = 0 Then txtRefLevelOffset.Text = "0"
 
             ' The order of the trace mode names must match the item order of cmboTraceMode.
-            For Each Temp As String In {"sens:freq:star " & d1.ToString("F6", cinv) & vbNewLine,
-                                  "sens:freq:stop " & d2.ToString("F6", cinv) & vbNewLine,
+            For Each Temp As String In {"sens:freq:star " & StartHz.ToString("F6", cinv) & vbNewLine,
+                                  "sens:freq:stop " & StopHz.ToString("F6", cinv) & vbNewLine,
                                   "sens:band:res " & cmboRBW.Text & vbNewLine,
                                   "sens:band:vid " & cmboVBW.Text & vbNewLine,
                                   "disp:wind:trac:y:scal:rlev " & rVal(txtReferenceLevel.Text).ToString("F1", cinv) & vbNewLine,

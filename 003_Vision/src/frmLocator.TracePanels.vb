@@ -9,8 +9,8 @@ Partial Public Class frmLocator
     ''' </summary>
     Private Sub pnlUnit1_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles pnlUnit1.MouseWheel, pnlUnit3.MouseWheel, pnlUnit2.MouseWheel
 
-        Dim F1 As Double 'Start Frequency in Hz
-        Dim F2 As Double 'Stop Frequency in Hz
+        Dim StartFreq As Double 'Start Frequency in Hz
+        Dim StopFreq As Double 'Stop Frequency in Hz
         Dim DF As Double 'Delta Frequency from one trace data point to next
         Dim TDP As Integer 'Trace data points
 
@@ -30,8 +30,8 @@ Partial Public Class frmLocator
 
                 TDP = Trace.Traces(HScrollBar1.Value).Split(DataSep).Count
 
-                F1 = Trace.StartFreq(HScrollBar1.Value)
-                F2 = Trace.StopFreq(HScrollBar1.Value)
+                StartFreq = Trace.StartFreq(HScrollBar1.Value)
+                StopFreq = Trace.StopFreq(HScrollBar1.Value)
 
             ElseIf sender.Equals(pnlUnit2) Then
 
@@ -47,8 +47,8 @@ Partial Public Class frmLocator
 
                 TDP = Trace.Traces(HScrollBar2.Value).Split(DataSep).Count
 
-                F1 = Trace.StartFreq(HScrollBar2.Value)
-                F2 = Trace.StopFreq(HScrollBar2.Value)
+                StartFreq = Trace.StartFreq(HScrollBar2.Value)
+                StopFreq = Trace.StopFreq(HScrollBar2.Value)
 
             ElseIf sender.Equals(pnlUnit3) Then
 
@@ -64,8 +64,8 @@ Partial Public Class frmLocator
 
                 TDP = Trace.Traces(HScrollBar3.Value).Split(DataSep).Count
 
-                F1 = Trace.StartFreq(HScrollBar3.Value)
-                F2 = Trace.StopFreq(HScrollBar3.Value)
+                StartFreq = Trace.StartFreq(HScrollBar3.Value)
+                StopFreq = Trace.StopFreq(HScrollBar3.Value)
 
             End If
 
@@ -85,8 +85,8 @@ Partial Public Class frmLocator
                 If LiveData1.Traces(HScrollBar1.Value).IndexOf(";") > -1 Then DataSep = ";"
 
                 TDP = LiveData1.Traces(HScrollBar1.Value).Split(DataSep).Count
-                F1 = LiveData1.StartFreq
-                F2 = LiveData1.StopFreq
+                StartFreq = LiveData1.StartFreq
+                StopFreq = LiveData1.StopFreq
 
             ElseIf sender.Equals(pnlUnit2) AndAlso HScrollBar2.Value > -1 And Not IsNothing(LiveData2.Traces(HScrollBar2.Value)) Then
 
@@ -100,8 +100,8 @@ Partial Public Class frmLocator
                 If LiveData2.Traces(HScrollBar2.Value).IndexOf(";") > -1 Then DataSep = ";"
 
                 TDP = LiveData2.Traces(HScrollBar2.Value).Split(DataSep).Count
-                F1 = LiveData2.StartFreq
-                F2 = LiveData2.StopFreq
+                StartFreq = LiveData2.StartFreq
+                StopFreq = LiveData2.StopFreq
 
             ElseIf sender.Equals(pnlUnit3) AndAlso HScrollBar3.Value > -1 And Not IsNothing(LiveData3.Traces(HScrollBar3.Value)) Then
 
@@ -115,8 +115,8 @@ Partial Public Class frmLocator
                 If LiveData3.Traces(HScrollBar3.Value).IndexOf(";") > -1 Then DataSep = ";"
 
                 TDP = LiveData3.Traces(HScrollBar3.Value).Split(DataSep).Count
-                F1 = LiveData3.StartFreq
-                F2 = LiveData3.StopFreq
+                StartFreq = LiveData3.StartFreq
+                StopFreq = LiveData3.StopFreq
 
             End If
 
@@ -127,14 +127,14 @@ Partial Public Class frmLocator
         If TDP < 1 Then Return 'No trace data
 
         'calculate the delta frequency
-        DF = (F2 - F1) / (TDP - 1)
+        DF = (StopFreq - StartFreq) / (TDP - 1)
 
         'adjust the xmitter frequency by one data point   
         FreqXmitter -= Math.Sign(e.Delta) * DF
 
         'limit the frequency to within the trace frequency range
-        If FreqXmitter < F1 Then FreqXmitter = F1
-        If FreqXmitter > F2 Then FreqXmitter = F2
+        If FreqXmitter < StartFreq Then FreqXmitter = StartFreq
+        If FreqXmitter > StopFreq Then FreqXmitter = StopFreq
 
         ' FreqXmitter is held in Hz and shown in MHz with six decimals, i.e. 1 Hz resolution.
         ' 433920000 shows as "433.920000".
