@@ -408,7 +408,7 @@ Partial Public Class frmLocator
                 HScrollBar3.Value = LiveData3.TraceCount - 1
             End If
 
-            If HScrollBar1.Value >= 0 Then
+            If HScrollBar1.Value < 0 Then
                 HScrollBar1.Value = 0
             End If
 

@@ -248,6 +248,23 @@ Public Class ViewerLocatorTests
         Assert.Equal({"Network connectivity problem. Live traces are not available."}, answers.Messages)
     End Sub
 
+    ' A live redraw keeps panel 1 on the trace its scroll bar was moved to, as panels 2 and 3.
+    <Fact>
+    Public Sub LiveRedrawKeepsEachPanelOnItsChosenTrace()
+        Using loc As New frmLocator
+            Dim trace As String = String.Join(",", Enumerable.Repeat("-100.0", 101))
+            For Each name As String In {"LiveData1", "LiveData2", "LiveData3"}
+                GetType(frmLocator).GetField(name, Flags).SetValue(loc, New Sam.LiveData With {.Traces = {trace, trace, trace}, .Times = {Now, Now, Now}, .TraceCount = 3, .StartFreq = 100000000, .StopFreq = 110000000, .RefLevel = -20, .Power = -100})
+            Next
+            For Each bar As HScrollBar In {loc.HScrollBar1, loc.HScrollBar2, loc.HScrollBar3}
+                bar.Maximum = 2
+                bar.Value = 1
+            Next
+            Run(loc, "RedrawAllPanels", True)
+            Assert.Equal({1, 1, 1}, {loc.HScrollBar1.Value, loc.HScrollBar2.Value, loc.HScrollBar3.Value})
+        End Using
+    End Sub
+
     ' Apply All sends the sweep settings shown (reset from the database, then Max Hold chosen)
     ' to the monitor of each of the three panels.
     <Fact>
