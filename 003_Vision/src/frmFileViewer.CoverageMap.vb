@@ -357,8 +357,10 @@ Partial Public Class frmFileViewer
                 KMLText = " <Placemark>" & vbCrLf
                 ' Power is scaled onto the nine styles, 0 to 8; CInt rounds to the nearest index.
                 ' With min -90, max -50 and a point at -70, 8*20/40 = 4 gives "#LightOrangeColor".
-                ' The weakest point gets gray and the strongest gets green.
-                ColorValue = CInt(8 * (RSM.ChnlPwr(I) - MinRefLevel) / (MaxRefLevel - MinRefLevel))
+                ' The weakest point gets gray and the strongest gets green. Where every sweep has
+                ' the same power (a single sweep, say) there is no range to scale on, and each
+                ' point is as strong as the strongest.
+                ColorValue = If(MaxRefLevel > MinRefLevel, CInt(8 * (RSM.ChnlPwr(I) - MinRefLevel) / (MaxRefLevel - MinRefLevel)), 8)
                 KMLText += "    <styleUrl>" & Colors(ColorValue) & "</styleUrl>" & vbCrLf
 
                 ' Create a description

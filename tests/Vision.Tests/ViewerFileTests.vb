@@ -241,6 +241,28 @@ Public Class ViewerFileTests
         Assert.Contains("data:image/png;base64,", marks(1).Element(ns + "description").Value)
     End Sub
 
+    ' A channel whose power is the same in every sweep is exported whole, each point in the
+    ' strongest colour.
+    <Fact>
+    Public Sub CoverageOfAChannelOfEvenPowerIsExportedToKml()
+        Dim file As String = Path.Combine(Folder, "Even.cpm")
+        IO.File.WriteAllLines(file, {Header(vbTab), "", Record(vbTab, "LTE B13", "rsm1", 1, 0, -60, 746, 756, {-100, -60, -99}),
+            Record(vbTab, "LTE B13", "rsm1", 1, 1, -60, 746, 756, {-100, -61, -99})})
+        Dim kml As String = Path.Combine(Folder, "even.kml")
+        WithViewer(Sub(fv, answers)
+                       fv.comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile
+                       fv.OpenCPMFile(file)
+                       fv.lvCPMFilelist.Items(0).Selected = True
+                       fv.ToolStripButtonCoverageMap.PerformClick()
+                       answers.AddFile(kml)
+                       CType(GetOn(fv, "ToolStripButtonExportKML"), ToolStripButton).PerformClick()
+                   End Sub)
+
+        Dim ns As XNamespace = "http://www.opengis.net/kml/2.2"
+        Dim marks = XDocument.Load(kml).Descendants(ns + "Placemark").ToList()
+        Assert.Equal({"#GreenColor", "#GreenColor"}, marks.Select(Function(m) m.Element(ns + "styleUrl").Value))
+    End Sub
+
     Friend Shared Sub ForgetDeleteLock()
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer")
             key.DeleteValue("LockRemoteDelete", False)
