@@ -330,11 +330,14 @@ Partial Public Class frmFileViewer
             ' Replies of 3 characters or fewer leave the previous preview in place.
             If strRSM.Length > 3 Then
                 Sam.CurrentTrace = Sam.ParseRSMTrace(strRSM)
-                DisplayTraceInfo(Sam.CurrentTrace)
                 If RemoteFolder.ToLower.EndsWith(".rsm") OrElse RemoteFolder.ToLower.EndsWith(".fmspa") Then
+                    ' OBW and channel power are computed first so DisplayTraceInfo shows the
+                    ' new values.
                     GetOBWnChnlPwr(Sam.CurrentTrace)
+                    DisplayTraceInfo(Sam.CurrentTrace)
                     pctrTrace.BackgroundImage = Sam.DrawTrace(Sam.CurrentTrace, pctrTrace.ClientSize.Width, pctrTrace.ClientSize.Height, Color.Yellow, False, False, False)
                 Else
+                    DisplayTraceInfo(Sam.CurrentTrace)
                     pctrTrace.BackgroundImage = Nothing
                     Sam.CurrentTrace = Nothing
                 End If

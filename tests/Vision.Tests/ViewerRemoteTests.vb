@@ -119,6 +119,21 @@ Public Class ViewerRemoteTests
             End Sub)
     End Sub
 
+    ' A previewed trace shows the channel power worked out for it, also where the file's own
+    ' figures lack it (a trace of one point).
+    <Fact>
+    Public Sub MonitorTracePreviewShowsItsChannelPower()
+        File.WriteAllText(Path.Combine(Folder, "one.rsm"), ViewerFileTests.Rsm().Replace("DisplayPointCount"" value=""5", "DisplayPointCount"" value=""1") _
+            .Replace("<Point value=""-100.00""/>", "").Replace("<Point value=""-70.00""/>", ""))
+        ViewerFileTests.WithViewer(
+            Sub(fv, answers)
+                OpenFolder(fv)
+                fv.lvRSMFileList.Items(0).Selected = True
+                ' The one point of -40 dBm over span / RBW = 10 MHz / 30 kHz.
+                Assert.Equal((-40 + 10 * Math.Log10(10000000 / 30000)).ToString("F2", Sam.ci) & " dBm", fv.lblTraceChnlPwr.Text)
+            End Sub)
+    End Sub
+
     ' Every file of the folder is downloaded into a new time-stamped folder, kept on the monitor
     ' when asked, combined into Combined.cpm, and that opens.
     <Fact>
