@@ -14,14 +14,14 @@ Partial Public Class frmLocator
 
 #Region "1 Minute Averager Routine"
     ''' <summary>
-    ''' Drops the 100 oldest live traces by shifting the rest down. The arrays must hold more than
+    ''' Drops the 100 oldest live traces by shifting the rest down. The arrays must hold at least
     ''' 100 entries, or the copy length goes negative and Array.Copy throws. Example: TraceCount 500
     ''' becomes 400 and the scrollbar maximum 399.
     ''' </summary>
     Private Sub TrimLiveData(ByRef LiveDataSet As Sam.LiveData, ByVal ScrollBar As HScrollBar)
 
-        Array.Copy(LiveDataSet.Traces, 100, LiveDataSet.Traces, 0, UBound(LiveDataSet.Traces) - 100)
-        Array.Copy(LiveDataSet.Times, 100, LiveDataSet.Times, 0, UBound(LiveDataSet.Times) - 100)
+        Array.Copy(LiveDataSet.Traces, 100, LiveDataSet.Traces, 0, LiveDataSet.Traces.Length - 100)
+        Array.Copy(LiveDataSet.Times, 100, LiveDataSet.Times, 0, LiveDataSet.Times.Length - 100)
         LiveDataSet.TraceCount -= 100
         ' The maximum is capped by both the trace count and the array bound, so the scrollbar
         ' never points past stored data.

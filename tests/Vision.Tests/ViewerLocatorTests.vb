@@ -265,6 +265,22 @@ Public Class ViewerLocatorTests
         End Using
     End Sub
 
+    ' A full live buffer drops its 100 oldest traces and keeps the rest, newest last.
+    <Fact>
+    Public Sub FullLiveBufferKeepsItsNewestTrace()
+        Using loc As New frmLocator
+            Dim data As New Sam.LiveData With {.Traces = Enumerable.Range(0, 1000).Select(Function(i) i.ToString()).ToArray(), .Times = Enumerable.Range(0, 1000).Select(Function(i) Date.Today.AddSeconds(i)).ToArray(), .TraceCount = 1000}
+            loc.HScrollBar1.Maximum = 999
+            Dim args As Object() = {data, loc.HScrollBar1}
+            Run(loc, "TrimLiveData", args)
+            data = CType(args(0), Sam.LiveData)
+            Assert.Equal(900, data.TraceCount)
+            Assert.Equal({"100", "998", "999"}, {data.Traces(0), data.Traces(898), data.Traces(899)})
+            Assert.Equal(Date.Today.AddSeconds(999), data.Times(899))
+            Assert.Equal(899, loc.HScrollBar1.Maximum)
+        End Using
+    End Sub
+
     ' Apply All sends the sweep settings shown (reset from the database, then Max Hold chosen)
     ' to the monitor of each of the three panels.
     <Fact>
