@@ -18,26 +18,26 @@ Public Class cls5GCCAG
    Property Antennas As Integer?
 
    ''' <summary>
-   ''' Overwrites every value, measured or not, with its type's missing marker instead of Nothing.
+   ''' Gives every value that is Nothing its type's missing marker; measured values stay as they are.
    ''' Any property added later must be listed here too.
    ''' </summary>
    Public Sub ConvertNulls()
 
-      Sync = intMissingValue
-      PCI = intMissingValue
-      CenterFreq = lngMissingValue
-      Bandwidth = lngMissingValue
+      If Not Sync.HasValue Then Sync = intMissingValue
+      If Not PCI.HasValue Then PCI = intMissingValue
+      If Not CenterFreq.HasValue Then CenterFreq = lngMissingValue
+      If Not Bandwidth.HasValue Then Bandwidth = lngMissingValue
 
-      RSRPMax = decMissingValue
-      RSRQ = decMissingValue
-      SINR = decMissingValue
-      RSSI = decMissingValue
-      rmsEVM = decMissingValue
+      If Not RSRPMax.HasValue Then RSRPMax = decMissingValue
+      If Not RSRQ.HasValue Then RSRQ = decMissingValue
+      If Not SINR.HasValue Then SINR = decMissingValue
+      If Not RSSI.HasValue Then RSSI = decMissingValue
+      If Not rmsEVM.HasValue Then rmsEVM = decMissingValue
 
-      FreqError = decMissingValue
-      TimeOffset = decMissingValue
+      If Not FreqError.HasValue Then FreqError = decMissingValue
+      If Not TimeOffset.HasValue Then TimeOffset = decMissingValue
 
-      Antennas = intMissingValue
+      If Not Antennas.HasValue Then Antennas = intMissingValue
    End Sub
 
 End Class

@@ -156,6 +156,16 @@ Public Class ViewerDemodTests
             Assert.Equal("-23.45", power.power)
         End Using
     End Sub
+
+    ' Filling the nulls of an aggregation carrier keeps what was measured and marks only the rest.
+    <Fact>
+    Public Sub CarrierKeepsItsMeasuredValuesWhenNullsAreFilled()
+        Dim carrier As New cls5GCCAG With {.PCI = 417, .CenterFreq = 3550000012L, .RSRPMax = -80.5D}
+        carrier.ConvertNulls()
+        Assert.Equal(New Object() {417, 3550000012L, -80.5D}, New Object() {carrier.PCI, carrier.CenterFreq, carrier.RSRPMax})
+        Assert.Equal(Sam.intMissingValue, carrier.Sync)
+        Assert.Equal(Sam.decMissingValue, carrier.SINR)
+    End Sub
 End Class
 
 ''' <summary>
