@@ -78,7 +78,7 @@ Public Class clsCaptureIQBlock
         Else
             If CapBW > 105000000 Then 'max rate
                 CSR = 5 * 8 * 5000000
-            ElseIf CapBW > 105000000 Then
+            ElseIf CapBW > 90000000 Then
                 CSR = 5 * 6 * 4096000
             ElseIf CapBW > 76000000 Then
                 CSR = 5 * 5 * 4000000

@@ -205,6 +205,15 @@ Public Class RsmJobTests
             Assert.True(bytes.Length > 10000)
         End Using
     End Sub
+
+    ' An IQ block of 16-bit words asked for 95 MHz of bandwidth is sized for 122.88 MHz sampling
+    ' (2 * 3 * 4 * 122880 bytes per ms, plus one), 80 MHz for 100 MHz sampling.
+    <Fact>
+    Public Sub IQBlock_SizedForTheSampleRateOfTheBandwidth()
+        Dim size = Function(bw As Double) CType(GetOn(New clsCaptureIQBlock(1, 16, 1, bw, Url, Nothing, False), "CaptureBytes"), Byte()).Length
+        Assert.Equal(2949121, size(95000000.0))
+        Assert.Equal(2400001, size(80000000.0))
+    End Sub
 End Class
 
 ''' <summary>The Trace Monitor's Signal ID on the shared monitor of MonitorUi, whose stations are simulators.</summary>
