@@ -72,7 +72,7 @@ Public Class clsControlChannelMeasurement
 
     ''' <summary>
     ''' Fills every scalar that has no value with the matching placeholder, then passes the call on
-    ''' to each child object.
+    ''' to each child object. The antenna on/off flags have no placeholder and stay as they are.
     ''' </summary>
     Public Sub ConvertNulls()
         If Not Me.carrierId.HasValue Then
