@@ -28,7 +28,7 @@ Public Class frmUpgrade
     Private Sub LinkLabelReleaseNotes_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelReleaseNotes.LinkClicked
         Dim webClient As New System.Net.WebClient
         DownloadFile = IO.Path.GetTempPath() & "MX280001A_RevisionHistory.pdf"
-        webClient.DownloadFile("http://updates.example/en-us/MX280001A_RevisionHistory.pdf", DownloadFile)
+        webClient.DownloadFile("https://updates.example/en-us/MX280001A_RevisionHistory.pdf", DownloadFile)
         Process.Start(DownloadFile)
     End Sub
 
@@ -39,7 +39,7 @@ Public Class frmUpgrade
         Timer1.Start()
         lblStatus.Refresh()
         InstallFilename = My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & UpgradeFilename
-        DownloadFile = "http://updates.example/en-us/" & UpgradeFilename
+        DownloadFile = "https://updates.example/en-us/" & UpgradeFilename
         DownloadThread = New System.Threading.Thread(AddressOf DownloadAFile)
         DownloadThread.Start()
         Do
@@ -125,7 +125,7 @@ Public Class frmUpgrade
         Dim webClient As New System.Net.WebClient
         Try
             DownloadFile = IO.Path.GetTempPath() & "MX280001A_Release.txt"
-            webClient.DownloadFile("http://updates.example/en-us/MX280001A_Release.txt", DownloadFile)
+            webClient.DownloadFile("https://updates.example/en-us/MX280001A_Release.txt", DownloadFile)
             FileLines = IO.File.ReadAllLines(DownloadFile)
             For Each linePtr In FileLines
                 If linePtr.StartsWith("Current") Then

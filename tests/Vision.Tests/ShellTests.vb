@@ -333,4 +333,42 @@ Public Class ShellTests
             Assert.True(CBool(GetOn(upgrade, "ErrorGettingUpdate")))
         End Using
     End Sub
+
+    ' Stands for the update service: notes each address asked of it and refuses it, so no request
+    ' leaves the process.
+    Private Class UpdateService
+        Implements Net.IWebRequestCreate
+        Public Shared ReadOnly Asked As New List(Of String)
+        Shared Sub New()
+            Net.WebRequest.RegisterPrefix("http://updates.example/", New UpdateService)
+            Net.WebRequest.RegisterPrefix("https://updates.example/", New UpdateService)
+        End Sub
+        Public Function Create(uri As Uri) As Net.WebRequest Implements Net.IWebRequestCreate.Create
+            SyncLock Asked
+                Asked.Add(uri.AbsoluteUri)
+            End SyncLock
+            Throw New Net.WebException("refused")
+        End Function
+    End Class
+
+    ' Help > Check for updates asks for the release list and then the installer that Install runs
+    ' over HTTPS, so neither can be swapped on the way (both went over plain HTTP).
+    <Fact>
+    Public Sub UpdateListAndInstallerAreFetchedOverHttps()
+        UpdateService.Asked.Clear()
+        ' The installer is saved on the desktop, here a folder of the test's (Mono reads it from
+        ' XDG_DESKTOP_DIR).
+        Dim desktop As String = Environment.GetEnvironmentVariable("XDG_DESKTOP_DIR")
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Path.GetTempPath())
+        Try
+            Using upgrade As New Vision.frmUpgrade
+                CallOn(upgrade, "UpdateIsAvailable")
+                SetOn(upgrade, "UpgradeFilename", "MX280001A_V9.0.0.exe")
+                CallOn(upgrade, "LinkLabelDownload_LinkClicked", upgrade.LinkLabelDownload, Nothing)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", desktop)
+        End Try
+        Assert.Equal({"https://updates.example/en-us/MX280001A_Release.txt", "https://updates.example/en-us/MX280001A_V9.0.0.exe"}, UpdateService.Asked)
+    End Sub
 End Class
