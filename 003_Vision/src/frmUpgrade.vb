@@ -48,7 +48,11 @@ Public Class frmUpgrade
         LinkLabelInstall.Enabled = IO.File.Exists(InstallFilename)
         LinkLabelDownload.Enabled = Not IO.File.Exists(InstallFilename)
         Timer1.Stop()
-        lblStatus.Text = "Download complete. Click Install to continue."
+        If ErrorGettingUpdate Then
+            lblStatus.Text = "Error reaching the Rendalor Software Update service."
+        Else
+            lblStatus.Text = "Download complete. Click Install to continue."
+        End If
     End Sub
 
     Private Sub LinkLabelInstall_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelInstall.LinkClicked

@@ -352,7 +352,8 @@ Public Class ShellTests
     End Class
 
     ' Help > Check for updates asks for the release list and then the installer that Install runs
-    ' over HTTPS, so neither can be swapped on the way (both went over plain HTTP).
+    ' over HTTPS, so neither can be swapped on the way (both went over plain HTTP). A download
+    ' that fails is reported as such (it was reported complete).
     <Fact>
     Public Sub UpdateListAndInstallerAreFetchedOverHttps()
         UpdateService.Asked.Clear()
@@ -365,6 +366,7 @@ Public Class ShellTests
                 CallOn(upgrade, "UpdateIsAvailable")
                 SetOn(upgrade, "UpgradeFilename", "MX280001A_V9.0.0.exe")
                 CallOn(upgrade, "LinkLabelDownload_LinkClicked", upgrade.LinkLabelDownload, Nothing)
+                Assert.Equal("Error reaching the Rendalor Software Update service.", upgrade.lblStatus.Text)
             End Using
         Finally
             Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", desktop)
