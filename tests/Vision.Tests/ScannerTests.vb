@@ -413,6 +413,23 @@ Public Class ScannerTests
         form.Dispose()
     End Sub
 
+    ' In sweep view with no channel in the list, moving, clicking and double-clicking over the
+    ' form find no plot under the pointer and throw nothing (the grid's column table was read at
+    ' index -1).
+    <Fact>
+    Public Sub MouseOverAnEmptySweepViewFindsNoPlot()
+        Using form As New frmChnlPowerMonitor()
+            form.radioShowSweep.Checked = True
+            For Each button In {MouseButtons.None, MouseButtons.Left, MouseButtons.Right}
+                Dim e As New MouseEventArgs(button, 1, 300, 300, 0)
+                CallOn(form, "frmChnlPowerMonitor_MouseMove", form, e)
+                CallOn(form, "frmChnlPowerMonitor_MouseDown", form, e)
+                CallOn(form, "frmChnlPowerMonitor_MouseDoubleClick", form, e)
+            Next
+            Assert.Equal(0, form.blvChannelList.Items.Count)
+        End Using
+    End Sub
+
     ''' <summary>Writes a command and its value, reads the one reply line.</summary>
     Friend Shared Function PipeExchange(pipe As String, command As String, value As String) As String
         Using client As New NamedPipeClientStream(".", pipe, PipeDirection.InOut)
