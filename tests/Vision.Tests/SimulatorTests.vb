@@ -167,7 +167,8 @@ Public Class SimulatorTests
     End Sub
 
     ' File > Save Configuration writes the monitors' places, the interferer and the track to a
-    ' .sim file; File > Open Configuration in another simulator window reads them back.
+    ' .sim file; File > Open Configuration in another simulator window reads them back. Each
+    ' source keeps its own Mobile box (source 2's was written from source 1's).
     <Fact>
     Public Sub ConfigurationSavedAndOpenedAgain()
         Dim restore = Snapshot()
@@ -177,6 +178,7 @@ Public Class SimulatorTests
                 Answering(Sub(answers)
                               saved.txt9002GPS.Text = "40.5; -75.25"
                               saved.updnInterfererFrequency1.Value = 433.92D
+                              saved.chkSource1Mobile.Checked = False
                               saved.ListBox1.Items.AddRange({"40.100000; -75.100000", "40.200000; -75.200000"})
                               answers.AddFile(file)
                               saved.SaveConfigurationFileToolStripMenuItem.PerformClick()
@@ -186,6 +188,7 @@ Public Class SimulatorTests
                           End Sub)
                 Assert.Equal("40.5; -75.25", opened.txt9002GPS.Text)
                 Assert.Equal(433.92D, opened.updnInterfererFrequency1.Value)
+                Assert.Equal({False, True}, {opened.chkSource1Mobile.Checked, opened.chkSource2Mobile.Checked})
                 Assert.Equal({"40.100000; -75.100000", "40.200000; -75.200000"}, opened.ListBox1.Items.Cast(Of String)())
             End Using
         Finally
