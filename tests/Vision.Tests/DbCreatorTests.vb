@@ -247,6 +247,66 @@ Public Class DbCreatorTests
         Assert.Equal({"-50", "-40", "-30"}, points.Select(Function(p) p.SubItems(1).Text).ToArray())
     End Sub
 
+    ' Capture from each monitor, on a machine whose decimal mark is a comma, reads the reference
+    ' level, its offset and the attenuation as the monitor sends them, with a point (the point
+    ' was read as a thousands separator, so -20.50 dBm became -2050). The monitor here answers
+    ' each query as an instrument does, and "0" to anything else.
+    <Fact>
+    Public Sub CaptureFromEachMonitorReadsDecimalPointsUnderACommaCulture()
+        Dim replies As New Dictionary(Of String, String) From {{"*IDN?", "Anritsu,MS2710xA,1,1.0"},
+            {":SENSE:FREQUENCY:START?", "100000000"}, {":SENSE:FREQUENCY:STOP?", "110000000"}, {":SWEEP:MODE?", "FFT"}, {":SENSE:AVERAGE:TYPE?", "NONE"},
+            {":DISPLAY:WINDOW:TRACE:Y:SCALE:RLEVEL?", "-20.50"}, {":DISPLAY:WINDOW:TRACE:Y:SCALE:RLEVEL:OFFSET?", "1.25"},
+            {":SENSE:POWER:RF:ATTENUATION?", "12.50"}, {":DISPLAY:POINTCOUNT?", "551"}}
+        Dim monitor As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        monitor.Start()
+        Dim answer = Sub(client As Net.Sockets.TcpClient)
+                         Dim reader As New StreamReader(client.GetStream())
+                         Try
+                             Do
+                                 Dim line As String = reader.ReadLine(), reply As String = Nothing
+                                 If line Is Nothing Then Exit Do
+                                 If Not replies.TryGetValue(line.Trim.ToUpperInvariant, reply) Then reply = "0"
+                                 Dim bytes = Text.Encoding.ASCII.GetBytes(reply & vbLf)
+                                 client.GetStream().Write(bytes, 0, bytes.Length)
+                             Loop
+                         Catch
+                         End Try
+                         client.Close()
+                     End Sub
+        Dim accept As New Threading.Thread(Sub()
+                                               Try
+                                                   Do
+                                                       Dim client = monitor.AcceptTcpClient()
+                                                       Call New Threading.Thread(Sub() answer(client)) With {.IsBackground = True}.Start()
+                                                   Loop
+                                               Catch
+                                               End Try
+                                           End Sub) With {.IsBackground = True}
+        accept.Start()
+        Dim sites = Definition()
+        For i As Integer = 0 To sites.Length - 1
+            sites(i).URL = "127.0.0.1:" & CType(monitor.LocalEndpoint, Net.IPEndPoint).Port
+        Next
+        Dim frm = LoadDefinition(WriteDefinition(sites))
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture, ci = Sam.ci, dot = Sam.SystemDot
+        Try
+            ' As Sam takes them at start on such a machine.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Sam.ci = Threading.Thread.CurrentThread.CurrentCulture
+            Sam.SystemDot = ","
+            DbUtilitiesTests.Answer("OK", Sub() Run(frm, "CaptureFromEachRSMToolStripMenuItem_Click", frm, EventArgs.Empty))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            Sam.ci = ci
+            Sam.SystemDot = dot
+            monitor.Stop()
+        End Try
+        For Each m In CType(Field(frm, "MonitorList").GetValue(frm), frmCreateDB.ProbeInfo())
+            Dim c = m.Channels.Single()
+            Assert.Equal({-20.5F, 1.25F, 12.5F}, {c.RefLevel, c.RefLevelOffset, c.AttenuationLevel})
+        Next
+    End Sub
+
     Private Shared Sub AssertSameMonitors(want As frmCreateDB.ProbeInfo(), got As frmCreateDB.ProbeInfo(), withModel As Boolean)
         Assert.Equal(want.Length, got.Length)
         For i = 0 To want.Length - 1
