@@ -402,11 +402,11 @@ Public Class frmSpectrogram
         End If
 
         If PictureBox1.Visible Then
-            Return 1
+            Return 0
         End If
 
         If Panel1.Visible Then
-            Return 0
+            Return 1
         End If
 
         Return -1

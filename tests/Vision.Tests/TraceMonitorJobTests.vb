@@ -147,6 +147,25 @@ Public Class TraceMonitorJobTests
                    viewer.Close()
                End Sub)
     End Sub
+
+    ' The Trace Viewer reads back the display mode it shows in the codes SetDisplayMode takes.
+    <Fact>
+    Public Sub TraceViewer_ReportsTheDisplayModeItWasSetTo()
+        Dim modes = Ui.Run(Function()
+                               Dim viewer As New frmSpectrogram With {.MdiParent = Ui.Host}
+                               viewer.SetMonitorInfo(Ui.Monitor.blvBaseStations.Items(0).Tag)
+                               viewer.SetTraceData(Sam.GetTracesFromDB("Alpha", 1, False, "Wide", Nothing))
+                               viewer.Show()
+                               Dim read As New List(Of Integer)
+                               For Each mode In {0, 1}
+                                   viewer.SetDisplayMode(mode)
+                                   read.Add(viewer.GetDisplayMode())
+                               Next
+                               viewer.Close()
+                               Return read
+                           End Function)
+        Assert.Equal({0, 1}, modes)
+    End Sub
     ' A channel's details copied from the Edit menu are pasted into another channel.
     <Fact>
     Public Sub CopiedChannelDetails_ArePastedIntoAnotherChannel()
