@@ -447,7 +447,7 @@ Partial Public Class frmVisionMonitor
             ' "NorthHill2.db". Names that differ only in these characters map to the same file.
             NewBaseStation.TraceTable = NewBaseStation.Name.Replace(" ", "").Replace("/", "").Replace("\", "").Replace("'", "").Replace("#", "").Replace(".", "").Replace(";", "") & ".db"
             NewBaseStation.URL = frmNewBaseStation.txtBSURL.Text
-            blvBaseStations.SelectedItems(0).Tag = NewBaseStation
+            If blvBaseStations.SelectedItems.Count > 0 Then blvBaseStations.SelectedItems(0).Tag = NewBaseStation
             Dim DBConnection As New SQLiteConnection
             Dim CMD As New SQLiteCommand
             Try

@@ -348,6 +348,30 @@ Public Class TraceMonitorJobTests
         Ui.Settle()
     End Sub
 
+    ' A new station is added when no station is selected.
+    <Fact>
+    Public Sub NewStation_NeedsNoSelection()
+        Ui.Answers.AddDialog(Of frmNewBS)(Sub(d)
+                                              d.txtBSName.Text = "Kappa"
+                                              d.txtBSURL.Text = Ui.Urls(0)
+                                          End Sub, Function(d) d.OK_Button)
+        Ui.Run(Sub()
+                   Ui.Monitor.blvBaseStations.SelectedItems.Clear()
+                   Ui.Monitor.AddNewBaseStationToolStripMenuItem.PerformClick()
+               End Sub)
+        Ui.Settle()
+        Assert.Equal(2L, CLng(Ui.Scalar("BaseStationMonitor.db", "SELECT COUNT(*) FROM Ports WHERE BaseStationName='Kappa'")))
+        Ui.Answers.AddMessage("OK")
+        Ui.Run(Sub()
+                   Dim list = Ui.Monitor.blvBaseStations
+                   list.SelectedItems.Clear()
+                   list.Items.First(Function(i) i.Text = "Kappa").Selected = True
+                   Ui.Monitor.DeleteBaseStationToolStripMenuItem.PerformClick()
+               End Sub)
+        Ui.Settle()
+        Assert.Equal(2, Ui.Run(Function() Ui.Monitor.blvBaseStations.Items.Count))
+    End Sub
+
     ' Options, GPS position and busy flag of a monitor, from the simulator.
     <Fact>
     Public Sub MonitorOptionsAndGps_AreReadFromTheMonitor()
