@@ -113,7 +113,7 @@ Partial Public Class frmVisionMonitor
 
     Private Sub CopySelectedMonitorDetailsAllChannelsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopySelectedMonitorDetailsAllChannelsToolStripMenuItem.Click
         ' copy all details of all channels of the selected monitor 
-        If Not IsNothing(blvBaseStations.SelectedItems(0)) Then
+        If blvBaseStations.SelectedItems.Count > 0 Then
             Dim MI As MonitorInfo = blvBaseStations.SelectedItems(0).Tag
             ' A whole-monitor copy fills slots 1 to MaxChannelsPerBS and leaves slot 0 untouched.
             For J As Integer = 1 To MaxChannelsPerBS

@@ -196,6 +196,17 @@ Public Class TraceMonitorJobTests
         Assert.Equal(2.5, Ui.Run(Function() Mhz(Ui.Monitor.txtCableLoss.Text)))
     End Sub
 
+    ' With no station selected, the Edit menu's whole-monitor copy copies nothing.
+    <Fact>
+    Public Sub MonitorDetails_WithNoStationSelectedAreLeftAsTheyAre()
+        Dim slot = Sam.MyClipboard(1)
+        Ui.Run(Sub()
+                   Ui.Monitor.blvBaseStations.SelectedItems.Clear()
+                   Ui.Monitor.CopySelectedMonitorDetailsAllChannelsToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.Equal(slot, Sam.MyClipboard(1))
+    End Sub
+
     ' Apply tests the stored traces of the channel against the chosen mask and recounts.
     <Fact>
     Public Sub ApplyingAMask_RecomputesTraceAndPortStatus()
