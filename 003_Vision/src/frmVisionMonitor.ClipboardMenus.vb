@@ -220,7 +220,7 @@ Partial Public Class frmVisionMonitor
         If GetPasteDetails(Details) Then
             For Each itm In blvBaseStations.Items
                 ' check if in the same group 
-                If Not IsNothing(itm.Group) AndAlso itm.Group.Equals(blvBaseStations.SelectedItems(0).Group) Then
+                If Not IsNothing(itm.Group) AndAlso blvBaseStations.SelectedItems.Count > 0 AndAlso itm.Group.Equals(blvBaseStations.SelectedItems(0).Group) Then
                     Dim MI As MonitorInfo = itm.Tag
                     For J As Integer = 1 To MaxChannelsPerBS
                         If MyClipboard(J).StartFreq > -1 Then

@@ -196,7 +196,8 @@ Public Class TraceMonitorJobTests
         Assert.Equal(2.5, Ui.Run(Function() Mhz(Ui.Monitor.txtCableLoss.Text)))
     End Sub
 
-    ' With no station selected, the Edit menu's whole-monitor copy copies nothing.
+    ' With no station selected, the Edit menu's whole-monitor copy copies nothing, and its paste
+    ' to the monitors in the group (Ctrl+Alt+U) has no group to paste to.
     <Fact>
     Public Sub MonitorDetails_WithNoStationSelectedAreLeftAsTheyAre()
         Dim slot = Sam.MyClipboard(1)
@@ -205,6 +206,19 @@ Public Class TraceMonitorJobTests
                    Ui.Monitor.CopySelectedMonitorDetailsAllChannelsToolStripMenuItem.PerformClick()
                End Sub)
         Assert.Equal(slot, Sam.MyClipboard(1))
+
+        Dim alpha = "SELECT StartFrequency, RBW, MaskName, TimeOut FROM Ports WHERE BaseStationName='Alpha' ORDER BY PortNumber"
+        Dim before = Ui.Rows("BaseStationMonitor.db", alpha)
+        Ui.Answers.AddDialog(Of frmPasteDetails)(Sub(d) d.chkPasteSweepParams.Checked = True, Function(d) d.bttnPasteOK)
+        Ui.Run(Sub()
+                   Dim list = Ui.Monitor.blvBaseStations
+                   list.Items(1).Selected = True
+                   Ui.Monitor.CopySelectedMonitorDetailsAllChannelsToolStripMenuItem.PerformClick()
+                   list.SelectedItems.Clear()
+                   Ui.Monitor.PasteMonitorDetailsToMonitorsInGroupToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.Equal(0, Ui.Answers.Pending)
+        Assert.Equal(before, Ui.Rows("BaseStationMonitor.db", alpha))
     End Sub
 
     ' Apply tests the stored traces of the channel against the chosen mask and recounts.
