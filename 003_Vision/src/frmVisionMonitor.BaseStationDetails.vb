@@ -56,6 +56,7 @@ Partial Public Class frmVisionMonitor
                     Dim bli As New BetterListViewSubItem
                     Dim ci As New Sam.ChannelInfo
                     Dim mi As New Sam.MonitorInfo
+                    Dim PortsReadFailed As Boolean = False
 
                     Dim SQL As String
 
@@ -306,6 +307,7 @@ Partial Public Class frmVisionMonitor
                             ' A ports read failure stops the monitor timer and puts a red message
                             ' in the status bar.
                             TimerMonitor.Stop()
+                            PortsReadFailed = True
                             SetMonitorToolstripLabelText(lblStatus, "Cannot read from Database: " & My.Settings.ActiveDBPath, Color.Red, Color.White)
                             Console.WriteLine("{0} - {1}", MethodBase.GetCurrentMethod, ex.Message)
                         End Try
@@ -329,9 +331,9 @@ Partial Public Class frmVisionMonitor
                     BarBrush.Dispose()
                     blvBaseStations.EndUpdate()
 
-                    ' Any status message starting with "Cannot" is cleared once the loop has
-                    ' finished.
-                    If GetMonitorToolstripLabelText(lblStatus).StartsWith("Cannot") Then
+                    ' A status message starting with "Cannot" is cleared once the loop has
+                    ' finished without a failed ports read.
+                    If Not PortsReadFailed AndAlso GetMonitorToolstripLabelText(lblStatus).StartsWith("Cannot") Then
                         SetMonitorToolstripLabelText(lblStatus, "", Me.BackColor, Color.Black)
                     End If
 

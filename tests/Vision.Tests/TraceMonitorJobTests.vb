@@ -36,6 +36,22 @@ Public Class TraceMonitorJobTests
         Assert.False(IsDBNull(Ui.Scalar("BaseStationMonitor.db", "SELECT Options FROM BaseStations WHERE BaseStationName='Alpha'")))
     End Sub
 
+    ' A refresh whose ports read fails says so in the status bar; the next good refresh clears it.
+    <Fact>
+    Public Sub RefreshOfTheBars_ShowsAFailedPortsRead()
+        Dim file = Path.Combine(Ui.Db, "BaseStationMonitor.db")
+        Dim status = Function() Ui.Run(Function() Ui.Monitor.lblStatus.Text)
+        MonitorUi.Exec(file, "ALTER TABLE Ports RENAME TO PortsAway")
+        Try
+            Ui.Settle()
+        Finally
+            MonitorUi.Exec(file, "ALTER TABLE PortsAway RENAME TO Ports")
+        End Try
+        Assert.Equal("Cannot read from Database: " & Ui.Db, status())
+        Ui.Settle()
+        Assert.Equal("", status())
+    End Sub
+
     ' A click on a channel loads its sweep parameters and draws trace, spectrogram and time chart.
     <Fact>
     Public Sub ChannelClick_LoadsParametersAndDrawsTheThreeViews()
