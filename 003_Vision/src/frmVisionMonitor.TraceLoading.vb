@@ -170,6 +170,9 @@ Partial Public Class frmVisionMonitor
                 If rdr.HasRows Then
 
                     While rdr.Read()                                        'For each base station
+                        Monitor = New MonitorInfo                           'Nothing is kept from the previous station
+                        MinutesFromLastOK = 0
+                        LastOnline = False
                         If Not rdr.IsDBNull(1) Then Monitor.Description = rdr.GetString(1)
                         If Not rdr.IsDBNull(2) Then Monitor.Latitude = rdr.GetValue(2)
                         If Not rdr.IsDBNull(3) Then Monitor.Longitude = rdr.GetValue(3)

@@ -36,6 +36,27 @@ Public Class TraceMonitorJobTests
         Assert.False(IsDBNull(Ui.Scalar("BaseStationMonitor.db", "SELECT Options FROM BaseStations WHERE BaseStationName='Alpha'")))
     End Sub
 
+    ' A station row without a URL is left out of the list, also after a complete row.
+    <Fact>
+    Public Sub OpenDatabase_LeavesOutAStationWithoutUrl()
+        Dim folder = Path.Combine(Ui.Root, "nourl")
+        Directory.CreateDirectory(folder)
+        IO.File.Copy(Path.Combine(Ui.Db, "BaseStationMonitor.db"), Path.Combine(folder, "BaseStationMonitor.db"), True)
+        MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"), "INSERT INTO BaseStations (BaseStationName, Latitude, Longitude, TracesDataBase, URL, LastFail, Status) VALUES ('Delta', 51, 0, 'Delta.db', NULL, '2000-01-01', 1)")
+        Dim names = Ui.Run(Function()
+                               Try
+                                   Vision.My.MySettings.Default.ActiveDBPath = folder
+                                   Ui.Monitor.LoadAllTraces(True)
+                                   Return Ui.Monitor.blvBaseStations.Items.Select(Function(i) i.Text).ToArray()
+                               Finally
+                                   Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
+                                   Ui.Monitor.LoadAllTraces(True)
+                               End Try
+                           End Function)
+        Ui.Settle()
+        Assert.Equal({"Alpha", "Beta"}, names)
+    End Sub
+
     ' A refresh whose ports read fails says so in the status bar; the next good refresh clears it.
     <Fact>
     Public Sub RefreshOfTheBars_ShowsAFailedPortsRead()
