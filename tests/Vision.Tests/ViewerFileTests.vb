@@ -219,26 +219,15 @@ Public Class ViewerFileTests
         Next
         Dim file As String = Path.Combine(Folder, "Drive.cpm")
         IO.File.WriteAllLines(file, lines)
-        Dim kml As String = Path.Combine(Folder, "drive.kml")
-        WithViewer(Sub(fv, answers)
-                       fv.comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile
-                       fv.OpenCPMFile(file)
-                       fv.lvCPMFilelist.Items(0).Selected = True
-                       fv.ToolStripButtonCoverageMap.PerformClick()
-                       answers.AddFile(kml)
-                       CType(GetOn(fv, "ToolStripButtonExportKML"), ToolStripButton).PerformClick()
-                   End Sub)
-
-        Dim ns As XNamespace = "http://www.opengis.net/kml/2.2"
-        Dim marks = XDocument.Load(kml).Descendants(ns + "Placemark").ToList()
+        Dim marks = ExportCoverage(file, Path.Combine(Folder, "drive.kml"))
         Assert.Equal(3, marks.Count)
         ' Strongest green, weakest gray, the middle one half way up the nine styles.
-        Assert.Equal({"#GreenColor", "#LightOrangeColor", "#GrayColor"}, marks.Select(Function(m) m.Element(ns + "styleUrl").Value))
-        Dim lonLat = marks(1).Descendants(ns + "coordinates").Single().Value.Split(","c).Select(Function(v) Double.Parse(v, inv)).ToArray()
+        Assert.Equal({"#GreenColor", "#LightOrangeColor", "#GrayColor"}, marks.Select(Function(m) m.Element(Kml + "styleUrl").Value))
+        Dim lonLat = marks(1).Descendants(Kml + "coordinates").Single().Value.Split(","c).Select(Function(v) Double.Parse(v, inv)).ToArray()
         Assert.Equal(-77.03, lonLat(0), 4)
         Assert.Equal(38.901, lonLat(1), 4)
-        Assert.Contains("Channel Power: -70.00dBm", marks(1).Element(ns + "description").Value)
-        Assert.Contains("data:image/png;base64,", marks(1).Element(ns + "description").Value)
+        Assert.Contains("Channel Power: -70.00dBm", marks(1).Element(Kml + "description").Value)
+        Assert.Contains("data:image/png;base64,", marks(1).Element(Kml + "description").Value)
     End Sub
 
     ' A channel whose power is the same in every sweep is exported whole, each point in the
@@ -248,20 +237,25 @@ Public Class ViewerFileTests
         Dim file As String = Path.Combine(Folder, "Even.cpm")
         IO.File.WriteAllLines(file, {Header(vbTab), "", Record(vbTab, "LTE B13", "rsm1", 1, 0, -60, 746, 756, {-100, -60, -99}),
             Record(vbTab, "LTE B13", "rsm1", 1, 1, -60, 746, 756, {-100, -61, -99})})
-        Dim kml As String = Path.Combine(Folder, "even.kml")
+        Dim marks = ExportCoverage(file, Path.Combine(Folder, "even.kml"))
+        Assert.Equal({"#GreenColor", "#GreenColor"}, marks.Select(Function(m) m.Element(Kml + "styleUrl").Value))
+    End Sub
+
+    Private Shared ReadOnly Kml As XNamespace = "http://www.opengis.net/kml/2.2"
+
+    ' Opens the .cpm file, shows the coverage map of its first channel, exports it to the KML file
+    ' and gives the file's placemarks.
+    Private Function ExportCoverage(file As String, kmlFile As String) As List(Of XElement)
         WithViewer(Sub(fv, answers)
                        fv.comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile
                        fv.OpenCPMFile(file)
                        fv.lvCPMFilelist.Items(0).Selected = True
                        fv.ToolStripButtonCoverageMap.PerformClick()
-                       answers.AddFile(kml)
+                       answers.AddFile(kmlFile)
                        CType(GetOn(fv, "ToolStripButtonExportKML"), ToolStripButton).PerformClick()
                    End Sub)
-
-        Dim ns As XNamespace = "http://www.opengis.net/kml/2.2"
-        Dim marks = XDocument.Load(kml).Descendants(ns + "Placemark").ToList()
-        Assert.Equal({"#GreenColor", "#GreenColor"}, marks.Select(Function(m) m.Element(ns + "styleUrl").Value))
-    End Sub
+        Return XDocument.Load(kmlFile).Descendants(Kml + "Placemark").ToList()
+    End Function
 
     Friend Shared Sub ForgetDeleteLock()
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\FileViewer")
