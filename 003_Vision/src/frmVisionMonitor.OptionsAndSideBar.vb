@@ -233,13 +233,14 @@ Partial Public Class frmVisionMonitor
                     RetData &= vbTab & vbTab & "<Description>" & System.Security.SecurityElement.Escape(BS.Description) & "</Description>" & vbCrLf
                     RetData &= vbTab & vbTab & "<Hostname>" & System.Security.SecurityElement.Escape(BS.URL) & "</Hostname>" & vbCrLf
                     RetData &= vbTab & vbTab & "<Antenna>" & CD.Antenna.ToString & "</Antenna>" & vbCrLf
-                    ' Frequencies are held in Hz and written in MHz using the invariant culture.
-                    ' For example, 98100000 becomes "98.100000" on any locale.
+                    ' Frequencies are held in Hz and written in MHz using the invariant culture,
+                    ' as is the reference level. For example, 98100000 becomes "98.100000" on any
+                    ' locale. RBW and VBW keep FormatFrequency's units with a decimal point.
                     RetData &= vbTab & vbTab & "<StartFreq>" & (ChanDets.StartFreq / MHz).ToString("F6", cinv) & "</StartFreq>" & vbCrLf
                     RetData &= vbTab & vbTab & "<StopFreq>" & (ChanDets.StopFreq / MHz).ToString("F6", cinv) & "</StopFreq>" & vbCrLf
-                    RetData &= vbTab & vbTab & "<RBW>" & FormatFrequency(ChanDets.RBW) & "</RBW>" & vbCrLf
-                    RetData &= vbTab & vbTab & "<VBW>" & FormatFrequency(ChanDets.VBW) & "</VBW>" & vbCrLf
-                    RetData &= vbTab & vbTab & "<RefLevel>" & ChanDets.RefLevel.ToString("N1") & "</RefLevel>" & vbCrLf
+                    RetData &= vbTab & vbTab & "<RBW>" & FormatFrequency(ChanDets.RBW).Replace(SystemDot, ".") & "</RBW>" & vbCrLf
+                    RetData &= vbTab & vbTab & "<VBW>" & FormatFrequency(ChanDets.VBW).Replace(SystemDot, ".") & "</VBW>" & vbCrLf
+                    RetData &= vbTab & vbTab & "<RefLevel>" & ChanDets.RefLevel.ToString("F1", cinv) & "</RefLevel>" & vbCrLf
                     RetData &= vbTab & vbTab & "<dBPerDiv>10</dBPerDiv>" & vbCrLf
                     ' With a Boolean Preamp, CInt(True) is -1 and CInt(False) is 0, so True
                     ' selects index 0 ("On") and False selects index 1 ("Off").

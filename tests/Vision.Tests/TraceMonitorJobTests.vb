@@ -612,6 +612,41 @@ Public Class TraceMonitorJobTests
         Assert.Equal(2, Ui.Run(Function() Ui.Monitor.blvBaseStations.Items.Count))
     End Sub
 
+    ' The sweep config exported on a decimal-comma machine is read by the Port Scanner of a
+    ' decimal-point one with the channels' RBW, VBW and reference level (-20 dBm), as its
+    ' frequencies are, and the sweep it sends to the monitor keeps its comma-separated fields.
+    <Fact>
+    Public Sub ExportedSweepConfig_KeepsItsNumbersAcrossLocales()
+        Dim ci = Sam.ci, dot = Sam.SystemDot
+        Dim file = Ui.Run(Function()
+                              Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                              Try
+                                  ' As Sam takes them at start on such a machine.
+                                  Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+                                  Sam.ci = Threading.Thread.CurrentThread.CurrentCulture
+                                  Sam.SystemDot = ","
+                                  Return CStr(CallOn(Ui.Monitor, "CreateCPCFromDB"))
+                              Finally
+                                  Threading.Thread.CurrentThread.CurrentCulture = culture
+                              End Try
+                          End Function)
+        Try
+            Sam.ci = New CultureInfo("en-US")
+            Sam.SystemDot = "."
+            Dim sweep = Ui.Run(Function()
+                                   Using scanner As New frmChnlPowerMonitor()
+                                       scanner.LoadConfigFile(file)
+                                       Return scanner.GetSweepString(scanner.blvChannelList.Items(0))
+                                   End Using
+                               End Function)
+            Assert.Equal("1, 100.000000 MHz, 110.000000 MHz, 30.0 kHz, 10.0 kHz, -20.00, 0, 0, NORMal" & vbLf, sweep)
+        Finally
+            Sam.ci = ci
+            Sam.SystemDot = dot
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     ' The shown trace is copied as frequency/level lines and exported as a .spa file whose
     ' checksum covers its text.
     <Fact>
