@@ -346,10 +346,10 @@ Partial Public Class frmVisionMonitor
 
                 UpdateProgress(blvBaseStations.Items.Count.ToString)
                 EnableToolStrip()
-                boolLoadingDetails = False
                 GC.Collect()
             End If
         End If
+        boolLoadingDetails = False
     End Sub
 
 End Class

@@ -612,6 +612,32 @@ Public Class TraceMonitorJobTests
         Assert.Equal(2, Ui.Run(Function() Ui.Monitor.blvBaseStations.Items.Count))
     End Sub
 
+    ' A refresh that finds no database does not hold the list filter off once the database is back.
+    <Fact>
+    Public Sub FailTimeFilter_AfterARefreshWithoutDatabase()
+        MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE BaseStations SET LastFail='" & DateTime.Now.AddMinutes(-10).ToString("yyyy-MM-dd HH:mm:ss") & "' WHERE BaseStationName='Alpha'",
+                       "UPDATE BaseStations SET LastFail='2000-01-01' WHERE BaseStationName='Beta'")
+        ' The program's message that the database file is missing.
+        Ui.Answers.AddMessage("OK")
+        Dim names = Ui.Run(Function()
+                               Try
+                                   Vision.My.MySettings.Default.ActiveDBPath = Path.Combine(Ui.Root, "gone")
+                                   CallOn(Ui.Monitor, "LoadBaseStationDetails")
+                               Finally
+                                   Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
+                               End Try
+                               Ui.Monitor.FilterByFailuresHourToolStripMenuItem.PerformClick()
+                               CallOn(Ui.Monitor, "TimerFilterBSList_Tick", Nothing, EventArgs.Empty)
+                               Dim kept = Ui.Monitor.blvBaseStations.Items.Select(Function(i) i.Text).ToArray()
+                               Ui.Monitor.NoFilterShowAllToolStripMenuItem.PerformClick()
+                               CallOn(Ui.Monitor, "TimerFilterBSList_Tick", Nothing, EventArgs.Empty)
+                               Return kept
+                           End Function)
+        Ui.Settle()
+        Assert.Equal(0, Ui.Answers.Pending)
+        Assert.Equal({"Alpha"}, names)
+    End Sub
+
     ' The sweep config exported on a decimal-comma machine is read by the Port Scanner of a
     ' decimal-point one with the channels' RBW, VBW and reference level (-20 dBm), as its
     ' frequencies are, and the sweep it sends to the monitor keeps its comma-separated fields.
