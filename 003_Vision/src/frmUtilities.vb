@@ -345,7 +345,7 @@ Public Class frmUtilities
                                 thisSQLStatement = thisSQLStatement.Replace("%FR%", "0")
                             End If
                             thisSQLStatement = thisSQLStatement.Replace("%LS%", Date.Parse(CStr(LastSweep)).ToString("yyyy-MM-dd HH:mm:ss", cinv))
-                            thisSQLStatement = thisSQLStatement.Replace("%LF%", Date.Parse(CStr(LastFail)).ToString(cinv))
+                            thisSQLStatement = thisSQLStatement.Replace("%LF%", Date.Parse(CStr(LastFail)).ToString("yyyy-MM-dd HH:mm:ss", cinv))
                             thisSQLStatement = thisSQLStatement.Replace("%PN%", PortNumber.ToString("D", cinv))
                             Call Add2LogOutput(thisSQLStatement)
                             cmdTraceTime = New SQLiteCommand(thisSQLStatement, db)

@@ -109,7 +109,8 @@ Public Class DbUtilitiesTests
     End Sub
 
     ' Traces older than the date go; the counters then describe what is left: the count, the share
-    ' of traces that did not pass, the newest trace and the newest failed one.
+    ' of traces that did not pass, the newest trace and the newest failed one (both written as
+    ' yyyy-MM-dd HH:mm:ss, as Acquire writes them, so that MAX(LastFail) finds a station's latest).
     <Fact>
     Public Sub EraseBeforeDateKeepsNewerTracesAndRecountsThePorts()
         Run("DeleteSomeTraces", Folder, New Date(2024, 3, 1, 8, 0, 0))
@@ -118,7 +119,7 @@ Public Class DbUtilitiesTests
         Assert.Equal(3L, p1(0))
         Assert.Equal(0.333, CDbl(p1(1)), 3)
         Assert.Equal("2024-03-07 10:00:00", p1(2))
-        Assert.Equal(#3/5/2024 9:30:00 AM#, Date.Parse(CStr(p1(3)), Globalization.CultureInfo.InvariantCulture))
+        Assert.Equal("2024-03-05 09:30:00", p1(3))
         ' A port left without traces counts nothing and dates back to 2000-01-01.
         Assert.Equal({CObj(0L), CObj(0.0), CObj("2000-01-01 00:00:00")}, Port(2).Take(3).ToArray)
     End Sub
