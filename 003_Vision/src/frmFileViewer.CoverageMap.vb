@@ -268,6 +268,7 @@ Partial Public Class frmFileViewer
         Dim Colors As String()
 
         ' At least one item must be selected; only the first selected sweep is exported.
+        If lvCPMFilelist.SelectedItems.Count < 1 Then Exit Sub
         RSM = CType(lvCPMFilelist.SelectedItems.Item(0).Tag, CPMSweepDefinition)
         If IsNothing(RSM) OrElse RSM.SweepCount < 1 Then Exit Sub
 

@@ -241,6 +241,26 @@ Public Class ViewerFileTests
         Assert.Equal({"#GreenColor", "#GreenColor"}, marks.Select(Function(m) m.Element(Kml + "styleUrl").Value))
     End Sub
 
+    ' Export stays on in the coverage map when the sweep is unselected: it then writes nothing.
+    <Fact>
+    Public Sub CoverageExportWithNoSweepSelectedWritesNothing()
+        Dim file As String = Path.Combine(Folder, "None.cpm")
+        IO.File.WriteAllLines(file, {Header(vbTab), "", Record(vbTab, "LTE B13", "rsm1", 1, 0, -60, 746, 756, {-100, -60, -99})})
+        Dim kmlFile As String = Path.Combine(Folder, "none.kml")
+        WithViewer(Sub(fv, answers)
+                       fv.comboFileLocation.SelectedIndex = Sam.FileModes.CPMFile
+                       fv.OpenCPMFile(file)
+                       fv.lvCPMFilelist.Items(0).Selected = True
+                       fv.ToolStripButtonCoverageMap.PerformClick()
+                       fv.lvCPMFilelist.Items(0).Selected = False
+                       Dim export = CType(GetOn(fv, "ToolStripButtonExportKML"), ToolStripButton)
+                       Assert.True(export.Enabled)
+                       answers.AddFile(kmlFile)
+                       export.PerformClick()
+                   End Sub)
+        Assert.False(IO.File.Exists(kmlFile))
+    End Sub
+
     Private Shared ReadOnly Kml As XNamespace = "http://www.opengis.net/kml/2.2"
 
     ' Opens the .cpm file, shows the coverage map of its first channel, exports it to the KML file
