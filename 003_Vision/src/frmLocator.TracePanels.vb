@@ -73,13 +73,14 @@ Partial Public Class frmLocator
         Else
             'LIVE TRACE
 
-            If sender.Equals(pnlUnit1) AndAlso HScrollBar1.Value > -1 And Not IsNothing(LiveData1.Traces(HScrollBar1.Value)) Then
+            If sender.Equals(pnlUnit1) AndAlso HScrollBar1.Value > -1 Then
 
                 If IsNothing(LiveData1.Traces) Then Return
 
                 If HScrollBar1.Value >= LiveData1.Traces.Count Then
                     HScrollBar1.Value = LiveData1.Traces.Count - 1
                 End If
+                If IsNothing(LiveData1.Traces(HScrollBar1.Value)) Then Return
 
                 Dim DataSep As Char = ","c
                 If LiveData1.Traces(HScrollBar1.Value).IndexOf(";") > -1 Then DataSep = ";"
@@ -88,13 +89,14 @@ Partial Public Class frmLocator
                 StartFreq = LiveData1.StartFreq
                 StopFreq = LiveData1.StopFreq
 
-            ElseIf sender.Equals(pnlUnit2) AndAlso HScrollBar2.Value > -1 And Not IsNothing(LiveData2.Traces(HScrollBar2.Value)) Then
+            ElseIf sender.Equals(pnlUnit2) AndAlso HScrollBar2.Value > -1 Then
 
                 If IsNothing(LiveData2.Traces) Then Return
 
                 If HScrollBar2.Value >= LiveData2.Traces.Count Then
                     HScrollBar2.Value = LiveData2.Traces.Count - 1
                 End If
+                If IsNothing(LiveData2.Traces(HScrollBar2.Value)) Then Return
 
                 Dim DataSep As Char = ","c
                 If LiveData2.Traces(HScrollBar2.Value).IndexOf(";") > -1 Then DataSep = ";"
@@ -103,13 +105,14 @@ Partial Public Class frmLocator
                 StartFreq = LiveData2.StartFreq
                 StopFreq = LiveData2.StopFreq
 
-            ElseIf sender.Equals(pnlUnit3) AndAlso HScrollBar3.Value > -1 And Not IsNothing(LiveData3.Traces(HScrollBar3.Value)) Then
+            ElseIf sender.Equals(pnlUnit3) AndAlso HScrollBar3.Value > -1 Then
 
                 If IsNothing(LiveData3.Traces) Then Return
 
                 If HScrollBar3.Value >= LiveData3.Traces.Count Then
                     HScrollBar3.Value = LiveData3.Traces.Count - 1
                 End If
+                If IsNothing(LiveData3.Traces(HScrollBar3.Value)) Then Return
 
                 Dim DataSep As Char = ","c
                 If LiveData3.Traces(HScrollBar3.Value).IndexOf(";") > -1 Then DataSep = ";"
@@ -122,8 +125,8 @@ Partial Public Class frmLocator
 
         End If
 
-        ' TDP stays 0 only when no branch above ran, for example a live panel whose current trace
-        ' is Nothing. String.Split always returns at least one element.
+        ' TDP stays 0 only when no branch above ran. String.Split always returns at least one
+        ' element.
         If TDP < 1 Then Return 'No trace data
 
         'calculate the delta frequency
@@ -148,25 +151,33 @@ Partial Public Class frmLocator
             ' trace. The index is the fraction of the span times the point count. Math.Round
             ' rounds halves to even, so 100 to 110 MHz with 1001 points at 105 MHz gives 500.5,
             ' which becomes 500.
-            Dim d() As String = LiveData1.Traces(HScrollBar1.Value).Split(","c)
-            Dim i = CInt(Math.Round((FreqXmitter - LiveData1.StartFreq) / (LiveData1.StopFreq - LiveData1.StartFreq) * d.Count))
-            ' An index outside the trace leaves Power unchanged. A value that fails to parse sets
-            ' Power to 0.
-            If i >= 0 AndAlso i < d.Length Then
+            Dim d() As String
+            Dim i As Integer
+            If Not IsNothing(LiveData1.Traces(HScrollBar1.Value)) Then
+                d = LiveData1.Traces(HScrollBar1.Value).Split(","c)
+                i = CInt(Math.Round((FreqXmitter - LiveData1.StartFreq) / (LiveData1.StopFreq - LiveData1.StartFreq) * d.Count))
+                ' An index outside the trace, or no current trace, leaves Power unchanged. A value
+                ' that fails to parse sets Power to 0.
+                If i >= 0 AndAlso i < d.Length Then
 
-                Single.TryParse(d(i), Globalization.NumberStyles.Any, cinv, LiveData1.Power)
+                    Single.TryParse(d(i), Globalization.NumberStyles.Any, cinv, LiveData1.Power)
+                End If
             End If
 
-            d = LiveData2.Traces(HScrollBar2.Value).Split(","c)
-            i = CInt(Math.Round((FreqXmitter - LiveData2.StartFreq) / (LiveData2.StopFreq - LiveData2.StartFreq) * d.Count))
-            If i >= 0 AndAlso i < d.Length Then
-                Single.TryParse(d(i), Globalization.NumberStyles.Any, cinv, LiveData2.Power)
+            If Not IsNothing(LiveData2.Traces(HScrollBar2.Value)) Then
+                d = LiveData2.Traces(HScrollBar2.Value).Split(","c)
+                i = CInt(Math.Round((FreqXmitter - LiveData2.StartFreq) / (LiveData2.StopFreq - LiveData2.StartFreq) * d.Count))
+                If i >= 0 AndAlso i < d.Length Then
+                    Single.TryParse(d(i), Globalization.NumberStyles.Any, cinv, LiveData2.Power)
+                End If
             End If
 
-            d = LiveData3.Traces(HScrollBar3.Value).Split(","c)
-            i = CInt(Math.Round((FreqXmitter - LiveData3.StartFreq) / (LiveData3.StopFreq - LiveData3.StartFreq) * d.Count))
-            If i >= 0 AndAlso i < d.Length Then
-                Single.TryParse(d(i), Globalization.NumberStyles.Any, cinv, LiveData3.Power)
+            If Not IsNothing(LiveData3.Traces(HScrollBar3.Value)) Then
+                d = LiveData3.Traces(HScrollBar3.Value).Split(","c)
+                i = CInt(Math.Round((FreqXmitter - LiveData3.StartFreq) / (LiveData3.StopFreq - LiveData3.StartFreq) * d.Count))
+                If i >= 0 AndAlso i < d.Length Then
+                    Single.TryParse(d(i), Globalization.NumberStyles.Any, cinv, LiveData3.Power)
+                End If
             End If
         End If
 

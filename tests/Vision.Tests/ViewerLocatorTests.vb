@@ -265,6 +265,30 @@ Public Class ViewerLocatorTests
         End Using
     End Sub
 
+    ' Live traces: a wheel notch over panel 1 with no trace list leaves the source frequency; over
+    ' panel 2 it moves it one trace point while receiver 1 has no trace yet (its list empty, as
+    ' Initialize leaves it).
+    <Fact>
+    Public Sub LiveWheelSkipsAReceiverWithNoTrace()
+        Using loc As New frmLocator
+            Dim trace As String = String.Join(",", Enumerable.Repeat("-100.0", 101))
+            Dim noTrace As New Sam.LiveData With {.Traces = New String(999) {}, .Times = New Date(999) {}}
+            GetType(frmLocator).GetField("LiveData1", Flags).SetValue(loc, noTrace)
+            For Each name As String In {"LiveData2", "LiveData3"}
+                GetType(frmLocator).GetField(name, Flags).SetValue(loc, New Sam.LiveData With {.Traces = {trace}, .Times = {Now}, .TraceCount = 1, .StartFreq = 100000000, .StopFreq = 110000000, .RefLevel = -20})
+            Next
+            loc.chkShowDatabase.Checked = False
+            loc.FreqXmitter = 105000000
+            Dim notch As New MouseEventArgs(MouseButtons.None, 0, 10, 10, -120)
+            GetType(frmLocator).GetField("LiveData1", Flags).SetValue(loc, New Sam.LiveData)
+            Run(loc, "pnlUnit1_MouseWheel", loc.pnlUnit1, notch)
+            Assert.Equal(105000000.0, loc.FreqXmitter)
+            GetType(frmLocator).GetField("LiveData1", Flags).SetValue(loc, noTrace)
+            Run(loc, "pnlUnit1_MouseWheel", loc.pnlUnit2, notch)
+            Assert.Equal(105100000.0, loc.FreqXmitter, 3)
+        End Using
+    End Sub
+
     ' A full live buffer drops its 100 oldest traces and keeps the rest, newest last.
     <Fact>
     Public Sub FullLiveBufferKeepsItsNewestTrace()
