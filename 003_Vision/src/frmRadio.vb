@@ -415,7 +415,7 @@ Public Class frmRadio
 #End Region
 #Region "Audio Mute"
     Private Sub chkPlayAudio_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkPlayAudio.CheckedChanged
-        rsm.AudioMute = chkPlayAudio.Checked
+        rsm.AudioMute = Not chkPlayAudio.Checked
     End Sub
 #End Region
 #Region "Sweep Methods"

@@ -78,6 +78,21 @@ Public Class RadioStreamTests
             End Sub)
     End Sub
 
+    ' Play Audio mutes the stream as starting it does (muted when unticked): ticking it while
+    ' streaming unmutes, unticking mutes.
+    <Fact>
+    Public Sub PlayAudioUnmutesTheStream()
+        Using radio As New frmRadio
+            radio.Show()
+            Dim play = CType(GetOn(radio, "chkPlayAudio"), CheckBox)
+            Dim monitor = CType(GetOn(radio, "rsm"), VisionAPI.RSM)
+            play.Checked = False
+            Assert.True(monitor.AudioMute)
+            play.Checked = True
+            Assert.False(monitor.AudioMute)
+        End Using
+    End Sub
+
     ' Radio in kHz: 950 typed, then K, and the AM test measures 950 kHz on the monitor.
     <Fact>
     Public Sub AmTestMeasuresTheFrequencyInItsUnit()
