@@ -375,8 +375,9 @@ Public Class frmScriptRunner
                                 NewVars(b(1), Value, VarCount, VValues, VNames)
                             End If
                         End If
-                    ElseIf Cmd.StartsWith("STATUS") Then   ' STATUS statement
+                    ElseIf Cmd.StartsWith("STATUS ") Then   ' STATUS statement
                         Parm = Mid(w, "STATUS".Length + 1).Trim
+                        RestoreLiterals(Parm, Literals)
                         Parm = Replace(Parm, Chr(34), "", 1)  'remove the start quotes
                         lblStatus.Text = Parm
                     ElseIf Cmd.StartsWith("STATUS.CLEAR") Then

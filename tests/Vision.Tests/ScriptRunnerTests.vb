@@ -54,6 +54,23 @@ Public Class ScriptRunnerTests
         Assert.Equal({"big 7", "seven", "tick 1", "tick 2", "tick 3", "n= 3 25.00%"}, out)
     End Sub
 
+    ' STATUS shows its quoted text in the status bar and STATUS.CLEAR empties it (read while a
+    ' message box of the script is open, since the run ends with "Ready").
+    <Fact>
+    Public Sub StatusClearEmptiesTheStatusBar()
+        Dim shown As New List(Of String)
+        Using answer As New Timer With {.Interval = 100, .Enabled = True}
+            AddHandler answer.Tick, Sub()
+                                        For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                            shown.Add(Runner.lblStatus.Text)
+                                            dialog.Close()
+                                        Next
+                                    End Sub
+            Run("STATUS ""Measuring""", "MSGBOX ""one""", "STATUS.CLEAR", "MSGBOX ""two""")
+        End Using
+        Assert.Equal({"Measuring", ""}, shown)
+    End Sub
+
     ' Raw SCPI lines and the named SCPI values go to the monitor the RSM list points at.
     <Fact>
     Public Sub RawScpiLineAndNamedValueAgainstAListener()
