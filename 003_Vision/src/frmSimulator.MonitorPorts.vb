@@ -378,9 +378,10 @@ Partial Public Class frmSimulator
     End Sub
 
     ''' <summary>
-    ''' Port must be 9001 to 9024, and Sims(Port - 9001) must exist.
+    ''' Port must be 9001 to 9024. A station whose simulator is not created yet is left as it is.
     ''' </summary>
     Friend Sub ToggleActiveStatus(ByVal Port As Integer)
+        If IsNothing(Sims(Port - 9001)) Then Exit Sub
         SetActiveStatus(Port, Not Sims(Port - 9001).boolInstrumentActive)
     End Sub
 

@@ -128,6 +128,21 @@ Public Class SimulatorTests
         End Using
     End Sub
 
+    ' A click on a station's label toggles its busy state; before that station's simulator is
+    ' created the click leaves it alone (it threw out of the mouse handler).
+    <Fact>
+    Public Sub ClickingAStationLabelTogglesItsBusyStateOnceItsSimulatorExists()
+        Using window As New frmSimulator
+            Dim click = Sub() CallOn(window, "lbl9001_MouseDown", window.lbl9002, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            click()
+            Dim sims = CType(GetOn(window, "Sims"), clsSimulator())
+            sims(1) = New clsSimulator
+            click()
+            Assert.True(sims(1).boolInstrumentActive)
+            Assert.Equal(Drawing.Color.Chartreuse, window.lbl9002.BackColor)
+        End Using
+    End Sub
+
     ' A port switched off in the simulator window stays silent.
     <Fact>
     Public Sub AnswersNothingWhileItsPortIsOff()
