@@ -677,7 +677,9 @@ Public Class frmMaskEditor
                 If fm.radioSegmented.Checked Then
                     MaskType = MaskTypes.Segmented
                     ' A segmented mask starts as one segment over the whole reference trace. This
-                    ' is built before AddMasktoDB because that method stores the first table row.
+                    ' is built before AddMasktoDB because that method stores the first table row;
+                    ' the envelope is built for the mask type, so the new type is set first.
+                    CurrentMask.MaskType = MaskType
                     GTrackBar1.Value = 1
                     bttnCreateEnvelope_Click(sender, e)
                     AddMasktoDB(sName, MaskType)

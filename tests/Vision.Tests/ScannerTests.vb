@@ -430,6 +430,62 @@ Public Class ScannerTests
         End Using
     End Sub
 
+    ' The mask editor's New Mask, chosen as segmented while a trace mask is shown, makes a
+    ' segmented mask of one segment over the reference trace (it was built as a trace mask and
+    ' stored with no segment).
+    <Fact>
+    Public Sub MaskEditorNewSegmentedMaskAfterATraceMaskHasItsSegment()
+        Dim limit As New Text.StringBuilder("CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY AUTOINCREMENT, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT")
+        For i = 1 To 21
+            limit.AppendFormat(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i)
+        Next
+        For i = 1 To 21
+            limit.AppendFormat(", Lower_{0} REAL", i)
+        Next
+        Dim trace As String = MonitorUi.MakeTrace(False)
+        Dim db As String = Path.Combine(Folder, "BaseStationMonitor.db")
+        MonitorUi.Exec(db, "CREATE TABLE Settings (Version INTEGER)", "INSERT INTO Settings VALUES (9)", limit.ToString() & ")", "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1, Lower_1) VALUES ('Shape', 0, 1, '" & trace & "', 100000000, 110000000, 0)")
+        Dim dbPath As String = Vision.My.MySettings.Default.ActiveDBPath
+        Vision.My.MySettings.Default.ActiveDBPath = Folder
+        Dim answered As New HashSet(Of Form)
+        Try
+            Using answer As New Windows.Forms.Timer With {.Interval = 150}
+                ' The new mask's name and type; No to saving a changed mask.
+                AddHandler answer.Tick, Sub()
+                                            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso answered.Add(x)).ToList()
+                                                Dim d = TryCast(f, frmNewMask)
+                                                If d IsNot Nothing Then
+                                                    d.txtMaskName.Text = "Envelope"
+                                                    d.radioSegmented.Checked = True
+                                                    d.bttnOk.PerformClick()
+                                                Else
+                                                    DialogAnswers.AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "No" OrElse b.Text = "OK").PerformClick()
+                                                End If
+                                            Next
+                                        End Sub
+                answer.Start()
+                Using ed As New frmMaskEditor
+                    ed.SetReferenceTraces(New ChannelData With {.TraceCount = 1, .Traces = {trace}, .Times = {""}, .StartFreq = {100000000.0}, .StopFreq = {110000000.0}, .RefLevel = {-20.0F}})
+                    ed.Show()
+                    ed.MaskName = "Shape"
+                    ed.bttnNewMask.PerformClick()
+                    ed.Close()
+                End Using
+            End Using
+        Finally
+            Vision.My.MySettings.Default.ActiveDBPath = dbPath
+        End Try
+        Using conn As New Data.SQLite.SQLiteConnection("Data Source=" & db & ";Version=3;")
+            conn.Open()
+            Using r = New Data.SQLite.SQLiteCommand("SELECT SegmentCount, MaskType, StartPwr_1 FROM LimitLines WHERE LimitLineName='Envelope'", conn).ExecuteReader()
+                Assert.True(r.Read())
+                Assert.Equal(1L, CLng(r(0)))
+                Assert.Equal(0L, CLng(r(1)))
+                Assert.Equal(-3900L, CLng(r(2)))                      ' the carrier's -40 dBm, 1 dB above
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>Writes a command and its value, reads the one reply line.</summary>
     Friend Shared Function PipeExchange(pipe As String, command As String, value As String) As String
         Using client As New NamedPipeClientStream(".", pipe, PipeDirection.InOut)
