@@ -430,6 +430,32 @@ Public Class ScannerTests
         End Using
     End Sub
 
+    ' Editing a channel's empty segmented mask after another channel's mask shows no segment, and
+    ' Apply keeps the mask empty (the other mask's segments were shown and saved into it).
+    <Fact>
+    Public Sub EditingAnEmptyMaskAfterAnotherShowsNoSegment()
+        Using form As New frmChnlPowerMonitor()
+            Dim shown As New List(Of String)
+            Dim answered As New HashSet(Of Form)
+            ' Notes the start frequencies the dialog shows, then presses Apply.
+            Using answer As New Windows.Forms.Timer With {.Interval = 150}
+                AddHandler answer.Tick, Sub()
+                                            For Each d In Application.OpenForms.OfType(Of frmCPMMaskEdit)().Where(Function(x) x.Modal AndAlso answered.Add(x)).ToList()
+                                                shown.Add(String.Join("|", d.lvSegments.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).Where(Function(t) t <> "")))
+                                                d.bttnApply.PerformClick()
+                                            Next
+                                        End Sub
+                answer.Start()
+                Dim first = CStr(CallOn(form, "EditMask", "<Mask>" & Segment("100", "100.5", "-30") & "</Mask>"))
+                Dim second = CStr(CallOn(form, "EditMask", ""))
+                Assert.Contains("<StartFreq>100.000000</StartFreq>", first)
+                Assert.Equal(100.0.ToString("F6"), shown(0))
+                Assert.Equal("", shown(1))
+                Assert.DoesNotContain("Segment", second)
+            End Using
+        End Using
+    End Sub
+
     ' The mask editor's New Mask, chosen as segmented while a trace mask is shown, makes a
     ' segmented mask of one segment over the reference trace (it was built as a trace mask and
     ' stored with no segment).
