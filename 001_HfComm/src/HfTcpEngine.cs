@@ -251,11 +251,14 @@ namespace HfComm
             }
             catch (Exception)
             {
+                // The link is made again for the next request, and the failure goes on to the
+                // caller waiting in DequeueResponse.
                 this.ConnectToServer();
                 this._processingCommand = false;
+                throw;
             }
-            // Every request is placed on the response queue, including those that expect no reply,
-            // so callers matching by request must dequeue in order.
+            // Every request sent without error is placed on the response queue, including those
+            // that expect no reply, so callers matching by request must dequeue in order.
             this._responseQueue.Enqueue(request);
             this._processingCommand = false;
         }

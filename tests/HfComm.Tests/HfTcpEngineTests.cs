@@ -135,6 +135,26 @@ namespace HfComm.Tests
         }
 
         [Fact]
+        public void QueryWithNoReplyOrADroppedLinkThrowsToTheCaller()
+        {
+            using (var silent = new TestServer())
+            using (var dropping = new TestServer())
+            {
+                silent.Serve((line, s) => { });
+                dropping.Serve((line, s) => s.Close());
+                var timingOut = new HfTcpEngine(silent.Address);
+                timingOut.ConnectToServer();
+                var dropped = new HfTcpEngine(dropping.Address);
+                dropped.ConnectToServer();
+
+                Assert.Throws<IOException>(() => timingOut.DequeueResponse("*IDN?", 300));
+                Assert.Throws<IOException>(() => dropped.DequeueResponse("*IDN?", 5000));
+                timingOut._tcpClient.Close();
+                dropped._tcpClient.Close();
+            }
+        }
+
+        [Fact]
         public void BlockReplyInSeveralReadsIsJoinedWhole()
         {
             using (var server = new TestServer())
