@@ -246,7 +246,7 @@ Public Class frmConverter
                 Dim Status As Integer
                 Me.lblProcessing.Text = "Creating trace tables ..."
                 For Each FileName In Files
-                    Dim TraceFileName As String = FileName.Replace(".mdb", ".db") ' Change the extension to .db
+                    Dim TraceFileName As String = Path.ChangeExtension(FileName, ".db") ' Change the extension to .db
 
                     CreateCount = CreateCount + 1 ' Update the progress of creating trace databases.
 
@@ -345,8 +345,8 @@ Public Class frmConverter
                 If AccessReader.IsDBNull(5) Then SQL = SQL & "0," Else SQL = SQL & AccessReader.GetValue(5).ToString & ","
 
                 ' This points TracesDataBase at the .db file that CreateTables made next to each
-                ' trace .mdb. Replace is case-sensitive, so ".MDB" is left unchanged.
-                If AccessReader.IsDBNull(6) Then SQL = SQL & "''," Else SQL = SQL & "'" & AccessReader.GetValue(6).ToString.Replace(".mdb", ".db").Replace("'", "''") & "',"
+                ' trace .mdb, whatever the case of ".mdb".
+                If AccessReader.IsDBNull(6) Then SQL = SQL & "''," Else SQL = SQL & "'" & System.Text.RegularExpressions.Regex.Replace(AccessReader.GetValue(6).ToString, "\.mdb", ".db", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Replace("'", "''") & "',"
 
                 If AccessReader.IsDBNull(7) Then SQL = SQL & "''," Else SQL = SQL & "'" & AccessReader.GetValue(7).ToString.Replace("'", "''") & "',"
 
@@ -620,7 +620,7 @@ Public Class frmConverter
                     Application.DoEvents()
 
                     AcCn = New OleDb.OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0}", FileName)) ' Access Database Connection
-                    SQLiteDBC = New SQLiteConnection(String.Format(TraceConnectionString, FileName.Replace(".mdb", ".db"))) 'Sqlite Connection
+                    SQLiteDBC = New SQLiteConnection(String.Format(TraceConnectionString, Path.ChangeExtension(FileName, ".db"))) 'Sqlite Connection
                     SQLiteCommand = New SQLiteCommand(SQLiteDBC)
                     AcCn.Open()
                     SQLiteDBC.Open()

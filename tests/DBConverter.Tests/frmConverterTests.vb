@@ -64,6 +64,18 @@ Public Class frmConverterTests
         Return result
     End Function
 
+    ' A started timer that closes each modal window (a message box) while that window's loop runs.
+    Private Shared Function MessageBoxCloser() As Timer
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                        f.Close()
+                                    Next
+                                End Sub
+        answer.Start()
+        Return answer
+    End Function
+
     <Fact>
     Public Sub FolderCountSkipsSubfolderWithoutBaseStationMonitorMdb()
         FakeMdb(Root, "BaseStationMonitor.mdb")
@@ -85,15 +97,9 @@ Public Class frmConverterTests
         FakeMdb(Path.Combine(Root, "StationA"), "BaseStationMonitor.mdb")
         FakeMdb(Path.Combine(Root, "StationB"), "Traces1.mdb")
 
-        Using form As New DBConverter.frmConverter(), answer As New Timer With {.Interval = 200}
-            ' Without Jet the row copy fails into a message box; its own message loop runs this
-            ' timer, which closes it.
-            AddHandler answer.Tick, Sub()
-                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                            f.Close()
-                                        Next
-                                    End Sub
-            answer.Start()
+        ' Without Jet the row copy fails into a message box; its own message loop runs this
+        ' timer, which closes it.
+        Using form As New DBConverter.frmConverter(), answer = MessageBoxCloser()
             form.Show()
             Find(Of CheckBox)(form, "chkConvertSubfolders").Checked = True
             Find(Of TextBox)(form, "txtDatabasePath").Text = Root
@@ -156,6 +162,21 @@ Public Class frmConverterTests
         Assert.Equal({"TimeFrame", "MaxChannels", "Ping", "Version", "DoAutoCorrect"}, tables("Settings"))
         Assert.Equal({"TimeStamp", "Duration", "Frequency", "ReportFile", "TrackCount", "TrackMonitor", "Channel", "Distance", "SigID"}, tables("Tracking"))
         Assert.Equal({"Traces"}, ColumnsOf(Path.Combine(Root, "Station1.db")).Keys.ToArray())
+    End Sub
+
+    ' Only the extension of a trace .mdb becomes .db: in a folder named Site.mdb the Traces
+    ' database was looked for under Site.db and not made.
+    <Fact>
+    Public Sub CreateTablesMakesTheTracesDatabaseBesideTheMdbInAFolderNamedLikeAnMdb()
+        Dim folder = Path.Combine(Root, "Site.mdb")
+        FakeMdb(folder, "BaseStationMonitor.mdb")
+        FakeMdb(folder, "Station1.mdb")
+
+        Using form As New DBConverter.frmConverter(), answer = MessageBoxCloser()
+            form.CreateTables(folder)
+        End Using
+
+        Assert.Equal({"Traces"}, ColumnsOf(Path.Combine(folder, "Station1.db")).Keys.ToArray())
     End Sub
 
     <Fact>
