@@ -127,7 +127,7 @@ Partial Module Sam
         'find all peaks in trace
         For i As Integer = 2 To pts.Length - 3
             'if point higher than neighbor then store as a peak
-            If pts(i) > (pts(0) + pts(i - 2)) / 2 AndAlso pts(i) > (pts(2) + pts(i + 2)) / 2 Then
+            If pts(i) > (pts(i - 1) + pts(i - 2)) / 2 AndAlso pts(i) > (pts(i + 1) + pts(i + 2)) / 2 Then
                 PeakBin(PeakCount) = i
                 PeakAmp(PeakCount) = pts(i)
                 PeakCount += 1
@@ -148,7 +148,7 @@ Partial Module Sam
         Dim mySorter As New myReverserClass
         Array.Sort(PeakAmp, PeakBin, mySorter)
         For pCount As Integer = 0 To PeakCount - 1
-            Dim chPower As Double = Math.Pow(10, pts(pCount) / 10)
+            Dim chPower As Double = Math.Pow(10, pts(PeakBin(pCount)) / 10)
             ' pts is the caller's array and is changed in place, so bins set to -200 stay that way
             ' after return.
             pts(PeakBin(pCount)) = -200
@@ -156,14 +156,14 @@ Partial Module Sam
             While PeakL >= 0
                 If pts(PeakL) < PeakAmp(pCount) - AbsoluteMinRSLDifference Then Exit While
                 chPower += Math.Pow(10, pts(PeakL) / 10)
-                pts(PeakBin(PeakL)) = -200
+                pts(PeakL) = -200
                 PeakL -= 1
             End While
             Dim PeakH As Integer = PeakBin(pCount) + 1
             While PeakH < pts.Length
                 If pts(PeakH) < PeakAmp(pCount) - AbsoluteMinRSLDifference Then Exit While
                 chPower += Math.Pow(10, pts(PeakH) / 10)
-                pts(PeakBin(PeakH)) = -200
+                pts(PeakH) = -200
                 PeakH += 1
             End While
             ' A channel is kept only when both edges stop inside the trace rather than running off

@@ -32,4 +32,30 @@ Public Class SamFrequencyTests
         Assert.Equal(-122.7636, Vision.Sam.DecimalFromDegreesMinutesSeconds("-122° 45.816' W"), 4)
         Assert.Equal(37.56133, Vision.Sam.DecimalFromDegreesMinutesSeconds("37° 33.680' N"), 4)
     End Sub
+
+    ' Channel detection of the Trace Monitor's signal list: three signals, each a peak bin 10 dB
+    ' over three bins either side, on a flat floor. Each is found at its peak, and its power is the
+    ' sum of its own bins times span / RBW * 1.128 / points (1.128 here).
+    <Fact>
+    Public Sub ProcessTraceDataFindsEachSignalAtItsPeakWithItsPower()
+        Dim pts(100) As Single
+        For i = 0 To 100
+            pts(i) = -100
+        Next
+        For Each s In {(5, -10.0F), (30, -35.0F), (60, -40.0F)}
+            For i = s.Item1 - 3 To s.Item1 + 3
+                pts(i) = s.Item2 - 10
+            Next
+            pts(s.Item1) = s.Item2
+        Next
+        Dim found = Vision.Sam.ProcessTraceData(pts, 100000000, 101010000, 10000, 10)
+        Assert.Equal(3, found.Length)
+        For Each s In {(0, -10.0, 5), (1, -35.0, 30), (2, -40.0, 60)}
+            Dim c = found(s.Item1)
+            Assert.Equal(CSng(s.Item2), c.Amplitude)
+            Assert.Equal(10 * Math.Log10((10 ^ (s.Item2 / 10) + 6 * 10 ^ ((s.Item2 - 10) / 10)) * 1.128), c.ChannelPower, 3)
+            ' The edges are the floor bins next to the signal.
+            Assert.Equal(CLng(100000000 + 10000 * s.Item3), c.CenterFrequency)
+        Next
+    End Sub
 End Class
