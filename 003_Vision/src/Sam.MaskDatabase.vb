@@ -133,13 +133,14 @@ Partial Module Sam
 
             reader = New SQLiteCommand(sCmd, conn).ExecuteReader()
             While reader.Read()
-                SegCount = CInt(reader.GetValue(2))
+                ' A null SegmentCount or MaskType reads as 0, so the row is listed with no segments.
+                SegCount = If(reader.IsDBNull(2), 0, CInt(reader.GetValue(2)))
                 If SegCount < 0 Then
                     SegCount = 0
                 End If
                 Mask.MaskName = reader.GetValue(1).ToString()
                 Mask.SegCount = SegCount
-                Mask.MaskType = CType(reader.GetValue(3), MaskTypes)
+                Mask.MaskType = If(reader.IsDBNull(3), MaskTypes.Segmented, CType(reader.GetValue(3), MaskTypes))
                 If reader.IsDBNull(4) Then
                     Mask.TraceMask = ""
                 Else
@@ -195,19 +196,20 @@ Partial Module Sam
                         If Not IsDBNull(reader(4 * Index + 6)) Then
                             Mask.Segments(Index).Amplitude = CSng(reader.GetValue(4 * Index + 6)) / 100
                         End If
-                        If Not IsDBNull(reader(89 + Index)) Then
+                        ' A table without the Lower columns loads every segment as an upper limit.
+                        If 89 + Index < reader.FieldCount AndAlso Not IsDBNull(reader(89 + Index)) Then
                             Mask.Segments(Index).Lower = CInt(reader.GetValue(89 + Index)) <> 0
                         End If
                     Next
-                    ' StopFreq is read from column 7, the first segment's stop column, even when
-                    ' there are more segments. The trace path above uses the last segment's Freq2
-                    ' instead.
-                    If Not IsDBNull(reader(5)) Then
-                        Mask.StartFreq = CSng(reader.GetValue(5)) / MHz
-                    End If
-                    If Not IsDBNull(reader(7)) Then
-                        Mask.StopFreq = CSng(reader.GetValue(7)) / MHz
-                    End If
+                End If
+                ' On both paths, start and stop come from columns 5 and 7, as a trace mask keeps its
+                ' range there. StopFreq is therefore the first segment's stop column, even when there
+                ' are more segments.
+                If Not IsDBNull(reader(5)) Then
+                    Mask.StartFreq = CSng(reader.GetValue(5)) / MHz
+                End If
+                If Not IsDBNull(reader(7)) Then
+                    Mask.StopFreq = CSng(reader.GetValue(7)) / MHz
                 End If
                 MaskList.Add(Mask)
             End While

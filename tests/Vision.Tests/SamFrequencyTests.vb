@@ -58,4 +58,32 @@ Public Class SamFrequencyTests
             Assert.Equal(CLng(100000000 + 10000 * s.Item3), c.CenterFrequency)
         Next
     End Sub
+
+    ' The mask list reads every LimitLines row: a segmented mask from a table made before the
+    ' Lower columns, a row with no segment count or type, and a trace mask with its range in Hz.
+    <Fact>
+    Public Sub GetMaskListReadsAnOldTableARowWithNullsAndATraceMask()
+        Dim folder = Path.Combine(Path.GetTempPath(), "masklist-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"),
+             "CREATE TABLE Settings (Version INTEGER)",
+             "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT, StartFreq_1 REAL, StartPwr_1 REAL, StopFreq_1 REAL, StopPwr_1 REAL)",
+             "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, StartFreq_1, StartPwr_1, StopFreq_1, StopPwr_1) VALUES ('Wide', 1, 0, 100000000, -3000, 110000000, -3000)",
+             "INSERT INTO LimitLines (LimitLineName) VALUES ('Blank')",
+             "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1) VALUES ('Shape', 0, 1, '-50,-40,-50', 400000000, 410000000)")
+        Dim before = Vision.My.MySettings.Default.ActiveDBPath
+        Dim masks As List(Of Vision.Sam.MaskDefinition)
+        Try
+            Vision.My.MySettings.Default.ActiveDBPath = folder
+            masks = Vision.Sam.GetMaskList()
+        Finally
+            Vision.My.MySettings.Default.ActiveDBPath = before
+            Directory.Delete(folder, True)
+        End Try
+        Assert.Equal({"Wide", "Blank", "Shape"}, masks.Select(Function(m) m.MaskName).ToArray())
+        Assert.Equal(-30.0F, masks(0).Segments(0).Amplitude)
+        Assert.False(masks(0).Segments(0).Lower)
+        Assert.Equal(0, masks(1).SegCount)
+        Assert.Equal({400.0F, 410.0F}, {masks(2).StartFreq, masks(2).StopFreq})
+    End Sub
 End Class
