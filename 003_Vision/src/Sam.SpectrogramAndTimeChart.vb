@@ -21,14 +21,18 @@ Partial Module Sam
             Dim h As Integer
             Dim GraphH As Integer = GraphBounds.Height
             Dim GraphW As Integer = GraphBounds.Width
+            Dim dBmPerDiv As Integer = 10
+            ' The default is 10 dB per division, capped at 16. The trace and the mask both span ten
+            ' divisions below RefLevel; for example, RefLevel -20 at 10 dB reaches -120.
+            If dBmPerDivision <> -1 Then dBmPerDiv = Math.Min(16, dBmPerDivision)
 
             For x = 0 To Trace.Length - 1
                 ' Multiplying before the integer division keeps the rounding per point: 500 px and
                 ' 11 points put point 3 at GraphLeft + 150.
                 h = GraphLeft + x * GraphW \ (Trace.Length - 1)
-                ' The trace is scaled to 100 dB over the graph height below RefLevel, and each
-                ' point is clamped one pixel inside the frame.
-                v = GraphTop + GraphH * (RefLevel - rVal(Trace(x))) / 100
+                ' The trace is scaled to ten divisions over the graph height below RefLevel, and
+                ' each point is clamped one pixel inside the frame.
+                v = GraphTop + GraphH * (RefLevel - rVal(Trace(x))) / (dBmPerDiv * 10)
                 If v <= GraphTop Then v = GraphTop + 1
                 If v >= GraphTop + GraphH Then v = GraphTop + GraphH - 1
                 If lastv < 999 Then g.DrawLine(MyPen, lasth, lastv, h, v)
@@ -37,11 +41,7 @@ Partial Module Sam
             Next
 
             If Not IsNothing(Mask) Then
-                Dim dBmPerDiv As Integer = 10
-                ' The default is 10 dB per division, capped at 16. RefLevel2 is the level ten
-                ' divisions down at the graph bottom; for example, RefLevel -20 at 10 dB gives
-                ' -120.
-                If dBmPerDivision <> -1 Then dBmPerDiv = Math.Min(16, dBmPerDivision)
+                ' RefLevel2 is the level ten divisions down at the graph bottom.
                 Dim RefLevel2 As Single = RefLevel - dBmPerDiv * 10
 
                 Dim GrayPen As New Pen(Color.Gray)

@@ -59,6 +59,23 @@ Public Class SamFrequencyTests
         Next
     End Sub
 
+    ' A trace added to the preview and its trace mask are drawn to the same dB range: at 8 dB per
+    ' division the graph spans 80 dB, so the -40 dBm mask sits half way down and the -60 dBm trace
+    ' three quarters.
+    <Fact>
+    Public Sub AddATraceDrawsTheTraceToTheMasksDbRange()
+        Vision.Sam.GraphBounds = New Drawing.Rectangle(80, 4, 500, 300)
+        Dim trace = Enumerable.Repeat("-60", 101).ToArray()
+        Dim mask As New Vision.Sam.MaskDefinition With {.MaskType = MaskTypes.TraceMask, .StartFreq = 100, .StopFreq = 110,
+                                                        .TraceMask = String.Join(",", Enumerable.Repeat("-40", 101))}
+        Using bmp As New Drawing.Bitmap(600, 320)
+            Vision.Sam.AddATrace(bmp, trace, 100000000, 110000000, 600, 80, 320, 0, mask, 8)
+            Dim rows = Function(c As Drawing.Color) Enumerable.Range(0, 320).Where(Function(y) bmp.GetPixel(330, y).ToArgb() = c.ToArgb()).ToArray()
+            Assert.Equal({4 + 225}, rows(Drawing.Color.Yellow))
+            Assert.Equal({4 + 150}, rows(Drawing.Color.White))
+        End Using
+    End Sub
+
     ' The mask list reads every LimitLines row: a segmented mask from a table made before the
     ' Lower columns, a row with no segment count or type, and a trace mask with its range in Hz.
     <Fact>
