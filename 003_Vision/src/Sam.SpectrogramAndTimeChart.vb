@@ -56,10 +56,11 @@ Partial Module Sam
                             With Mask.Segments(i)
                                 ' Segment edges in MHz become trace indices: 100 to 200 MHz over
                                 ' 1001 points puts 150 MHz at index 500. A segment is checked only
-                                ' if one end lies inside the trace and a < b.
+                                ' if one end lies inside the trace or it spans the whole trace, and
+                                ' a < b.
                                 a = CInt((.Freq1 - StartMHz) / (StopMHz - StartMHz) * (Trace.Length - 1))
                                 b = CInt((.Freq2 - StartMHz) / (StopMHz - StartMHz) * (Trace.Length - 1))
-                                If (a >= 0 And a < Trace.Length Or b >= 0 And b < Trace.Length) And a < b Then
+                                If (a >= 0 And a < Trace.Length Or b >= 0 And b < Trace.Length Or a < 0 And b >= Trace.Length) And a < b Then
                                     ' The first and last trace points are never tested. A Lower
                                     ' segment is a floor and any other segment is a ceiling; the
                                     ' first violation ends the scan. Nothing here sets Status back

@@ -276,7 +276,7 @@ Partial Module Sam
                             ' to 600.
                             X0 = CLng((Seg.Freq1 - Mfreq1) / (Mfreq2 - Mfreq1) * (TraceData.Length - 1))
                             X1 = CLng((Seg.Freq2 - Mfreq1) / (Mfreq2 - Mfreq1) * (TraceData.Length - 1))
-                            If (X0 >= 0 And X0 < TraceData.Length Or X1 >= 0 And X1 < TraceData.Length) And X0 < X1 Then
+                            If (X0 >= 0 And X0 < TraceData.Length Or X1 >= 0 And X1 < TraceData.Length Or X0 < 0 And X1 >= TraceData.Length) And X0 < X1 Then
                                 ' The first and last bins are never tested.
                                 For i As Long = Math.Max(X0, 1) To Math.Min(X1, TraceData.Length - 2)
                                     ' An upper segment fails when any bin reaches its level. A

@@ -103,4 +103,21 @@ Public Class SamFrequencyTests
         Assert.Equal(0, masks(1).SegCount)
         Assert.Equal({400.0F, 410.0F}, {masks(2).StartFreq, masks(2).StopFreq})
     End Sub
+
+    ' The preview drawings judge a mask segment that runs past both ends of the trace, as the
+    ' monitor's own test does: the -20 dBm spur breaks a -30 dBm limit from 95 to 120 MHz.
+    <Fact>
+    Public Sub PreviewDrawingsJudgeASegmentWiderThanTheTrace()
+        Dim m As New Vision.Sam.MaskDefinition With {.MaskType = MaskTypes.Segmented, .SegCount = 1}
+        ReDim m.Segments(0)
+        m.Segments(0) = New Vision.Sam.Segment With {.Freq1 = 95, .Freq2 = 120, .Amplitude = -30}
+        Dim spur = MonitorUi.MakeTrace(True).Split(","c)
+        Vision.Sam.DrawTrace(spur, 100000000, 110000000, 0, 600, 320, 80, 20, m).Dispose()
+        Assert.False(m.Segments(0).Status)
+        m.Segments(0).Status = True
+        Using bmp As New Drawing.Bitmap(600, 320)
+            Vision.Sam.AddATrace(bmp, spur, 100000000, 110000000, 600, 80, 320, 0, m)
+        End Using
+        Assert.False(m.Segments(0).Status)
+    End Sub
 End Class
