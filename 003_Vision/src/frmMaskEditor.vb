@@ -115,7 +115,8 @@ Public Class frmMaskEditor
             Dim DBdr As SQLite.SQLiteDataReader = New SQLite.SQLiteCommand(sSQL, RefConn).ExecuteReader
             While DBdr.Read
                 Dim lVI As ListViewItem = lvMasks.Items.Add(DBdr.GetString(0))
-                If CInt(DBdr.GetValue(1)) = MaskTypes.Segmented Then
+                ' A null MaskType is listed as segmented, as the mask list load reads it.
+                If IsDBNull(DBdr.GetValue(1)) OrElse CInt(DBdr.GetValue(1)) = MaskTypes.Segmented Then
                     lVI.Group = lvMasks.Groups("lvgSegmented")
                 Else
                     lVI.Group = lvMasks.Groups("lvgTraceMasks")

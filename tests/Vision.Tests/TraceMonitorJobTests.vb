@@ -359,6 +359,14 @@ Public Class TraceMonitorJobTests
         Assert.Equal(100.0F, fromText.Segments(0).Freq1)
         Assert.Equal(-45.5F, fromText.Segments(0).Amplitude)
         Assert.True(fromText.Segments(1).Lower)
+
+        ' A mask row with a null type is listed with the segmented masks.
+        Ui.Rows("BaseStationMonitor.db", "INSERT INTO LimitLines (LimitLineName) VALUES ('Blank')")
+        Try
+            WithMaskEditor(Nothing, Sub(ed) Assert.Equal("lvgSegmented", ed.lvMasks.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Blank").Group.Name))
+        Finally
+            Ui.Rows("BaseStationMonitor.db", "DELETE FROM LimitLines WHERE LimitLineName='Blank'")
+        End Try
     End Sub
 
     ' Base stations are added (with a trace file), renamed (file too) and deleted; groups and
