@@ -461,16 +461,9 @@ Public Class ScannerTests
     ' stored with no segment).
     <Fact>
     Public Sub MaskEditorNewSegmentedMaskAfterATraceMaskHasItsSegment()
-        Dim limit As New Text.StringBuilder("CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY AUTOINCREMENT, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT")
-        For i = 1 To 21
-            limit.AppendFormat(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i)
-        Next
-        For i = 1 To 21
-            limit.AppendFormat(", Lower_{0} REAL", i)
-        Next
         Dim trace As String = MonitorUi.MakeTrace(False)
         Dim db As String = Path.Combine(Folder, "BaseStationMonitor.db")
-        MonitorUi.Exec(db, "CREATE TABLE Settings (Version INTEGER)", "INSERT INTO Settings VALUES (9)", limit.ToString() & ")", "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1, Lower_1) VALUES ('Shape', 0, 1, '" & trace & "', 100000000, 110000000, 0)")
+        MonitorUi.Exec(db, "CREATE TABLE Settings (Version INTEGER)", "INSERT INTO Settings VALUES (9)", MonitorUi.LimitLinesTable(), "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1, Lower_1) VALUES ('Shape', 0, 1, '" & trace & "', 100000000, 110000000, 0)")
         Dim dbPath As String = Vision.My.MySettings.Default.ActiveDBPath
         Vision.My.MySettings.Default.ActiveDBPath = Folder
         Dim answered As New HashSet(Of Form)

@@ -172,8 +172,8 @@ Friend NotInheritable Class MonitorUi
         Return ports
     End Function
 
-    Private Sub MakeDatabase()
-        Directory.CreateDirectory(Db)
+    ''' <summary>The program's LimitLines table: 21 segments and their Lower flags.</summary>
+    Public Shared Function LimitLinesTable() As String
         Dim limit As New StringBuilder("CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY AUTOINCREMENT, LimitLineName TEXT NOT NULL, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT")
         For i = 1 To 21
             limit.AppendFormat(", StartFreq_{0} REAL, StartPwr_{0} REAL, StopFreq_{0} REAL, StopPwr_{0} REAL", i)
@@ -181,10 +181,15 @@ Friend NotInheritable Class MonitorUi
         For i = 1 To 21
             limit.AppendFormat(", Lower_{0} REAL", i)
         Next
+        Return limit.ToString() & ")"
+    End Function
+
+    Private Sub MakeDatabase()
+        Directory.CreateDirectory(Db)
         Const PortCols As String = "(BaseStationName, PortNumber, StartFrequency, StopFrequency, RBW, VBW, ReferenceLevel, RefLevelOffset, TraceCount, LastSweep, LastFail, Status, FailRate, Active, MaskName, TraceMode, Direction, Frequency, Preamp, Averaging, TracePoints, FFT, TimeOut, ChannelDelay, PowerOffset, ViewTop, ViewStep, Antenna, FailCount, AttenuationLevel)"
         Exec(Path.Combine(Db, "BaseStationMonitor.db"),
              "CREATE TABLE BaseStations (ID INTEGER PRIMARY KEY AUTOINCREMENT, BaseStationName TEXT, Description TEXT, Longitude REAL, Latitude REAL, Height REAL, TracesDataBase TEXT, URL TEXT, Contact TEXT, LastFail TEXT, Status INTEGER, GroupName TEXT, Options TEXT, Port INTEGER, ErrorCount INTEGER, OffLine INTEGER)",
-             limit.ToString() & ")",
+             LimitLinesTable(),
              "CREATE TABLE Ports (ID INTEGER PRIMARY KEY AUTOINCREMENT, BaseStationName TEXT, PortNumber INTEGER, StartFrequency REAL, StopFrequency REAL, RBW REAL, VBW REAL, ReferenceLevel REAL, RefLevelOffset REAL, TraceCount INTEGER, LastSweep TEXT, LastFail TEXT, Status INTEGER, FailRate REAL, Active INTEGER, MaskName TEXT, TraceMode INTEGER, Direction INTEGER, Frequency REAL, Preamp INTEGER, Averaging INTEGER, TracePoints INTEGER, FFT INTEGER, TimeOut INTEGER, ChannelDelay INTEGER, PowerOffset REAL, ViewTop REAL, ViewStep REAL, Antenna INTEGER, FailCount INTEGER, AttenuationLevel REAL)",
              "CREATE TABLE Groups (ID INTEGER PRIMARY KEY AUTOINCREMENT, GroupName TEXT)",
              "CREATE TABLE Settings (TimeFrame INTEGER, MaxChannels INTEGER, Ping INTEGER, Version INTEGER, DoAutoCorrect INTEGER)",
