@@ -249,12 +249,16 @@ namespace HfComm
                     this.OnResponseReceived(request);
                 }
             }
-            catch (Exception)
+            catch (Exception ex)
             {
                 // The link is made again for the next request, and the failure goes on to the
-                // caller waiting in DequeueResponse.
+                // caller waiting in DequeueResponse: a read that ran out of time (TimedOut, or
+                // WouldBlock under Mono) as a TimeoutException, which callers tell apart from a
+                // failed link.
                 this.ConnectToServer();
                 this._processingCommand = false;
+                if (ex.InnerException is SocketException se && (se.SocketErrorCode == SocketError.TimedOut || se.SocketErrorCode == SocketError.WouldBlock))
+                    throw new TimeoutException(ex.Message, ex);
                 throw;
             }
             // Every request sent without error is placed on the response queue, including those

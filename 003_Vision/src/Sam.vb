@@ -209,7 +209,7 @@ Partial Friend Module Sam
             ' Timeouts return "" with no dialog. Other failures show a dialog and return
             ' SCPIError, so callers can tell the two cases apart.
             Select Case ex.HResult
-                Case -2146233040 'Timeout exception
+                Case -2146233083 'Timeout exception
                     Return ""
                 Case -2146232800 'System.IO.IOException: Unable to read data from the transport connection:
                     ' Trace polls tolerate transport errors. No dialog is shown until the third

@@ -147,7 +147,7 @@ namespace HfComm.Tests
                 var dropped = new HfTcpEngine(dropping.Address);
                 dropped.ConnectToServer();
 
-                Assert.Throws<IOException>(() => timingOut.DequeueResponse("*IDN?", 300));
+                Assert.Throws<TimeoutException>(() => timingOut.DequeueResponse("*IDN?", 300));
                 Assert.Throws<IOException>(() => dropped.DequeueResponse("*IDN?", 5000));
                 timingOut._tcpClient.Close();
                 dropped._tcpClient.Close();

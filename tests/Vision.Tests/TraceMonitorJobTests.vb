@@ -36,6 +36,22 @@ Public Class TraceMonitorJobTests
         Assert.False(IsDBNull(Ui.Scalar("BaseStationMonitor.db", "SELECT Options FROM BaseStations WHERE BaseStationName='Alpha'")))
     End Sub
 
+    ' A monitor that does not answer a query (the simulator's options, while its Options box is
+    ' empty) gives an empty reply and no connection-failure message.
+    <Fact>
+    Public Sub OptionsQuery_ToASilentMonitorGivesAnEmptyReplyWithoutAMessage()
+        Dim silent As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        silent.Start()
+        Try
+            Dim before = Ui.Answers.Messages.Count
+            Dim url = "127.0.0.1:" & CType(silent.LocalEndpoint, Net.IPEndPoint).Port
+            Assert.Equal("", Ui.Run(Function() Sam.SendSCPI("system:options?", url, 300)))
+            Assert.Equal(before, Ui.Answers.Messages.Count)
+        Finally
+            silent.Stop()
+        End Try
+    End Sub
+
     ' A station row without a URL is left out of the list, also after a complete row.
     <Fact>
     Public Sub OpenDatabase_LeavesOutAStationWithoutUrl()
