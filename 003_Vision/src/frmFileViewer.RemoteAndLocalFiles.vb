@@ -423,7 +423,8 @@ Partial Public Class frmFileViewer
         Next
         LocalFolder = DownloadSelected()
 
-        ' DownloadSelected returns "" on cancel, so nothing below runs in that case.
+        ' DownloadSelected returns "" on cancel or with no monitor folder chosen, so nothing below
+        ' runs in that case.
         If Directory.Exists(LocalFolder) Then
             If boolLockRemoteDelete = False AndAlso MsgBox("Files have been downloaded." & vbCr & "Delete from remote instrumnent?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DeleteRemoteFolderAndFiles()
@@ -474,7 +475,7 @@ Partial Public Class frmFileViewer
 
         fbd.SelectedPath = strTimeStamped
         fbd.ShowNewFolderButton = True
-        If fbd.ShowDialog(Me) = DialogResult.OK Then
+        If fbd.ShowDialog(Me) = DialogResult.OK AndAlso Not IsNothing(treeRemoteFolders.SelectedNode) Then
             If Not Directory.Exists(fbd.SelectedPath) Then
                 Directory.CreateDirectory(fbd.SelectedPath)
             End If

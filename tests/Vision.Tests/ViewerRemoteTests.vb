@@ -91,6 +91,15 @@ Public Class ViewerRemoteTests
         fv.treeRemoteFolders.SelectedNode = node
     End Sub
 
+    ''' <summary>Closes the next folder dialog with OK, keeping the folder it offers.</summary>
+    Private Shared Sub AnswerFolderOk(answers As DialogAnswers)
+        answers.Add(Function(f)
+                        If Not f.GetType().FullName.Contains("CommonDialog") Then Return False
+                        DialogAnswers.AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                        Return True
+                    End Function)
+    End Sub
+
     Private Shared Function Listed(fv As frmFileViewer) As String()
         Return fv.lvRSMFileList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(n) n).ToArray()
     End Function
@@ -144,11 +153,7 @@ Public Class ViewerRemoteTests
         ViewerFileTests.WithViewer(
             Sub(fv, answers)
                 OpenFolder(fv)
-                answers.Add(Function(f)
-                                If Not f.GetType().FullName.Contains("CommonDialog") Then Return False
-                                DialogAnswers.AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                                Return True
-                            End Function)
+                AnswerFolderOk(answers)
                 answers.AddMessage("No")
                 fv.bttnDownloadAndConvert.PerformClick()
                 Dim local As String = fv.txtLocalFolder.Text
@@ -167,6 +172,20 @@ Public Class ViewerRemoteTests
                 Finally
                     Directory.Delete(local, True)
                 End Try
+            End Sub)
+    End Sub
+
+    ' Download pressed before the monitor's folders are listed, so with no folder chosen, and the
+    ' folder dialog closed with OK, downloads nothing and shows no error.
+    <Fact>
+    Public Sub DownloadWithNoMonitorFolderChosenDoesNothing()
+        ViewerFileTests.WithViewer(
+            Sub(fv, answers)
+                fv.comboFileLocation.SelectedIndex = Sam.FileModes.RemoteRSM
+                Assert.Null(fv.treeRemoteFolders.SelectedNode)
+                AnswerFolderOk(answers)
+                fv.bttnDownloadRMS.PerformClick()
+                Assert.Empty(answers.Messages)
             End Sub)
     End Sub
 
