@@ -1651,7 +1651,7 @@ Public Class frmScriptRunner
                 Case "MONITOR.ATTENUATION"
                     MyRSM.Attenuation = Parm
                 Case "MONITOR.AUDIOMUTE"
-                    MyRSM.AudioMute = Parm = "ON" OrElse MyRSM.AudioMute = (Parm = "TRUE") OrElse dp <> 0
+                    MyRSM.AudioMute = Parm = "ON" OrElse Parm = "TRUE" OrElse dp <> 0
                 Case "MONITOR.AVERAGECOUNT"
                     MyRSM.AverageCount = CInt(dp)
                 Case "MONITOR.BWRATIO"
@@ -1694,7 +1694,7 @@ Public Class frmScriptRunner
                 Case "MONITOR.SWEEPMODE"
                     MyRSM.SweepMode = Parm
                 Case "MONITOR.SWEEPING"
-                    MyRSM.Sweeping = Parm = "ON" OrElse MyRSM.AudioMute = (Parm = "TRUE") OrElse dp <> 0
+                    MyRSM.Sweeping = Parm = "ON" OrElse Parm = "TRUE" OrElse dp <> 0
                 Case "MONITOR.TRACEMODE"
                     MyRSM.TraceMode = Parm
                 Case "MONITOR.URL"

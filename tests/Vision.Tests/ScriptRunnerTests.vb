@@ -112,6 +112,39 @@ Public Class ScriptRunnerTests
         Assert.Equal({"SENSE:FREQUENCY:CENTER 433.92 MHZ", "SENSE:FREQUENCY:CENTER?", "*IDN?"}, heard.ToArray)
     End Sub
 
+    ' MONITOR.AUDIOMUTE and MONITOR.SWEEPING are set by ON, TRUE or a nonzero number and cleared
+    ' by anything else: OFF while mute was off set both.
+    <Fact>
+    Public Sub MonitorOnOffSettingsFollowTheValue()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim heard As New List(Of String)
+        Dim server As New Threading.Thread(
+            Sub()
+                Using c = listener.AcceptTcpClient(), r As New IO.StreamReader(c.GetStream())
+                    Dim line As String = r.ReadLine()
+                    While line IsNot Nothing
+                        SyncLock heard
+                            heard.Add(line)
+                        End SyncLock
+                        line = r.ReadLine()
+                    End While
+                End Using
+            End Sub) With {.IsBackground = True}
+        server.Start()
+
+        Dim out() As String = Run(
+            "MONITOR.URL = 127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port,
+            "MONITOR.AUDIOMUTE = OFF",
+            "OUTPUT MONITOR.AUDIOMUTE",
+            "MONITOR.SWEEPING = OFF",
+            "MONITOR.SWEEPING = ON")
+        Threading.SpinWait.SpinUntil(Function() heard.Count >= 2, 5000)
+        listener.Stop()
+        Assert.Equal({"FALSE"}, out)
+        Assert.Equal({":INITiate:CONTinuous OFF", ":INITiate:CONTinuous ON"}, heard.ToArray)
+    End Sub
+
     ' Edit > Find and Replace opens the search dialog on the editor: Find Next selects the next
     ' whole word, Replace changes the one after it, Replace All the rest.
     <Fact>
