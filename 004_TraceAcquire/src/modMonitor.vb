@@ -525,7 +525,7 @@ Module modMonitor
                         For X = 1 To Math.Min(tMask.Length - 1, TraceData.Length - 2)
                             If Single.TryParse(tMask(X).Replace(".", SystemDot), NumberStyles.Any, ci, Amp) AndAlso Single.TryParse(TraceData(X).Replace(".", SystemDot), NumberStyles.Any, ci, TraceValue) Then
                                 LinePen.Color = Color.White
-                                MaskFreq = Mask.StartFreq + ((Mask.StopFreq - Mask.StartFreq) * X) \ (tMask.Length - 1)
+                                MaskFreq = Mask.StartFreq + ((Mask.StopFreq - Mask.StartFreq) * X) / (tMask.Length - 1)
                                 XPos = CInt(MinX + ((MaskFreq - SweepStart) / (SweepStop - SweepStart)) * MaxX)
                                 YPos = MinY + (MaxY * (RefLevel - Single.Parse(tMask(X).Replace(".", SystemDot))) / 100)
                                 If YPos <= MinY Then YPos = MinY + 1

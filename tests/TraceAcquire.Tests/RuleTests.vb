@@ -34,6 +34,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub MaskPreview_TraceMaskViolationIsFilledWhereItIs()
+        ' 301 points over 100..103 MHz; the trace breaks the -60 dBm mask at points 140..160.
+        Dim trace = Enumerable.Range(0, 301).Select(Function(i) If(i >= 140 AndAlso i <= 160, "-50", "-80")).ToArray()
+        Dim mask As New MaskDefinition("Trace", MaskTypes.TraceMask, String.Join(",", Enumerable.Repeat("-60", 301)), 100, 103, 0, {})
+        Using image = DrawTrace(trace, 100000000, 103000000, 0, 300, 212, mask, "")
+            Dim fill = image.GetPixel(145, 165)                            ' point 145, below both lines
+            Assert.True(fill.R > 30 AndAlso fill.G < 10, fill.ToString())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Sweep_SkipsMonitorsHeldByAnotherMachineButTakesBackItsOwn()
         Using inst As New FakeInstrument()
             Using folder As New VisionFolder(inst.Url)
