@@ -126,7 +126,7 @@ Partial Public Class frmVisionMonitor
                         Case "AutoClear"
                             'Set auto remove traces to : Optional
                             If Boolean.TryParse([Optional], boolRetVal) Then
-                                Me.chkRemoveStaleTraces.Checked = boolRetVal
+                                CheckaBox(Me.chkRemoveStaleTraces, boolRetVal)
                             End If
 
                             'Return string
@@ -135,11 +135,11 @@ Partial Public Class frmVisionMonitor
                         Case "AutoArchive"
 
                             If Boolean.TryParse([Optional], boolRetVal) Then
-                                Me.comboArchiveMode.SelectedIndex = If(boolRetVal, 1, 0) '0 for manual, 1 for auto
+                                SetComboBox(Me.comboArchiveMode, If(boolRetVal, 1, 0)) '0 for manual, 1 for auto
                             End If
 
                             'Return integer
-                            strRetVal = comboArchiveMode.SelectedIndex.ToString
+                            strRetVal = GetComboBoxIndex(Me.comboArchiveMode).ToString
 
 
                         Case "ArchivePeriod"

@@ -403,6 +403,29 @@ Public Class JobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Pipe_SetsAutoClearAndAutoArchiveOnTheWindowsThread()
+        Using folder As New VisionFolder(), form As New frmVisionMonitor()
+            form.Show()                                           ' Load starts the pipe server
+            Dim changedOn As New List(Of Integer)
+            AddHandler form.chkRemoveStaleTraces.CheckedChanged, Sub() changedOn.Add(Thread.CurrentThread.ManagedThreadId)
+            AddHandler form.comboArchiveMode.SelectedIndexChanged, Sub() changedOn.Add(Thread.CurrentThread.ManagedThreadId)
+            Dim answers As New List(Of String)
+            For Each query In {"AutoClear", "AutoArchive"}
+                Dim answer = Tasks.Task.Run(Function() Ask(query, "True"))
+                While Not answer.Wait(10)
+                    Application.DoEvents()
+                End While
+                answers.Add(answer.Result)
+            Next
+            Assert.Equal({"True", "1"}, answers)
+            Assert.Equal({Thread.CurrentThread.ManagedThreadId, Thread.CurrentThread.ManagedThreadId}, changedOn)
+
+            SetOn(form, "StopListening", True)
+            Ask("DatabaseName", "")
+        End Using
+    End Sub
+
     ''' <summary>Presses Yes or OK on each modal window while Action runs (message boxes, folder dialog).</summary>
     Private Shared Sub AnsweringYes(action As Action)
         Dim answered As New HashSet(Of Form)
