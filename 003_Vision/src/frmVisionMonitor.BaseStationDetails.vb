@@ -175,36 +175,39 @@ Partial Public Class frmVisionMonitor
                                         ' and the sweep counts at y 42.
                                         g.DrawRectangle(BlackPen, 1, 25, BarWidth + 1, 14)
 
-                                        'set colors based on %
-                                        Dim FailRate As Single = SQLReader.GetValue(4)
-                                        ' The stored value is a fail rate. Under 10% is green,
-                                        ' under 35% is dark goldenrod, and anything higher is red.
-                                        If FailRate < 0.1 Then
-                                            BarBrush = New SolidBrush(Color.Green)
-                                            passTextBrush = New SolidBrush(Color.Green)
-                                        ElseIf FailRate < 0.35 Then
-                                            BarBrush = New SolidBrush(Color.DarkGoldenrod)
-                                            passTextBrush = New SolidBrush(Color.DarkGoldenrod)
-                                        Else
-                                            BarBrush = New SolidBrush(Color.Red)
-                                            passTextBrush = New SolidBrush(Color.Red)
-                                        End If
+                                        ' A null fail rate draws no bar and no counts, as in the thin layouts.
+                                        If Not SQLReader.IsDBNull(4) Then
+                                            'set colors based on %
+                                            Dim FailRate As Single = SQLReader.GetValue(4)
+                                            ' The stored value is a fail rate. Under 10% is green,
+                                            ' under 35% is dark goldenrod, and anything higher is red.
+                                            If FailRate < 0.1 Then
+                                                BarBrush = New SolidBrush(Color.Green)
+                                                passTextBrush = New SolidBrush(Color.Green)
+                                            ElseIf FailRate < 0.35 Then
+                                                BarBrush = New SolidBrush(Color.DarkGoldenrod)
+                                                passTextBrush = New SolidBrush(Color.DarkGoldenrod)
+                                            Else
+                                                BarBrush = New SolidBrush(Color.Red)
+                                                passTextBrush = New SolidBrush(Color.Red)
+                                            End If
 
-                                        ' The filled length is the pass share of the bar. BarWidth
-                                        ' 84 with a fail rate of 0.25 fills 63 pixels.
-                                        g.FillRectangle(BarBrush, 2, 26, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 13)
-                                        g.DrawString(caPercent(1 - FailRate, 0), FontSweeps16, passTextBrush, 30, 2, passStringFormat)
+                                            ' The filled length is the pass share of the bar. BarWidth
+                                            ' 84 with a fail rate of 0.25 fills 63 pixels.
+                                            g.FillRectangle(BarBrush, 2, 26, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 13)
+                                            g.DrawString(caPercent(1 - FailRate, 0), FontSweeps16, passTextBrush, 30, 2, passStringFormat)
 
-                                        Sweeps = SQLReader.GetValue(2)
-                                        ' Assigning to an Integer rounds the product. 200 sweeps
-                                        ' at a 0.25 fail rate gives 150, shown as "150/200".
-                                        Dim passCount As Integer = (1 - FailRate) * Sweeps
-                                        ' Counts of 10000 or more switch to the 9-point font so
-                                        ' the longer text fits.
-                                        If Sweeps < 10000 Then
-                                            g.DrawString(passCount.ToString & "/" & Sweeps.ToString, FontSweeps10, passTextBrush, 30, 42, passStringFormat)
-                                        Else
-                                            g.DrawString(passCount.ToString & "/" & Sweeps.ToString, FontSweeps9, passTextBrush, 30, 42, passStringFormat)
+                                            Sweeps = SQLReader.GetValue(2)
+                                            ' Assigning to an Integer rounds the product. 200 sweeps
+                                            ' at a 0.25 fail rate gives 150, shown as "150/200".
+                                            Dim passCount As Integer = (1 - FailRate) * Sweeps
+                                            ' Counts of 10000 or more switch to the 9-point font so
+                                            ' the longer text fits.
+                                            If Sweeps < 10000 Then
+                                                g.DrawString(passCount.ToString & "/" & Sweeps.ToString, FontSweeps10, passTextBrush, 30, 42, passStringFormat)
+                                            Else
+                                                g.DrawString(passCount.ToString & "/" & Sweeps.ToString, FontSweeps9, passTextBrush, 30, 42, passStringFormat)
+                                            End If
                                         End If
 
                                         passTextBrush.Dispose()
@@ -273,7 +276,8 @@ Partial Public Class frmVisionMonitor
                                             BarBrush = New SolidBrush(Color.Red)
                                         End If
 
-                                        g.FillRectangle(BarBrush, 2, 2, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 8)
+                                        ' A null fail rate draws no bar, as in the layout above.
+                                        If Not SQLReader.IsDBNull(4) Then g.FillRectangle(BarBrush, 2, 2, CInt(BarWidth * (1 - CSng(SQLReader.GetValue(4)))), 8)
 
                                     End If
 

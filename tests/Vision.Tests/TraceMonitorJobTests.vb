@@ -89,6 +89,36 @@ Public Class TraceMonitorJobTests
         Assert.Equal("", status())
     End Sub
 
+    ' A port whose fail rate is null gets no bar, in the many-channel and the one-channel layout;
+    ' the station's next port is still drawn and the refresh reports no failed read.
+    <Fact>
+    Public Sub RefreshOfTheBars_DrawsNoBarForANullFailRate()
+        Dim folder = Path.Combine(Ui.Root, "nullrate")
+        Dim file = Path.Combine(folder, "BaseStationMonitor.db")
+        Directory.CreateDirectory(folder)
+        IO.File.Copy(Path.Combine(Ui.Db, "BaseStationMonitor.db"), file, True)
+        MonitorUi.Exec(file, "UPDATE Ports SET FailRate=NULL WHERE BaseStationName='Alpha' AND PortNumber=1", "UPDATE Settings SET MaxChannels=18")
+        Dim shown As New List(Of String)
+        Ui.Run(Sub()
+                   Try
+                       Vision.My.MySettings.Default.ActiveDBPath = folder
+                       Ui.Monitor.LoadAllTraces(True)
+                       CallOn(Ui.Monitor, "LoadBaseStationDetails")
+                       shown.Add(Ui.Monitor.lblStatus.Text)
+                       shown.Add(CType(Ui.Monitor.blvBaseStations.Items(0).SubItems(2).Tag, Sam.ChannelInfo).PassRate.ToString(CultureInfo.InvariantCulture))
+                       MonitorUi.Exec(file, "DELETE FROM Ports WHERE PortNumber=2", "UPDATE Settings SET MaxChannels=1")
+                       Ui.Monitor.LoadAllTraces(True)
+                       CallOn(Ui.Monitor, "LoadBaseStationDetails")
+                       shown.Add(Ui.Monitor.lblStatus.Text)
+                   Finally
+                       Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
+                       Ui.Monitor.LoadAllTraces(True)
+                   End Try
+               End Sub)
+        Ui.Settle()
+        Assert.Equal({"Database location: " & folder, "1", "Database location: " & folder}, shown)
+    End Sub
+
     ' A click on a channel loads its sweep parameters and draws trace, spectrogram and time chart.
     <Fact>
     Public Sub ChannelClick_LoadsParametersAndDrawsTheThreeViews()
