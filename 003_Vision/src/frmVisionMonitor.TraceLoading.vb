@@ -91,6 +91,11 @@ Partial Public Class frmVisionMonitor
                     rdr.Close()
                 Catch ex As Exception
                     Console.WriteLine("{0} - {1}", MethodBase.GetCurrentMethod(), ex.Message)
+                    ' The load ends here (no Groups table in an older database), but the
+                    ' connection is closed and the timer runs again.
+                    db.Close()
+                    ShutDown = False
+                    TimerMonitor.Start()
                     Exit Sub
                 End Try
 

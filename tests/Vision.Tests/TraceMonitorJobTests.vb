@@ -73,6 +73,28 @@ Public Class TraceMonitorJobTests
         Assert.Equal({"Alpha", "Beta"}, names)
     End Sub
 
+    ' A database without a Groups table (an older one) ends the load, but the monitor timer runs
+    ' again after it.
+    <Fact>
+    Public Sub OpenDatabase_WithoutGroupsRestartsTheTimer()
+        Dim folder = Path.Combine(Ui.Root, "nogroups")
+        Directory.CreateDirectory(folder)
+        IO.File.Copy(Path.Combine(Ui.Db, "BaseStationMonitor.db"), Path.Combine(folder, "BaseStationMonitor.db"), True)
+        MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"), "DROP TABLE Groups")
+        Dim loaded = Ui.Run(Function()
+                                Try
+                                    Vision.My.MySettings.Default.ActiveDBPath = folder
+                                    Ui.Monitor.LoadAllTraces(True)
+                                    Return Ui.Monitor.TimerMonitor.Enabled
+                                Finally
+                                    Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
+                                    Ui.Monitor.LoadAllTraces(True)
+                                End Try
+                            End Function)
+        Ui.Settle()
+        Assert.True(loaded)
+    End Sub
+
     ' A refresh whose ports read fails says so in the status bar; the next good refresh clears it.
     <Fact>
     Public Sub RefreshOfTheBars_ShowsAFailedPortsRead()
