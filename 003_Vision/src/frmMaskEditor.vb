@@ -1049,12 +1049,16 @@ Public Class frmMaskEditor
             RefCmd.Parameters.AddWithValue("@MaskName", MaskName)
             If CurrentMask.MaskType = MaskTypes.TraceMask Then RefCmd.Parameters.AddWithValue("@TraceMask", CurrentMask.TraceMask)
         End If
-        ' A failed write is only logged to the console. The saved banner below is shown either
-        ' way.
+        ' A failed write (or a database that would not open) is reported and the mask stays
+        ' changed, so it is offered for saving again; the saved banner below is not shown.
         Try
             RefCmd.ExecuteNonQuery()
         Catch ex As Exception
             Console.WriteLine("{0} - {1}", System.Reflection.MethodBase.GetCurrentMethod, ex.Message)
+            RefConn.Close()
+            boolMaskChanged = True
+            MsgBox("Failed to save the mask to the current database." & vbCrLf & "Mask not saved!", MsgBoxStyle.Critical, "Vision Mask Editor")
+            Exit Sub
         End Try
         RefConn.Close()
         boolMaskChanged = False

@@ -437,6 +437,30 @@ Public Class TraceMonitorJobTests
         End Try
     End Sub
 
+    ' A mask save that cannot reach the database says so, shows no saved banner and keeps the mask
+    ' changed, so closing the editor offers to save it again.
+    <Fact>
+    Public Sub MaskEditor_AFailedSaveIsReportedAndTheMaskStaysChanged()
+        Dim before = Ui.Answers.Messages.Count
+        Ui.Answers.AddMessage("OK")
+        Ui.Answers.AddMessage("No")
+        Dim banner As String = Nothing
+        WithMaskEditor("Wide", Sub(ed)
+                                   Try
+                                       Vision.My.MySettings.Default.ActiveDBPath = Path.Combine(Ui.Root, "gone")
+                                       ed.bttnSaveMask.PerformClick()
+                                   Finally
+                                       Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
+                                   End Try
+                                   banner = ed.lblSaveMessage.Text
+                               End Sub)
+        Dim shown = Ui.Answers.Messages.Skip(before).ToList()
+        Assert.NotEqual("Mask saved to database", banner)
+        Assert.Equal(2, shown.Count)
+        Assert.Contains("Mask not saved", shown(0))
+        Assert.Contains("has changed", shown(1))
+    End Sub
+
     ' Base stations are added (with a trace file), renamed (file too) and deleted; groups and
     ' channel delays are kept in the database.
     <Fact>
