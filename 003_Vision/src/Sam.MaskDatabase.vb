@@ -102,8 +102,8 @@ Partial Module Sam
             Dim cmdSelect As New SQLiteCommand("SELECT MaskName FROM Ports WHERE BaseStationName=@MonitorName AND PortNumber=" & Channel.ToString, conn)
             cmdSelect.Parameters.AddWithValue("@MonitorName", MonitorName)
             Dim reader As SQLiteDataReader = cmdSelect.ExecuteReader()
-            ' A channel with no matching port gives "".
-            If reader.Read() Then
+            ' A channel with no matching port or no mask name gives "".
+            If reader.Read() AndAlso Not reader.IsDBNull(0) Then
                 MaskName = reader.GetString(0)
             End If
             reader.Close()
@@ -221,7 +221,8 @@ Partial Module Sam
 
     ''' <summary>
     ''' Returns the raw TraceMask text of the mask assigned to the channel. Returns "" if the port,
-    ''' its mask name or the mask row is not found.
+    ''' its mask name or the mask row is not found, or the mask has no TraceMask text (a segmented
+    ''' mask kept in its segment columns).
     ''' </summary>
     Public Function LoadTraceMaskFromDB(ByVal MonitorName As String, ByVal Channel As Integer) As String
         Dim conn As New SQLiteConnection(), cmdSQL As New SQLiteCommand
@@ -237,12 +238,12 @@ Partial Module Sam
             cmdSQL.Parameters.AddWithValue("@MonitorName", MonitorName)
             reader = cmdSQL.ExecuteReader()
             If reader.Read() Then
-                Dim MaskName As String = reader.GetString(0)
+                Dim MaskName As String = If(reader.IsDBNull(0), "", reader.GetString(0))
                 reader.Close()
                 cmdSQL = New SQLiteCommand("SELECT TraceMask FROM LimitLines WHERE LimitLineName=@MaskName", conn)
                 cmdSQL.Parameters.AddWithValue("@MaskName", MaskName)
                 reader = cmdSQL.ExecuteReader()
-                If reader.Read() Then
+                If reader.Read() AndAlso Not reader.IsDBNull(0) Then
                     TraceMask = reader.GetString(0)
                 End If
                 reader.Close()

@@ -80,6 +80,27 @@ Public Class SamFrequencyTests
     ' Lower columns, a row with no segment count or type, and a trace mask with its range in Hz.
     <Fact>
     Public Sub GetMaskListReadsAnOldTableARowWithNullsAndATraceMask()
+        Dim masks = OnMaskDb(Function() Vision.Sam.GetMaskList())
+        Assert.Equal({"Wide", "Blank", "Shape"}, masks.Select(Function(m) m.MaskName).ToArray())
+        Assert.Equal(-30.0F, masks(0).Segments(0).Amplitude)
+        Assert.False(masks(0).Segments(0).Lower)
+        Assert.Equal(0, masks(1).SegCount)
+        Assert.Equal({400.0F, 410.0F}, {masks(2).StartFreq, masks(2).StopFreq})
+    End Sub
+
+    ' A channel's trace mask text: the segmented mask stored in its columns has no TraceMask, and a
+    ' port with no mask name has no mask; each gives "", as a port with no row does.
+    <Fact>
+    Public Sub LoadTraceMaskFromDBGivesEmptyForASegmentedMaskOrNoMaskName()
+        Dim got = OnMaskDb(Function() {Vision.Sam.LoadTraceMaskFromDB("Hill", 1), Vision.Sam.LoadTraceMaskFromDB("Hill", 2),
+                                       Vision.Sam.LoadTraceMaskFromDB("Hill", 3), Vision.Sam.GetMaskNameFromDB("Hill", 2)})
+        Assert.Equal({"", "", "-50,-40,-50", ""}, got)
+    End Sub
+
+    ' Runs read on a monitor database whose LimitLines holds a segmented mask from a table made
+    ' before the Lower columns, a row with no segment count or type, and a trace mask with its
+    ' range in Hz; station Hill's ports 1 to 3 use the first, no mask and the last.
+    Private Shared Function OnMaskDb(Of T)(read As Func(Of T)) As T
         Dim folder = Path.Combine(Path.GetTempPath(), "masklist-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"),
@@ -87,22 +108,18 @@ Public Class SamFrequencyTests
              "CREATE TABLE LimitLines (ID INTEGER PRIMARY KEY, LimitLineName TEXT, SegmentCount INTEGER, MaskType INTEGER, TraceMask TEXT, StartFreq_1 REAL, StartPwr_1 REAL, StopFreq_1 REAL, StopPwr_1 REAL)",
              "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, StartFreq_1, StartPwr_1, StopFreq_1, StopPwr_1) VALUES ('Wide', 1, 0, 100000000, -3000, 110000000, -3000)",
              "INSERT INTO LimitLines (LimitLineName) VALUES ('Blank')",
-             "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1) VALUES ('Shape', 0, 1, '-50,-40,-50', 400000000, 410000000)")
+             "INSERT INTO LimitLines (LimitLineName, SegmentCount, MaskType, TraceMask, StartFreq_1, StopFreq_1) VALUES ('Shape', 0, 1, '-50,-40,-50', 400000000, 410000000)",
+             "CREATE TABLE Ports (BaseStationName TEXT, PortNumber INTEGER, MaskName TEXT)",
+             "INSERT INTO Ports VALUES ('Hill', 1, 'Wide'), ('Hill', 2, NULL), ('Hill', 3, 'Shape')")
         Dim before = Vision.My.MySettings.Default.ActiveDBPath
-        Dim masks As List(Of Vision.Sam.MaskDefinition)
         Try
             Vision.My.MySettings.Default.ActiveDBPath = folder
-            masks = Vision.Sam.GetMaskList()
+            Return read()
         Finally
             Vision.My.MySettings.Default.ActiveDBPath = before
             Directory.Delete(folder, True)
         End Try
-        Assert.Equal({"Wide", "Blank", "Shape"}, masks.Select(Function(m) m.MaskName).ToArray())
-        Assert.Equal(-30.0F, masks(0).Segments(0).Amplitude)
-        Assert.False(masks(0).Segments(0).Lower)
-        Assert.Equal(0, masks(1).SegCount)
-        Assert.Equal({400.0F, 410.0F}, {masks(2).StartFreq, masks(2).StopFreq})
-    End Sub
+    End Function
 
     ' The preview drawings judge a mask segment that runs past both ends of the trace, as the
     ' monitor's own test does: the -20 dBm spur breaks a -30 dBm limit from 95 to 120 MHz.
