@@ -143,6 +143,7 @@ Partial Public Class frmCreateDB
             End If
             If Answer = MsgBoxResult.Yes Then
                 blvBaseStations.Items.Clear()
+                blvChannels.Items.Clear()
                 MonitorList = Nothing
             End If
             blvBaseStations.BeginUpdate()

@@ -197,26 +197,28 @@ Public Class DbCreatorTests
                                   "Hill,Tower,38.6,-90.2,10.0.0.1,North",
                                   "Vale,Mast,38.5,-90.3,10.0.0.2,South,ops"})
         Dim frm = NewCreator()
-        ' The import dialog is answered as a user would: header row skipped, columns in file order.
-        Using answer As New Windows.Forms.Timer With {.Interval = 150}
-            AddHandler answer.Tick, Sub()
-                                        Dim d = Application.OpenForms.OfType(Of frmImportBS)().FirstOrDefault(Function(f) f.Modal)
-                                        If d Is Nothing Then Return
-                                        answer.Stop()
-                                        GetOn(d, "chksSkipLineOne").Checked = True
-                                        Dim columns = {d.cmboCol1, d.cmboCol2, d.cmboCol3, d.cmboCol4, d.cmboCol5, d.cmboCol6, d.cmboCol7}
-                                        For i = 0 To 6
-                                            columns(i).SelectedIndex = i
-                                        Next
-                                        CType(GetOn(d, "bttnImport"), Button).PerformClick()
-                                    End Sub
-            answer.Start()
-            Assert.Equal(DialogResult.OK, Run(frm, "ImportBaseStations", list, ","))
-        End Using
+        Assert.Equal(DialogResult.OK, Import(frm, list))
         Dim monitors = CType(Field(frm, "MonitorList").GetValue(frm), frmCreateDB.ProbeInfo())
         Assert.Equal({"Hill", "Vale"}, monitors.Select(Function(m) m.Name).ToArray())
         Assert.Equal({"North", "South"}, monitors.Select(Function(m) m.GroupName).ToArray())
         Assert.Equal({"", "ops"}, monitors.Select(Function(m) m.Contact).ToArray())
+    End Sub
+
+    ' Import replacing the station list while a station's channels are shown: picking a new
+    ' station shows it with no channels, and the new stations have none.
+    <Fact>
+    Public Sub StationsImportedToReplaceTheListHaveNoChannels()
+        Dim frm = LoadDefinition(WriteDefinition(Definition()))
+        Dim stations = CType(Member(frm, "blvBaseStations"), BetterListView)
+        stations.Items(0).Selected = True
+        Dim list As String = Path.Combine(Folder, "sites.lst")
+        File.WriteAllLines(list, {"Name,Description,Latitude,Longitude,Host,Group,Contact", "Hill,Tower,38.6,-90.2,10.0.0.1,North,ops"})
+        DbUtilitiesTests.Answer("Yes", Sub() Import(frm, list))
+        stations.Items(0).Selected = True
+        Assert.Empty(CType(Member(frm, "blvChannels"), BetterListView).Items)
+        Dim monitors = CType(Field(frm, "MonitorList").GetValue(frm), frmCreateDB.ProbeInfo())
+        Assert.Equal("Hill", monitors.Single().Name)
+        Assert.Null(monitors.Single().Channels)
     End Sub
 
     ' A segmented mask that has no segments yet is stored with the other masks.
@@ -306,6 +308,26 @@ Public Class DbCreatorTests
             Assert.Equal({-20.5F, 1.25F, 12.5F}, {c.RefLevel, c.RefLevelOffset, c.AttenuationLevel})
         Next
     End Sub
+
+    ' Import (Load from List), its dialog answered as a user would: header row skipped, columns in
+    ' file order.
+    Private Shared Function Import(frm As frmCreateDB, list As String) As Object
+        Using answer As New Windows.Forms.Timer With {.Interval = 150}
+            AddHandler answer.Tick, Sub()
+                                        Dim d = Application.OpenForms.OfType(Of frmImportBS)().FirstOrDefault(Function(f) f.Modal)
+                                        If d Is Nothing Then Return
+                                        answer.Stop()
+                                        GetOn(d, "chksSkipLineOne").Checked = True
+                                        Dim columns = {d.cmboCol1, d.cmboCol2, d.cmboCol3, d.cmboCol4, d.cmboCol5, d.cmboCol6, d.cmboCol7}
+                                        For i = 0 To 6
+                                            columns(i).SelectedIndex = i
+                                        Next
+                                        CType(GetOn(d, "bttnImport"), Button).PerformClick()
+                                    End Sub
+            answer.Start()
+            Return Run(frm, "ImportBaseStations", list, ",")
+        End Using
+    End Function
 
     Private Shared Sub AssertSameMonitors(want As frmCreateDB.ProbeInfo(), got As frmCreateDB.ProbeInfo(), withModel As Boolean)
         Assert.Equal(want.Length, got.Length)
