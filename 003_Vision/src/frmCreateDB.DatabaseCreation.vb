@@ -45,6 +45,7 @@ Partial Public Class frmCreateDB
         blvChannels.Items.Clear()
         blvmasks.Items.Clear()
         blvMaskData.Items.Clear()
+        MonitorList = Nothing
 
         'Add Base Station parameters
         cmd = New SQLiteCommand("Select * FROM BaseStations", con)

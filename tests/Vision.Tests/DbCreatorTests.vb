@@ -221,6 +221,22 @@ Public Class DbCreatorTests
         Assert.Null(monitors.Single().Channels)
     End Sub
 
+    ' "Load from database" after a definition was loaded: a station with a null contact and no
+    ' ports is loaded so, not with the contact and channels of the station first in the list before.
+    <Fact>
+    Public Sub LoadFromDatabaseKeepsNothingOfTheListBefore()
+        Dim out As String = Path.Combine(Folder, "db")
+        CreateDatabase(out)
+        Dim main As String = Path.Combine(out, "BaseStationMonitor.db")
+        MonitorUi.Exec(main, "UPDATE BaseStations SET Contact=NULL WHERE BaseStationName='North Site'", "DELETE FROM Ports WHERE BaseStationName='North Site'")
+        Dim frm = LoadDefinition(WriteDefinition(Definition()))
+        Run(frm, "OpenMDB4Definition", main)
+        Dim north = CType(Field(frm, "MonitorList").GetValue(frm), frmCreateDB.ProbeInfo())(0)
+        Assert.Equal("North Site", north.Name)
+        Assert.Null(north.Contact)
+        Assert.Null(north.Channels)
+    End Sub
+
     ' A segmented mask that has no segments yet is stored with the other masks.
     <Fact>
     Public Sub SegmentedMaskWithNoSegmentsIsStoredWithTheOthers()
