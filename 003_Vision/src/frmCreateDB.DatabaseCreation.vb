@@ -166,7 +166,7 @@ Partial Public Class frmCreateDB
                             If LLReader.IsDBNull(4) = False Then
                                 MaskData &= LLReader.GetString(4) & ","  'Get the trace mask
                             Else
-                                MaskData &= " ,"
+                                MaskData &= ","
                             End If
                             'Get the limit line data values
                             If LLReader.FieldCount > 100 Then

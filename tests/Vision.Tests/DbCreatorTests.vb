@@ -188,6 +188,20 @@ Public Class DbCreatorTests
         Assert.Equal(1, Member(frm, "blvmasks").Items.Count)
     End Sub
 
+    ' A database the Creator made, loaded back ("Load from database") and created again: its
+    ' segmented mask (stored in the segment columns, with no TraceMask) is written as it was.
+    <Fact>
+    Public Sub CreatedDatabaseLoadedBackCreatesAgainWithItsMask()
+        Dim out As String = Path.Combine(Folder, "db")
+        CreateDatabase(out)
+        Dim frm = NewCreator()
+        Run(frm, "OpenMDB4Definition", Path.Combine(out, "BaseStationMonitor.db"))
+        Dim again As String = Path.Combine(Folder, "again")
+        CreateDatabase(frm, again)
+        Assert.Equal("2,750.0,-60.0", Scalar(Path.Combine(again, "BaseStationMonitor.db"),
+                                             "SELECT SegmentCount || ',' || StartFreq_2 || ',' || StopPwr_2 FROM LimitLines WHERE LimitLineName='LTE700'"))
+    End Sub
+
     ' Import (Load from List) of a list with a header row where one station lacks its last field:
     ' each station keeps its own fields.
     <Fact>
