@@ -266,8 +266,8 @@ Partial Public Class frmVisionMonitor
 
                     chkActive.Checked = reader.GetValue(14)
 
-                    Dim maskName As String = reader.GetString(15)
-                    ' When the stored mask name is not in the list, the first entry is used.
+                    Dim maskName As String = If(reader.IsDBNull(15), "", reader.GetString(15))
+                    ' When the stored mask name is null or not in the list, the first entry is used.
                     comboMaskList.SelectedIndex = comboMaskList.FindStringExact(maskName)
                     If comboMaskList.SelectedIndex = -1 Then comboMaskList.SelectedIndex = 0
 

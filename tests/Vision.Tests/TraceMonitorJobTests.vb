@@ -271,6 +271,18 @@ Public Class TraceMonitorJobTests
                            End Function)
         Assert.Equal({0, 1}, modes)
     End Sub
+    ' A channel whose port has no mask name (NULL) opens with the mask list's first entry.
+    <Fact>
+    Public Sub ChannelDetails_OfAPortWithANullMaskNameShowTheFirstMask()
+        MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET MaskName=NULL WHERE BaseStationName='Alpha' AND PortNumber=1")
+        Try
+            Ui.ClickChannel(0, 1)
+            Assert.Equal(0, Ui.Run(Function() Ui.Monitor.comboMaskList.SelectedIndex))
+        Finally
+            MonitorUi.Exec(Path.Combine(Ui.Db, "BaseStationMonitor.db"), "UPDATE Ports SET MaskName='Wide' WHERE BaseStationName='Alpha' AND PortNumber=1")
+        End Try
+    End Sub
+
     ' A channel's details copied from the Edit menu are pasted into another channel.
     <Fact>
     Public Sub CopiedChannelDetails_ArePastedIntoAnotherChannel()
