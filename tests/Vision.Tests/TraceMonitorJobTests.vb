@@ -52,24 +52,32 @@ Public Class TraceMonitorJobTests
         End Try
     End Sub
 
+    ' Loads a copy of the test database, changed by the given SQL, into the Trace Monitor, reads
+    ' the form with read (given the copy's folder), and loads the test database again.
+    Private Function LoadChangedCopy(Of T)(name As String, read As Func(Of String, T), ParamArray sql() As String) As T
+        Dim folder = Path.Combine(Ui.Root, name)
+        Directory.CreateDirectory(folder)
+        IO.File.Copy(Path.Combine(Ui.Db, "BaseStationMonitor.db"), Path.Combine(folder, "BaseStationMonitor.db"), True)
+        MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"), sql)
+        Dim result = Ui.Run(Function()
+                                Try
+                                    Vision.My.MySettings.Default.ActiveDBPath = folder
+                                    Ui.Monitor.LoadAllTraces(True)
+                                    Return read(folder)
+                                Finally
+                                    Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
+                                    Ui.Monitor.LoadAllTraces(True)
+                                End Try
+                            End Function)
+        Ui.Settle()
+        Return result
+    End Function
+
     ' A station row without a URL is left out of the list, also after a complete row.
     <Fact>
     Public Sub OpenDatabase_LeavesOutAStationWithoutUrl()
-        Dim folder = Path.Combine(Ui.Root, "nourl")
-        Directory.CreateDirectory(folder)
-        IO.File.Copy(Path.Combine(Ui.Db, "BaseStationMonitor.db"), Path.Combine(folder, "BaseStationMonitor.db"), True)
-        MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"), "INSERT INTO BaseStations (BaseStationName, Latitude, Longitude, TracesDataBase, URL, LastFail, Status) VALUES ('Delta', 51, 0, 'Delta.db', NULL, '2000-01-01', 1)")
-        Dim names = Ui.Run(Function()
-                               Try
-                                   Vision.My.MySettings.Default.ActiveDBPath = folder
-                                   Ui.Monitor.LoadAllTraces(True)
-                                   Return Ui.Monitor.blvBaseStations.Items.Select(Function(i) i.Text).ToArray()
-                               Finally
-                                   Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
-                                   Ui.Monitor.LoadAllTraces(True)
-                               End Try
-                           End Function)
-        Ui.Settle()
+        Dim names = LoadChangedCopy("nourl", Function(folder) Ui.Monitor.blvBaseStations.Items.Select(Function(i) i.Text).ToArray(),
+                                    "INSERT INTO BaseStations (BaseStationName, Latitude, Longitude, TracesDataBase, URL, LastFail, Status) VALUES ('Delta', 51, 0, 'Delta.db', NULL, '2000-01-01', 1)")
         Assert.Equal({"Alpha", "Beta"}, names)
     End Sub
 
@@ -77,22 +85,7 @@ Public Class TraceMonitorJobTests
     ' again after it.
     <Fact>
     Public Sub OpenDatabase_WithoutGroupsRestartsTheTimer()
-        Dim folder = Path.Combine(Ui.Root, "nogroups")
-        Directory.CreateDirectory(folder)
-        IO.File.Copy(Path.Combine(Ui.Db, "BaseStationMonitor.db"), Path.Combine(folder, "BaseStationMonitor.db"), True)
-        MonitorUi.Exec(Path.Combine(folder, "BaseStationMonitor.db"), "DROP TABLE Groups")
-        Dim loaded = Ui.Run(Function()
-                                Try
-                                    Vision.My.MySettings.Default.ActiveDBPath = folder
-                                    Ui.Monitor.LoadAllTraces(True)
-                                    Return Ui.Monitor.TimerMonitor.Enabled
-                                Finally
-                                    Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
-                                    Ui.Monitor.LoadAllTraces(True)
-                                End Try
-                            End Function)
-        Ui.Settle()
-        Assert.True(loaded)
+        Assert.True(LoadChangedCopy("nogroups", Function(folder) Ui.Monitor.TimerMonitor.Enabled, "DROP TABLE Groups"))
     End Sub
 
     ' A refresh whose ports read fails says so in the status bar; the next good refresh clears it.
@@ -115,29 +108,18 @@ Public Class TraceMonitorJobTests
     ' the station's next port is still drawn and the refresh reports no failed read.
     <Fact>
     Public Sub RefreshOfTheBars_DrawsNoBarForANullFailRate()
+        Dim shown = LoadChangedCopy("nullrate", Function(copy)
+                                                    Dim read As New List(Of String)
+                                                    CallOn(Ui.Monitor, "LoadBaseStationDetails")
+                                                    read.Add(Ui.Monitor.lblStatus.Text)
+                                                    read.Add(CType(Ui.Monitor.blvBaseStations.Items(0).SubItems(2).Tag, Sam.ChannelInfo).PassRate.ToString(CultureInfo.InvariantCulture))
+                                                    MonitorUi.Exec(Path.Combine(copy, "BaseStationMonitor.db"), "DELETE FROM Ports WHERE PortNumber=2", "UPDATE Settings SET MaxChannels=1")
+                                                    Ui.Monitor.LoadAllTraces(True)
+                                                    CallOn(Ui.Monitor, "LoadBaseStationDetails")
+                                                    read.Add(Ui.Monitor.lblStatus.Text)
+                                                    Return read
+                                                End Function, "UPDATE Ports SET FailRate=NULL WHERE BaseStationName='Alpha' AND PortNumber=1", "UPDATE Settings SET MaxChannels=18")
         Dim folder = Path.Combine(Ui.Root, "nullrate")
-        Dim file = Path.Combine(folder, "BaseStationMonitor.db")
-        Directory.CreateDirectory(folder)
-        IO.File.Copy(Path.Combine(Ui.Db, "BaseStationMonitor.db"), file, True)
-        MonitorUi.Exec(file, "UPDATE Ports SET FailRate=NULL WHERE BaseStationName='Alpha' AND PortNumber=1", "UPDATE Settings SET MaxChannels=18")
-        Dim shown As New List(Of String)
-        Ui.Run(Sub()
-                   Try
-                       Vision.My.MySettings.Default.ActiveDBPath = folder
-                       Ui.Monitor.LoadAllTraces(True)
-                       CallOn(Ui.Monitor, "LoadBaseStationDetails")
-                       shown.Add(Ui.Monitor.lblStatus.Text)
-                       shown.Add(CType(Ui.Monitor.blvBaseStations.Items(0).SubItems(2).Tag, Sam.ChannelInfo).PassRate.ToString(CultureInfo.InvariantCulture))
-                       MonitorUi.Exec(file, "DELETE FROM Ports WHERE PortNumber=2", "UPDATE Settings SET MaxChannels=1")
-                       Ui.Monitor.LoadAllTraces(True)
-                       CallOn(Ui.Monitor, "LoadBaseStationDetails")
-                       shown.Add(Ui.Monitor.lblStatus.Text)
-                   Finally
-                       Vision.My.MySettings.Default.ActiveDBPath = Ui.Db
-                       Ui.Monitor.LoadAllTraces(True)
-                   End Try
-               End Sub)
-        Ui.Settle()
         Assert.Equal({"Database location: " & folder, "1", "Database location: " & folder}, shown)
     End Sub
 
